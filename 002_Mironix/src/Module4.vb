@@ -1,0 +1,61 @@
+Module Module4
+
+    Private Declare Function OpenProcess Lib "kernel32" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
+    Private Declare Function GetExitCodeProcess Lib "kernel32" (ByVal hProcess As Integer, ByRef lpExitCode As Integer) As Integer
+
+    Private Const PROCESS_QUERY_INFORMATION As Short = &H400S
+    Private Const STATUS_PENDING As Integer = &H103
+
+    Public Function ShellandWait(ByRef ExeFullPath As String, Optional ByRef TimeOutValue As Integer = 0) As Boolean
+
+        On Error GoTo ErrorHandler
+
+
+        Dim ProcessID As Integer
+        Dim hProcess As Integer
+        Dim ExitCode As Integer
+        Dim StartOre As Integer
+        Dim EndTime As Integer
+        Dim OverMidnight As Boolean
+        Dim ProcessName As String
+
+        StartOre = Timer
+        ProcessName = ExeFullPath
+
+
+        If TimeOutValue > 0 Then
+            EndTime = StartOre + TimeOutValue
+            ' Wrap the deadline past midnight, since Timer restarts at zero: starting at 86000
+            ' with a 1000-second timeout gives EndTime 1000.
+            If EndTime >= 86400 Then
+                EndTime -= 86400
+                OverMidnight = True
+            End If
+        End If
+
+        ProcessID = Shell(ProcessName, vbMinimizedNoFocus)
+
+        hProcess = OpenProcess(PROCESS_QUERY_INFORMATION, False, ProcessID)
+
+        ' La funzione GetExitCodeProcess(handle, exitcode) permette di sapere se
+        ' il processo è ancora in esecuzione:
+        '       se exitCode = STILL_ACTIVE (ovvero 259) allora è ancora in esecuzione. 
+        '       In caso sia terminato allora exitCode = exit code del programma
+        Do
+            GetExitCodeProcess(hProcess, ExitCode)
+            ' DoEvents keeps the form responsive while polling.
+            System.Windows.Forms.Application.DoEvents()
+            If TimeOutValue And Timer > EndTime Then If OverMidnight Then If Timer = 0 Then Exit Do Else Exit Do
+        Loop Until ExitCode <> STATUS_PENDING
+
+        ' True means only that the program started; its exit code is not returned.
+        ShellandWait = True
+
+        Exit Function
+' Any runtime error, such as Shell failing to start the program, lands here and returns False.
+ErrorHandler:
+        ShellandWait = False
+
+    End Function
+
+End Module

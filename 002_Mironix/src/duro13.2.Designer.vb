@@ -1,0 +1,51 @@
+Partial Class duro13
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Label15 As System.Windows.Forms.Label
+    Public WithEvents Label45 As System.Windows.Forms.Label
+    Public WithEvents Label44 As System.Windows.Forms.Label
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Label43 As System.Windows.Forms.Label
+    Public WithEvents Label49 As System.Windows.Forms.Label
+    Public WithEvents Text3 As System.Windows.Forms.TextBox
+    Public WithEvents Text4 As System.Windows.Forms.TextBox
+    Public WithEvents Text6 As System.Windows.Forms.TextBox
+    Public WithEvents Text7 As System.Windows.Forms.TextBox
+    Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+    Public WithEvents _SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents Text8 As System.Windows.Forms.TextBox
+    Public WithEvents Text11 As System.Windows.Forms.TextBox
+    Public WithEvents Text14 As System.Windows.Forms.TextBox
+    Public WithEvents Text25 As System.Windows.Forms.TextBox
+    Public WithEvents Text48 As System.Windows.Forms.TextBox
+    Public WithEvents Text15 As System.Windows.Forms.TextBox
+    Public WithEvents Text49 As System.Windows.Forms.TextBox
+    Public WithEvents Text43 As System.Windows.Forms.TextBox
+    Public WithEvents Text42 As System.Windows.Forms.TextBox
+    Public WithEvents Command7 As System.Windows.Forms.Button
+    Public WithEvents Command6 As System.Windows.Forms.Button
+    Public WithEvents Text2 As System.Windows.Forms.TextBox
+    Public WithEvents TEXT29 As TextBox
+    Public WithEvents Label59 As Label
+    Public WithEvents Text30 As TextBox
+    Public WithEvents Label60 As Label
+    Public WithEvents Label61 As Label
+    Public WithEvents Label62 As Label
+    Public WithEvents Label63 As Label
+    Public WithEvents Label64 As Label
+    Public WithEvents Label65 As Label
+    Public WithEvents Text47 As TextBox
+    Public WithEvents Text57 As TextBox
+    Public WithEvents Text58 As TextBox
+    Public WithEvents Text59 As TextBox
+    Public WithEvents Label66 As Label
+    Public WithEvents Label70 As Label
+    Public WithEvents Text60 As TextBox
+    Public WithEvents Text64 As TextBox
+    Public WithEvents Label67 As Label
+    Public WithEvents Label68 As Label
+    Public WithEvents Text61 As TextBox
+    Public WithEvents Text62 As TextBox
+    Public WithEvents Label57 As Label
+End Class
