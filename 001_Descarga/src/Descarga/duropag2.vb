@@ -47,6 +47,8 @@ Partial Friend Class duropag2
 
   Private Sub ResizeControls()
     If WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+    ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+    If m_ControlPositions Is Nothing Then Exit Sub
     Dim i As Short
     Dim ctl As System.Windows.Forms.Control
     Dim X_ratio As Single
