@@ -19,7 +19,7 @@ Module Module4
         Dim OverMidnight As Boolean
         Dim ProcessName As String
 
-        StartOre = Timer
+        StartOre = DateAndTime.Timer
         ProcessName = ExeFullPath
 
 
@@ -45,7 +45,7 @@ Module Module4
             GetExitCodeProcess(hProcess, ExitCode)
             ' DoEvents keeps the form responsive while polling.
             System.Windows.Forms.Application.DoEvents()
-            If TimeOutValue And Timer > EndTime Then If OverMidnight Then If Timer = 0 Then Exit Do Else Exit Do
+            If TimeOutValue And DateAndTime.Timer > EndTime Then If OverMidnight Then If DateAndTime.Timer = 0 Then Exit Do Else Exit Do
         Loop Until ExitCode <> STATUS_PENDING
 
         ' True means only that the program started; its exit code is not returned.

@@ -1,0 +1,22 @@
+' Makes the program folder a test runs in: a fresh folder with the files the program ships, made the current one.
+Public Module Carpetas
+    Public ReadOnly Binarios As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "bin"))
+
+    ' A fresh program folder named after the test, with the shipped data files; PATH5.TXT names it as the data folder too.
+    Public Function Preparar(nombre As String) As String
+        Dim prog = Path.Combine(Path.GetTempPath(), "pruebas-mironix", nombre)
+        If Directory.Exists(prog) Then Directory.Delete(prog, True)
+        Directory.CreateDirectory(prog)
+        For Each archivo In Directory.GetFiles(Binarios)
+            Select Case Path.GetExtension(archivo).ToLowerInvariant()
+                Case ".exe", ".dll", ".pdb", ".config", ".so", ".xml"
+                Case Else
+                    File.Copy(archivo, Path.Combine(prog, Path.GetFileName(archivo)))
+            End Select
+        Next
+        File.WriteAllText(Path.Combine(prog, "PATH5.TXT"), """" & prog & "\""" & vbCrLf)
+        ChDir(prog)
+        Dialogos.Iniciar()
+        Return prog & "/"
+    End Function
+End Module
