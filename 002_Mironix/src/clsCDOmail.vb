@@ -1,0 +1,74 @@
+Imports MailKit.Net.Smtp
+Imports MailKit.Security
+Imports MimeKit
+
+' Sends one mail by SMTP (MailKit) and tells the form how it went through its events, before Enviar_Backup returns.
+Public Class clsCDOmail
+    Public servidor As String = ""
+    Public puerto As Integer = 25
+    Public UseAuntentificacion As Boolean
+    Public ssl As Boolean
+    Public Usuario As String = ""
+    Public PassWord As String = ""
+    Public Asunto As String = ""
+    ' One file path, or the receipt's files as the forms write them: the path without extension twice, then its
+    ' length in three digits ("C:\r\a" & "C:\r\a" & "006"): the first is the .xml, the second the .pdf.
+    Public Adjunto As String = ""
+    Public de As String = ""
+    ' One address or several, separated by ";" or ",".
+    Public para As String = ""
+    Public Mensaje As String = ""
+
+    Public Event EnvioCompleto()
+    ' The server refused the sender, a recipient or the message.
+    Public Event EnvioIncompleto()
+    Public Event Error_Renamed(ByRef Descripcion As String, ByRef Numero As Object)
+
+    Public Sub Enviar_Backup()
+        Try
+            Dim correo As New MimeMessage()
+            correo.From.Add(MailboxAddress.Parse(de))
+            For Each destino As String In para.Split({";"c, ","c}, StringSplitOptions.RemoveEmptyEntries)
+                If Trim(destino) <> "" Then correo.To.Add(MailboxAddress.Parse(Trim(destino)))
+            Next
+            correo.Subject = Asunto
+            Dim cuerpo As New BodyBuilder()
+            cuerpo.TextBody = Mensaje
+            For Each archivo As String In Archivos()
+                cuerpo.Attachments.Add(archivo.Replace("\", "/"))
+            Next
+            correo.Body = cuerpo.ToMessageBody()
+            Using cliente As New SmtpClient()
+                ' SSL on port 465 is SSL from the connection on; on other ports the session is raised to TLS.
+                Dim seguridad As SecureSocketOptions = SecureSocketOptions.None
+                If ssl Then seguridad = If(puerto = 465, SecureSocketOptions.SslOnConnect, SecureSocketOptions.StartTls)
+                cliente.Connect(servidor, puerto, seguridad)
+                If UseAuntentificacion Then cliente.Authenticate(Usuario, PassWord)
+                cliente.Send(correo)
+                cliente.Disconnect(True)
+            End Using
+        Catch ex As SmtpCommandException
+            RaiseEvent EnvioIncompleto()
+            Exit Sub
+        Catch ex As Exception
+            Dim descripcion As String = ex.Message
+            Dim numero As Object = Err.Number
+            RaiseEvent Error_Renamed(descripcion, numero)
+            Exit Sub
+        End Try
+        RaiseEvent EnvioCompleto()
+    End Sub
+
+    Private Function Archivos() As List(Of String)
+        Dim lista As New List(Of String)
+        If Adjunto = "" Then Return lista
+        Dim largo As Integer
+        If Adjunto.Length > 3 AndAlso Integer.TryParse(Right(Adjunto, 3), largo) AndAlso largo > 0 AndAlso Adjunto.Length = 2 * largo + 3 Then
+            lista.Add(Left(Adjunto, largo) & ".xml")
+            lista.Add(Mid(Adjunto, largo + 1, largo) & ".pdf")
+        Else
+            lista.Add(Adjunto)
+        End If
+        Return lista
+    End Function
+End Class
