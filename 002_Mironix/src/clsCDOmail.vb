@@ -1,7 +1,3 @@
-Imports MailKit.Net.Smtp
-Imports MailKit.Security
-Imports MimeKit
-
 ' Sends one mail by SMTP (MailKit) and tells the form how it went through its events, before Enviar_Backup returns.
 Public Class clsCDOmail
     Public servidor As String = ""
@@ -26,28 +22,28 @@ Public Class clsCDOmail
 
     Public Sub Enviar_Backup()
         Try
-            Dim correo As New MimeMessage()
-            correo.From.Add(MailboxAddress.Parse(de))
+            Dim correo As New MimeKit.MimeMessage()
+            correo.From.Add(MimeKit.MailboxAddress.Parse(de))
             For Each destino As String In para.Split({";"c, ","c}, StringSplitOptions.RemoveEmptyEntries)
-                If Trim(destino) <> "" Then correo.To.Add(MailboxAddress.Parse(Trim(destino)))
+                If Trim(destino) <> "" Then correo.To.Add(MimeKit.MailboxAddress.Parse(Trim(destino)))
             Next
             correo.Subject = Asunto
-            Dim cuerpo As New BodyBuilder()
+            Dim cuerpo As New MimeKit.BodyBuilder()
             cuerpo.TextBody = Mensaje
             For Each archivo As String In Archivos()
                 cuerpo.Attachments.Add(archivo.Replace("\", "/"))
             Next
             correo.Body = cuerpo.ToMessageBody()
-            Using cliente As New SmtpClient()
+            Using cliente As New MailKit.Net.Smtp.SmtpClient()
                 ' SSL on port 465 is SSL from the connection on; on other ports the session is raised to TLS.
-                Dim seguridad As SecureSocketOptions = SecureSocketOptions.None
-                If ssl Then seguridad = If(puerto = 465, SecureSocketOptions.SslOnConnect, SecureSocketOptions.StartTls)
+                Dim seguridad As MailKit.Security.SecureSocketOptions = MailKit.Security.SecureSocketOptions.None
+                If ssl Then seguridad = If(puerto = 465, MailKit.Security.SecureSocketOptions.SslOnConnect, MailKit.Security.SecureSocketOptions.StartTls)
                 cliente.Connect(servidor, puerto, seguridad)
                 If UseAuntentificacion Then cliente.Authenticate(Usuario, PassWord)
                 cliente.Send(correo)
                 cliente.Disconnect(True)
             End Using
-        Catch ex As SmtpCommandException
+        Catch ex As MailKit.Net.Smtp.SmtpCommandException
             RaiseEvent EnvioIncompleto()
             Exit Sub
         Catch ex As Exception
