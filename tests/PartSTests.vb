@@ -66,11 +66,12 @@ Public Class PartSTests
     End Sub
 
     ' The SUA lookups as the forms send them: SQL with quoted values, and a Command with '?' parameters; a Date
-    ' comes out as the forms cut it (dd/MM/yyyy), a missing value as DBNull, no rows as EOF and BOF.
+    ' comes out as the forms cut it (dd/MM/yyyy), a missing value as DBNull, no rows as EOF and BOF; text compares as in
+    ' Jet, without regard to case.
     <Test>
     Public Sub M58_ConsultasDeSuaDanSusFilas()
         Dim prog = Carpetas.Preparar("M58sua")
-        Dim mdb = SuaPrueba.Crear(prog & "sua\",
+        SuaPrueba.Crear(prog & "sua\",
             "INSERT INTO PATRON VALUES ('Y5410001101','O''HARA SA','CALLE 1','MERIDA','OHA010101AAA','3')",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','01234567890','11','2025-03-15',2,NULL,NULL,NULL,'')",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','01234567890','02','2025-01-06',0,315.04,NULL,NULL,'')",
@@ -78,7 +79,7 @@ Public Class PartSTests
         Dim cn As New ADODB.Connection
         cn.Open("PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" & prog & "sua\sua.mdb; Jet OLEDB:Database Password=x")
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from PATRON where REG_PAT = '" & "Y5410001101" & "'", cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from PATRON where REG_PAT = 'y5410001101'", cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Assert.AreEqual("O'HARA SA", rs.Fields("NOM_PAT").Value)
         rs.Close()
         Dim cmd As New ADODB.Command
