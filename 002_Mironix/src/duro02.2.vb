@@ -37,7 +37,7 @@ Partial Public Class duro02
                 Exit Sub
         End Select
 
-        If Right(F, 2) < "00" Or Right(F, 2) > "25" Then
+        If Strings.Right(F, 2) < "00" Or Strings.Right(F, 2) > "25" Then
             FileClose()
             Exit Sub
         End If
@@ -51,7 +51,7 @@ Partial Public Class duro02
         For k = 1 To A
             ' Str gives a leading space for positive numbers. Removing it turns 3 into "3", so the
             ' file is FEDIA3.TXT.
-            sDir = Right(Str(k), Len(Str(k)) - 1)
+            sDir = Strings.Right(Str(k), Len(Str(k)) - 1)
             ' The year record is day 01 and month 01 plus the four-digit year. For example, 2024
             ' gives "01012024", written at the start of each FEDIA file.
             fil2 = "0101" & F  '01 01 97 el año es ultimos dos bytes
@@ -65,39 +65,39 @@ Partial Public Class duro02
         ' The table suffix is the last two digits of the year, so 2024 copies tar124.txt from the
         ' program folder into La400. When A is zero the loop never runs and fil2 keeps its eight
         ' spaces.
-        If Dir(CarpetaActual & "\tar1" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\tar1" & Right(fil2, 2) & ".txt", La400.Text & "tar1" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\tar1" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\tar1" & Strings.Right(fil2, 2) & ".txt", La400.Text & "tar1" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\tar2" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\tar2" & Right(fil2, 2) & ".txt", La400.Text & "tar2" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\tar2" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\tar2" & Strings.Right(fil2, 2) & ".txt", La400.Text & "tar2" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\tar3" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\tar3" & Right(fil2, 2) & ".txt", La400.Text & "tar3" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\tar3" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\tar3" & Strings.Right(fil2, 2) & ".txt", La400.Text & "tar3" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\seg1" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg1" & Right(fil2, 2) & ".txt", La400.Text & "seg1" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\seg1" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\seg1" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg1" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\seg2" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg2" & Right(fil2, 2) & ".txt", La400.Text & "seg2" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\seg2" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\seg2" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg2" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\seg3" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg3" & Right(fil2, 2) & ".txt", La400.Text & "seg3" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\seg3" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\seg3" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg3" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\seg4" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg4" & Right(fil2, 2) & ".txt", La400.Text & "seg4" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\seg4" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\seg4" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg4" & Strings.Right(fil2, 2) & ".txt")
         End If
 
-        If Dir(CarpetaActual & "\min1" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\min1" & Right(fil2, 2) & ".txt", La400.Text & "min1" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\min1" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\min1" & Strings.Right(fil2, 2) & ".txt", La400.Text & "min1" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\min2" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\min2" & Right(fil2, 2) & ".txt", La400.Text & "min2" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\min2" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\min2" & Strings.Right(fil2, 2) & ".txt", La400.Text & "min2" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\iss" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\iss" & Right(fil2, 2) & ".txt", La400.Text & "iss" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\iss" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\iss" & Strings.Right(fil2, 2) & ".txt", La400.Text & "iss" & Strings.Right(fil2, 2) & ".txt")
         End If
-        If Dir(CarpetaActual & "\UMA" & Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\UMA" & Right(fil2, 2) & ".txt", La400.Text & "UMA" & Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\UMA" & Strings.Right(fil2, 2) & ".txt") <> "" Then
+            FSO.copyfile(CarpetaActual & "\UMA" & Strings.Right(fil2, 2) & ".txt", La400.Text & "UMA" & Strings.Right(fil2, 2) & ".txt")
         End If
     End Sub
 
@@ -176,19 +176,19 @@ Partial Public Class duro02
         ListBox1.Items.Clear()
         ' La400 ends in a backslash. For "C:\NOM\EMP1\", z is "C:\NOM\EMP1", X becomes "EMP1" (the
         ' text after the last backslash), fil2 is "C:\NOM" and y is "C:\NOM\".
-        z = Left(La400.Text, Len(La400.Text) - 1)
+        z = Strings.Left(La400.Text, Len(La400.Text) - 1)
         For i = 1 To Len(z)
-            If Mid(z, i, 1) = "\" Then X = Right(z, Len(z) - i)
+            If Mid(z, i, 1) = "\" Then X = Strings.Right(z, Len(z) - i)
         Next
-        fil2 = Left(z, Len(z) - Len(X) - 1)
-        y = Left(z, Len(z) - Len(X))
+        fil2 = Strings.Left(z, Len(z) - Len(X) - 1)
+        y = Strings.Left(z, Len(z) - Len(X))
         ' Listado de Archivos en un Subdirectorio
         On Error GoTo 6020
         For Each carpeta As String In IO.Directory.GetDirectories(y)
             ' Mid skips the parent path and its backslash, so "C:\NOM\EMP2" is listed as "EMP2".
             ' Label34 ends up holding the parent path.
             ListBox1.Items.Add(Mid(carpeta, Len(fil2) + 2, Len(carpeta) - Len(fil2)))
-            Label34.Text = Left(carpeta, Len(fil2))
+            Label34.Text = Strings.Left(carpeta, Len(fil2))
         Next
         For i = 0 To ListBox1.Items.Count - 1
             If ListBox1.Items(i) = X Then
@@ -288,10 +288,10 @@ Partial Public Class duro02
         For m = 1 To Val(por)
 160:
             cve = Str(m)
-            cve = Right(cve, Len(cve) - 1)
+            cve = Strings.Right(cve, Len(cve) - 1)
             ' The number is right-aligned in two characters, so 7 becomes " 7". Only the last two
             ' characters are kept.
-            cia = Right("  " & cve, 2) ' cia toma MODA 255
+            cia = Strings.Right("  " & cve, 2) ' cia toma MODA 255
 
             ' MODA 170 NOTA : LOS ARCHIVOS DE FEDIA Y CIA DEBEN DE EXISTIR EN EL autoexec
             'variante hay que proporcionar un disco llamado fedia excluyente  para todos los errores
@@ -307,10 +307,10 @@ Partial Public Class duro02
             FileClose(1)
 
             ' Entries whose name starts with dots or spaces are left out of the list.
-            If Left(nom, 5) = "....." Then GoTo 210
-            If Left(nom, 5) = "     " Then GoTo 210
+            If Strings.Left(nom, 5) = "....." Then GoTo 210
+            If Strings.Left(nom, 5) = "     " Then GoTo 210
 
-            List1.Items.Add(cia & "   " & Left(nom, 45)) 'MODA 210
+            List1.Items.Add(cia & "   " & Strings.Left(nom, 45)) 'MODA 210
 210:
         Next m
         For m = 0 To List1.Items.Count - 1
@@ -344,15 +344,15 @@ Partial Public Class duro02
         With List1
             If .SelectedIndex > -1 Then
                 c3 = .SelectedIndex
-                h = Val(Left(List1.Items(c3), 2))
+                h = Val(Strings.Left(List1.Items(c3), 2))
                 ' Lines without a leading company number, such as the help text, give 0 and are
                 ' ignored.
                 If Val(h) < 1 Then Exit Sub
                 Pref = Str(CDbl(h))
-                Pref = Right(Pref, Len(Pref) - 1)
-                Pref = Right("0" & Pref, 2) 'debe llenar
-                If Left(Pref, 1) = "0" Or Left(Pref, 1) = " " Then
-                    Pref = Right(Pref, 1)
+                Pref = Strings.Right(Pref, Len(Pref) - 1)
+                Pref = Strings.Right("0" & Pref, 2) 'debe llenar
+                If Strings.Left(Pref, 1) = "0" Or Strings.Left(Pref, 1) = " " Then
+                    Pref = Strings.Right(Pref, 1)
                 End If
 
                 If Val(Pref) < 10 Then

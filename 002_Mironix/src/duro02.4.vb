@@ -9,7 +9,7 @@ Partial Class duro02
     ''' with a path separator. Every step reuses file number 1, so each FileClose has to run before
     ''' the next FileOpen.
     ''' </summary>
-    Private Sub DALRAVIA()
+    Private Sub RAMON()
 ' Holds the eight colour values read back from COLOR.TXT.
 Dim dee, di, dat, THED, THED2, THED3, THED4, scrad As Double
 Dim A1, A2, A3, A4, A5, A6 As String

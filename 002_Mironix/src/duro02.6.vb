@@ -162,6 +162,24 @@ Fin:
         Public FontSize As Single
     End Structure
 
+    Private m_ControlPositions() As ControlPositionType
+
+    ' Stores each control's original position, size and font size.
+    Private Sub SaveSizes()
+        ReDim m_ControlPositions(Me.Controls.Count)
+        Dim i As Short = 1
+        For Each ctlTemp As Control In Me.Controls
+            With m_ControlPositions(i)
+                .Left_Renamed = CSng(ctlTemp.Left)
+                .Top_Renamed = CSng(ctlTemp.Top)
+                .Width_Renamed = CSng(ctlTemp.Width)
+                .Height_Renamed = CSng(ctlTemp.Height)
+                .FontSize = CSng(ctlTemp.Font.SizeInPoints)
+            End With
+            i = i + 1
+        Next ctlTemp
+    End Sub
+
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
 

@@ -332,118 +332,11 @@ FIN:
         update1()
     End Sub
 
-    Private Sub update1()
-        ' Re-runs the load handler to refresh the form after a dialog closes.
-        Call duro05_load1(Me, New System.EventArgs())
-    End Sub
-
     Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem4.Click
         duro39.ShowDialog()
         duro39.Close()
         update1()
     End Sub
 
-    Private Sub RESPA1()
-        Dim B, C, D As Object
-        Dim E As String
-        Dim AN, AO As String
-        Dim Linea60 As String = Space(600)
-        Dim BY, BY1 As Object
-        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, AO)
-        FileClose(1)
-        FileOpen(1, La400.Text & "FEDIA" & AO & ".TXT", OpenMode.Input)
-        Input(1, AN)
-        FileClose(1)
-        B = Dir(La400.Text & "NOM" & Strings.Right(AN, 2) & AO & ".TXT", FileAttribute.Normal)
-        BY1 = B
-        B = Dir(La400.Text & "RESPALDO\NOM" & Strings.Right(AN, 2) & AO & ".TXT", FileAttribute.Normal)
-        BY = B
-        If BY1 <> "" And BY <> "" Then
-            ' Deleting the live file before copying ensures that no records of a longer live file
-            ' remain after the backup's records.
-            Kill(La400.Text & "NOM" & Strings.Right(AN, 2) & AO & ".TXT")
-        End If
-        E = "RESPALDO\" & "NOM" & Strings.Right(AN, 2) & AO & ".TXT"
-200:
-        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
-        D = 1
-        C = 1
-202:
-        ' An empty backup is deleted and nothing is copied.
-        If LOF(3) / 600 = 0 Then
-            FileClose()
-            Kill(La400.Text & E)
-        Else
-            ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = LOF(3) / 600
-            ProgressBar1.Visible = True
-210:
-            FileOpen(1, La400.Text & "NOM" & Strings.Right(AN, 2) & AO & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
-260:
-            If D > LOF(3) / 600 Then
-                C = 1
-                FileClose()
-            Else
-280:
-                FileGet(3, Linea60, D, 1)
-285:
-                FilePut(1, Linea60, C, 1)
-                C = C + 1
-                ProgressBar1.Value = D
-                D = D + 1
-                GoTo 260
-            End If
-        End If
-        ProgressBar1.Visible = False
-    End Sub
-
-    Private Sub RESPA2()
-        Dim B, C, D As Object
-        Dim E As String
-        Dim AN As String
-        Dim Linea60 As String = Space(600)
-        Dim BY, BY1 As Object
-        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, AN)
-        FileClose(1)
-        B = Dir(La400.Text & "MSTNOM" & AN & ".TXT", FileAttribute.Normal)
-        BY1 = B
-        B = Dir(La400.Text & "RESPALDO\MSTNOM" & AN & ".TXT", FileAttribute.Normal)
-        BY = B
-        If BY1 <> "" And BY <> "" Then
-            Kill(La400.Text & "MSTNOM" & AN & ".TXT")
-        End If
-        E = "RESPALDO\" & "MSTNOM" & AN & ".TXT"
-200:
-        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
-        D = 1
-        C = 1
-202:
-        ' An empty backup is deleted and nothing is copied.
-        If LOF(3) / 600 = 0 Then
-            FileClose()
-            Kill(La400.Text & E)
-        Else
-            ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = LOF(3) / 600
-            ProgressBar1.Visible = True
-            FileOpen(1, La400.Text & "MSTNOM" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
-260:
-            If D > LOF(3) / 600 Then
-                C = 1
-                FileClose()
-            Else
-                FileGet(3, Linea60, D, 1)
-                FilePut(1, Linea60, C, 1)
-                C = C + 1
-                ProgressBar1.Value = D
-                D = D + 1
-                GoTo 260
-            End If
-300:
-        End If
-        ProgressBar1.Visible = False
-    End Sub
 #End Region 'FRMs05
 End Class

@@ -1324,4 +1324,501 @@ Partial Public Class duro05
         End If
 11112:
     End Sub
+
+    Private Sub Command9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command9.Click
+        ' Disabled first so no other button can be used while correo() runs.
+        Me.Enabled = False
+        correo()
+        Me.Close()
+    End Sub
+
+    Private Sub update1()
+        ' Re-runs the load handler to refresh the form after a dialog closes.
+        Call duro05_load1(Me, New System.EventArgs())
+    End Sub
+
+    Private Sub RESPA1()
+        Dim B, C, D As Object
+        Dim E As String
+        Dim AN, AO As String
+        Dim Linea60 As String = Space(600)
+        Dim BY, BY1 As Object
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
+        Input(1, AO)
+        FileClose(1)
+        FileOpen(1, La400.Text & "FEDIA" & AO & ".TXT", OpenMode.Input)
+        Input(1, AN)
+        FileClose(1)
+        B = Dir(La400.Text & "NOM" & Strings.Right(AN, 2) & AO & ".TXT", FileAttribute.Normal)
+        BY1 = B
+        B = Dir(La400.Text & "RESPALDO\NOM" & Strings.Right(AN, 2) & AO & ".TXT", FileAttribute.Normal)
+        BY = B
+        If BY1 <> "" And BY <> "" Then
+            ' Deleting the live file before copying ensures that no records of a longer live file
+            ' remain after the backup's records.
+            Kill(La400.Text & "NOM" & Strings.Right(AN, 2) & AO & ".TXT")
+        End If
+        E = "RESPALDO\" & "NOM" & Strings.Right(AN, 2) & AO & ".TXT"
+200:
+        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+        D = 1
+        C = 1
+202:
+        ' An empty backup is deleted and nothing is copied.
+        If LOF(3) / 600 = 0 Then
+            FileClose()
+            Kill(La400.Text & E)
+        Else
+            ProgressBar1.Minimum = 0
+            ProgressBar1.Maximum = LOF(3) / 600
+            ProgressBar1.Visible = True
+210:
+            FileOpen(1, La400.Text & "NOM" & Strings.Right(AN, 2) & AO & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+260:
+            If D > LOF(3) / 600 Then
+                C = 1
+                FileClose()
+            Else
+280:
+                FileGet(3, Linea60, D, 1)
+285:
+                FilePut(1, Linea60, C, 1)
+                C = C + 1
+                ProgressBar1.Value = D
+                D = D + 1
+                GoTo 260
+            End If
+        End If
+        ProgressBar1.Visible = False
+    End Sub
+
+    Private Sub RESPA2()
+        Dim B, C, D As Object
+        Dim E As String
+        Dim AN As String
+        Dim Linea60 As String = Space(600)
+        Dim BY, BY1 As Object
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
+        Input(1, AN)
+        FileClose(1)
+        B = Dir(La400.Text & "MSTNOM" & AN & ".TXT", FileAttribute.Normal)
+        BY1 = B
+        B = Dir(La400.Text & "RESPALDO\MSTNOM" & AN & ".TXT", FileAttribute.Normal)
+        BY = B
+        If BY1 <> "" And BY <> "" Then
+            Kill(La400.Text & "MSTNOM" & AN & ".TXT")
+        End If
+        E = "RESPALDO\" & "MSTNOM" & AN & ".TXT"
+200:
+        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+        D = 1
+        C = 1
+202:
+        ' An empty backup is deleted and nothing is copied.
+        If LOF(3) / 600 = 0 Then
+            FileClose()
+            Kill(La400.Text & E)
+        Else
+            ProgressBar1.Minimum = 0
+            ProgressBar1.Maximum = LOF(3) / 600
+            ProgressBar1.Visible = True
+            FileOpen(1, La400.Text & "MSTNOM" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+260:
+            If D > LOF(3) / 600 Then
+                C = 1
+                FileClose()
+            Else
+                FileGet(3, Linea60, D, 1)
+                FilePut(1, Linea60, C, 1)
+                C = C + 1
+                ProgressBar1.Value = D
+                D = D + 1
+                GoTo 260
+            End If
+300:
+        End If
+        ProgressBar1.Visible = False
+    End Sub
+
+    Private Sub RESPA3()
+        Dim B, C, D As Object
+        Dim E As String
+        Dim AN As String
+        Dim Linea60 As String = Space(600)
+        Dim BY, BY1 As Object
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
+        Input(1, AN)
+        FileClose(1)
+        B = Dir(La400.Text & "MOVNOM" & AN & ".TXT", FileAttribute.Normal)
+        BY1 = B
+        B = Dir(La400.Text & "RESPALDO\MOVNOM" & AN & ".TXT", FileAttribute.Normal)
+        BY = B
+        If BY1 <> "" And BY <> "" Then
+            Kill(La400.Text & "MOVNOM" & AN & ".TXT")
+        End If
+        E = "RESPALDO\" & "MOVNOM" & AN & ".TXT"
+200:
+        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+        D = 1
+        C = 1
+202:
+        ' An empty backup is deleted and nothing is copied.
+        If LOF(3) / 600 = 0 Then
+            FileClose()
+            Kill(La400.Text & E)
+        Else
+            ProgressBar1.Minimum = 0
+            ProgressBar1.Maximum = LOF(3) / 600
+            ProgressBar1.Visible = True
+            FileOpen(1, La400.Text & "MOVNOM" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+260:
+            If D > LOF(3) / 600 Then
+                C = 1
+                FileClose()
+            Else
+                FileGet(3, Linea60, D, 1)
+                FilePut(1, Linea60, C, 1)
+                C = C + 1
+                ProgressBar1.Value = D
+                D = D + 1
+                GoTo 260
+            End If
+300:
+        End If
+        ProgressBar1.Visible = False
+    End Sub
+
+    Private Sub RESPA4()
+        Dim B, C, D As Object
+        Dim E As String
+        Dim AN As String
+        Dim Linea60 As String = Space(150)
+        Dim BY, BY1 As Object
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
+        Input(1, AN)
+        FileClose(1)
+        B = Dir(La400.Text & "MSTDEP" & AN & ".TXT", FileAttribute.Normal)
+        BY1 = B
+        B = Dir(La400.Text & "RESPALDO\MSTDEP" & AN & ".TXT", FileAttribute.Normal)
+        BY = B
+        If BY1 <> "" And BY <> "" Then
+            Kill(La400.Text & "MSTDEP" & AN & ".TXT")
+        End If
+        E = "RESPALDO\" & "MSTDEP" & AN & ".TXT"
+200:
+        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 150)
+        D = 1
+        C = 1
+202:
+        ' An empty backup is deleted and nothing is copied.
+        If LOF(3) / 150 = 0 Then
+            FileClose()
+            Kill(La400.Text & E)
+        Else
+            ProgressBar1.Minimum = 0
+            ProgressBar1.Maximum = LOF(3) / 150
+            ProgressBar1.Visible = True
+            FileOpen(1, La400.Text & "MSTDEP" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 150)
+260:
+            If D > LOF(3) / 150 Then
+                C = 1
+                FileClose()
+            Else
+                FileGet(3, Linea60, D, 1)
+                FilePut(1, Linea60, C, 1)
+                C = C + 1
+                ProgressBar1.Value = D
+                D = D + 1
+                GoTo 260
+            End If
+300:
+        End If
+        ProgressBar1.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Converts this year's NOM file from 500- to 600-character records by appending 99 spaces and
+    ''' a "$" to each. The file name uses the last two characters of the first FEDIA field. A file
+    ''' whose first record already ends in "$" counts as converted.
+    ''' </summary>
+    Private Sub RESPALDO1()
+        Dim nombre As Object
+        Dim registro As String
+        Dim f As Object
+        Dim registroext As String
+        Dim nombrestotales, nombrestotales1 As String
+        Dim anoactivo As String
+
+        nombrestotales = New String(" ", 600)
+        registro = New String(" ", 500)
+        registroext = New String(" ", 600)
+
+        FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
+        Input(1, anoactivo)
+        FileClose(1)
+
+        FileOpen(1, La400.Text + "FEDIA" + anoactivo + ".TXT", OpenMode.Input)
+        Input(1, nombrestotales1)
+        FileClose(1)
+
+        FileOpen(3, La400.Text + "NOM" + Microsoft.VisualBasic.Right(nombrestotales1, 2) + anoactivo + ".TXT", OpenMode.Random, , , 600)
+        f = 1
+        nombre = 1
+
+        ' Nothing compares as zero here, so only an empty file is skipped.
+        If LOF(3) / 600 = Nothing Then
+            FileClose()
+            GoTo salida
+        End If
+
+        FileGet(3, nombrestotales, f, True)
+        If Mid(nombrestotales, 600, 1) = "$" Then
+            ' A length that is not a multiple of 600 means the last record is short. For example,
+            ' 1450 bytes gives 2 full records and 250 bytes in record 3.
+            If LOF(3) / 600 <> Int(LOF(3) / 600) Then
+                FileGet(3, nombrestotales, Int(LOF(3) / 600) + 1, True)
+                ' Pads the short record to 600 characters so it can carry the "$" marker. After
+                ' the write the file is a whole multiple of 600 (1450 becomes 1800).
+                nombrestotales1 = Microsoft.VisualBasic.Left(Trim(nombrestotales) & Space(600), 600)
+                Mid(nombrestotales1, 600, 1) = "$"
+                nombrestotales = LSet(nombrestotales1, Len(nombrestotales1))
+                FilePut(3, nombrestotales, (Int(LOF(3) / 600) + 1), True)
+            End If
+            FileClose()
+            GoTo salida
+        Else
+
+            ' Only a first record with a digit or "D" at position 5 is taken as the 500-character
+            ' layout. Anything else is left untouched.
+            If Not ((Mid(nombrestotales, 5, 1) >= "0" And Mid(nombrestotales, 5, 1) <= "9") Or Mid(nombrestotales, 5, 1) = "D") Then
+                FileClose()
+                GoTo salida
+            End If
+
+        End If
+
+        FileClose()
+        FileOpen(3, La400.Text + "NOM" + Microsoft.VisualBasic.Right(nombrestotales1, 2) + anoactivo + ".TXT", OpenMode.Random, , , 500)
+        f = 1
+        nombre = 1
+        ProgressBar1.Minimum = 0
+
+        ' Value is set to the record number in the loop, so it must not exceed this record count.
+        ProgressBar1.Maximum = LOF(3) / 500
+
+        ProgressBar1.Visible = True
+        FileOpen(1, La400.Text + "EXTRA.TXT", OpenMode.Random, , , 600)
+        ' Runs while f is at most LOF/500; a 1000-byte file copies records 1 and 2.
+        Do Until (f > LOF(3) / 500)
+            FileGet(3, registro, f, True)
+            ' 500 + 99 + 1 = 600 characters, so the "$" lands at position 600, which is where the
+            ' check above looks to skip converted files.
+            registroext = registro & Space(99) & "$"
+            FilePut(1, registroext, nombre, True)
+            nombre = nombre + 1
+            ProgressBar1.Value = f
+            f = f + 1
+        Loop
+        nombre = 1
+        ' Closes both the source and EXTRA.TXT, which must be closed before the delete and rename
+        ' below.
+        FileClose()
+
+        ' The old file is deleted first because Rename will not overwrite an existing file. Until
+        ' Rename finishes, the converted data exists only as EXTRA.TXT.
+        Kill(La400.Text + "NOM" + Microsoft.VisualBasic.Right(nombrestotales1, 2) + anoactivo + ".TXT")
+        Rename(La400.Text + "EXTRA.TXT", La400.Text + "NOM" + Microsoft.VisualBasic.Right(nombrestotales1, 2) + anoactivo + ".TXT")
+
+salida:
+        ' Every exit path reaches this, so the bar is hidden whether or not a conversion ran.
+        ProgressBar1.Visible = False
+
+    End Sub
+    ''' <summary>
+    ''' Same conversion for MSTNOM of the active year. Here the old layout is recognised by "I" or
+    ''' "A" at position 5.
+    ''' </summary>
+    Private Sub RESPALDO2()
+        Dim nombre As Object
+        Dim registro As String
+        Dim f As Object
+        Dim registroext As String
+        Dim nombrestotales, nombrestotales1 As String
+        Dim anoactivo As String
+
+        nombrestotales = New String(" ", 600)
+        registro = New String(" ", 500)
+        registroext = New String(" ", 600)
+
+        FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
+        Input(1, anoactivo)
+        FileClose(1)
+
+        FileOpen(1, La400.Text + "FEDIA" + anoactivo + ".TXT", OpenMode.Input)
+        Input(1, nombrestotales1)
+        FileClose(1)
+
+        FileOpen(3, La400.Text + "MSTNOM" + anoactivo + ".TXT", OpenMode.Random, , , 600)
+        f = 1
+        nombre = 1
+
+        If LOF(3) / 600 = Nothing Then
+            FileClose()
+            GoTo salida
+        End If
+
+        FileGet(3, nombrestotales, f, True)
+        If Mid(nombrestotales, 600, 1) = "$" Then
+            If LOF(3) / 600 <> Int(LOF(3) / 600) Then
+                FileGet(3, nombrestotales, Int(LOF(3) / 600) + 1, True)
+                nombrestotales1 = Microsoft.VisualBasic.Left(Trim(nombrestotales) & Space(600), 600)
+                Mid(nombrestotales1, 600, 1) = "$"
+                nombrestotales = LSet(nombrestotales1, Len(nombrestotales1))
+                FilePut(3, nombrestotales, (Int(LOF(3) / 600) + 1), True)
+            End If
+            FileClose()
+            GoTo salida
+        Else
+
+            If Not (Mid(nombrestotales, 5, 1) = "I" Or Mid(nombrestotales, 5, 1) = "A") Then
+                FileClose()
+                GoTo salida
+            End If
+
+        End If
+
+        FileClose()
+        FileOpen(3, La400.Text + "MSTNOM" + anoactivo + ".TXT", OpenMode.Random, , , 500)
+        f = 1
+        nombre = 1
+        ProgressBar1.Minimum = 0
+
+        ProgressBar1.Maximum = LOF(3) / 500
+
+        ProgressBar1.Visible = True
+        FileOpen(1, La400.Text + "EXTRA.TXT", OpenMode.Random, , , 600)
+        Do Until (f > LOF(3) / 500)
+            FileGet(3, registro, f, True)
+            registroext = registro & Space(99) & "$"
+            FilePut(1, registroext, nombre, True)
+            nombre = nombre + 1
+            ProgressBar1.Value = f
+            f = f + 1
+        Loop
+        nombre = 1
+        FileClose()
+
+        Kill(La400.Text + "MSTNOM" + anoactivo + ".TXT")
+        Rename(La400.Text + "EXTRA.TXT", La400.Text + "MSTNOM" + anoactivo + ".TXT")
+
+salida:
+        ProgressBar1.Visible = False
+
+    End Sub
+    ''' <summary>
+    ''' Same conversion for MOVNOM of the active year, using the digit-or-"D" test.
+    ''' </summary>
+    Private Sub RESPALDO3()
+        Dim nombre As Object
+        Dim registro As String
+        Dim f As Object
+        Dim registroext As String
+        Dim nombrestotales, nombrestotales1 As String
+        Dim anoactivo As String
+
+        nombrestotales = New String(" ", 600)
+        registro = New String(" ", 500)
+        registroext = New String(" ", 600)
+
+        FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
+        Input(1, anoactivo)
+        FileClose(1)
+
+        FileOpen(1, La400.Text + "FEDIA" + anoactivo + ".TXT", OpenMode.Input)
+        Input(1, nombrestotales1)
+        FileClose(1)
+
+        FileOpen(3, La400.Text + "MOVNOM" + anoactivo + ".TXT", OpenMode.Random, , , 600)
+        f = 1
+        nombre = 1
+
+        If LOF(3) / 600 = Nothing Then
+            FileClose()
+            GoTo salida
+        End If
+
+        FileGet(3, nombrestotales, f, True)
+        If Mid(nombrestotales, 600, 1) = "$" Then
+            If LOF(3) / 600 <> Int(LOF(3) / 600) Then
+                FileGet(3, nombrestotales, Int(LOF(3) / 600) + 1, True)
+                nombrestotales1 = Microsoft.VisualBasic.Left(Trim(nombrestotales) & Space(600), 600)
+                Mid(nombrestotales1, 600, 1) = "$"
+                nombrestotales = LSet(nombrestotales1, Len(nombrestotales1))
+                FilePut(3, nombrestotales, (Int(LOF(3) / 600) + 1), True)
+            End If
+            FileClose()
+            GoTo salida
+        Else
+
+            If Not ((Mid(nombrestotales, 5, 1) >= "0" And Mid(nombrestotales, 5, 1) <= "9") Or Mid(nombrestotales, 5, 1) = "D") Then
+                FileClose()
+                GoTo salida
+            End If
+
+        End If
+
+        FileClose()
+        FileOpen(3, La400.Text + "MOVNOM" + anoactivo + ".TXT", OpenMode.Random, , , 500)
+        f = 1
+        nombre = 1
+        ProgressBar1.Minimum = 0
+
+        ProgressBar1.Maximum = LOF(3) / 500
+
+        ProgressBar1.Visible = True
+        FileOpen(1, La400.Text + "EXTRA.TXT", OpenMode.Random, , , 600)
+        Do Until (f > LOF(3) / 500)
+            FileGet(3, registro, f, True)
+            registroext = registro & Space(99) & "$"
+            FilePut(1, registroext, nombre, True)
+            nombre = nombre + 1
+            ProgressBar1.Value = f
+            f = f + 1
+        Loop
+        nombre = 1
+        FileClose()
+
+        Kill(La400.Text + "MOVNOM" + anoactivo + ".TXT")
+        Rename(La400.Text + "EXTRA.TXT", La400.Text + "MOVNOM" + anoactivo + ".TXT")
+
+salida:
+        ProgressBar1.Visible = False
+
+
+    End Sub
+
+    Private Structure ControlPositionType
+        Dim Left_Renamed As Single
+        Dim Top_Renamed As Single
+        Dim Width_Renamed As Single
+        Dim Height_Renamed As Single
+        Dim FontSize As Single
+    End Structure
+
+    Private Structure ControlPositionType1
+        Dim Left_Renamed1 As Single
+        Dim Top_Renamed1 As Single
+        Dim Width_Renamed1 As Single
+        Dim Height_Renamed1 As Single
+        Dim FontSize1 As Single
+    End Structure
+
+    Private Structure ControlPositionType2
+        Dim Left_Renamed2 As Single
+        Dim Top_Renamed2 As Single
+        Dim Width_Renamed2 As Single
+        Dim Height_Renamed2 As Single
+        Dim FontSize2 As Single
+    End Structure
+
 End Class

@@ -262,12 +262,6 @@ A:
 fff:
         update1()
     End Sub
-    Private Sub Command9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command9.Click
-        ' Disabled first so no other button can be used while correo() runs.
-        Me.Enabled = False
-        correo()
-        Me.Close()
-    End Sub
     Public Sub CON10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles con10.Click
         duro66.ShowDialog()
         duro66.Close()
