@@ -1,5 +1,31 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class DescargaTests
+    ' The folder the FTP stand-in (stubs/ftp.py) serves as files.example.
+    Private Const Servidas As String = "/tmp/ftp-mironix"
+
+    <Test>
+    Public Sub D1_ConexionAbreLasDescargas()
+        Carpetas.Preparar("D1")
+        Dim inicio = Global.My.MyProject.Forms.duropag3
+        Dim estados As New List(Of String)
+        Dim reloj As New Timer With {.Interval = 200}
+        ' Each time the downloads screen shows, note the state of the start form; close it with its X twice, then with Salir.
+        AddHandler reloj.Tick, Sub()
+                                   For Each descargas In Application.OpenForms.OfType(Of Global.Descarga.duropag2)().ToList()
+                                       If Not descargas.Visible Then Continue For
+                                       estados.Add(inicio.lblEstado.Text)
+                                       If estados.Count < 3 Then descargas.Close() Else descargas.Command7.PerformClick()
+                                   Next
+                               End Sub
+        reloj.Start()
+        inicio.Show()
+        inicio.Command1.PerformClick()
+        inicio.Command3.PerformClick()
+        reloj.Stop()
+        Assert.AreEqual({"CONECTADO!", "CONECTADO!", "CONECTADO!"}, estados.ToArray())
+        Assert.IsTrue(inicio.IsDisposed)
+    End Sub
+
     <Test>
     Public Sub D2_DireccionUrlGuardaDiurl()
         Dim prog = Carpetas.Preparar("D2")
@@ -10,4 +36,105 @@ Public Class DescargaTests
         f.Close()
         StringAssert.Contains("http://www.ejemplo.test", File.ReadAllText(prog & "DIURL.TXT"))
     End Sub
+
+    <Test>
+    Public Sub D3_TarifasDelAnoEnDatosYPrograma()
+        Dim prog = Carpetas.Preparar("D3")
+        Dim datos = prog & "datos/"
+        Directory.CreateDirectory(datos)
+        File.WriteAllText(prog & "PATH5.TXT", """" & prog & "datos\""" & vbCrLf)
+        File.WriteAllText(datos & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        Dim f = Global.My.MyProject.Forms.duropag2
+        f.Show()
+        Dim botones = {f.Button1, f.Button3, f.Button4, f.Command1}
+        For i = 0 To 3
+            Dim aa = CStr(22 + i)
+            Dim tarifa = "0.01".PadLeft(12) & "746.04".PadLeft(12) & "0.00".PadLeft(12) & aa & ".00".PadLeft(8) & vbCrLf
+            Publicar("tari20" & aa & ".zip", "TAR1" & aa & ".TXT", tarifa, "SEG1" & aa & ".TXT", "0 0" & vbCrLf)
+            botones(i).PerformClick()
+            Assert.AreEqual(tarifa, File.ReadAllText(datos & "TAR1" & aa & ".TXT"), "datos 20" & aa)
+            Assert.AreEqual(tarifa, File.ReadAllText(prog & "TAR1" & aa & ".TXT"), "programa 20" & aa)
+            FileAssert.Exists(datos & "SEG1" & aa & ".TXT")
+        Next
+        f.Close()
+        Assert.AreEqual(Enumerable.Repeat("Descarga finalizada.", 4).ToArray(), Dialogos.Mensajes.ToArray())
+    End Sub
+
+    <Test>
+    Public Sub D4_ActualizacionSeDescomprimeEnElPrograma()
+        Dim prog = Carpetas.Preparar("D4")
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        Publicar("mironix2.zip", "leeme.txt", "Actualizacion 2025.7")
+        Publicar("mironix4.zip", "leeme.txt", "Actualizacion1 2025.7")
+        Dim f = Global.My.MyProject.Forms.duropag2
+        f.Show()
+        f.Command3.PerformClick()
+        Assert.AreEqual("Actualizacion 2025.7", File.ReadAllText(prog & "leeme.txt"))
+        f.Button2.PerformClick()
+        Assert.AreEqual("Actualizacion1 2025.7", File.ReadAllText(prog & "leeme.txt"))
+        f.Close()
+        Assert.AreEqual({"Descarga finalizada.", "Descarga finalizada."}, Dialogos.Mensajes.ToArray())
+    End Sub
+
+    <Test>
+    Public Sub D5_InstaladorSeDescargaYArranca()
+        Dim prog = Carpetas.Preparar("D5")
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        Directory.CreateDirectory(prog & "descargas")
+        Environment.SetEnvironmentVariable("USERPROFILE", prog.TrimEnd("/"c))
+        Dim marca = prog & "descargas/instalado.txt"
+        Publicar("insnp.zip")
+        Using zip = Compression.ZipFile.Open(Servidas & "/insnp.zip", Compression.ZipArchiveMode.Update)
+            Compression.ZipFileExtensions.CreateEntryFromFile(zip, Instalador(prog & "fuente", marca), "insnp.exe")
+        End Using
+        Dim f = Global.My.MyProject.Forms.duropag2
+        f.Show()
+        f.Button5.PerformClick()
+        For espera = 1 To 100
+            If File.Exists(marca) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        StringAssert.Contains("descargas\insnp.exe", Dialogos.Mensajes(0))
+        FileAssert.Exists(marca)
+    End Sub
+
+    ' Puts a zip on the FTP stand-in, with these files (name, then text), starting the stand-in if it isn't running.
+    Private Shared Sub Publicar(nombre As String, ParamArray nombresYTextos() As String)
+        Directory.CreateDirectory(Servidas)
+        File.Delete(Path.Combine(Servidas, nombre))
+        Using zip = Compression.ZipFile.Open(Path.Combine(Servidas, nombre), Compression.ZipArchiveMode.Create)
+            For i = 0 To nombresYTextos.Length - 1 Step 2
+                Using escritor As New StreamWriter(zip.CreateEntry(nombresYTextos(i)).Open())
+                    escritor.Write(nombresYTextos(i + 1))
+                End Using
+            Next
+        End Using
+        For intento = 1 To 50
+            Try
+                Using cliente As New Net.Sockets.TcpClient("127.0.0.1", 21)
+                End Using
+                Exit Sub
+            Catch ex As Net.Sockets.SocketException
+                If intento = 1 Then Process.Start("/usr/bin/python3", Path.Combine(Carpetas.Binarios, "..", "stubs", "ftp.py") & " " & Servidas)
+                Threading.Thread.Sleep(200)
+            End Try
+        Next
+    End Sub
+
+    ' A tiny installer (a .NET program, run by Mono) that only writes "instalado" into the file marca.
+    Private Shared Function Instalador(carpeta As String, marca As String) As String
+        Directory.CreateDirectory(carpeta)
+        Dim ensamblado = AppDomain.CurrentDomain.DefineDynamicAssembly(New Reflection.AssemblyName("insnp"), Reflection.Emit.AssemblyBuilderAccess.Save, carpeta)
+        Dim tipo = ensamblado.DefineDynamicModule("insnp", "insnp.exe").DefineType("Instalador")
+        Dim principal = tipo.DefineMethod("Main", Reflection.MethodAttributes.Public Or Reflection.MethodAttributes.Static, GetType(Void), Type.EmptyTypes)
+        Dim il = principal.GetILGenerator()
+        il.Emit(Reflection.Emit.OpCodes.Ldstr, marca)
+        il.Emit(Reflection.Emit.OpCodes.Ldstr, "instalado")
+        il.Emit(Reflection.Emit.OpCodes.Call, GetType(File).GetMethod("WriteAllText", {GetType(String), GetType(String)}))
+        il.Emit(Reflection.Emit.OpCodes.Ret)
+        tipo.CreateType()
+        ensamblado.SetEntryPoint(principal)
+        ensamblado.Save("insnp.exe")
+        Return Path.Combine(carpeta, "insnp.exe")
+    End Function
 End Class

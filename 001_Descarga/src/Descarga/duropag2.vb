@@ -165,7 +165,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2025.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2025.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -176,7 +176,7 @@ Partial Friend Class duropag2
     End If
 
 
-    Unzip1.ZipFileName = la400.Text & "tari2025.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2025.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -259,7 +259,7 @@ Partial Friend Class duropag2
 
     Dim Unzip As New CGZipLibrary.CGUnzipFiles
 
-    Unzip.ZipFileName = CurDir() & "\mironix2.Zip"
+    Unzip.ZipFileName = CurDir() & "\mironix2.zip"
     Unzip.ExtractDir = CurDir()
     Unzip.HonorDirectories = True
     If Unzip.Unzip() = 0 Then
@@ -305,7 +305,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2022.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2022.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -316,7 +316,7 @@ Partial Friend Class duropag2
     End If
 
 
-    Unzip1.ZipFileName = la400.Text & "tari2022.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2022.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -363,7 +363,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2023.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2023.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -374,7 +374,7 @@ Partial Friend Class duropag2
     End If
 
 
-    Unzip1.ZipFileName = la400.Text & "tari2023.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2023.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -421,7 +421,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2024.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2024.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -431,7 +431,7 @@ Partial Friend Class duropag2
 
     End If
 
-    Unzip1.ZipFileName = la400.Text & "tari2024.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2024.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -480,7 +480,7 @@ Partial Friend Class duropag2
 
         Dim Unzip As New CGZipLibrary.CGUnzipFiles
 
-        Unzip.ZipFileName = CurDir() & "\mironix4.Zip"
+        Unzip.ZipFileName = CurDir() & "\mironix4.zip"
         Unzip.ExtractDir = CurDir()
         Unzip.HonorDirectories = True
         If Unzip.Unzip() = 0 Then
@@ -538,6 +538,11 @@ Partial Friend Class duropag2
         End If
 
         My.Computer.Network.DownloadFile("FTP://files.example/insnp.zip", Carpeta & "\insnp.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Dim Unzip As New CGZipLibrary.CGUnzipFiles
+        Unzip.ZipFileName = Carpeta & "\insnp.zip"
+        Unzip.ExtractDir = Carpeta
+        Unzip.HonorDirectories = True
+        If Unzip.Unzip() <> 0 Then MsgBox(Unzip.GetLastMessage())
         Me.Enabled = True
         Me.Text = "Finalizado"
 
