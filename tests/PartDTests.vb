@@ -10,6 +10,17 @@ Public Class PartDTests
         Return prog
     End Function
 
+    ' Reads a file of numbers the way the print routines do (Input, one value after another).
+    Private Function Numeros(archivo As String, cuantos As Integer) As Double()
+        Dim v(cuantos - 1) As Double
+        FileSystem.FileOpen(9, archivo, OpenMode.Input)
+        For i = 0 To cuantos - 1
+            FileSystem.Input(9, v(i))
+        Next
+        FileSystem.FileClose(9)
+        Return v
+    End Function
+
     <Test>
     Public Sub M20_LeyendaDeRecibosQuedaEnLeyenda1()
         Dim prog = Preparar("M20L")
@@ -21,5 +32,31 @@ Public Class PartDTests
         Dim datos = File.ReadAllText(prog & "LEYENDA1.TXT", Text.Encoding.GetEncoding(1252))
         Assert.AreEqual(6 * 65, datos.Length)
         Assert.AreEqual("Recibi de conformidad".PadRight(65), datos.Substring(65, 65))
+    End Sub
+
+    <Test>
+    Public Sub M20_ReportesYEspaciosComparteLineasSinPisarse()
+        Dim prog = Preparar("M20R")
+        File.WriteAllText(prog & "LETRAS.TXT", "Courier New" & vbCrLf)
+        File.WriteAllText(prog & "FONTS.TXT", "8.4 8.9 8.9 6.9 9.9 9.3 9.3 0 9 9.9" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55 44 50 80 55 13 16 0 13 0 0 9.9" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS4.TXT", "5 9.9 11 3" & vbCrLf)
+        Dim r = Mironix.My.MyProject.Forms.duro44
+        r.Show()
+        Assert.AreEqual("Courier New", r.Text1.Text)
+        r.Text1.Text = "DejaVu Sans Mono"
+        r.Text7.Text = "8.5"
+        r.Option2.Checked = True
+        r.Command2.PerformClick()
+        Dim e = Mironix.My.MyProject.Forms.duro50
+        e.Show()
+        Assert.AreEqual("16", e.Text2.Text)
+        e.Text2.Text = "20"
+        e.Text8.Text = "4"
+        e.Command2.PerformClick()
+        StringAssert.StartsWith("DejaVu Sans Mono", File.ReadAllText(prog & "LETRAS.TXT"))
+        Assert.AreEqual(8.5, Numeros(prog & "FONTS.TXT", 10)(5))
+        Assert.AreEqual({55, 44, 50, 80, 55, 13, 20, 0, 13, 0, 1, 9.9}, Numeros(prog & "LINEAS.TXT", 12))
+        Assert.AreEqual({5, 9.9, 11, 4}, Numeros(prog & "LINEAS4.TXT", 4))
     End Sub
 End Class
