@@ -35,6 +35,30 @@ Public Class PartDTests
     End Sub
 
     <Test>
+    Public Sub M20_PremiosYDespensaQuedanEnSusArchivos()
+        Dim prog = Preparar("M20P")
+        For Each archivo In {"PREAS", "PREPU", "AYUTR"}
+            File.WriteAllText(prog & archivo & ".TXT", " 10 " & vbCrLf)
+        Next
+        File.WriteAllText(prog & "PREASI.TXT", " 0 " & vbCrLf)
+        File.WriteAllText(prog & "PREPUN.TXT", " 0 " & vbCrLf)
+        File.WriteAllText(prog & "INCDESP.TXT", "S" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro69
+        f.Show()
+        Assert.IsTrue(f.Option2.Checked)
+        Assert.IsTrue(f.Option5.Checked)
+        f.Text2.Text = "7.5"
+        f.Option3.Checked = True
+        f.Option6.Checked = True
+        f.Command2.PerformClick()
+        Assert.AreEqual({10}, Numeros(prog & "PREAS.TXT", 1))
+        Assert.AreEqual({7.5}, Numeros(prog & "PREPU.TXT", 1))
+        Assert.AreEqual({0}, Numeros(prog & "PREASI.TXT", 1))
+        Assert.AreEqual({1}, Numeros(prog & "PREPUN.TXT", 1))
+        StringAssert.StartsWith("N", File.ReadAllText(prog & "INCDESP.TXT"))
+    End Sub
+
+    <Test>
     Public Sub M20_ReportesYEspaciosComparteLineasSinPisarse()
         Dim prog = Preparar("M20R")
         File.WriteAllText(prog & "LETRAS.TXT", "Courier New" & vbCrLf)
@@ -58,5 +82,37 @@ Public Class PartDTests
         Assert.AreEqual(8.5, Numeros(prog & "FONTS.TXT", 10)(5))
         Assert.AreEqual({55, 44, 50, 80, 55, 13, 20, 0, 13, 0, 1, 9.9}, Numeros(prog & "LINEAS.TXT", 12))
         Assert.AreEqual({5, 9.9, 11, 4}, Numeros(prog & "LINEAS4.TXT", 4))
+    End Sub
+
+    <Test>
+    Public Sub M21_DatosParaCfdiEnElRegistroQueLeeElTimbrado()
+        Dim prog = Preparar("M21")
+        ' A new company's record: 435 blank bytes, as duro05 leaves it.
+        File.WriteAllText(prog & "CFCIA1.TXT", New String(" "c, 435))
+        Dim f = Mironix.My.MyProject.Forms.duro77
+        f.Show()
+        Dim ruta = prog & "certificados/CSD_Emisor_de_prueba_con_un_nombre_largo.key"
+        f.Text1.Text = "EKU9003173C9"
+        f.Text3.Text = "ESCUELA KEMPER URGATE"
+        f.Text5.Text = "JAL"
+        f.Text7.Text = ruta
+        f.Text14.Text = "NOM"
+        f.Command2.PerformClick()
+        Assert.AreEqual(778, New FileInfo(prog & "CFCIA1.TXT").Length)
+        ' Read as duro18.13 reads it.
+        Dim e1 = New String(" "c, 778)
+        FileSystem.FileOpen(9, prog & "CFCIA1.TXT", OpenMode.Random, , , 778)
+        FileSystem.FileGet(9, e1, 1, True)
+        FileSystem.FileClose(9)
+        Assert.AreEqual("EKU9003173C9 ", Mid(e1, 1, 13))
+        Assert.AreEqual("ESCUELA KEMPER URGATE", Trim(Mid(e1, 69, 100)))
+        Assert.AreEqual("JAL", Trim(Mid(e1, 424, 35)))
+        Assert.AreEqual(ruta, Trim(Mid(e1, 504, 55) & Mid(e1, 244, 55)))
+        Assert.AreEqual("NOM", Trim(Mid(e1, 759, 20)))
+        ' Opened again, the screen shows what it saved.
+        f = Mironix.My.MyProject.Forms.duro77
+        f.Show()
+        Assert.AreEqual(ruta, f.Text7.Text)
+        f.Close()
     End Sub
 End Class
