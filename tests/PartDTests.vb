@@ -115,4 +115,14 @@ Public Class PartDTests
         Assert.AreEqual(ruta, f.Text7.Text)
         f.Close()
     End Sub
+
+    <Test>
+    Public Sub M56_MiComputadoraMuestraCarpetasDelPrograma()
+        Dim prog = Preparar("M56")
+        Dim f = Mironix.My.MyProject.Forms.duro25
+        f.Show()
+        Assert.AreEqual(prog.TrimEnd("/"c), f.TextBox1.Text)
+        Assert.AreEqual(prog.TrimEnd("/"c) & "\", f.TextBox2.Text)
+        f.Command3.PerformClick()
+    End Sub
 End Class
