@@ -160,6 +160,8 @@ Partial Public Class duro66
 	Private Sub ResizeControls()
 		' A minimized form would give ratios of zero and shrink every control and font.
 		If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+		' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+		If m_ControlPositions Is Nothing Then Exit Sub
         Dim xratio As Single
         Dim yratio As Single
         xratio = Me.ClientRectangle.Width / m_FormWid

@@ -153,6 +153,8 @@ Partial Public Class duro68
 		' A minimized form has a near-zero client area, and scaling against it would shrink every
 		' control to nothing.
 		If WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+		' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+		If m_ControlPositions Is Nothing Then Exit Sub
 
 		' Get the form's scale factors.
 		Dim wid_ratio As Single = Me.ClientRectangle.Width / m_FormWid
