@@ -142,4 +142,113 @@ Public Class PartDTests
         Assert.AreEqual(prog.TrimEnd("/"c) & "\", f.TextBox2.Text)
         f.Command3.PerformClick()
     End Sub
+
+    <Test>
+    Public Sub M20_VacacionesCambiaSuValorYConservaElOtro()
+        Dim prog = Preparar("M20V")
+        Iniciales(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro26
+        f.Show()
+        f.Option1.Checked = True
+        f.RadioButton2.Checked = True
+        f.Command3.PerformClick()
+        Assert.AreEqual({1, 2}, Numeros(prog & "VACA.TXT", 2))
+        Assert.AreEqual({1}, Numeros(prog & "VACA3.TXT", 1))
+    End Sub
+
+    <Test>
+    Public Sub M20_SindicatoGuardaPorcentajeYConservaLaBase()
+        Dim prog = Preparar("M20S")
+        Iniciales(prog)
+        File.WriteAllText(prog & "SINDIC.TXT", "2 3" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro27
+        f.Show()
+        f.Text12.Text = "1.5"
+        f.Command2.PerformClick()
+        Assert.AreEqual({1.5, 3}, Numeros(prog & "SINDIC.TXT", 2))
+    End Sub
+
+    <Test>
+    Public Sub M20_FirmasCajaVaciaConservaSuLinea()
+        Dim prog = Preparar("M20F")
+        Iniciales(prog)
+        File.WriteAllText(prog & "FIRMA1.TXT", "Gerente General".PadRight(120))
+        Dim f = Mironix.My.MyProject.Forms.duro38
+        f.Show()
+        f.Text1.Text = ""
+        f.Text2.Text = "Contador"
+        f.Command1.PerformClick()
+        f.Close()
+        Dim registro = File.ReadAllText(prog & "FIRMA1.TXT")
+        Assert.AreEqual(120, registro.Length)
+        Assert.AreEqual("Gerente General".PadRight(40) & "Contador".PadRight(80), registro)
+    End Sub
+
+    <Test>
+    Public Sub M20_ColoresQuedanComoLosLeeCadaPantalla()
+        Dim prog = Preparar("M20C")
+        Iniciales(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro40
+        f.Show()
+        ' What the colour dialog leaves in the first box.
+        f.Text1.BackColor = Color.FromArgb(0, 128, 0)
+        f.Command1.PerformClick()
+        Dim colores = Numeros(prog & "COLOR.TXT", 8)
+        Assert.AreEqual(ColorTranslator.ToOle(Color.FromArgb(0, 128, 0)), colores(0))
+        Assert.AreEqual(12632256, colores(7))
+        Dim otra = Mironix.My.MyProject.Forms.duro69
+        File.WriteAllText(prog & "PREAS.TXT", "10" & vbCrLf)
+        For Each archivo In {"PREPU", "AYUTR", "PREASI", "PREPUN"}
+            File.WriteAllText(prog & archivo & ".TXT", "0" & vbCrLf)
+        Next
+        File.WriteAllText(prog & "INCDESP.TXT", "S" & vbCrLf)
+        otra.Show()
+        Assert.AreEqual(Color.FromArgb(0, 128, 0).ToArgb(), otra.BackColor.ToArgb())
+        otra.Close()
+    End Sub
+
+    <Test>
+    Public Sub M20_ImssEnLosArchivosDelAnioDeLaEmpresa()
+        Dim prog = Preparar("M20I")
+        Iniciales(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro66
+        f.Show()
+        f.Text3.Text = "20.4"
+        f.Text24.Text = "113.14"
+        f.Command2.PerformClick()
+        Assert.AreEqual({20.4}, Numeros(prog & "SEG125.TXT", 1))
+        Assert.AreEqual({11314}, Numeros(prog & "MIN225.TXT", 1))
+    End Sub
+
+    <Test>
+    Public Sub M20_VariosSoloAceptaUnPacDel1Al4()
+        Dim prog = Preparar("M20T")
+        Iniciales(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro68
+        f.Show()
+        f.Text1.Text = "2"
+        f.Command3.PerformClick()
+        Assert.AreEqual({2}, Numeros(prog & "TIMILI1.TXT", 1))
+        f = Mironix.My.MyProject.Forms.duro68
+        f.Show()
+        f.Text1.Text = "7"
+        f.Command3.PerformClick()
+        Assert.AreEqual({2}, Numeros(prog & "TIMILI1.TXT", 1))
+    End Sub
+
+    <Test>
+    Public Sub M20_PercepcionesEnSuColumnaYFiniquitoSolo3o6()
+        Dim prog = Preparar("M20D")
+        Iniciales(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro70
+        f.Show()
+        f.Text2.Text = "BONO"
+        f.Text27.Text = "5"
+        f.Command2.PerformClick()
+        Dim percea = File.ReadAllLines(prog & "PERCEA1.TXT")(0)
+        Assert.AreEqual(72, percea.Length)
+        Assert.AreEqual("BONO     ", Mid(percea, 13, 9))
+        Assert.AreEqual({3}, Numeros(prog & "FINIQ1.TXT", 1))
+    End Sub
 End Class
+
