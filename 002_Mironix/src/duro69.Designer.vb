@@ -79,7 +79,7 @@
         Me.Frame1.Name = "Frame1"
         Me.Frame1.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame1.Size = New System.Drawing.Size(506, 111)
+        Me.Frame1.Size = New System.Drawing.Size(586, 111)
         Me.Frame1.TabIndex = 6
         Me.Frame1.TabStop = False
         Me.Frame1.Text = "Porcentajes sobre el Sueldo del Periodo"
@@ -179,7 +179,7 @@
         Me.Frame2.Name = "Frame2"
         Me.Frame2.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame2.Size = New System.Drawing.Size(506, 57)
+        Me.Frame2.Size = New System.Drawing.Size(586, 57)
         Me.Frame2.TabIndex = 9
         Me.Frame2.TabStop = False
         Me.Frame2.Text = "Premio de Asistencia en Aguinaldo, Vacaciones y Finiquito"
@@ -225,7 +225,7 @@
         Me.Frame3.Name = "Frame3"
         Me.Frame3.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame3.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame3.Size = New System.Drawing.Size(506, 57)
+        Me.Frame3.Size = New System.Drawing.Size(586, 57)
         Me.Frame3.TabIndex = 12
         Me.Frame3.TabStop = False
         Me.Frame3.Text = "Premio de Puntualidad en Aguinaldo, Vacaciones y Finiquito"
@@ -271,7 +271,7 @@
         Me.Frame4.Name = "Frame4"
         Me.Frame4.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame4.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame4.Size = New System.Drawing.Size(506, 57)
+        Me.Frame4.Size = New System.Drawing.Size(586, 57)
         Me.Frame4.TabIndex = 15
         Me.Frame4.TabStop = False
         Me.Frame4.Text = "Incluir Despensa en Recibos, Reportes y CFDI"
@@ -312,7 +312,7 @@
         Me.Command2.Cursor = System.Windows.Forms.Cursors.Default
         Me.Command2.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command2.Location = New System.Drawing.Point(152, 332)
+        Me.Command2.Location = New System.Drawing.Point(192, 332)
         Me.Command2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command2.Name = "Command2"
         Me.Command2.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -329,7 +329,7 @@
         Me.Command3.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Command3.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command3.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command3.Location = New System.Drawing.Point(277, 332)
+        Me.Command3.Location = New System.Drawing.Point(317, 332)
         Me.Command3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command3.Name = "Command3"
         Me.Command3.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -355,7 +355,7 @@
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.BackColor = System.Drawing.SystemColors.Highlight
         Me.CancelButton = Me.Command3
-        Me.ClientSize = New System.Drawing.Size(520, 382)
+        Me.ClientSize = New System.Drawing.Size(600, 382)
         Me.Controls.Add(Me.La400)
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Frame2)
