@@ -257,11 +257,11 @@ Sem90:
                 F3 = SalInt
             End If
             If con >= 1 And con <= 7 Then
-                PreAsis = Int(F3 * (7 / con) * MC1 * 10 + 0.5) / 100
+                PreAsis = Int(F3 * (7 / con) * MC1 * VarPreA + 0.5) / 100
             ElseIf con = 10 Then
-                PreAsis = Int(F3 * (10 / con) * MC1 * 10 + 0.5) / 100
+                PreAsis = Int(F3 * (10 / con) * MC1 * VarPreA + 0.5) / 100
             ElseIf con = 13 Or con = 15 Then
-                PreAsis = Int(F3 * (15 / con) * MC1 * 10 + 0.5) / 100
+                PreAsis = Int(F3 * (15 / con) * MC1 * VarPreA + 0.5) / 100
             End If
             If con >= 1 And con <= 7 Then
                 PrePunt = Int(F3 * (7 / con) * MC1 * VarPreP + 0.5) / 100
