@@ -3,6 +3,12 @@ Option Explicit On
 Partial Public Class duro35
 	Inherits System.Windows.Forms.Form
 
+    ' Up and Down move between the fields above Text9 in their tab order, as Text9-Text15 do.
+    Private Sub Campo_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Combo1.KeyUp, Text2.KeyUp, Text3.KeyUp, Combo2.KeyUp, Combo3.KeyUp, Text6.KeyUp, Text7.KeyUp
+        If eventArgs.KeyCode = &H26 Or eventArgs.KeyCode = &H28 Then 'arriba o abajo
+            Me.SelectNextControl(eventSender, eventArgs.KeyCode = &H28, True, False, True)
+        End If
+    End Sub
     Private Sub Text9_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text9.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
