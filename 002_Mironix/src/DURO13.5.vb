@@ -192,7 +192,7 @@ Partial Public Class duro13
                                     ' This works because the number check above already rejects
                                     ' "0", so ulte can no longer equal "0" and later tests still
                                     ' take the edit branch.
-                                    ulte = Left(Me.Text1.Text & Space(4), 4)
+                                    ulte = Strings.Left(Me.Text1.Text & Space(4), 4)
                                 End If
                                 ' MCIA.TXT supplies the company key used in every data file name
                                 ' below.
@@ -271,20 +271,20 @@ Partial Public Class duro13
                                     MsgBox("No hay Empleado seleccionado.")
                                     GoTo 82
                                 End If
-6:                              numero = Left(Me.Text1.Text & Space(4), 4)
+6:                              numero = Strings.Left(Me.Text1.Text & Space(4), 4)
                                 ' The three name parts are joined with "$" and cut to 50
                                 ' characters. The record stores characters 1-22 at positions 6-27,
                                 ' 23-37 at positions 127-141, and 38-50 near the end. The name
                                 ' scans read back positions 6-27 and 127-141, so any change to a
                                 ' field width before those positions breaks the duplicate-name
                                 ' check.
-                                nombre = Left(Trim(Me.Text2.Text) & "$" & Trim(Me.Text72.Text) & "$" & Trim(Me.Text73.Text) & Space(50), 50)
-                                fText3 = Left(Me.Text3.Text & Space(13), 13)
-                                fText21 = Left(Me.Text21.Text & Space(18), 18)
+                                nombre = Strings.Left(Trim(Me.Text2.Text) & "$" & Trim(Me.Text72.Text) & "$" & Trim(Me.Text73.Text) & Space(50), 50)
+                                fText3 = Strings.Left(Me.Text3.Text & Space(13), 13)
+                                fText21 = Strings.Left(Me.Text21.Text & Space(18), 18)
                                 ' An empty status becomes "A". Otherwise the last character typed
                                 ' is kept.
-                                fText23 = Right("A" & Me.Text23.Text, 1)
-                                fText4 = Left(Me.Text4.Text & Space(11), 11)
+                                fText23 = Strings.Right("A" & Me.Text23.Text, 1)
+                                fText4 = Strings.Left(Me.Text4.Text & Space(11), 11)
                                 If fText23 = "I" And Val(Me.Text24.Text) = 0 Then
                                     MsgBox("La Fecha de Baja esta incorrecta.")
                                     FileClose()
@@ -297,13 +297,13 @@ Partial Public Class duro13
                                     If Len(Me.Text8.Text) = 0 Then
                                         ' An empty entry date defaults to January 1 of the year
                                         ' taken from the last two characters of the FEDIA file.
-                                        Me.Text8.Text = "0101" & Right(fedia, 2)
+                                        Me.Text8.Text = "0101" & Strings.Right(fedia, 2)
                                     End If
                                     vText8 = Val(Me.Text8.Text)
                                     ' An empty box becomes "0". Otherwise only the last character
                                     ' is kept, so "12" becomes "2".
-                                    fText14 = Right("0" & Me.Text14.Text, 1)
-                                    fText18 = Right("0" & Me.Text18.Text, 1)
+                                    fText14 = Strings.Right("0" & Me.Text14.Text, 1)
+                                    fText18 = Strings.Right("0" & Me.Text18.Text, 1)
                                     vText34 = Val(Me.Text34.Text)
                                     ' Both S and G are stored as G, and every other value is
                                     ' stored as 0.
@@ -330,7 +330,7 @@ Partial Public Class duro13
                                     End If
                                     vText26 = Val(Me.Text26.Text)
                                     vText27 = Val(Me.Text27.Text)
-                                    fText6 = Left(Me.Text6.Text & Space(20), 20)
+                                    fText6 = Strings.Left(Me.Text6.Text & Space(20), 20)
                                     vText20 = Val(Me.Text20.Text)
                                     vText28 = Val(Me.Text28.Text)
                                     vText31 = Val(Me.Text31.Text)
@@ -342,10 +342,10 @@ Partial Public Class duro13
                                     vText38 = Val(Me.Text38.Text)
                                     vText39 = Val(Me.Text39.Text)
                                     vText40 = Val(Me.Text40.Text)
-                                    fText16 = Right("0" & Me.Text16.Text, 1)
-                                    fText17 = Right("0" & Me.Text17.Text, 1)
+                                    fText16 = Strings.Right("0" & Me.Text16.Text, 1)
+                                    fText17 = Strings.Right("0" & Me.Text17.Text, 1)
                                     cero = "0"
-                                    fText9 = Right("0" & Me.Text9.Text, 1)
+                                    fText9 = Strings.Right("0" & Me.Text9.Text, 1)
                                     vText41 = Val(Me.Text41.Text)
                                     vText44 = Val(Me.Text44.Text)
                                     vText45 = Val(Me.Text45.Text)
@@ -355,7 +355,7 @@ Partial Public Class duro13
                                     vCero6 = 0
                                     vText24 = Val(Me.Text24.Text)
                                     'conversion de numero de departamento
-                                    depto = Right("00" & Left(Me.Text48.Text, 2), 2)
+                                    depto = Strings.Right("00" & Strings.Left(Me.Text48.Text, 2), 2)
                                     le = depto
                                     ' Binary search of MSTDEP, whose 150-byte records must be
                                     ' sorted by the 2-character department code at positions 4-5.
@@ -394,14 +394,14 @@ Partial Public Class duro13
                                         vCero3 = 0
                                         vCero4 = 0
                                         vText10 = Val(Me.Text10.Text)
-                                        fText12 = Right("0" & Me.Text12.Text, 1)
-                                        fText13 = Right("0" & Me.Text13.Text, 1)
+                                        fText12 = Strings.Right("0" & Me.Text12.Text, 1)
+                                        fText13 = Strings.Right("0" & Me.Text13.Text, 1)
                                         ' Pads the account to 20 characters so both 10-character
                                         ' halves always exist, even for an empty account.
-                                        cuenta = Left(Me.Text25.Text & Space(20), 20)
-                                        cuenta1 = Left(cuenta, 10)
+                                        cuenta = Strings.Left(Me.Text25.Text & Space(20), 20)
+                                        cuenta1 = Strings.Left(cuenta, 10)
                                         cuenta2 = Mid(cuenta, 11, 10)
-                                        fText15 = Left(Me.Text15.Text & Space(5), 5)
+                                        fText15 = Strings.Left(Me.Text15.Text & Space(5), 5)
                                         valor = vText7
                                         largo = 12
                                         NUMEROS(resul, valor, largo)
@@ -415,23 +415,23 @@ Partial Public Class duro13
                                         ' digits, for example 10124 becomes "010124". The same
                                         ' pattern is used below for the date parts and Text24.
                                         fText8 = Str(vText8)
-                                        fText8 = Right(fText8, Len(fText8) - 1)
-                                        fText8 = Right("000000" & fText8, 6)
+                                        fText8 = Strings.Right(fText8, Len(fText8) - 1)
+                                        fText8 = Strings.Right("000000" & fText8, 6)
                                         xa = Me.Text8.Text
                                         ' The entry date is read as DDMMYY from the text, not from
                                         ' the number above.
-                                        dia = Val(Left(xa, 2))
+                                        dia = Val(Strings.Left(xa, 2))
                                         mes = Val(Mid(xa, 3, 2))
-                                        anio = Val(Right(xa, 2))
+                                        anio = Val(Strings.Right(xa, 2))
                                         diaTxt = Str(dia)
-                                        diaTxt = Right(diaTxt, Len(diaTxt) - 1)
-                                        diaTxt = Right("00" & diaTxt, 2)
+                                        diaTxt = Strings.Right(diaTxt, Len(diaTxt) - 1)
+                                        diaTxt = Strings.Right("00" & diaTxt, 2)
                                         mesTxt = Str(mes)
-                                        mesTxt = Right(mesTxt, Len(mesTxt) - 1)
-                                        mesTxt = Right("00" & mesTxt, 2)
+                                        mesTxt = Strings.Right(mesTxt, Len(mesTxt) - 1)
+                                        mesTxt = Strings.Right("00" & mesTxt, 2)
                                         anioTxt = Str(anio)
-                                        anioTxt = Right(anioTxt, Len(anioTxt) - 1)
-                                        anioTxt = Right("00" & anioTxt, 2)
+                                        anioTxt = Strings.Right(anioTxt, Len(anioTxt) - 1)
+                                        anioTxt = Strings.Right("00" & anioTxt, 2)
                                         ' Accepts only six characters, day 01-31 and month 01-12.
                                         ' Day 31 is rejected in April, June, September and
                                         ' November. February accepts up to day 29 in any year.
@@ -463,20 +463,20 @@ Partial Public Class duro13
                                         valor = vText19
                                         largo = 12
                                         resul = Str(valor)
-                                        resul = Right(resul, Len(resul) - 1)
-                                        resul = Right(Space(largo) & resul, largo)
+                                        resul = Strings.Right(resul, Len(resul) - 1)
+                                        resul = Strings.Right(Space(largo) & resul, largo)
                                         If Mid(resul, largo - 4, 1) = "." Then
                                         Else
                                             If Mid(resul, largo - 3, 1) = "." Then
-                                                resul = Right(Space(largo) & resul & "0", largo)
+                                                resul = Strings.Right(Space(largo) & resul & "0", largo)
                                             Else
                                                 If Mid(resul, largo - 2, 1) = "." Then
-                                                    resul = Right(Space(largo) & resul & "00", largo)
+                                                    resul = Strings.Right(Space(largo) & resul & "00", largo)
                                                 Else
                                                     If Mid(resul, largo - 1, 1) = "." Then
-                                                        resul = Right(Space(largo) & resul & "000", largo)
+                                                        resul = Strings.Right(Space(largo) & resul & "000", largo)
                                                     Else
-                                                        resul = Right(Space(largo) & resul & ".0000", largo)
+                                                        resul = Strings.Right(Space(largo) & resul & ".0000", largo)
                                                     End If
                                                 End If
                                             End If
@@ -491,21 +491,21 @@ Partial Public Class duro13
                                         NUMEROS(resul, valor, largo)
                                         fCero6 = resul
                                         fText24 = Str(vText24)
-                                        fText24 = Right(fText24, Len(fText24) - 1)
-                                        fText24 = Right("000000" & fText24, 6)
+                                        fText24 = Strings.Right(fText24, Len(fText24) - 1)
+                                        fText24 = Strings.Right("000000" & fText24, 6)
                                         valor = vText34
                                         largo = 8
                                         NUMEROS(resul, valor, largo)
                                         fText34 = resul
                                         fText26 = Str(vText26)
-                                        fText26 = Right(fText26, Len(fText26) - 1)
+                                        fText26 = Strings.Right(fText26, Len(fText26) - 1)
                                         ' Right-aligns in 2 characters, so a value of 3 or more
                                         ' digits keeps only its last two. mesTxt is reused here
                                         ' for Text27.
-                                        fText26 = Right("  " & fText26, 2)
+                                        fText26 = Strings.Right("  " & fText26, 2)
                                         mesTxt = Str(vText27)
-                                        mesTxt = Right(mesTxt, Len(mesTxt) - 1)
-                                        mesTxt = Right("  " & mesTxt, 2)
+                                        mesTxt = Strings.Right(mesTxt, Len(mesTxt) - 1)
+                                        mesTxt = Strings.Right("  " & mesTxt, 2)
                                         valor = vText20
                                         largo = 6
                                         NUMEROS(resul, valor, largo)
@@ -622,37 +622,37 @@ Partial Public Class duro13
                                             Me.Text30.Text = "0"
                                         End If
                                         fText30 = Me.Text30.Text
-                                        fText30 = Right(" " & fText30, 1)
+                                        fText30 = Strings.Right(" " & fText30, 1)
                                         fText53 = Me.Text53.Text
-                                        fText53 = Right("  " & fText53, 2)
+                                        fText53 = Strings.Right("  " & fText53, 2)
                                         fText54 = Me.Text54.Text
-                                        fText54 = Right("  " & fText54, 2)
+                                        fText54 = Strings.Right("  " & fText54, 2)
                                         fText55 = Me.Text55.Text
-                                        fText55 = Right("  " & fText55, 2)
+                                        fText55 = Strings.Right("  " & fText55, 2)
                                         fText56 = Me.Text56.Text
-                                        fText56 = Right("  " & fText56, 2)
+                                        fText56 = Strings.Right("  " & fText56, 2)
                                         ' Code fields keep their first character, or a blank when
                                         ' empty. Numeric fields built with Right keep their last
                                         ' characters instead.
-                                        fText47 = Left(Me.Text47.Text & " ", 1)
-                                        fText57 = Left(Me.Text57.Text & " ", 1)
-                                        fText58 = Left(Me.Text58.Text & " ", 1)
-                                        fText59 = Left(Me.Text59.Text & " ", 1)
-                                        fText60 = Left(Me.Text60.Text & "     ", 5)
-                                        fText61 = Left(Me.Text61.Text & "  ", 2)
-                                        fText62 = Left(Me.Text62.Text & "  ", 2)
-                                        fText63 = Left(Me.Text63.Text & " ", 1)
-                                        fText64 = Left(Me.Text64.Text & Space(35), 35)
-                                        fText66 = Left(Me.Text66.Text & Space(6), 6)
-                                        fText67 = Left(Me.Text67.Text & Space(6), 6)
-                                        fTextBox1 = Right("00" & Me.TextBox1.Text, 2)
-                                        fText70 = Left(Me.Text70.Text & "      ", 6)
+                                        fText47 = Strings.Left(Me.Text47.Text & " ", 1)
+                                        fText57 = Strings.Left(Me.Text57.Text & " ", 1)
+                                        fText58 = Strings.Left(Me.Text58.Text & " ", 1)
+                                        fText59 = Strings.Left(Me.Text59.Text & " ", 1)
+                                        fText60 = Strings.Left(Me.Text60.Text & "     ", 5)
+                                        fText61 = Strings.Left(Me.Text61.Text & "  ", 2)
+                                        fText62 = Strings.Left(Me.Text62.Text & "  ", 2)
+                                        fText63 = Strings.Left(Me.Text63.Text & " ", 1)
+                                        fText64 = Strings.Left(Me.Text64.Text & Space(35), 35)
+                                        fText66 = Strings.Left(Me.Text66.Text & Space(6), 6)
+                                        fText67 = Strings.Left(Me.Text67.Text & Space(6), 6)
+                                        fTextBox1 = Strings.Right("00" & Me.TextBox1.Text, 2)
+                                        fText70 = Strings.Left(Me.Text70.Text & "      ", 6)
                                         fText5 = Me.Text5.Text
-                                        fText5 = Left(fText5 & " ", 1)
-                                        fText71 = Left(Me.Text71.Text & "     ", 5)
+                                        fText5 = Strings.Left(fText5 & " ", 1)
+                                        fText71 = Strings.Left(Me.Text71.Text & "     ", 5)
                                         ' Trimmed and zero-padded to 5 characters. Longer input
                                         ' keeps its last 5 characters.
-                                        fText74 = Right("00000" & Trim(Me.Text74.Text), 5)
+                                        fText74 = Strings.Right("00000" & Trim(Me.Text74.Text), 5)
                                         ' Only blank, S, N and * are stored. Any other character
                                         ' is saved as blank.
                                         If fText5 = " " Or fText5 = "S" Or fText5 = "N" Or fText5 = "*" Then
@@ -665,8 +665,8 @@ Partial Public Class duro13
                                         ' ends with "$" at position 600. Text3 is split: the first
                                         ' 10 characters go here and the last 3 go to positions
                                         ' 124-126.
-                                        parte1 = numero & fText23 & Left(nombre, 22) & Left(fText3, 10) & fText4 & fText7 & fText11 & fText8 & fText14
-                                        parte2 = fText18 & fText19 & fText21 & fTextBox1 & "    " & fText24 & "0" & Right(fText3, 3) & Mid(nombre, 23, 15) & depto & "00000" & fText34
+                                        parte1 = numero & fText23 & Strings.Left(nombre, 22) & Strings.Left(fText3, 10) & fText4 & fText7 & fText11 & fText8 & fText14
+                                        parte2 = fText18 & fText19 & fText21 & fTextBox1 & "    " & fText24 & "0" & Strings.Right(fText3, 3) & Mid(nombre, 23, 15) & depto & "00000" & fText34
                                         parte3 = fText26 & mesTxt & fText6 & fText20 & fText31 & fText33 & fText32 & fText35 & fText36 & fText37 & fText38 & fText39 & fText40
                                         parte4 = "0" & fText16 & fCero1 & fCero2 & fText17 & cero & fText9 & fText70 & "  " & fText69 & fText10 & fText12 & fText13 & cuenta1 & fText41
                                         ' The account is stored in two 10-character halves that
@@ -737,7 +737,7 @@ Partial Public Class duro13
                                         End If
 12348:                                  li = li
                                         cla = li
-12346:                                  le = Left(Me.Text2.Text & Space(37), 37)
+12346:                                  le = Strings.Left(Me.Text2.Text & Space(37), 37)
                                         ' Linear scans of both files for the name, so their cost
                                         ' grows with file size. The stored 37 name characters,
                                         ' with "$" turned into spaces, are compared with Text2

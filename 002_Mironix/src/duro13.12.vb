@@ -8,7 +8,7 @@ Partial Public Class duro13
 	Public WithEvents Text46 As System.Windows.Forms.TextBox
 #End Region 
 
-	Private Sub Text69_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text40.KeyPress
+	Private Sub Text69_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text69.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			Text44.Focus()

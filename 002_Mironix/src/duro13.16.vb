@@ -115,7 +115,7 @@ Partial Public Class duro13
 			Text56.SelectionLength = Len(Text56.Text)
 		End If
 		FileOpen(1, CurDir & "\RECORD5.TXT", OpenMode.Output)
-		PrintLine(1, 52)
+		PrintLine(1, 65)
 		FileClose(1)
 		eventArgs.KeyChar = Chr(KeyAscii)
 		If KeyAscii = 0 Then

@@ -158,7 +158,7 @@ Partial Public Class duro13
 ERROR_HANDLER: 
 	End Sub
 	
-	Private Sub form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
 		ResizeControls()
 	End Sub
 	

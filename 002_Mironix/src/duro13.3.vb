@@ -238,7 +238,7 @@ BAILA1:
         duro35.Close()
     End Sub
 
-    Private Sub duro13_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub duro13_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim temp4 As String
         Dim hh, ww As Double
         Dim vh, vw As Double

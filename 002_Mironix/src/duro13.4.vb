@@ -7,7 +7,7 @@ Partial Public Class duro13
     ''' employee's movement history, fills the selection lists and saves the position for the next
     ''' open.
     ''' </summary>
-    Private Sub duro13_LOAD1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub duro13_LOAD1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim CIA, CIA2, recdeds_990_24, LINEAB As String
         Dim RUTA, RUTASUA, promp, PROMP1, PROMP2, NOMDIR, NOMDIR1, REGPAT As String

@@ -332,7 +332,7 @@ Partial Public Class duro13
             eventArgs.Handled = True
         End If
     End Sub
-    Private Sub Text69_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text40.Click
+    Private Sub Text69_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text69.Click
         FileOpen(1, CurDir() & "\RECORD5.TXT", OpenMode.Output)
         PrintLine(1, 69)
         FileClose(1)
