@@ -9,6 +9,28 @@ Partial Public Class duro46
         Public FontSize As Single
     End Structure
 
+    Private m_ControlPositions() As ControlPositionType
+    Private m_FormWid As Single
+    Private m_FormHgt As Single
+
+    ' Saves each control's position, size and font size, and the form's client size.
+    Private Sub SaveSizes()
+        ReDim m_ControlPositions(Controls.Count)
+        Dim i As Short = 1
+        For Each ctl As Control In Me.Controls
+            With m_ControlPositions(i)
+                .Left_Renamed = ctl.Left
+                .Top_Renamed = ctl.Top
+                .Width_Renamed = ctl.Width
+                .Height_Renamed = ctl.Height
+                .FontSize = ctl.Font.SizeInPoints
+            End With
+            i = i + 1
+        Next ctl
+        m_FormWid = Me.ClientRectangle.Width
+        m_FormHgt = Me.ClientRectangle.Height
+    End Sub
+
     ''' <summary>
     ''' Copies each NOM record of the selected employee into MOVNOM under the code the user types,
     ''' but only after that code is found in MSTNOM.
