@@ -66,6 +66,8 @@ Public Class duro08
     End Sub
     Private Sub ResizeControls()
         If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         Dim CTL As Windows.Forms.Control
         Dim xratio As Single
@@ -1086,7 +1088,7 @@ fin:
         I = 1
         Do
             If I > LOF(3) / 150 Then GoTo seguir
-            FileGet(3, linea17, KEY2, True)
+            FileGet(3, linea17, I, True)
             If Mid(linea17, 1, 1) <> ("0") Then
                 GoTo seguir1
             End If

@@ -62,6 +62,8 @@ Partial Public Class duro09
 		' Ratios compare against the client size SaveSizes captured; growing from 682 to 1023 wide
 		' gives 1.5, which multiplies every left and width. Fonts scale by the height ratio alone.
 		If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+		' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+		If m_ControlPositions Is Nothing Then Exit Sub
 
 		' Get the form's current size.
 		xx_ratio = Me.ClientRectangle.Width / m_FormWid

@@ -58,6 +58,8 @@ Public Class duro10
         ' A minimized form reports a zero client area, and scaling by it would shrink every
         ' control and its font to nothing.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         ' Get the ratios.
         Dim x_ratio As Single = wid / m_FormWid
@@ -172,7 +174,7 @@ Public Class duro10
         ' mode with record length 5 is used here only to read LOF.
         If LOF(1) = 0 Then
             FileClose(1)
-            Kill(La400.Text & "MCIA.TXT")
+            Kill(CurDir() & "\MCIA.TXT")
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Output)
             PrintLine(1, 0)
             FileClose(1)

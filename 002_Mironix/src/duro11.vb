@@ -47,6 +47,8 @@ Partial Public Class duro11
         Dim hgt_ratio As Single
         ' Check for the minimized condition.
         If WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
         ' Until SaveSizes has run, m_FormWid is 0 and the array is Nothing. Early Resize events
         ' then only reach the error-suppressed assignments below.
         wid_ratio = Me.ClientRectangle.Width / m_FormWid

@@ -51,6 +51,8 @@ Public Class duro12
         ' A minimized form reports a zero client area, and scaling to it would shrink every
         ' control to nothing.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         Dim i As Short
 

@@ -23,6 +23,8 @@ Partial Public Class duro13
 		' A minimized form reports an empty client area, which would scale every control down to
 		' nothing.
 		If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+		' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+		If m_ControlPositions Is Nothing Then Exit Sub
 		Dim i As Short
 		Dim ctl As System.Windows.Forms.Control
 		Dim sx As Single

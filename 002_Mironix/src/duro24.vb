@@ -57,6 +57,8 @@ Public Class duro24
     Private Sub ResizeControls()
         ' Get the form's current client area dimensions.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         ' Get the form's current client area dimensions.
         Dim wid As Single = Me.ClientRectangle.Width

@@ -64,6 +64,8 @@ Partial Public Class duro37
     Private Sub ResizeControls()
         'If we're minimized, do nothing.
         If WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         'Get the form's current scale relative to its original size.
         Dim xscale As Single
