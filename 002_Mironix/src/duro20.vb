@@ -207,10 +207,10 @@ Partial Public Class duro20
 			FileClose()
 			GoTo 20
 		End If
+		DI = MF
 		DES = DI
 		DE = DI
 		DE = Strings.Right(DE, 2) & Mid(DE, 3, 2) & Strings.Left(DE, 2)
-		DI = MF
 		DH = MI
 		DG = DH
 		' Reorders ddmmyy to yymmdd so that text comparison follows date order. For example,
@@ -223,7 +223,7 @@ Partial Public Class duro20
 		U = 1
 		Y = "      "
 		X = 1
-		FileOpen(6, La400.Text & "NOM" & Strings.Right(ANO, 2) & (CAD) & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+		FileOpen(6, La400.Text & "NOM" & Strings.Right(MI, 2) & (CAD) & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
 		'// Read file
 		
 		Q = 1

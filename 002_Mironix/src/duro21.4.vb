@@ -249,7 +249,7 @@ Norma:
         ' period arithmetic below is plain addition and subtraction on this number.
         Record3 = Ańofcorrido * 366 + Ańofsobrante * 365 - 1
         Record3 = Int(Record3 + cuantostotal)
-        DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
+        Me.DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
 
         Pregunta = 1
         GoTo caraA
@@ -261,7 +261,7 @@ anterior:
         If SemaSel = 2 Or SemaSel = 5 Then GoTo Seratodo
         If SemaSel = 3 Then GoTo Mironix
 IReteIR:
-        DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
+        Me.DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
         ' Moves Record3 back by sacado minus ESP days. When that difference is negative, 7 more
         ' days are taken off, so the move is always backwards. With both values from 0 to 6, the
         ' move is 0 to 6 days.
@@ -281,7 +281,7 @@ Consema:
             GoTo ArribaA
         End If
 ArribaN:
-        DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
+        Me.DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
         Sacadiaactual = (sacado - ESP)
         sacado = sacado - Sacadiaactual
         ' Same step for fortnightly periods, but a negative difference takes off 14 days. Esemanal
@@ -307,9 +307,9 @@ ArribaA:
         End If
 
 Seratodo:
-        DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
+        Me.DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
 Mironix:
-        DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
+        Me.DIASEM(srte98, Record3, vayago1, Diaalf, sacado, rrmsg)
 itera:
         If SemaSel = 0 Then GoTo Birra
         If SemaSel = 1 Or SemaSel = 4 Then GoTo Biri
