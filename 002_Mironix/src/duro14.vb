@@ -46,6 +46,8 @@ Friend Class duro14
     ''' height ratio only.
     ''' </summary>
     Private Sub ResizeControls()
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
         Dim ctl As Windows.Forms.Control
         Dim i As Short
         Dim wid_ratio As Single

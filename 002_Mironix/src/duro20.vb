@@ -41,6 +41,8 @@ Partial Public Class duro20
 
 
     Private Sub ResizeControls()
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
         ' Skipped when minimized, because the client area is then zero and every ratio would be
         ' zero.
         If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then

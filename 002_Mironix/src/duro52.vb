@@ -44,6 +44,8 @@ Public Class duro52
     End Sub
 
     Private Sub ResizeControls()
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
         ' Don't bother if we are minimized.
         If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Return
 

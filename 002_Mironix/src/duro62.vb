@@ -179,6 +179,8 @@ Partial Public Class duro62
 
     'Resize the controls to fit the current size of the form.
     Private Sub ResizeControls()
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         Dim i As Short
         Dim ctl As Control

@@ -42,6 +42,8 @@ Public Class duro75
 
     ' Resize the controls.
     Private Sub ResizeControls()
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
         ' Get the form's current scale factors.
         If WindowState = FormWindowState.Minimized Then Exit Sub
         ' Ratios are taken against the size stored by SaveSizes, which must have run first.

@@ -1,0 +1,173 @@
+' Part E: the payroll in process (duro14, duro16, duro17, duro20, duro21 ...), jobs M22-M28, M34.
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class PartETests
+    Private prog As String
+
+    ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
+    ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
+    Private Sub Empresa(nombre As String)
+        prog = Carpetas.Preparar(nombre)
+        File.WriteAllText(prog & "MCIA.TXT", """01""" & vbCrLf)
+        For Each r In {"RECORD1", "RECORD2", "RECORD3", "RECORD4", "RECORD6", "GRUPO"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        File.WriteAllText(prog & "SEMANA01.TXT", "0" & vbCrLf)
+        File.WriteAllText(prog & "PERIOD01.TXT", "1" & vbCrLf)
+        File.WriteAllText(prog & "PECATO01.TXT", """N""" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA01.TXT", """151226""" & vbCrLf)
+        File.WriteAllText(prog & "SIZE.TXT", "1,1" & vbCrLf)
+        File.WriteAllText(prog & "COLOR.TXT", "16777215,0,0,16777215,0,16777215,0,0" & vbCrLf)
+        Escribir("MSTDEP01.TXT", 150, Depto("01", "OFICINA", " 1"), Depto("02", "PLANTA", " 2"))
+        Escribir("MSTNOM01.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$JUAN", 500, "01"),
+                 Empleado("0002", "A", "GARCIA$RUIZ$ANA", 350.5, "02"), Empleado("0003", "B", "BAJA$BAJA$LUIS", 400, "01"))
+    End Sub
+    Private Function Depto(cod As String, nom As String, ind As String) As String
+        Dim r = New String(" "c, 150).ToCharArray()
+        Poner(r, 4, cod) : Poner(r, 6, "01") : Poner(r, 12, nom) : Poner(r, 132, ind)
+        Return New String(r)
+    End Function
+    Private Function Empleado(cve As String, st As String, nom As String, salario As Double, dep As String) As String
+        Dim r = New String(" "c, 600).ToCharArray()
+        Poner(r, 1, cve) : Poner(r, 5, st) : Poner(r, 6, nom) : Poner(r, 49, salario.ToString("0.00").PadLeft(12))
+        Poner(r, 142, dep) : Poner(r, 600, "$")
+        Return New String(r)
+    End Function
+    ' A movement of the payroll in process: key, period, days, salary, ISR, IMSS, department, index, type.
+    Private Function Movimiento(cve As String, ini As String, fin As String, sueldo As Double, dep As String) As String
+        Dim r = New String(" "c, 600).ToCharArray()
+        Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00") : Poner(r, 36, sueldo.ToString("0.00").PadLeft(11))
+        Poner(r, 131, "10.00".PadLeft(12)) : Poner(r, 144, "5.00".PadLeft(11))
+        Poner(r, 191, dep) : Poner(r, 489, " 1") : Poner(r, 500, "1") : Poner(r, 600, "$")
+        Return New String(r)
+    End Function
+    Private Sub Poner(r As Char(), col As Integer, s As String)
+        s.CopyTo(0, r, col - 1, s.Length)
+    End Sub
+    Private Sub Escribir(archivo As String, largo As Integer, ParamArray regs() As String)
+        File.WriteAllText(prog & archivo, String.Join("", regs), Text.Encoding.GetEncoding(1252))
+    End Sub
+    Private Function Leer(archivo As String, largo As Integer) As List(Of String)
+        Dim t = If(File.Exists(prog & archivo), File.ReadAllText(prog & archivo, Text.Encoding.GetEncoding(1252)), "")
+        Dim l As New List(Of String)
+        For i = 0 To t.Length - largo Step largo
+            l.Add(t.Substring(i, largo))
+        Next
+        Return l
+    End Function
+    ' Does something with a form of the program as soon as it is open (for forms opened modally).
+    Private Sub Cuando(nombre As String, accion As Action(Of Form))
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Name = nombre AndAlso f.Visible Then
+                                       t.Stop()
+                                       accion(f)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Test>
+    Public Sub M22_NominaAutomaticaCreaMovnomDeLosActivos()
+        Empresa("M22")
+        Dim f = Mironix.My.MyProject.Forms.duro16
+        f.Show()
+        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Text6.Text = "7"
+        f.Command1.PerformClick()
+        Dim movs = Leer("MOVNOM01.TXT", 600)
+        Assert.AreEqual(2, movs.Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("00010071226131226", movs(0).Substring(0, 17))
+        Assert.AreEqual(3500.0, Val(movs(0).Substring(35, 11)))
+        Assert.AreEqual(2453.5, Val(movs(1).Substring(35, 11)))
+        Assert.AreEqual("02", movs(1).Substring(190, 2))
+        Assert.AreEqual(" 2", movs(1).Substring(488, 2))
+        Assert.AreEqual("1", movs(1).Substring(499, 1))
+        Assert.IsFalse(File.Exists(prog & "MOVTOS01.TXT"))
+    End Sub
+
+    ' The period fields start from the PERIOD weekday and step a week back and forward.
+    <Test>
+    Public Sub M22_PeriodoSemanalEmpiezaEnElDiaDePeriodYSeRecorre()
+        Empresa("M22b")
+        Dim f = Mironix.My.MyProject.Forms.duro16
+        f.Show()
+        Dim ini = Date.ParseExact(f.Text1.Text, "ddMMyy", Nothing)
+        Assert.AreEqual(DayOfWeek.Monday, ini.DayOfWeek)
+        Assert.AreEqual(ini.AddDays(6).ToString("ddMMyy"), f.Text2.Text)
+        f.Command3.PerformClick()
+        Assert.AreEqual(ini.AddDays(-7).ToString("ddMMyy"), f.Text1.Text)
+        f.Command4.PerformClick()
+        f.Command4.PerformClick()
+        Assert.AreEqual(ini.AddDays(7).ToString("ddMMyy"), f.Text1.Text)
+        f.Close()
+    End Sub
+
+    <Test>
+    Public Sub M22_SoloElDepartamentoElegido()
+        Empresa("M22c")
+        Dim f = Mironix.My.MyProject.Forms.duro16
+        f.Show()
+        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Text4.Text = "2"
+        f.Command1.PerformClick()
+        Dim movs = Leer("MOVNOM01.TXT", 600)
+        Assert.AreEqual(1, movs.Count)
+        Assert.AreEqual("0002", movs(0).Substring(0, 4))
+    End Sub
+
+    <Test>
+    Public Sub M25_AcumularMezclaEnNomOrdenadoYVaciaMovnom()
+        Empresa("M25")
+        Escribir("NOM2601.TXT", 600, Movimiento("0001", "301126", "061226", 3500, "01"), Movimiento("0002", "301126", "061226", 2453.5, "02"))
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        File.WriteAllText(prog & "RECORD6.TXT", "1" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro17
+        f.Show()
+        Assert.IsTrue(f.Command3.Visible)
+        f.Command3.PerformClick()
+        Dim nom = Leer("NOM2601.TXT", 600)
+        Assert.AreEqual(4, nom.Count)
+        Assert.AreEqual({"0001301126", "0001071226", "0002301126", "0002071226"}, nom.ConvertAll(Function(r) r.Substring(0, 4) & r.Substring(5, 6)).ToArray())
+        Assert.AreEqual(0, Leer("MOVNOM01.TXT", 600).Count)
+        Assert.AreEqual(2, Leer("RESPALDO/NOM2601.TXT", 600).Count)
+        Assert.AreEqual(2, Leer("RESPALDO/MOVNOM01.TXT", 600).Count)
+    End Sub
+
+    <Test>
+    Public Sub M27_RecuperarNominaAnteriorDelAcumulado()
+        Empresa("M27")
+        Escribir("NOM2601.TXT", 600, Movimiento("0001", "301126", "061226", 3500, "01"), Movimiento("0001", "071226", "131226", 3500, "01"),
+                 Movimiento("0002", "301126", "061226", 2453.5, "02"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        Dim f = Mironix.My.MyProject.Forms.duro21
+        f.Show()
+        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Combo1.Text = "00" : f.Text4.Text = "" : f.Text5.Text = "" : f.TextBox1.Text = ""
+        f.Command6.PerformClick()
+        Dim movs = Leer("MOVNOM01.TXT", 600)
+        Assert.AreEqual(2, movs.Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("071226", movs(1).Substring(5, 6))
+        Dim nom = Leer("NOM2601.TXT", 600)
+        Assert.AreEqual(2, nom.Count)
+        Assert.IsTrue(nom.TrueForAll(Function(r) r.Substring(5, 6) = "301126"))
+    End Sub
+
+    <Test>
+    Public Sub M28_CopiaDeNominaYCambioDePeriodo()
+        Empresa("M28")
+        Escribir("NOM2601.TXT", 600, Movimiento("0001", "301126", "061226", 3500, "01"), Movimiento("0002", "301126", "061226", 2453.5, "02"))
+        Cuando("duro20", Sub(d)
+                             CType(d.Controls("Text1"), TextBox).Text = "141226"
+                             CType(d.Controls("Text2"), TextBox).Text = "201226"
+                             CType(d.Controls("Command1"), Button).PerformClick()
+                             d.Close()
+                         End Sub)
+        Dim f = Mironix.My.MyProject.Forms.duro14
+        f.Show()
+        f.Text1.Text = "301126" : f.Text2.Text = "061226" : f.Text4.Text = ""
+        f.Command2.PerformClick()
+        Dim movs = Leer("MOVNOM01.TXT", 600)
+        Assert.AreEqual(2, movs.Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("141226201226", movs(0).Substring(5, 12))
+        Assert.AreEqual(2, Leer("NOM2601.TXT", 600).Count)
+    End Sub
+End Class
