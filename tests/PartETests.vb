@@ -170,4 +170,42 @@ Public Class PartETests
         Assert.AreEqual("141226201226", movs(0).Substring(5, 12))
         Assert.AreEqual(2, Leer("NOM2601.TXT", 600).Count)
     End Sub
+
+    ' The newest PDF the cups-pdf printer wrote since the given time, as text.
+    Private Function PdfDesde(desde As Date) As String
+        For intento = 1 To 60
+            For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
+                If Directory.Exists(carpeta) Then
+                    For Each pdf In New DirectoryInfo(carpeta).GetFiles("*.pdf")
+                        If pdf.LastWriteTime >= desde AndAlso pdf.Length > 0 Then
+                            Threading.Thread.Sleep(500)
+                            Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                            Dim t = p.StandardOutput.ReadToEnd()
+                            p.WaitForExit()
+                            Return t
+                        End If
+                    Next
+                End If
+            Next
+            Threading.Thread.Sleep(500)
+        Next
+        Return ""
+    End Function
+
+    <Test>
+    Public Sub M24_ImprimirRegistroDeNominaEnProceso()
+        Empresa("M24")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim f = Mironix.My.MyProject.Forms.duro17
+        f.Show()
+        Assert.IsTrue(f.Command1.Visible)
+        f.Command1.PerformClick()
+        f.Close()
+        Dim texto = PdfDesde(desde)
+        StringAssert.Contains("PEREZ LOPEZ JUAN", texto)
+        StringAssert.Contains("2,453.50", texto)
+        StringAssert.Contains("5,953.50", texto)
+        StringAssert.Contains("GARCIA RUIZ ANA", File.ReadAllText(prog & "NOMINA01.TXT"))
+    End Sub
 End Class

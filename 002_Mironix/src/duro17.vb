@@ -118,15 +118,15 @@ Friend Class duro17
             Input(1, LETRA)
             FileClose(1)
         End If
-        Dim F As New System.Drawing.Font(LETRA, 7)
+        Dim F As New System.Drawing.Font(LETRA, 6.5)
         Dim Y As Single = e.MarginBounds.Top
-        Dim X As Single = e.MarginBounds.Left - 50
+        Dim X As Single = 25
         Dim H As Single = F.GetHeight(e.Graphics)
         If RC = 0 Then Array.Clear(TOTALES, 0, 5)
         HOJA += 1
         e.Graphics.DrawString("REGISTRO DE NOMINA DEL " & Mid(REGS(0), 6, 6) & " AL " & Mid(REGS(0), 12, 6) & Space(20) & "HOJA NO. " & HOJA, F, Brushes.Black, X, Y)
         Y += H
-        e.Graphics.DrawString("CVE. NOMBRE                            DIAS  PERCEPCION         ISR        IMSS    OTRAS D.        NETO", F, Brushes.Black, X, Y)
+        e.Graphics.DrawString("CVE. NOMBRE                              DIAS  PERCEPCION         ISR        IMSS    OTRAS D.        NETO", F, Brushes.Black, X, Y)
         Y += H * 2
         Do While RC < REGS.Count And Y + H < e.MarginBounds.Bottom
             e.Graphics.DrawString(RENGLON(REGS(RC)), F, Brushes.Black, X, Y)
@@ -136,7 +136,7 @@ Friend Class duro17
         If RC < REGS.Count Then
             e.HasMorePages = True
         Else
-            e.Graphics.DrawString("TOTALES" & Space(41) & CIFRA(TOTALES(0)) & CIFRA(TOTALES(1)) & CIFRA(TOTALES(2)) & CIFRA(TOTALES(3)) & CIFRA(TOTALES(4)), F, Brushes.Black, X, Y + H)
+            e.Graphics.DrawString("TOTALES" & Space(37) & CIFRA(TOTALES(0)) & CIFRA(TOTALES(1)) & CIFRA(TOTALES(2)) & CIFRA(TOTALES(3)) & CIFRA(TOTALES(4)), F, Brushes.Black, X, Y + H)
             e.HasMorePages = False
             RC = 0
             HOJA = 0
