@@ -390,7 +390,7 @@ MALO:
         If KeyAscii = 13 Then
             FECHAS((Combo2.Text), fe)
             If fe = 0 Then
-                Command1.Focus()
+                Command2.Focus()
             Else
                 MsgBox("La fecha Final esta incorrecta")
                 Combo2.Focus()

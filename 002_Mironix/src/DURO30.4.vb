@@ -233,7 +233,7 @@ Partial Friend Class duro30
     Combo1.Focus()
 
   End Sub
-	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		' Enter (13) moves focus to the next field, the same in each KeyPress handler here.
 		If KeyAscii = 13 Then
@@ -245,7 +245,7 @@ Partial Friend Class duro30
       eventArgs.Handled = True
     End If
   End Sub
-	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			Dim a, b, c As Double
@@ -320,7 +320,7 @@ Exitus:
       eventArgs.Handled = True
     End If
   End Sub
-  Private Sub Text4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+  Private Sub Text4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text4.KeyPress
     Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
     If KeyAscii = 13 Then
       Combo1.Focus()

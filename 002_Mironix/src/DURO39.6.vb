@@ -376,7 +376,7 @@ NOOK:
 		'***********************************************************
 		Dim cuenta As Double
 		Dim renta As String
-		FileOpen(1, "LINEAS.TXT", OpenMode.Input)
+		FileOpen(1, La400.Text & "LINEAS.TXT", OpenMode.Input)
 		Input(1, Linea_ipc)
 		Input(1, Linea_mch)
 		Input(1, Linea_casa)

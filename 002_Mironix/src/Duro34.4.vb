@@ -261,7 +261,7 @@ Partial Friend Class duro34
 
 	End Sub
 	
-	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		Dim I As Double
 		
@@ -283,7 +283,7 @@ Partial Friend Class duro34
 		If KeyAscii = 0 Then eventArgs.Handled = True
 	End Sub
 	
-	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			Text3.Focus()
@@ -292,7 +292,7 @@ Partial Friend Class duro34
 		If KeyAscii = 0 Then eventArgs.Handled = True
 	End Sub
 	
-	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			
@@ -355,7 +355,7 @@ Partial Friend Class duro34
 		If KeyAscii = 0 Then eventArgs.Handled = True
 	End Sub
 	
-	Private Sub Text4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text4.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			Combo1.Focus()

@@ -342,7 +342,7 @@ Partial Public Class duro06
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         If KeyAscii = 13 Then
             Call FECHAS((Combo2.Text), CU)
-            If CU = 0 Then ADMSALARIO.SetFocus() Else MsgBox("La fecha Final esta incorrecta") : Combo2.Focus()
+            If CU = 0 Then Command6.Focus() Else MsgBox("La fecha Final esta incorrecta") : Combo2.Focus()
         End If
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then

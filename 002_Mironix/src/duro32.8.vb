@@ -298,10 +298,10 @@ Partial Public Class duro32
             ' these steps jumps to 11111, shows the busy message and leaves the method without
             ' touching the duro325 marker.
             FileOpen(1, La400.Text & "errorred" & cbicia & ".txt", OpenMode.Random, , , 5)
-            FilePut(1, myerror, 1)
+            FilePut(1, myerror, 1, True)
             FileClose(1)
             FileOpen(1, La400.Text & "errorred1" & cbicia & ".txt", OpenMode.Random, , , 5)
-            FilePut(1, myerror, 1)
+            FilePut(1, myerror, 1, True)
             FileClose(1)
             Kill(La400.Text & "errorred" & cbicia & ".txt")
             Rename(La400.Text & "errorred1" & cbicia & ".txt", La400.Text & "errorred" & cbicia & ".txt")
@@ -417,7 +417,7 @@ Partial Public Class duro32
 70:
 
         FileOpen(1, La400.Text & "DEDUCA" & cbicia & ".TXT", OpenMode.Random, , , 84)
-        FileGet(1, naf, 1)
+        FileGet(1, naf, 1, True)
         FileClose()
         ' Record 1 of DEDUCA holds 9-character column labels every 12 characters (1, 13, 25 … 73).
         ' PERCEA below uses the same layout for six labels.
@@ -432,7 +432,7 @@ Partial Public Class duro32
 
 92:
         FileOpen(1, La400.Text & "PERCEA" & cbicia & ".TXT", OpenMode.Random, , , 84)
-        FileGet(1, vale, 1)
+        FileGet(1, vale, 1, True)
         FileClose()
         mes = Mid(vale, 1, 9)
         suma1 = Mid(vale, 13, 9)
@@ -456,7 +456,7 @@ Partial Public Class duro32
 150:
 
         FileOpen(1, La400.Text & "CIA" & cbicia & ".TXT", OpenMode.Random, , , 325)
-        FileGet(1, percepcion, 1)
+        FileGet(1, percepcion, 1, True)
         ' CIA record 1 is 325 bytes. The company block is its first 255, with the name in the
         ' first 40.
         empresa = Microsoft.VisualBasic.Left(percepcion, 255)
@@ -580,7 +580,7 @@ Partial Public Class duro32
             GoTo 2200
         End If
 1510:
-        FileGet(3, fecha, rec)
+        FileGet(3, fecha, rec, True)
 1540:
         num = Mid(fecha, 191, 2) & Mid(fecha, 1, 4)
 1550:
@@ -663,7 +663,7 @@ Partial Public Class duro32
 
         Else
 1690:
-            FilePut(1, newclave, CInt(val1))
+            FilePut(1, newclave, CInt(val1), True)
             val1 = val1 + 1
         End If
 
@@ -680,7 +680,7 @@ Partial Public Class duro32
             GoTo 2111
         End If
 2050:
-        FileGet(4, tarjeta, noRet)
+        FileGet(4, tarjeta, noRet, True)
 2060:
         ' On the group pass status2 is not yet set (499 runs later), so the scan falls through to
         ' group matching at 2090.
@@ -745,7 +745,7 @@ Partial Public Class duro32
         Input(1, cbicia)
         FileClose(1)
         FileOpen(1, La400.Text & "CIA" & cbicia & ".TXT", OpenMode.Random, , , 325)
-        FileGet(1, percepcion, 1)
+        FileGet(1, percepcion, 1, True)
         empresa = Microsoft.VisualBasic.Left(percepcion, 255)
         grupo2 = Microsoft.VisualBasic.Right(percepcion, 70)
         FileClose(1)
@@ -937,7 +937,7 @@ Partial Public Class duro32
             salida2 = 1
         Else
 5380:
-            FileGet(1, newclave, valor2)
+            FileGet(1, newclave, valor2, True)
 5400:
             If clavedepto = "" Or clavedepto = "00" Then
 
@@ -1144,7 +1144,7 @@ Partial Public Class duro32
             GoTo 5682
         End If
 5730:
-        FileGet(2, cla, recNom)
+        FileGet(2, cla, recNom, True)
 5740:
         If Mid(cla, 1, 4) > Mid(newclave, 1, 4) Then
             MsgBox("LA CLAVE " & Mid(newclave, 1, 4) & " NO EXISTE")
@@ -1587,7 +1587,7 @@ Partial Public Class duro32
             direc = "00"
         Else
 8130:
-            FileGet(4, tarjeta, noRet)
+            FileGet(4, tarjeta, noRet, True)
 8140:
             If Mid(tarjeta, 4, 2) = depto Then
 

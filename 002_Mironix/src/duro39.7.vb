@@ -28,10 +28,10 @@ Partial Friend Class duro39
 		Dim J As Double
 		For J = 1 To 5
 			FileOpen(1, La400.Text & "errorred" & Mesess & ".txt", OpenMode.Random, , , 5)
-			FilePut(1, MiOtroMSG, 1)
+			FilePut(1, MiOtroMSG, 1, True)
 			FileClose(1)
 			FileOpen(1, La400.Text & "errorred1" & Mesess & ".txt", OpenMode.Random, , , 5)
-			FilePut(1, MiOtroMSG, 1)
+			FilePut(1, MiOtroMSG, 1, True)
 			FileClose(1)
 			Kill(La400.Text & "errorred" & Mesess & ".txt")
 			Rename(La400.Text & "errorred1" & Mesess & ".txt", La400.Text & "errorred" & Mesess & ".txt")
@@ -52,11 +52,11 @@ Partial Friend Class duro39
 		FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 		Input(1, Mesess)
 		FileClose(1)
-		FileOpen(1, "LETRAS.TXT", OpenMode.Input)
+		FileOpen(1, La400.Text & "LETRAS.TXT", OpenMode.Input)
 		Dim NombreLetra As String
 		Input(1, NombreLetra)
 		FileClose(1)
-		FileOpen(1, "FONTS.TXT", OpenMode.Input)
+		FileOpen(1, La400.Text & "FONTS.TXT", OpenMode.Input)
 		Dim SizeF, TU1, TU2, TU3, TM1, TM2, TM3, TM4 As Object
 		Input(1, SizeF)
 		Input(1, TU1)
@@ -68,7 +68,7 @@ Partial Friend Class duro39
 		Input(1, TM4)
 		Dim Negrita As Object
 		FileClose(1)
-		FileOpen(1, "LINEAS.TXT", OpenMode.Input)
+		FileOpen(1, La400.Text & "LINEAS.TXT", OpenMode.Input)
 		Dim Renglon1, Renglon2, Renglon3, Renglon4, Renglon5, Renglon6, Renglon7, Renglon8, Renglon9 As Object
 		Dim Separacion As Double
 		Dim Separador As String

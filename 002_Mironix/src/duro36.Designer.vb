@@ -1,0 +1,272 @@
+Partial Class duro36
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Combo2 = New System.Windows.Forms.ComboBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Combo3 = New System.Windows.Forms.ComboBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Combo4 = New System.Windows.Forms.ComboBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Text2 = New System.Windows.Forms.TextBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Text3 = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Text4 = New System.Windows.Forms.TextBox()
+        Me.Combo5 = New System.Windows.Forms.ComboBox()
+        Me.label7 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.List1 = New System.Windows.Forms.ListBox()
+        Me.Command2 = New System.Windows.Forms.Button()
+        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Command40 = New System.Windows.Forms.Button()
+        Me.Command3 = New System.Windows.Forms.Button()
+        Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
+        Me.La400 = New System.Windows.Forms.Label()
+        Me.SuspendLayout()
+        '
+        'Label5
+        '
+        Me.Label5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.Location = New System.Drawing.Point(4, 6)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(190, 18)
+        Me.Label5.Text = "Fecha Inicial: (ddmmaa)"
+        '
+        'Combo2
+        '
+        Me.Combo2.Location = New System.Drawing.Point(198, 4)
+        Me.Combo2.Name = "Combo2"
+        Me.Combo2.Size = New System.Drawing.Size(110, 20)
+        Me.Combo2.TabIndex = 0
+        '
+        'Label6
+        '
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(320, 6)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(190, 18)
+        Me.Label6.Text = "Fecha Final : (ddmmaa)"
+        '
+        'Combo3
+        '
+        Me.Combo3.Location = New System.Drawing.Point(514, 4)
+        Me.Combo3.Name = "Combo3"
+        Me.Combo3.Size = New System.Drawing.Size(110, 20)
+        Me.Combo3.TabIndex = 1
+        '
+        'Label11
+        '
+        Me.Label11.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label11.Location = New System.Drawing.Point(4, 28)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(190, 18)
+        Me.Label11.Text = "Mes:"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Location = New System.Drawing.Point(198, 26)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(110, 20)
+        Me.ComboBox1.TabIndex = 2
+        '
+        'Label1
+        '
+        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(320, 28)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(190, 18)
+        Me.Label1.Text = "Desea Totales o Analisis (T/A)"
+        '
+        'Combo4
+        '
+        Me.Combo4.Location = New System.Drawing.Point(514, 26)
+        Me.Combo4.Name = "Combo4"
+        Me.Combo4.Size = New System.Drawing.Size(110, 20)
+        Me.Combo4.TabIndex = 3
+        '
+        'Label2
+        '
+        Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(320, 50)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(190, 18)
+        Me.Label2.Text = "Numero de Grupo:"
+        '
+        'Text2
+        '
+        Me.Text2.Location = New System.Drawing.Point(514, 48)
+        Me.Text2.Name = "Text2"
+        Me.Text2.Size = New System.Drawing.Size(110, 20)
+        Me.Text2.TabIndex = 4
+        '
+        'Label3
+        '
+        Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.Location = New System.Drawing.Point(4, 72)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(190, 18)
+        Me.Label3.Text = "Numero de Departamento:"
+        '
+        'Text3
+        '
+        Me.Text3.Location = New System.Drawing.Point(198, 70)
+        Me.Text3.Name = "Text3"
+        Me.Text3.Size = New System.Drawing.Size(110, 20)
+        Me.Text3.TabIndex = 5
+        '
+        'Label4
+        '
+        Me.Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.Location = New System.Drawing.Point(320, 72)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(190, 18)
+        Me.Label4.Text = "Clave del Empleado:"
+        '
+        'Text4
+        '
+        Me.Text4.Location = New System.Drawing.Point(514, 70)
+        Me.Text4.Name = "Text4"
+        Me.Text4.Size = New System.Drawing.Size(110, 20)
+        Me.Text4.TabIndex = 6
+        '
+        'Combo5
+        '
+        Me.Combo5.Location = New System.Drawing.Point(198, 92)
+        Me.Combo5.Name = "Combo5"
+        Me.Combo5.Size = New System.Drawing.Size(110, 20)
+        Me.Combo5.TabIndex = 7
+        '
+        'label7
+        '
+        Me.label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.label7.Location = New System.Drawing.Point(2, 118)
+        Me.label7.Name = "label7"
+        Me.label7.Size = New System.Drawing.Size(634, 17)
+        Me.label7.Text = ""
+        Me.label7.Font = New System.Drawing.Font("Courier New", 8.25!)
+        '
+        'Label8
+        '
+        Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.Location = New System.Drawing.Point(2, 135)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(634, 17)
+        Me.Label8.Text = ""
+        Me.Label8.Font = New System.Drawing.Font("Courier New", 8.25!)
+        '
+        'Label9
+        '
+        Me.Label9.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label9.Location = New System.Drawing.Point(2, 152)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(634, 17)
+        Me.Label9.Text = ""
+        Me.Label9.Font = New System.Drawing.Font("Courier New", 8.25!)
+        '
+        'List1
+        '
+        Me.List1.Location = New System.Drawing.Point(2, 169)
+        Me.List1.Name = "List1"
+        Me.List1.Size = New System.Drawing.Size(634, 260)
+        Me.List1.Font = New System.Drawing.Font("Courier New", 8.25!)
+        Me.List1.HorizontalScrollbar = True
+        '
+        'Command2
+        '
+        Me.Command2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Command2.Location = New System.Drawing.Point(4, 433)
+        Me.Command2.Name = "Command2"
+        Me.Command2.Size = New System.Drawing.Size(153, 26)
+        Me.Command2.TabIndex = 8
+        Me.Command2.Text = "&Imprimir"
+        Me.Command2.UseVisualStyleBackColor = True
+        '
+        'Button1
+        '
+        Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Button1.Location = New System.Drawing.Point(161, 433)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(153, 26)
+        Me.Button1.TabIndex = 9
+        Me.Button1.Text = "&Pantalla"
+        Me.Button1.UseVisualStyleBackColor = True
+        '
+        'Command40
+        '
+        Me.Command40.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Command40.Location = New System.Drawing.Point(318, 433)
+        Me.Command40.Name = "Command40"
+        Me.Command40.Size = New System.Drawing.Size(153, 26)
+        Me.Command40.TabIndex = 10
+        Me.Command40.Text = "Calculadora"
+        Me.Command40.UseVisualStyleBackColor = True
+        '
+        'Command3
+        '
+        Me.Command3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Command3.Location = New System.Drawing.Point(475, 433)
+        Me.Command3.Name = "Command3"
+        Me.Command3.Size = New System.Drawing.Size(153, 26)
+        Me.Command3.TabIndex = 11
+        Me.Command3.Text = "&Salir"
+        Me.Command3.UseVisualStyleBackColor = True
+        '
+        'ProgressBar1
+        '
+        Me.ProgressBar1.Location = New System.Drawing.Point(2, 463)
+        Me.ProgressBar1.Name = "ProgressBar1"
+        Me.ProgressBar1.Size = New System.Drawing.Size(480, 20)
+        Me.ProgressBar1.Visible = False
+        '
+        'La400
+        '
+        Me.La400.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.La400.Location = New System.Drawing.Point(490, 463)
+        Me.La400.Name = "La400"
+        Me.La400.Size = New System.Drawing.Size(140, 18)
+        Me.La400.Text = ""
+        Me.La400.Visible = False
+        '
+        'duro36
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(640, 487)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Combo2)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Combo3)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Combo4)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Text2)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Text3)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Text4)
+        Me.Controls.Add(Me.Combo5)
+        Me.Controls.Add(Me.label7)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.List1)
+        Me.Controls.Add(Me.Command2)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Command40)
+        Me.Controls.Add(Me.Command3)
+        Me.Controls.Add(Me.ProgressBar1)
+        Me.Controls.Add(Me.La400)
+        Me.Name = "duro36"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Reporte de Vacaciones Pagadas en el Ejercicio"
+        Me.ResumeLayout(False)
+    End Sub
+End Class
