@@ -67,12 +67,13 @@ Public Module NominaPrueba
     End Function
 
     ' A payroll record of NOMyy (duro15.8.vb:641-648): key 1-4, "0", period start and end DDMMYY 6-17, days 18-25,
-    ' salary (sueldo) 35-46, department 191-192, "$" at 600; more amounts as (column, width, value) triples, e.g.
-    ' 437, 12, isr. Column 500 is the period type ("1" weekly), 499 " " (not stamped).
+    ' sueldo 119-130, department 191-192, "$" at 600; more amounts as (column, width, value) triples, e.g. 131, 12, isr.
+    ' The columns of each concept are in duro54's table (duro54.6.vb:180-390): 131 ISR, 143 IMSS, 35 PERCEA's third.
+    ' Column 500 is the period type ("1" weekly), 499 " " (not stamped).
     Public Function Nomina(clave As String, desde As String, hasta As String, depto As String, dias As Double, sueldo As Double,
                            ParamArray campos() As Object) As String
         Dim r = (Izq(clave, 4) & "0" & desde & hasta & Right(Space(8) & dias.ToString("0.000", CultureInfo.InvariantCulture), 8)).PadRight(599) & "$"
-        r = Poner(r, 35, Num(sueldo, 12))
+        r = Poner(r, 119, Num(sueldo, 12))
         r = Poner(r, 191, depto & "0")
         r = Poner(r, 500, "1")
         For i = 0 To campos.Length - 1 Step 3
@@ -94,8 +95,8 @@ Public Module NominaPrueba
     End Sub
 
     ' A small company: departments 01 and 02, employees 0101/0102 (dept 01) and 0201 (dept 02), and 12 monthly
-    ' payrolls each in 2025: 30 days, sueldo = 30 x daily salary, and a tenth of it in column 437 (12 wide).
-    ' Yearly sueldo: 0101 108,000.00; 0102 144,000.00; 0201 180,000.00; all 432,000.00.
+    ' payrolls each in 2025: 30 days, sueldo = 30 x daily salary, ISR a tenth of it, IMSS a fortieth.
+    ' Yearly sueldo: 0101 108,000.00; 0102 144,000.00; 0201 180,000.00; all 432,000.00 (ISR 43,200.00, IMSS 10,800.00).
     Public Function AnioDePrueba(prog As String) As List(Of String)
         Empresa(prog)
         Escribir(prog & "MSTDEP" & Cia & ".TXT", 150, {Departamento("01", "ADMINISTRACION"), Departamento("02", "PRODUCCION")})
@@ -108,7 +109,7 @@ Public Module NominaPrueba
             For m = 1 To 12
                 Dim ultimo = Date.DaysInMonth(2025, m)
                 nom.Add(Nomina(e.Item1, "01" & m.ToString("00") & Anio, ultimo.ToString("00") & m.ToString("00") & Anio, e.Item3, 30,
-                               e.Item2 * 30, 437, 12, e.Item2 * 3))
+                               e.Item2 * 30, 131, 12, e.Item2 * 3, 143, 12, e.Item2 * 0.75))
             Next
         Next
         Escribir(prog & "NOM" & Anio & Cia & ".TXT", 600, nom)

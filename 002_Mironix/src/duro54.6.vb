@@ -396,6 +396,7 @@ Partial Class duro54
         ' buffer must have the same length as the record size of its file (600, 150, 72, 325).
         sourceRecord = New String(" "c, 600)
         payrollRecord = New String(" "c, 600)
+        employeeRecord = New String(" "c, 600)
         departmentRecord = New String(" "c, 150)
         sourceRecord = New String(" "c, 600)
         perceptionRecord = New String(" "c, 72)
