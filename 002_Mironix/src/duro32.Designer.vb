@@ -28,6 +28,8 @@ Partial Class duro32
         Me.Text3 = New System.Windows.Forms.TextBox()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Text4 = New System.Windows.Forms.TextBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.Label12 = New System.Windows.Forms.Label()
         Me.label7 = New System.Windows.Forms.Label()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.Label9 = New System.Windows.Forms.Label()
@@ -148,10 +150,24 @@ Partial Class duro32
         Me.Text4.Size = New System.Drawing.Size(110, 20)
         Me.Text4.TabIndex = 6
         '
+        'Label11
+        '
+        Me.Label11.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label11.Location = New System.Drawing.Point(320, 72)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(190, 18)
+        '
+        'Label12
+        '
+        Me.Label12.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label12.Location = New System.Drawing.Point(4, 94)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(190, 18)
+        '
         'label7
         '
         Me.label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.label7.Location = New System.Drawing.Point(2, 96)
+        Me.label7.Location = New System.Drawing.Point(2, 118)
         Me.label7.Name = "label7"
         Me.label7.Size = New System.Drawing.Size(634, 17)
         Me.label7.Text = ""
@@ -160,7 +176,7 @@ Partial Class duro32
         'Label8
         '
         Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label8.Location = New System.Drawing.Point(2, 113)
+        Me.Label8.Location = New System.Drawing.Point(2, 135)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(634, 17)
         Me.Label8.Text = ""
@@ -169,7 +185,7 @@ Partial Class duro32
         'Label9
         '
         Me.Label9.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label9.Location = New System.Drawing.Point(2, 130)
+        Me.Label9.Location = New System.Drawing.Point(2, 152)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(634, 17)
         Me.Label9.Text = ""
@@ -177,7 +193,7 @@ Partial Class duro32
         '
         'List1
         '
-        Me.List1.Location = New System.Drawing.Point(2, 147)
+        Me.List1.Location = New System.Drawing.Point(2, 169)
         Me.List1.Name = "List1"
         Me.List1.Size = New System.Drawing.Size(634, 260)
         Me.List1.Font = New System.Drawing.Font("Courier New", 8.25!)
@@ -186,7 +202,7 @@ Partial Class duro32
         'Command2
         '
         Me.Command2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Command2.Location = New System.Drawing.Point(4, 411)
+        Me.Command2.Location = New System.Drawing.Point(4, 433)
         Me.Command2.Name = "Command2"
         Me.Command2.Size = New System.Drawing.Size(121, 26)
         Me.Command2.TabIndex = 7
@@ -196,7 +212,7 @@ Partial Class duro32
         'Button2
         '
         Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button2.Location = New System.Drawing.Point(129, 411)
+        Me.Button2.Location = New System.Drawing.Point(129, 433)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(121, 26)
         Me.Button2.TabIndex = 8
@@ -206,7 +222,7 @@ Partial Class duro32
         'Command4
         '
         Me.Command4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Command4.Location = New System.Drawing.Point(254, 411)
+        Me.Command4.Location = New System.Drawing.Point(254, 433)
         Me.Command4.Name = "Command4"
         Me.Command4.Size = New System.Drawing.Size(121, 26)
         Me.Command4.TabIndex = 9
@@ -216,7 +232,7 @@ Partial Class duro32
         'Command6
         '
         Me.Command6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Command6.Location = New System.Drawing.Point(379, 411)
+        Me.Command6.Location = New System.Drawing.Point(379, 433)
         Me.Command6.Name = "Command6"
         Me.Command6.Size = New System.Drawing.Size(121, 26)
         Me.Command6.TabIndex = 10
@@ -226,7 +242,7 @@ Partial Class duro32
         'Button1
         '
         Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button1.Location = New System.Drawing.Point(504, 411)
+        Me.Button1.Location = New System.Drawing.Point(504, 433)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(121, 26)
         Me.Button1.TabIndex = 11
@@ -236,7 +252,7 @@ Partial Class duro32
         'Command40
         '
         Me.Command40.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Command40.Location = New System.Drawing.Point(4, 441)
+        Me.Command40.Location = New System.Drawing.Point(4, 463)
         Me.Command40.Name = "Command40"
         Me.Command40.Size = New System.Drawing.Size(121, 26)
         Me.Command40.TabIndex = 12
@@ -246,7 +262,7 @@ Partial Class duro32
         'Command3
         '
         Me.Command3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Command3.Location = New System.Drawing.Point(129, 441)
+        Me.Command3.Location = New System.Drawing.Point(129, 463)
         Me.Command3.Name = "Command3"
         Me.Command3.Size = New System.Drawing.Size(121, 26)
         Me.Command3.TabIndex = 13
@@ -255,7 +271,7 @@ Partial Class duro32
         '
         'ProgressBar1
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(2, 471)
+        Me.ProgressBar1.Location = New System.Drawing.Point(2, 493)
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Size = New System.Drawing.Size(480, 20)
         Me.ProgressBar1.Visible = False
@@ -263,7 +279,7 @@ Partial Class duro32
         'La400
         '
         Me.La400.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.La400.Location = New System.Drawing.Point(490, 471)
+        Me.La400.Location = New System.Drawing.Point(490, 493)
         Me.La400.Name = "La400"
         Me.La400.Size = New System.Drawing.Size(140, 18)
         Me.La400.Text = ""
@@ -273,7 +289,7 @@ Partial Class duro32
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(640, 495)
+        Me.ClientSize = New System.Drawing.Size(640, 517)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Combo1)
         Me.Controls.Add(Me.Label6)
@@ -288,6 +304,8 @@ Partial Class duro32
         Me.Controls.Add(Me.Text3)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.Text4)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label12)
         Me.Controls.Add(Me.label7)
         Me.Controls.Add(Me.Label8)
         Me.Controls.Add(Me.Label9)
