@@ -37,7 +37,7 @@ Partial Public Class duro29
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 3)
         FileClose(1)
-        imprimir2()
+        imprimir3()
     End Sub
     Private Sub Command8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command8.Click
         Dim i As String
@@ -69,11 +69,11 @@ Partial Public Class duro29
         ' Each of the five passes writes both files, deletes the first and renames the second onto
         ' its name, so any pass can fail if another session has either file open.
         For u = 1 To 5
-            FileOpen(1, La400.Text & "errorred" & k & ".txt", OpenMode.Random, Len:=5)
+            FileOpen(1, La400.Text & "errorred" & k & ".txt", OpenMode.Random, , , 5)
             FilePut(1, Prwad, 1, True)
             FileClose(1)
 
-            FileOpen(1, La400.Text & "errorred1" & k & ".txt", OpenMode.Random, Len:=5)
+            FileOpen(1, La400.Text & "errorred1" & k & ".txt", OpenMode.Random, , , 5)
             FilePut(1, Prwad, 1, True)
             FileClose(1)
 
@@ -98,7 +98,7 @@ Partial Public Class duro29
 175:
         ' DateString is mm-dd-yyyy, so this builds the day, month and two-digit year in the ddmmaa
         ' order asked for.
-        ld = Mid(DateString, 4, 2) & Left(DateString, 2) & Right(DateString, 2)
+        ld = Mid(DateString, 4, 2) & Microsoft.VisualBasic.Left(DateString, 2) & Microsoft.VisualBasic.Right(DateString, 2)
         j = InputBox("Teclear fecha de pago de Saldo a Favor (ddmmaa)= ", "Saldo a Favor", ld)
         ' An empty entry or Cancel ends here without resetting anything.
         If j = "" Then GoTo 20
@@ -121,7 +121,7 @@ Partial Public Class duro29
 
         ' The last two characters of a ddmmaa entry are the year, compared here as text. Anything
         ' that sorts after "25" ends without resetting.
-        If Right(j, 2) > "25" Then
+        If Microsoft.VisualBasic.Right(j, 2) > "25" Then
             FileClose()
             GoTo 20
         End If
@@ -131,14 +131,14 @@ Partial Public Class duro29
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, i)
         FileClose(1)
-        FileOpen(3, La400.Text & "MSTDEP" & i & ".TXT", OpenMode.Random, Len:=150)
+        FileOpen(3, La400.Text & "MSTDEP" & i & ".TXT", OpenMode.Random, , , 150)
 
         p2 = j
         p1 = j
-		g = Right("00", 2)
-        yr = Right("00", 2)
-		e1 = Left((tr + "  "), 2)
-		datetodayreversed = Right("        ", 8)
+		g = Microsoft.VisualBasic.Right("00", 2)
+        yr = Microsoft.VisualBasic.Right("00", 2)
+		e1 = Microsoft.VisualBasic.Left((tr + "  "), 2)
+		datetodayreversed = Microsoft.VisualBasic.Right("        ", 8)
 		FileOpen(1, La400.Text & "DANOM.TXT", OpenMode.Output)
 		' The line is the date twice, then "0000", two characters from tr and eight spaces. With a
 		' six-character date this is 30 characters wide.
@@ -275,42 +275,42 @@ Partial Public Class duro29
 
         ' Each item is ddmmaa for the first of a month, with the year taken from the last two
         ' characters of FEDIA.
-        Combo1.Items.Add("0101" & Right(e1, 2))
-        Combo1.Items.Add("0102" & Right(e1, 2))
-        Combo1.Items.Add("0103" & Right(e1, 2))
-        Combo1.Items.Add("0104" & Right(e1, 2))
-        Combo1.Items.Add("0105" & Right(e1, 2))
-        Combo1.Items.Add("0106" & Right(e1, 2))
-        Combo1.Items.Add("0107" & Right(e1, 2))
-        Combo1.Items.Add("0108" & Right(e1, 2))
-        Combo1.Items.Add("0109" & Right(e1, 2))
-        Combo1.Items.Add("0110" & Right(e1, 2))
-        Combo1.Items.Add("0111" & Right(e1, 2))
-        Combo1.Items.Add("0112" & Right(e1, 2))
+        Combo1.Items.Add("0101" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0102" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0103" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0104" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0105" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0106" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0107" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0108" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0109" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0110" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0111" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo1.Items.Add("0112" & Microsoft.VisualBasic.Right(e1, 2))
         ' Characters 3-4 are the month. The current month always falls between 01 and 12, so the
         ' loop stops before running past the last item.
         For i = 0 To Combo1.Items.Count - 1
-            If Mid(Combo1.Items.Item(i), 3, 2) = Left(DateString, 2) Then
+            If Mid(Combo1.Items.Item(i), 3, 2) = Microsoft.VisualBasic.Left(DateString, 2) Then
                 Exit For
             End If
         Next i
         Combo1.Text = Combo1.Items.Item(i)
 
         ' Each item is the last day of a month. February is always 29.
-        Combo2.Items.Add("3101" & Right(e1, 2))
-        Combo2.Items.Add("2902" & Right(e1, 2))
-        Combo2.Items.Add("3103" & Right(e1, 2))
-        Combo2.Items.Add("3004" & Right(e1, 2))
-        Combo2.Items.Add("3105" & Right(e1, 2))
-        Combo2.Items.Add("3006" & Right(e1, 2))
-        Combo2.Items.Add("3107" & Right(e1, 2))
-        Combo2.Items.Add("3108" & Right(e1, 2))
-        Combo2.Items.Add("3009" & Right(e1, 2))
-        Combo2.Items.Add("3110" & Right(e1, 2))
-        Combo2.Items.Add("3011" & Right(e1, 2))
-        Combo2.Items.Add("3112" & Right(e1, 2))
+        Combo2.Items.Add("3101" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("2902" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3103" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3004" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3105" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3006" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3107" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3108" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3009" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3110" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3011" & Microsoft.VisualBasic.Right(e1, 2))
+        Combo2.Items.Add("3112" & Microsoft.VisualBasic.Right(e1, 2))
         For i = 0 To Combo2.Items.Count - 1
-            If Mid(Combo2.Items.Item(i), 3, 2) = Left(DateString, 2) Then
+            If Mid(Combo2.Items.Item(i), 3, 2) = Microsoft.VisualBasic.Left(DateString, 2) Then
                 Exit For
             End If
         Next i
@@ -367,10 +367,10 @@ Partial Public Class duro29
                 Input(1, kt)
                 FileClose(1)
 
-                FileOpen(3, La400.Text & "MSTDEP" & kt & ".TXT", OpenMode.Random, Len:=150)
+                FileOpen(3, La400.Text & "MSTDEP" & kt & ".TXT", OpenMode.Random, , , 150)
                 ' The department code is padded or cut to two characters, so "5" becomes "05" and
                 ' "123" becomes "23".
-                x1 = Right("00" & Text3.Text, 2)
+                x1 = Microsoft.VisualBasic.Right("00" & Text3.Text, 2)
 again:
 				' This is a binary search over 150-byte records, keyed on characters 4-5 and
 				' compared as text, so the records must be sorted ascending on that key. It starts

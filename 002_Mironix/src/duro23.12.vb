@@ -223,20 +223,20 @@ OTRA2:
         If aa1 < 0 Then GoTo OTRA125
         Dim ano5hh As Double = Val(Mid(antig01, 3, 2))
 
-        DIASMES(ano5hh, DiasAcum, DiasMes)
+        Rutinas.DIASMES(ano5hh, DiasAcum, DiasMes)
         ' DiasAcum minus the days left in the month is used as the day of the year, so Dias4
         ' counts from the start date through 31 December and Diasen2 from 1 January through
         ' the end date.
         Diasen1 = DiasAcum - (DiasMes - Val(Microsoft.VisualBasic.Left(antig01, 2)))
         ano5hh = 12
-        DIASMES(ano5hh, DiasAcum, DiasMes)
+        Rutinas.DIASMES(ano5hh, DiasAcum, DiasMes)
         Diasaguin = DiasAcum - (DiasMes - 31)
         Dias4 = Diasaguin - Diasen1 + 1
         ano5hh = 1
-        DIASMES(ano5hh, DiasAcum, DiasMes)
+        Rutinas.DIASMES(ano5hh, DiasAcum, DiasMes)
         Diasen1 = DiasAcum - (DiasMes - 1)
         ano5hh = Val(Mid(fehas1, 3, 2))
-        DIASMES(ano5hh, DiasAcum, DiasMes)
+        Rutinas.DIASMES(ano5hh, DiasAcum, DiasMes)
         Diasaguin = DiasAcum - (DiasMes - Val(Microsoft.VisualBasic.Left(fehas1, 2)))
         Diasen2 = Diasaguin - Diasen1 + 1
         Dias2 = Int(aa1 * 365.25) + Dias4 + Diasen2
@@ -267,10 +267,10 @@ OTRA125:
 OTRA126:
 
         ano5hh = Val(Mid(antig01, 3, 2))
-        DIASMES(ano5hh, DiasAcum, DiasMes)
+        Rutinas.DIASMES(ano5hh, DiasAcum, DiasMes)
         Diasen1 = DiasAcum - (DiasMes - Val(Microsoft.VisualBasic.Left(antig01, 2)))
         ano5hh = Val(Mid(fehas1, 3, 2))
-        DIASMES(ano5hh, DiasAcum, DiasMes)
+        Rutinas.DIASMES(ano5hh, DiasAcum, DiasMes)
         Diasaguin = DiasAcum - (DiasMes - Val(Microsoft.VisualBasic.Left(fehas1, 2)))
         Dis = Dias2 + (Diasaguin - Diasen1 + 1)
         dia2val = Dis

@@ -377,7 +377,7 @@ ProcVac:
 			jMes = Val(Microsoft.VisualBasic.Left(FecIni2, 2))
 			jDia = Val(Mid(FecIni2, 3, 2))
 			jAno = Val(Microsoft.VisualBasic.Right(FecIni2, 4))
-			DIASMES(jDia, DifDias, jDiasMes)
+			Rutinas.DIASMES(jDia, DifDias, jDiasMes)
 			jData2 = DifDias - (jDiasMes - jMes)
 			If Combo1.Text = "N" Then
 				Massalario = Val(Label16.Text)
@@ -390,7 +390,7 @@ ProcVac:
 			If jAno < Val(Microsoft.VisualBasic.Right(Base510, 4)) Then
 				Vencimiento = jData2
 			Else
-				DIASMES(jDia, DifDias, jDiasMes)
+				Rutinas.DIASMES(jDia, DifDias, jDiasMes)
 				Vencimiento = jData2 - (DifDias - (jDiasMes - jMes + 1))
 			End If
 			' Prorated over 365, e.g. 15 days over 73 counted days is 3 days; at 240.00 a day
@@ -538,19 +538,19 @@ ProcVacas:
 				GoTo CalEntre2
 			End If
 			var = Val(Mid(Pb, 3, 2))
-			DIASMES(var, DiasAc, DiasMes)
+			Rutinas.DIASMES(var, DiasAc, DiasMes)
 			Deb = DiasAc - (DiasMes - Val(Microsoft.VisualBasic.Left(Pb, 2)))
 			var = 12
-			DIASMES(var, DiasAc, DiasMes)
+			Rutinas.DIASMES(var, DiasAc, DiasMes)
 			Derb = DiasAc - (DiasMes - 31)
 			' Days from the start date to December 31 inclusive; br counts January 1 to the
 			' payroll date.
 			Datos = Derb - Deb + 1
 			var = 1
-			DIASMES(var, DiasAc, DiasMes)
+			Rutinas.DIASMES(var, DiasAc, DiasMes)
 			Deb = DiasAc - (DiasMes - 1)
 			var = Val(Mid(Puesto, 3, 2))
-			DIASMES(var, DiasAc, DiasMes)
+			Rutinas.DIASMES(var, DiasAc, DiasMes)
 			Derb = DiasAc - (DiasMes - Val(Microsoft.VisualBasic.Left(Puesto, 2)))
 			br = Derb - Deb + 1
 			' 365.25 spreads leap days over whole years, e.g. Vn 2 gives Int(730.5) = 730.
@@ -575,10 +575,10 @@ CalEntre2:
 			GoTo sigo8
 sigo7: 
 			var = Val(Microsoft.VisualBasic.Mid(Pb, 3, 2))
-			DIASMES(var, DiasAc, DiasMes)
+			Rutinas.DIASMES(var, DiasAc, DiasMes)
 			Deb = DiasAc - (DiasMes - Val(Microsoft.VisualBasic.Left(Pb, 2)))
 			var = Val(Microsoft.VisualBasic.Mid(Puesto, 3, 2))
-			DIASMES(var, DiasAc, DiasMes)
+			Rutinas.DIASMES(var, DiasAc, DiasMes)
 			Derb = DiasAc - (DiasMes - Val(Microsoft.VisualBasic.Left(Puesto, 2)))
 			DiasTot = Diasa11 + (Derb - Deb + 1)
 			sumanae = DiasTot

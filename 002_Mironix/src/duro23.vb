@@ -21,6 +21,13 @@ Partial Public Class duro23
     Public WithEvents Label37 As System.Windows.Forms.Label
 #End Region 
 
+    Private prtSettings As PrinterSettings
+    Private prtDoc As PrintDocument
+    Private PR As Short
+    Private m_ControlPositions() As ControlPositionType
+    Private m_FormWid As Single
+    Private m_FormHgt As Single
+
 #Region "Resize Code"
     ' Save the starting position and dimensions
     ' of the controls.

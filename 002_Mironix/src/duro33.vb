@@ -1,4 +1,3 @@
-Imports Mironix.eTITULO
 Imports System.Drawing.Printing
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class duro33

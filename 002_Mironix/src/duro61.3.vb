@@ -69,10 +69,10 @@ Partial Class duro61
         FileOpen(1, La400.Text + "FEDIA" + cNumCia + ".TXT", OpenMode.Input)
         Input(1, cFechaDia)
         FileClose(1)
-        FileOpen(1, La400.Text + "MIN1" + Right(cFechaDia, 2) + ".TXT", OpenMode.Input)
+        FileOpen(1, La400.Text + "MIN1" + Microsoft.VisualBasic.Right(cFechaDia, 2) + ".TXT", OpenMode.Input)
         Input(1, SalMinimo)
         FileClose(1)
-        FileOpen(1, La400.Text + "UMA" + Right(cFechaDia, 2) + ".TXT", OpenMode.Input)
+        FileOpen(1, La400.Text + "UMA" + Microsoft.VisualBasic.Right(cFechaDia, 2) + ".TXT", OpenMode.Input)
         Input(1, ValorUMA)
         FileClose(1)
 
@@ -92,7 +92,7 @@ Partial Class duro61
         cQUINCENA = Mid(tmpMANuevo, 13, 2)
         cMES = Mid(tmpMANuevo, 15, 2)
         cAño = Mid(tmpMANuevo, 17, 2)
-        Movcafec = Right(tmpMANuevo, 8)
+        Movcafec = Microsoft.VisualBasic.Right(tmpMANuevo, 8)
 
         FileOpen(1, La400.Text + "VACA.TXT", OpenMode.Input)
         ' Values are read in file order, so DPERIODOVACA must come first.
@@ -116,16 +116,16 @@ Partial Class duro61
         ' The next free record number comes from the file length, so the FilePut at the end
         ' appends after the last 600-byte record and never overwrites one.
         MOVFINAL = LOF(2) / 600 + 1
-        FileOpen(6, La400.Text + "NOM" + Right(cFechaDia, 2) + cNumCia + ".TXT", OpenMode.Random, , , 600)
+        FileOpen(6, La400.Text + "NOM" + Microsoft.VisualBasic.Right(cFechaDia, 2) + cNumCia + ".TXT", OpenMode.Random, , , 600)
 
         Quinasaux = Fecha7
         ' Swaps the outer two-character pairs so that string comparison follows the calendar.
         ' Later code reads this as year, month, day: "150324" becomes "240315".
-        Quinasaux = Right(Quinasaux, 2) + Mid(Quinasaux, 3, 2) + Left(Quinasaux, 2)
+        Quinasaux = Microsoft.VisualBasic.Right(Quinasaux, 2) + Mid(Quinasaux, 3, 2) + Microsoft.VisualBasic.Left(Quinasaux, 2)
         Fecha8 = Quinasaux
         ' The key is padded or cut to exactly 4 characters so it compares equal to the 4-character
         ' key field in the files.
-        tmpNumEmpresaN = Left(tmpNumEmpresaN + Space(4), 4)
+        tmpNumEmpresaN = Microsoft.VisualBasic.Left(tmpNumEmpresaN + Space(4), 4)
         QNAAUX = tmpNumEmpresaN + Quinasaux
 
         ' This is a binary search over the payroll file, which must be sorted by employee key plus
@@ -151,7 +151,7 @@ Partial Class duro61
             valqna = valqna / 2
             suma = suma / 2
             complmovtos = Mid(Nomruti, 6, 6)
-            complmovtos = Right(complmovtos, 2) + Mid(complmovtos, 3, 2) + Left(complmovtos, 2)
+            complmovtos = Microsoft.VisualBasic.Right(complmovtos, 2) + Mid(complmovtos, 3, 2) + Microsoft.VisualBasic.Left(complmovtos, 2)
             nominabusca = Mid(Nomruti, 1, 4) + complmovtos
             If nominabusca > QNAAUX Then
                 Registro1777 = Registro1777 - valqna
@@ -181,11 +181,11 @@ Partial Class duro61
             FileGet(6, Linea31777, Registro1777, True)
             Nomruti = Linea31777
             complmovtos = Mid(Nomruti, 6, 6)
-            complmovtos = Right(complmovtos, 2) + Mid(complmovtos, 3, 2) + Left(complmovtos, 2)
+            complmovtos = Microsoft.VisualBasic.Right(complmovtos, 2) + Mid(complmovtos, 3, 2) + Microsoft.VisualBasic.Left(complmovtos, 2)
             nominabusca = Mid(Nomruti, 1, 4) + complmovtos
             NomAux = Mid(Nomruti, 500, 1)
             complfecha = Mid(Nomruti, 12, 6)
-            complfecha = Right(complfecha, 2) + Mid(complfecha, 3, 2) + Left(complfecha, 2)
+            complfecha = Microsoft.VisualBasic.Right(complfecha, 2) + Mid(complfecha, 3, 2) + Microsoft.VisualBasic.Left(complfecha, 2)
             ' Keys are compared as fixed-width strings. Once the record's key plus date passes the
             ' wanted one, no later record can match, so the scan stops.
             If nominabusca + complfecha > QNAAUX + Fecha8 Then
@@ -353,8 +353,8 @@ DatosEmpleado:
         cRegistro = Str(Registro2)
         ' Str leaves a leading sign space, so it is stripped before left-padding to four digits:
         ' 37 becomes "0037".
-        cRegistro = Right(cRegistro, Len(cRegistro) - 1)
-        cRegistro = Right("0000" + cRegistro, 4)
+        cRegistro = Microsoft.VisualBasic.Right(cRegistro, Len(cRegistro) - 1)
+        cRegistro = Microsoft.VisualBasic.Right("0000" + cRegistro, 4)
         DiasVaca = Val(cDiasVaca)
         DiasVacaCapt = DiasVaca
         cFechaAlta = Mid(LineaNom, 73, 6)
@@ -378,12 +378,12 @@ DatosEmpleado:
         cFecFin = Fecha3
         ' Two-digit years pivot at "25": "25" and below become 20xx, anything above becomes 19xx.
         ' "150310" becomes "15032010".
-        If Right(cFecIng, 2) <= "25" Then cSiglo = "20" Else cSiglo = "19"
-        cFecIng = Left(cFecIng, 4) + cSiglo + Right(cFecIng, 2)
-        If Right(cFecFin, 2) <= "25" Then cSiglo = "20" Else cSiglo = "19"
-        cFecFin = Left(cFecFin, 4) + cSiglo + Right(cFecFin, 2)
-        AñoIngreso = Val(Right(cFecIng, 4))
-        AñoFin = Val(Right(cFecFin, 4))
+        If Microsoft.VisualBasic.Right(cFecIng, 2) <= "25" Then cSiglo = "20" Else cSiglo = "19"
+        cFecIng = Microsoft.VisualBasic.Left(cFecIng, 4) + cSiglo + Microsoft.VisualBasic.Right(cFecIng, 2)
+        If Microsoft.VisualBasic.Right(cFecFin, 2) <= "25" Then cSiglo = "20" Else cSiglo = "19"
+        cFecFin = Microsoft.VisualBasic.Left(cFecFin, 4) + cSiglo + Microsoft.VisualBasic.Right(cFecFin, 2)
+        AñoIngreso = Val(Microsoft.VisualBasic.Right(cFecIng, 4))
+        AñoFin = Val(Microsoft.VisualBasic.Right(cFecFin, 4))
         ' This counts calendar years strictly between the entry year and the end year. It is -1
         ' when both fall in the same year, and then the block below is skipped.
         AñosCompletos = AñoFin - AñoIngreso - 1
@@ -392,7 +392,7 @@ DatosEmpleado:
             DIAMES(MesCalc, DiaDelAño, DiasDelMes)
             ' DiaDelAño is taken as the day number of the month's last day. With 90 and a month
             ' length of 31, entry day 15 gives 90 - (31 - 15) = 74.
-            DiaAñoIni = DiaDelAño - (DiasDelMes - Val(Left(cFecIng, 2)))
+            DiaAñoIni = DiaDelAño - (DiasDelMes - Val(Microsoft.VisualBasic.Left(cFecIng, 2)))
             MesCalc = 12
             DIAMES(MesCalc, DiaDelAño, DiasDelMes)
             DiaAñoFin = DiaDelAño - (DiasDelMes - 31)
@@ -402,7 +402,7 @@ DatosEmpleado:
             DiaAñoIni = DiaDelAño - (DiasDelMes - 1)
             MesCalc = Val(Mid(cFecFin, 3, 2))
             DIAMES(MesCalc, DiaDelAño, DiasDelMes)
-            DiaAñoFin = DiaDelAño - (DiasDelMes - Val(Left(cFecFin, 2)))
+            DiaAñoFin = DiaDelAño - (DiasDelMes - Val(Microsoft.VisualBasic.Left(cFecFin, 2)))
             DiasUltimoAño = DiaAñoFin - DiaAñoIni + 1
             DiasTotales = Int(AñosCompletos * 365) + DiasPrimerAño + DiasUltimoAño
         End If
@@ -432,10 +432,10 @@ DatosEmpleado:
 Abajo44:
         MesCalc = Val(Mid(cFecIng, 3, 2))
         DIAMES(MesCalc, DiaDelAño, DiasDelMes)
-        DiaAñoIni = DiaDelAño - (DiasDelMes - Val(Left(cFecIng, 2)))
+        DiaAñoIni = DiaDelAño - (DiasDelMes - Val(Microsoft.VisualBasic.Left(cFecIng, 2)))
         MesCalc = Val(Mid(cFecFin, 3, 2))
         DIAMES(MesCalc, DiaDelAño, DiasDelMes)
-        DiaAñoFin = DiaDelAño - (DiasDelMes - Val(Left(cFecFin, 2)))
+        DiaAñoFin = DiaDelAño - (DiasDelMes - Val(Microsoft.VisualBasic.Left(cFecFin, 2)))
         DiasTrab = DiasTotales + (DiaAñoFin - DiaAñoIni + 1)
         Diasacumulados = DiasTrab
         cDias = Str(DiasTrab)
@@ -469,9 +469,9 @@ Directo2:
         DiasVacPagar = Int((ImporteVaca - SeptimoDia) / SalarioDiario + 0.5)
 
         ' Quinasaux is split as YYMMDD, and the year is always placed in the 2000s.
-        DiaFecha = Val(Right(Quinasaux, 2))
+        DiaFecha = Val(Microsoft.VisualBasic.Right(Quinasaux, 2))
         MesFecha = Val(Mid(Quinasaux, 3, 2))
-        AñoFecha = 2000 + Val(Left(Quinasaux, 2))
+        AñoFecha = 2000 + Val(Microsoft.VisualBasic.Left(Quinasaux, 2))
         ' A year is leap whenever it divides by 4. No century rule is applied.
         If AñoFecha / 4 > Int(AñoFecha / 4) Then Bisiesto = 0 Else Bisiesto = 1
         AñoFecha = AñoFecha - 1
@@ -507,9 +507,9 @@ Directo2:
         dAux7 = 0
         ' The same sign-space strip, then padding to two digits. The year keeps only its last two
         ' digits.
-        cDia = Right("00" + Right(Str(dDiaCalc), Len(Str(dDiaCalc)) - 1), 2)
-        cMesReg = Right("00" + Right(Str(dMesCalc), Len(Str(dMesCalc)) - 1), 2)
-        cAñoReg = Right("00" + Right(Str(dSiglo + dAñoCorto), 2), 2)
+        cDia = Microsoft.VisualBasic.Right("00" + Microsoft.VisualBasic.Right(Str(dDiaCalc), Len(Str(dDiaCalc)) - 1), 2)
+        cMesReg = Microsoft.VisualBasic.Right("00" + Microsoft.VisualBasic.Right(Str(dMesCalc), Len(Str(dMesCalc)) - 1), 2)
+        cAñoReg = Microsoft.VisualBasic.Right("00" + Microsoft.VisualBasic.Right(Str(dSiglo + dAñoCorto), 2), 2)
         cFechaRegreso = cAñoReg + cMesReg + cDia
 
 CalculaImportes:
@@ -586,17 +586,17 @@ CalculaImportes:
         NUMEROS2(Letras1, SalarioMensual, Longitud)
         cDeduccion1Fmt = Letras1
         cDiasPago = Str(DiasPago)
-        cDiasPago = Right(cDiasPago, Len(cDiasPago) - 1)
-        cDiasPago = Right("  " + cDiasPago, 2)
+        cDiasPago = Microsoft.VisualBasic.Right(cDiasPago, Len(cDiasPago) - 1)
+        cDiasPago = Microsoft.VisualBasic.Right("  " + cDiasPago, 2)
         cHorasTot = Str(HorasTot)
-        cHorasTot = Right(cHorasTot, Len(cHorasTot) - 1)
-        cHorasTot = Right("        " + cHorasTot, 8)
+        cHorasTot = Microsoft.VisualBasic.Right(cHorasTot, Len(cHorasTot) - 1)
+        cHorasTot = Microsoft.VisualBasic.Right("        " + cHorasTot, 8)
         cMinutosTot = Str(MinutosTot)
-        cMinutosTot = Right(cMinutosTot, Len(cMinutosTot) - 1)
-        cMinutosTot = Right("        " + cMinutosTot, 8)
+        cMinutosTot = Microsoft.VisualBasic.Right(cMinutosTot, Len(cMinutosTot) - 1)
+        cMinutosTot = Microsoft.VisualBasic.Right("        " + cMinutosTot, 8)
         cDiasFalta = Str(DiasFalta)
-        cDiasFalta = Right(cDiasFalta, Len(cDiasFalta) - 1)
-        cDiasFalta = Right("        " + cDiasFalta, 8)
+        cDiasFalta = Microsoft.VisualBasic.Right(cDiasFalta, Len(cDiasFalta) - 1)
+        cDiasFalta = Microsoft.VisualBasic.Right("        " + cDiasFalta, 8)
         SalarioMensual = tNacional
         Longitud = 12
         NUMEROS2(Letras1, SalarioMensual, Longitud)

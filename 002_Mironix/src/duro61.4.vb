@@ -50,7 +50,7 @@ Partial Class duro61
         Dim NumNomAnt, NumRegAnt, NomDep, ClaveLei As String
         Dim Punt, BaseCalc, F10, PAY As Double
         Dim Mintr, Hstr, ClaveBus, Clave As String
-        Dim PreapD, PreasD, DespenD, zcad22 As String
+        Dim PreapD, PreasD, DespenD, AyutrD, zcad22 As String
         Dim Cia, Semn, CorNo, NumDep, NumReg, NumNom As String
         Dim DiasAli As Double
         Dim xDespenR As String

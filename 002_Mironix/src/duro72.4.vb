@@ -15,7 +15,26 @@ Partial Class duro72
 		End If
 		
 	End Sub
-	Function FECHAS(ByRef FIA As String, ByRef C As Double) As Object
+	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+		' RECORD1.TXT is overwritten with a single line "0", and the totals are zeroed before
+		' recalculating.
+		FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
+		PrintLine(1, 0)
+		
+		FileClose(1)
+		R = 0
+		HO = 0
+		REC = 0
+		TOT = 0
+		
+		RUTINA1()
+		
+	End Sub
+	
+End Class
+' Date and number helpers shared by duro22, duro33 and duro72.
+Friend Module Rutinas
+	Public Function FECHAS(ByRef FIA As String, ByRef C As Double) As Object
 		Dim MES, DIA, AGNO As String
 		Dim D, M, A As Short
 		D = Val(Microsoft.VisualBasic.Left(FIA, 2))
@@ -55,7 +74,7 @@ Partial Class duro72
 			End If
 		End If
 	End Function
-	Function DIASMES(ByRef ME1 As Double, ByRef J As Double, ByRef N As Double) As Object
+	Public Function DIASMES(ByRef ME1 As Double, ByRef J As Double, ByRef N As Double) As Object
 		' J is days through the end of month ME1 and N is that month's days; e.g. March gives 90 =
 		' 31+28+31.
 		If ME1 = 1 Then J = 31 : N = 31
@@ -71,7 +90,7 @@ Partial Class duro72
 		If ME1 = 11 Then J = 334 : N = 30
 		If ME1 = 12 Then J = 365 : N = 31
 	End Function
-	Function DIASMES1(ByRef ME1 As Double, ByRef J As Double, ByRef N As Double) As Object
+	Public Function DIASMES1(ByRef ME1 As Double, ByRef J As Double, ByRef N As Double) As Object
 		If ME1 = 1 Then J = 31 : N = 31
 		If ME1 = 2 Then J = 60 : N = 29
 		If ME1 = 3 Then J = 91 : N = 31
@@ -85,7 +104,7 @@ Partial Class duro72
 		If ME1 = 11 Then J = 335 : N = 30
 		If ME1 = 12 Then J = 366 : N = 31
 	End Function
-	Function NUMEROS1(ByRef IM As String, ByRef RUT As Double, ByRef T1 As Double) As Object
+	Public Function NUMEROS1(ByRef IM As String, ByRef RUT As Double, ByRef T1 As Double) As Object
 		' Rounds half up to three decimals, then right-aligns in T1 columns with exactly three
 		' decimals; e.g. 12.5 with width 10 gives "    12.500".
 		IM = Str(Int((RUT * 1000) + 0.5) / 1000)
@@ -100,7 +119,7 @@ Partial Class duro72
 			IM = Microsoft.VisualBasic.Right(Space(T1) & IM & ".000", T1)
 		End If
 	End Function
-	Function NUMEROS(ByRef IM As String, ByRef RUT As Double, ByRef T1 As Double) As Object
+	Public Function NUMEROS(ByRef IM As String, ByRef RUT As Double, ByRef T1 As Double) As Object
 		IM = Str(Int((RUT * 100) + 0.5) / 100)
 		IM = Microsoft.VisualBasic.Right(IM, Len(IM) - 1)
 		IM = Microsoft.VisualBasic.Right(Space(T1) & IM, T1)
@@ -115,20 +134,4 @@ Partial Class duro72
 			Mid(IM, 1, 1) = "-"
 		End If
 	End Function
-	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-		' RECORD1.TXT is overwritten with a single line "0", and the totals are zeroed before
-		' recalculating.
-		FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
-		PrintLine(1, 0)
-		
-		FileClose(1)
-		R = 0
-		HO = 0
-		REC = 0
-		TOT = 0
-		
-		RUTINA1()
-		
-	End Sub
-	
-End Class
+End Module

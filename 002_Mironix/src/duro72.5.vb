@@ -293,7 +293,7 @@ Partial Class duro72
 161:    dia = Val(Strings.Left(finAnio, 2))
         mes = Val(Mid(finAnio, 3, 2))
         anio = Val(Strings.Right(finAnio, 4))
-        DIASMES(mes, diasAcumMes, diasMes)
+        Rutinas.DIASMES(mes, diasAcumMes, diasMes)
         diasRestantes = diasAcumMes - (diasMes - dia)
 170:    FileOpen(1, La400.Text & "MOVTOS" & empresa & ".TXT", OpenMode.Random, , , 600)
         indice2 = 1
@@ -406,7 +406,7 @@ Partial Class duro72
         dia = Val(Strings.Left(fechaCalculo, 2))
         mes = Val(Mid(fechaCalculo, 3, 2))
         anio = Val(Strings.Right(fechaCalculo, 4))
-300:    If diasAnio = 365 Then DIASMES(mes, diasAcumMes, diasMes)
+300:    If diasAnio = 365 Then Rutinas.DIASMES(mes, diasAcumMes, diasMes)
         If diasAnio = 366 Then DIASMES1(mes, diasAcumMes, diasMes)
 310:    diasCalc = diasAnio - (diasAcumMes - (diasMes - dia))
 320:    diasTrab = diasAdic + diasCalc

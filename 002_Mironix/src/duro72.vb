@@ -22,6 +22,24 @@ Partial Friend Class duro72
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents La400 As System.Windows.Forms.Label
 
+    Private Sub SaveSizes()
+        ReDim m_ControlPositions(Controls.Count)
+        Dim i As Short = 1
+        Dim ctl As Control
+        For Each ctl In Me.Controls
+            With m_ControlPositions(i)
+                .Left_Renamed = ctl.Left
+                .Top_Renamed = ctl.Top
+                .Width_Renamed = ctl.Width
+                .Height_Renamed = ctl.Height
+                .FontSize = ctl.Font.SizeInPoints
+            End With
+            i = i + 1
+        Next ctl
+        m_FormWid = Me.ClientRectangle.Width
+        m_FormHgt = Me.ClientRectangle.Height
+    End Sub
+
     Private Sub ResizeControls()
         ' A minimized form has a zero client area, which would scale every control and font to
         ' zero.
