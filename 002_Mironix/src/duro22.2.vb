@@ -96,7 +96,7 @@ Partial Public Class duro22
 4120:
         ' MOVTOS stays open as unit 1 for the whole sort, because the merges fetch full
         ' 600-byte records from it by record number.
-        FileOpen(1, La400.Text & "MOVTOS" & Arc1 & ".txt", OpenMode.Random, , , 600)
+        FileOpen(1, La400.Text & "MOVTOS" & Arc1 & ".TXT", OpenMode.Random, , , 600)
         REGIS = 1
         ie = 1
         Ktam = 1
@@ -475,8 +475,8 @@ Partial Public Class duro22
         Kill(La400.Text & MOV2)
         Rename(La400.Text & "GRABA2" & Arc1 & ".TXT", La400.Text & MOV2)
 5290:
-        Kill(La400.Text & "MOVTOS" & Arc1 & ".txt")
-        Rename(La400.Text & MOV2, La400.Text & "MOVTOS" & Arc1 & ".txt")
+        Kill(La400.Text & "MOVTOS" & Arc1 & ".TXT")
+        Rename(La400.Text & MOV2, La400.Text & "MOVTOS" & Arc1 & ".TXT")
 5310:
         FileClose()
         GoTo 6010
@@ -652,8 +652,8 @@ Partial Public Class duro22
         Kill(La400.Text & MOV2)
         Rename(La400.Text & "GRABA2" & Arc1 & ".TXT", La400.Text & MOV2)
 5980:
-        Kill(La400.Text & "MOVTOS" & Arc1 & ".txt")
-        Rename(La400.Text & MOV2, La400.Text & "MOVTOS" & Arc1 & ".txt")
+        Kill(La400.Text & "MOVTOS" & Arc1 & ".TXT")
+        Rename(La400.Text & MOV2, La400.Text & "MOVTOS" & Arc1 & ".TXT")
 6000:
         FileClose()
 6010:
@@ -675,7 +675,7 @@ Partial Public Class duro22
         MOV2 = "MOVNOM" & Arc1 & ".TXT"
 
 6100:
-        FileOpen(1, La400.Text & "MOVTOS" & Arc1 & ".txt", OpenMode.Random, , , 600)
+        FileOpen(1, La400.Text & "MOVTOS" & Arc1 & ".TXT", OpenMode.Random, , , 600)
         REGIS = 1
         ie = 1
         Ktam = 1
@@ -789,7 +789,7 @@ Partial Public Class duro22
         Kill(La400.Text & MOV2)
         Rename(La400.Text & "GRABA" & Arc1 & ".TXT", La400.Text & MOV2)
 6470:
-        Kill(La400.Text & "MOVTOS" & Arc1 & ".txt")
+        Kill(La400.Text & "MOVTOS" & Arc1 & ".TXT")
         FileClose()
 6480:
         ProgressBar1.Visible = False
