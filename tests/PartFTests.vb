@@ -67,4 +67,59 @@ Public Class PartFTests
         TestContext.WriteLine(String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual(3, mov.Count)
     End Sub
+    ' The company's SUA folder (SUADOS) with sua.mdb holding these movements of the year.
+    Private Sub Sua(prog As String, ParamArray movtos() As String)
+        Dim cia = File.ReadAllText(prog & "CIA1.TXT")
+        Dim regPatr = cia.Substring(85, 11)
+        SuaPrueba.Crear(prog & "sua/", movtos.Select(Function(m) "INSERT INTO MOVTOS (REG_PATR, NUM_AFIL, TIP_MOVS, FEC_INIC, NUM_DIAS, TIP_RIE) VALUES ('" & regPatr & "', " & m & ")").ToArray())
+        File.WriteAllText(prog & "SUADOS1.TXT", """" & prog & "sua/""" & vbCrLf)
+    End Sub
+
+    <Test>
+    Public Sub M30_AguinaldoPorDiasTrabajados()
+        Dim prog = Carpetas.Preparar("M30b")
+        ' 0201 left at the end of June: its payrolls stop there.
+        Dim nom = NominaPrueba.AnioDePrueba(prog).Where(Function(r) Not (r.StartsWith("0201") AndAlso Val(Mid(r, 8, 2)) > 6)).ToList()
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Sua(prog, "'12345678901', '11', '2025-03-10', 5, '1'")
+        Dim f = Mironix.My.MyProject.Forms.duro72
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        Dim desde = Now
+        f.Command1.PerformClick()
+        Dim pdf = Impreso(desde)
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        For Each r In mov
+            TestContext.WriteLine(r)
+        Next
+        TestContext.WriteLine(pdf)
+        TestContext.WriteLine(String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(3, mov.Count)
+    End Sub
+    ' The bonus by hire date is proportional for a worker hired during the year, and loses the days of an incapacity
+    ' (SUA type 11) unless "sin faltas del SUA" (Text4 "S") is asked.
+    <TestCase("N", 4438.5, 3024.8)>
+    <TestCase("S", 4500.0, 3024.8)>
+    Public Sub M30_AguinaldoProporcionalYMenosIncapacidades(sinSua As String, ana As Double, luis As Double)
+        Dim prog = Carpetas.Preparar("M30c" & sinSua)
+        NominaPrueba.AnioDePrueba(prog)
+        Dim emp = File.ReadAllText(prog & "MSTNOM1.TXT").Remove(600 + 72, 6).Insert(600 + 72, "010725")
+        File.WriteAllText(prog & "MSTNOM1.TXT", emp)
+        Sua(prog, "'12345678901', '11', '2025-03-10', 5, '1'")
+        Dim f = Mironix.My.MyProject.Forms.duro22
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        f.Text4.Text = sinSua
+        f.Command1.PerformClick()
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        For Each r In mov
+            TestContext.WriteLine(r.Substring(0, 80))
+        Next
+        Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
+        Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
+    End Sub
 End Class

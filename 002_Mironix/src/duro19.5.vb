@@ -803,7 +803,7 @@ BuscaNomina:
             Loop
 LeeSua:
             Marca = 1
-            If Not Fso.FileExists(RutaSua & " Thensua.mdb") Then
+            If Not Fso.FileExists(RutaSua & "sua.mdb") Then
                 Marca = 1
                 GoTo CalculaVac
             End If

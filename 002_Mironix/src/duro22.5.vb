@@ -806,7 +806,7 @@ Partial Public Class duro22
         Loop
 122:
         SDEA = 1
-        If Text4.Text = " ThenS" Then
+        If Text4.Text = "S" Then
             SDEA = 1
             GoTo 110
         End If
