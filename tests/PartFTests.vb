@@ -60,12 +60,11 @@ Public Class PartFTests
         f.Command1.PerformClick()
         Dim pdf = Impreso(desde)
         Dim mov = Leer(prog & "MOVNOM1.TXT")
-        For Each r In mov
-            TestContext.WriteLine(r)
-        Next
-        TestContext.WriteLine(pdf)
-        TestContext.WriteLine(String.Join("|", Dialogos.Mensajes))
-        Assert.AreEqual(3, mov.Count)
+        ' Hired before the year: the whole 15 days of each one's daily salary (300, 400, 500), as bonus records ("8").
+        CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
+        CollectionAssert.AreEqual({"8", "8", "8"}, mov.Select(Function(r) Mid(r, 500, 1)))
+        StringAssert.Contains("AguinaldoS  EJERCICIO 2025", pdf)
+        StringAssert.Contains("0102 GARCIA RUIZ LUIS", pdf)
     End Sub
     ' The company's SUA folder (SUADOS) with sua.mdb holding these movements of the year.
     Private Sub Sua(prog As String, ParamArray movtos() As String)
@@ -91,12 +90,9 @@ Public Class PartFTests
         f.Command1.PerformClick()
         Dim pdf = Impreso(desde)
         Dim mov = Leer(prog & "MOVNOM1.TXT")
-        For Each r In mov
-            TestContext.WriteLine(r)
-        Next
-        TestContext.WriteLine(pdf)
-        TestContext.WriteLine(String.Join("|", Dialogos.Mensajes))
-        Assert.AreEqual(3, mov.Count)
+        ' Days paid in the year, and for 0201 projected from its last payroll to the year's end: all reach the year.
+        CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
+        StringAssert.Contains("0201 SOTO DIAZ EVA", pdf)
     End Sub
     ' The bonus by hire date is proportional for a worker hired during the year, and loses the days of an incapacity
     ' (SUA type 11) unless "sin faltas del SUA" (Text4 "S") is asked.
@@ -121,5 +117,24 @@ Public Class PartFTests
         Next
         Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
         Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
+    End Sub
+    <Test>
+    Public Sub M31_PtuMitadPorDiasMitadPorIngresos()
+        Dim prog = Carpetas.Preparar("M31")
+        ' The PTU paid in 2025 shares the profits of 2024: the same year of payrolls, as NOM24.
+        Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17))
+        NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro33
+        f.Show()
+        f.Text1.Text = "43200"
+        f.Text2.Text = "151225"
+        Dim desde = Now
+        f.Command2.PerformClick()
+        Dim pdf = Impreso(desde)
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        ' 43,200 to share: half by days (equal for the three), half by the year's income (108,000 / 144,000 / 180,000).
+        CollectionAssert.AreEqual({12600.0, 14400.0, 16200.0}, mov.Select(Function(r) Val(Mid(r, 258, 11))))
+        CollectionAssert.AreEqual({"7", "7", "7"}, mov.Select(Function(r) Mid(r, 500, 1)))
+        StringAssert.Contains("REPARTO DE UTILIDADES DEL 01/01/24 AL 31/12/24", pdf)
     End Sub
 End Class

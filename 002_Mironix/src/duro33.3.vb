@@ -86,7 +86,7 @@ Partial Public Class duro33
         FileOpen(1, La400.Text & "duro332" & junio & ".TXT", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
-        FECHAS(Combo1.Text, resp)
+        FECHAS((Combo1.Text), resp)
         If resp = 0 Then
         Else
             MsgBox("La fecha esta incorrecta")
@@ -96,7 +96,7 @@ Partial Public Class duro33
             Exit Sub
         End If
 12:
-        FECHAS(Combo2.Text, resp)
+        FECHAS((Combo2.Text), resp)
         If resp = 0 Then
         Else
             MsgBox("La fecha esta incorrecta")
@@ -106,7 +106,7 @@ Partial Public Class duro33
             Exit Sub
         End If
 20:
-        FECHAS(Text2.Text, resp)
+        FECHAS((Text2.Text), resp)
         If resp = 0 Then
         Else
             MsgBox("La fecha esta incorrecta")
