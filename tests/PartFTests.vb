@@ -63,7 +63,7 @@ Public Class PartFTests
         ' Hired before the year: the whole 15 days of each one's daily salary (300, 400, 500), as bonus records ("8").
         CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
         CollectionAssert.AreEqual({"8", "8", "8"}, mov.Select(Function(r) Mid(r, 500, 1)))
-        StringAssert.Contains("AguinaldoS  EJERCICIO 2025", pdf)
+        StringAssert.Contains("AguinaldoS EJERCICIO 2025", pdf)
         StringAssert.Contains("0102 GARCIA RUIZ LUIS", pdf)
     End Sub
     ' The company's SUA folder (SUADOS) with sua.mdb holding these movements of the year.
