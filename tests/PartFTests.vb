@@ -2,6 +2,8 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartFTests
     Private WithEvents reloj As Timer
+    ' What went wrong inside a form opened modally (Cuando), for the test to report.
+    Private fallas As New List(Of String)
     Private abierto As DateTime
 
     ' Closes the print preview once it has drawn its pages (the PrintPage handler runs while it draws).
@@ -16,6 +18,7 @@ Public Class PartFTests
 
     <SetUp>
     Public Sub Iniciar()
+        fallas.Clear()
         reloj = New Timer With {.Interval = 200}
         reloj.Start()
     End Sub
@@ -37,15 +40,53 @@ Public Class PartFTests
     End Function
 
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
-    Private Function Impreso(desde As DateTime) As String
+    Private Function Impreso(desde As DateTime, Optional hasta As String = "") As String
         Dim texto = ""
         For i = 1 To 60
             Threading.Thread.Sleep(500)
             texto = NominaPrueba.PdfsDesde(desde)
-            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde)
+            If texto <> "" AndAlso texto.Contains(hasta) Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde)
         Next
         Return texto
     End Function
+
+    ' Does something with a form of the program as soon as it is open (for forms opened modally).
+    Private Sub Cuando(nombre As String, accion As Action(Of Form), Optional listo As Func(Of Form, Boolean) = Nothing)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Name = nombre AndAlso f.Visible AndAlso (listo Is Nothing OrElse listo(f)) Then
+                                       t.Stop()
+                                       Try
+                                           accion(f)
+                                       Catch ex As Exception
+                                           fallas.Add(ex.ToString())
+                                           f.Close()
+                                       End Try
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' The flag files duro05's button writes before it opens duro61 (RECORD6: 1 vacations, 3 settlement, 5 balance).
+    Private Sub Banderas(ParamArray valores() As String)
+        For i = 0 To valores.Length - 1 Step 2
+            File.WriteAllText(CurDir() & "/" & valores(i) & ".TXT", valores(i + 1) & vbCrLf)
+        Next
+    End Sub
+
+    ' Picks a worker in duro61's list by key and presses "Hacer Nomina".
+    Private Sub HacerNomina(clave As String)
+        Dim f = Mironix.My.MyProject.Forms.duro61
+        f.Show()
+        For i = 0 To f.List1.Items.Count - 1
+            If Mid(CStr(f.List1.Items(i)), 40, 4) = clave Then f.List1.SelectedIndex = i
+        Next
+        f.Command1.PerformClick()
+        If f.Visible Then f.Close()
+    End Sub
 
     <Test>
     Public Sub M30_AguinaldoPorFechaDeIngreso()
@@ -112,9 +153,6 @@ Public Class PartFTests
         f.Text4.Text = sinSua
         f.Command1.PerformClick()
         Dim mov = Leer(prog & "MOVNOM1.TXT")
-        For Each r In mov
-            TestContext.WriteLine(r.Substring(0, 80))
-        Next
         Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
         Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
     End Sub
@@ -136,5 +174,66 @@ Public Class PartFTests
         CollectionAssert.AreEqual({12600.0, 14400.0, 16200.0}, mov.Select(Function(r) Val(Mid(r, 258, 11))))
         CollectionAssert.AreEqual({"7", "7", "7"}, mov.Select(Function(r) Mid(r, 500, 1)))
         StringAssert.Contains("REPARTO DE UTILIDADES DEL 01/01/24 AL 31/12/24", pdf)
+    End Sub
+    ' duro05's "Finiquitos e Indemnizaciones" (RECORD6 3) -> duro61 -> duro23: the settlement of 0102 (400 a day, hired
+    ' 15/03/20, leaving 15/12/25), its letter and receipt, and its movement.
+    <Test>
+    Public Sub M32_FiniquitoCartaReciboYMovimiento()
+        Dim prog = Carpetas.Preparar("M32")
+        NominaPrueba.AnioDePrueba(prog)
+        Banderas("RECORD6", "3", "RECORD7", "0")
+        Dialogos.Responder("=151225")
+        Dim total = ""
+        Cuando("duro23", Sub(f)
+                             Dim d = CType(f, Mironix.duro23)
+                             d.Text1.Text = "151225"
+                             d.Command7.PerformClick()
+                             total = d.Label22.Text
+                             d.Command3.PerformClick()
+                             d.Command4.PerformClick()
+                             Cuando("duro63", Sub(v) v.Close())
+                             d.Command1.PerformClick()
+                         End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
+        Dim desde = Now
+        HacerNomina("0102")
+        Dim pdf = Impreso(desde, "RECIBI de")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        ' Aguinaldo 15 x 349/365 days; vacations 22 days (6th year) x 276/365 plus the seventh day (7/6); premium 25 %.
+        Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual("01020151225151225", Left(mov(0), 17))
+        Assert.AreEqual(5736.99, Val(Mid(mov(0), 60, 11)), 0.001)
+        Assert.AreEqual(7763.29, Val(Mid(mov(0), 48, 11)), 0.001)
+        Assert.AreEqual(1663.56, Val(Mid(mov(0), 96, 11)), 0.001)
+        Assert.AreEqual("6", Mid(mov(0), 500, 1))
+        Assert.AreEqual(15163.84, Val(total), 0.001)
+        StringAssert.Contains("F   I   N   I   Q    U   I     T   O", pdf)
+        StringAssert.Contains("RECIBI de", pdf)
+        StringAssert.Contains("QUINCE MIL CIENTO SESENTA Y TRES PESOS 84/100", pdf)
+    End Sub
+
+    ' A liquidation pays three months of integrated salary and the seniority premium: 12 days a year on the integrated
+    ' salary, capped at twice the minimum wage (MIN4, in hundredths).
+    <TestCase(27880, 29028.34)>
+    <TestCase(20000, 27629.59)>
+    Public Sub M32_LiquidacionIndemnizacionYPrimaDeAntiguedadConTope(min4 As Integer, prima As Double)
+        Dim prog = Carpetas.Preparar("M32b" & min4)
+        NominaPrueba.AnioDePrueba(prog)
+        File.WriteAllText(prog & "MIN425.TXT", min4 & vbCrLf)
+        Banderas("RECORD6", "3", "RECORD7", "0")
+        Dialogos.Responder("=151225")
+        Cuando("duro23", Sub(f)
+                             Dim d = CType(f, Mironix.duro23)
+                             d.Text1.Text = "151225"
+                             d.Command8.PerformClick()
+                             Cuando("duro63", Sub(v) v.Close())
+                             d.Command1.PerformClick()
+                         End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
+        HacerNomina("0102")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.AreEqual(37822.5, Val(Mid(mov(0), 374, 11)), 0.001)
+        Assert.AreEqual(prima, Val(Mid(mov(0), 398, 11)), 0.001)
+        Assert.AreEqual("D", Mid(mov(0), 500, 1))
     End Sub
 End Class

@@ -264,7 +264,7 @@ Partial Class duro23
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(190, 22)
         Me.Label6.TabIndex = 15
-        Me.Label6.Text = "Sueldos Pendientes"
+        Me.Label6.Text = "Parte Proporcional de Aguinaldo"
         '
         'Text4
         '
@@ -366,7 +366,7 @@ Partial Class duro23
         Me.Label10.Name = "Label10"
         Me.Label10.Size = New System.Drawing.Size(190, 22)
         Me.Label10.TabIndex = 29
-        Me.Label10.Text = "Aguinaldo"
+        Me.Label10.Text = "Septimo Dia de Vacaciones"
         '
         'Text21
         '
