@@ -18,18 +18,20 @@ Public Class PartCTests
         Return prog
     End Function
 
-    ' The print preview has no button to answer: it is closed as a user would, once it has drawn.
+    ' The print preview has no button to answer: it is closed as a user would, once it has been on screen and drawn its pages.
     Private WithEvents vistas As Timer
+    Private vistos As New List(Of Form)
     Private Sub CerrarVistas(sender As Object, e As EventArgs) Handles vistas.Tick
         For Each f In Application.OpenForms.OfType(Of PrintPreviewDialog).ToList()
-            f.Close()
+            vistos.Add(f)
+            If vistos.FindAll(Function(v) v Is f).Count > 3 Then f.Close()
         Next
     End Sub
 
     ' The text of the PDF the cups-pdf printer made since antes for this company (other runs may print at the same time).
     Private Function PdfNuevo(antes As DateTime, empresa As String) As String
         Dim carpetas = {"/var/spool/cups-pdf/ANONYMOUS", Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/PDF"}
-        For intento = 1 To 60
+        For intento = 1 To 240
             Threading.Thread.Sleep(500)
             For Each c In carpetas.Where(Function(d) Directory.Exists(d))
                 For Each pdf In New DirectoryInfo(c).GetFiles("*.pdf").Where(Function(x) x.LastWriteTimeUtc >= antes AndAlso x.Length > 0)
@@ -91,5 +93,53 @@ Public Class PartCTests
         StringAssert.StartsWith("VENTAS", deptos(1).Substring(11))
         Assert.AreEqual("115", deptos(1).Substring(130, 3))
         StringAssert.Contains("VENTAS", PdfNuevo(antes, "EMPRESA M13 PARTE C"))
+    End Sub
+    ' A row of an ISR table (48 bytes): lower limit, upper limit, fixed fee, percentage, 12 characters each.
+    Private Function Renglon(ParamArray columnas() As String) As String
+        Return String.Concat(columnas.Select(Function(c) Right(Space(12) & c, 12)))
+    End Function
+
+    <Test>
+    Public Sub M19_CambioDeRenglonDeTarifaSeGuardaYSeImprime()
+        Dim prog = Empresa("M19")
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        File.WriteAllText(prog & "RECORD1.TXT", "1" & vbCrLf)
+        Registros(prog & "TAR125.TXT", 48, Renglon("0.01", "746.04", "0.00", "1.92"), Renglon("746.05", "7777.77", "14.32", "6.40"), Renglon("7777.78", "11128.01", "371.83", "10.88"))
+        Dim f = Mironix.My.MyProject.Forms.duro10
+        Dim cambio = Mironix.My.MyProject.Forms.duro11
+        AddHandler cambio.Shown, Sub()
+                                     cambio.Text3.Text = "15.50"
+                                     cambio.Command1.PerformClick()
+                                 End Sub
+        f.Show()
+        Assert.AreEqual(3, f.List2.Items.Count)
+        f.List2.SelectedIndex = 1
+        f.Command2.PerformClick()
+        Dim renglones = Leer(prog & "TAR125.TXT", 48)
+        Assert.AreEqual(15.5, Val(renglones(1).Substring(24, 12)))
+        Assert.AreEqual(7777.77, Val(renglones(1).Substring(12, 12)))
+        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        f.Command3.PerformClick()
+        f.Close()
+        StringAssert.Contains("15.50", PdfNuevo(antes, "7777.77"))
+    End Sub
+
+    ' duro10 mends an empty MCIA.TXT in the program folder, even when the data folder (PATH5) is another one.
+    <Test>
+    Public Sub M19_McaVaciaConCarpetaDeDatosAparte()
+        Dim prog = Empresa("M19b")
+        Dim datos = prog & "datos/"
+        Directory.CreateDirectory(datos)
+        For Each a In {"SIZE.TXT", "COLOR.TXT"}
+            File.Copy(prog & a, datos & a)
+        Next
+        File.WriteAllText(datos & "FEDIA0.TXT", "01012025" & vbCrLf)
+        File.WriteAllText(prog & "PATH5.TXT", """" & datos & """" & vbCrLf)
+        File.WriteAllText(prog & "MCIA.TXT", "")
+        File.WriteAllText(prog & "RECORD1.TXT", "1" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro10
+        f.Show()
+        f.Close()
+        Assert.AreEqual("0", File.ReadAllText(prog & "MCIA.TXT").Trim())
     End Sub
 End Class
