@@ -2,13 +2,14 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartETests
     Private prog As String
+    Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1"}
 
     ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
     ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
     Private Sub Empresa(nombre As String)
         prog = Carpetas.Preparar(nombre)
         File.WriteAllText(prog & "MCIA.TXT", """01""" & vbCrLf)
-        For Each r In {"RECORD1", "RECORD2", "RECORD3", "RECORD4", "RECORD6", "GRUPO"}
+        For Each r In {"RECORD1", "RECORD2", "RECORD3", "RECORD4", "RECORD5", "RECORD6", "RECORD7", "GRUPO"}
             File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
         Next
         File.WriteAllText(prog & "SEMANA01.TXT", "0" & vbCrLf)
@@ -16,6 +17,10 @@ Public Class PartETests
         File.WriteAllText(prog & "PECATO01.TXT", """N""" & vbCrLf)
         File.WriteAllText(prog & "FEDIA01.TXT", """151226""" & vbCrLf)
         File.WriteAllText(prog & "SIZE.TXT", "1,1" & vbCrLf)
+        ' Settings duro01 writes on the first run (zero: no premiums, no absences rules, minutes).
+        For Each r In CEROS
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
         File.WriteAllText(prog & "COLOR.TXT", "16777215,0,0,16777215,0,16777215,0,0" & vbCrLf)
         Escribir("MSTDEP01.TXT", 150, Depto("01", "OFICINA", " 1"), Depto("02", "PLANTA", " 2"))
         Escribir("MSTNOM01.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$JUAN", 500, "01"),
@@ -208,4 +213,5 @@ Public Class PartETests
         StringAssert.Contains("5,953.50", texto)
         StringAssert.Contains("GARCIA RUIZ ANA", File.ReadAllText(prog & "NOMINA01.TXT"))
     End Sub
+
 End Class

@@ -8,6 +8,8 @@ Partial Class duro15
     ' form size
     '------------------------------------
     Private Sub ResizeControls()
+        ' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+        If m_ControlPositions Is Nothing Then Exit Sub
 
         Dim wid_ratio As Single
         Dim hgt_ratio As Single
@@ -111,7 +113,7 @@ Partial Class duro15
         Next ctl
         On Error GoTo 0
     End Sub
-    Private Sub form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
         ResizeControls()
     End Sub
 End Class

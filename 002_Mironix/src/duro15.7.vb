@@ -49,7 +49,7 @@ ee:     Dim C As String = InputBox("Teclear con cuatro digitos la Clave del Empl
         duro35.Close()
     End Sub
 
-    Private Sub duro15_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub duro15_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FileOpen(1, CurDir() + "\PATH5.TXT", OpenMode.Input)
         Dim MAQUI As String = Nothing
         Input(1, MAQUI)
