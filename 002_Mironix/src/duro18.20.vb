@@ -672,7 +672,7 @@ LEEMOV:
 		End If
 		NUM2 = Val(XZ1) + PROPOR
 		ME1 = 8
-		NUMEROS2(X1, NUM2, ME1)
+		Me.NUMEROS2(X1, NUM2, ME1)
 		XZ1 = X1
 
 		PER1 = Mid(JO, 6, 6)

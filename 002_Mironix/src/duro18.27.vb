@@ -1,14 +1,6 @@
 Partial Public Class duro18
     Inherits System.Windows.Forms.Form
 
-    Private Structure ControlPositionType
-        Public Left_Renamed As Single
-        Public Top_Renamed As Single
-        Public Width_Renamed As Single
-        Public Height_Renamed As Single
-        Public FontSize As Single
-    End Structure
-
     Private Sub Command25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command25.Click
         '===========================REPORTE DE NOMINAS TIMBRADAS================================================
         Dim t As Object

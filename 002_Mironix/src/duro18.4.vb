@@ -16,7 +16,7 @@ Partial Public Class duro18
         Dim ahpa1 As Double
         Dim Out, PrimaAnt, Indem20, Indem90, TD8, TD10, NO19, NO18, TX24, TX23, TX21, TX20, TX19, TX17, SAL As String
         Dim TX21A, TX20A, TX19A, TX18, TX16, NO17, TX15, NO10, NO11, NO12, NO13, NO9, NO8, NO7, NO6, NO5 As String
-        Dim TX9, NO3, NO2, NO1, TX7, TX6, TX4, TX3, TX11 As String
+        Dim TX9, NO3, NO2, NO1, TX7, TX6, TX4, TX3, TX11, NO14 As String
         Dim NumeDep, TO4, NC1 As Double
         Dim FECHA1, FECHA, INFO3, NOMDEP, DEPT As String
         Dim TPG As Double
