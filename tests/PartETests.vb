@@ -61,10 +61,10 @@ Public Class PartETests
     End Function
     ' Does something with a form of the program as soon as it is open (for forms opened modally).
     Private Sub Cuando(nombre As String, accion As Action(Of Form))
-        Dim t As New Timer With {.Interval = 200}
+        Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If f.Name = nombre AndAlso f.Visible Then
+                                   If (f.Name = nombre OrElse f.GetType().Name = nombre) AndAlso f.Visible Then
                                        t.Stop()
                                        accion(f)
                                        Exit For
@@ -176,18 +176,18 @@ Public Class PartETests
         Assert.AreEqual(2, Leer("NOM2601.TXT", 600).Count)
     End Sub
 
-    ' The newest PDF the cups-pdf printer wrote since the given time, as text.
-    Private Function PdfDesde(desde As Date) As String
+    ' The text of a PDF the cups-pdf printer wrote since the given time that holds the given text
+    ' (other runs print at the same time).
+    Private Function PdfCon(desde As Date, clave As String) As String
         For intento = 1 To 60
             For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
                 If Directory.Exists(carpeta) Then
                     For Each pdf In New DirectoryInfo(carpeta).GetFiles("*.pdf")
                         If pdf.LastWriteTime >= desde AndAlso pdf.Length > 0 Then
-                            Threading.Thread.Sleep(500)
                             Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                             Dim t = p.StandardOutput.ReadToEnd()
                             p.WaitForExit()
-                            Return t
+                            If t.Contains(clave) Then Return t
                         End If
                     Next
                 End If
@@ -207,11 +207,74 @@ Public Class PartETests
         Assert.IsTrue(f.Command1.Visible)
         f.Command1.PerformClick()
         f.Close()
-        Dim texto = PdfDesde(desde)
+        Dim texto = PdfCon(desde, "REGISTRO DE NOMINA DEL 071226")
         StringAssert.Contains("PEREZ LOPEZ JUAN", texto)
         StringAssert.Contains("2,453.50", texto)
         StringAssert.Contains("5,953.50", texto)
         StringAssert.Contains("GARCIA RUIZ ANA", File.ReadAllText(prog & "NOMINA01.TXT"))
     End Sub
 
+    ' Employees' accounts (MSTNOM 302-311 and 385-394) for the bank file.
+    Private Sub Cuentas()
+        Dim l = Leer("MSTNOM01.TXT", 600)
+        For i = 0 To l.Count - 1
+            Dim r = l(i).ToCharArray()
+            Poner(r, 302, "00123456" & (i + 1).ToString("00")) : Poner(r, 385, "0000000000")
+            l(i) = New String(r)
+        Next
+        Escribir("MSTNOM01.TXT", 600, l.ToArray())
+    End Sub
+
+    Private Function Boton(c As Control, texto As String) As Button
+        For Each h As Control In c.Controls
+            If TypeOf h Is Button AndAlso (h.Text.Replace("&", "").StartsWith(texto) OrElse texto = "OK" AndAlso h.Text.Replace("&", "") = "Aceptar") Then Return CType(h, Button)
+            Dim b = Boton(h, texto)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ' The bank file is written while the print preview draws its pages: the preview is let draw, then closed;
+    ' the boxes are answered here too (Dialogos would close the preview before it draws).
+    <Test>
+    Public Sub M34_ArchivoParaBancoHsbc()
+        Empresa("M34")
+        Cuentas()
+        File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
+        File.WriteAllText(prog & "LETRAS.TXT", """Courier New""" & vbCrLf)
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        Dim dialogos = GetType(Dialogos).GetField("_reloj", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        CType(dialogos.GetValue(Nothing), Timer).Stop()
+        Dim respuestas As New Queue(Of String)({"OK"})
+        Dim propio As New Timer With {.Interval = 100}
+        AddHandler propio.Tick, Sub()
+                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If TypeOf d Is PrintPreviewDialog Then
+                                            Dim doc = CType(d, PrintPreviewDialog).Document
+                                            doc.PrintController = New Printing.PreviewPrintController
+                                            doc.Print()
+                                            d.DialogResult = DialogResult.Cancel
+                                        ElseIf d.GetType().Name = "MessageBoxForm" Then
+                                            Dim r = respuestas.Dequeue()
+                                            Dim b = Boton(d, r)
+                                            b.PerformClick()
+                                        ElseIf d.Name = "duro63" AndAlso d.Visible Then
+                                            d.DialogResult = DialogResult.Cancel
+                                        End If
+                                    Next
+                                End Sub
+        propio.Start()
+        Dim f = Mironix.My.MyProject.Forms.duro55
+        f.Show()
+        f.Text36.Text = "1234567"
+        f.Command1.PerformClick()
+        f.Close()
+        propio.Stop()
+        CType(dialogos.GetValue(Nothing), Timer).Start()
+        Dim t = File.ReadAllLines(prog & "TARJETA01.TXT")
+        Assert.AreEqual(2, t.Length)
+        StringAssert.Contains("0012345601", t(0))
+        StringAssert.Contains("000000000348500", t(0))
+        StringAssert.Contains("GARCIA RUIZ ANA", t(1))
+    End Sub
 End Class

@@ -3,7 +3,7 @@ Option Explicit On
 Partial Friend Class duro17
     Inherits System.Windows.Forms.Form
     ' Receipts and CFDI (duro18) read the department from RECORD2 ("00" = all) and the index
-    ' from RECORD3; the bank file (duro55) reads MOVNOM and its mode from RECORD1.
+    ' from RECORD3.
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         FileOpen(1, CurDir() & "\RECORD2.TXT", OpenMode.Output)
         PrintLine(1, Strings.Right("00" & Trim(Text1.Text), 2))
@@ -13,9 +13,5 @@ Partial Friend Class duro17
         FileClose(1)
         duro18.ShowDialog()
         duro18.Close()
-    End Sub
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
-        duro55.ShowDialog()
-        duro55.Close()
     End Sub
 End Class

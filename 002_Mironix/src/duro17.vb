@@ -143,6 +143,11 @@ Friend Class duro17
         End If
     End Sub
 
+    ' Bank file or report (duro55), from MOVNOM.
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
+        duro55.ShowDialog()
+        duro55.Close()
+    End Sub
     ' Monthly ISR (duro62) over every movement of the payroll in process.
     Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
