@@ -14,7 +14,7 @@ Public Class PartDTests
     Private Sub Iniciales(prog As String)
         For Each par In {"VACA=2 2", "VACA3=0", "SINDIC=0 0", "INDEM=3", "INFO=S", "INFO1=S", "HEXENT=2", "VERSUA=2", "INTIMSS=0",
                          "MON=0", "ISRMIN=N", "GRUPO=0", "CAJAHO=N", "FEDIA1=01012025", "ISS25=1.8 35", "SEG125=0", "SEG225=0", "SEG325=0", "SEG425=0",
-                         "MIN125=0", "MIN225=0", "RETIMS1=0", "NOCOM1=0", "GRAEXE1=N", "TIMILI1=1", "PECATO1=N", "DIAREN1=1", "FINIQ1=3",
+                         "MIN125=0", "MIN225=0", "RETIMS1=0", "NOCOM1=0", "GRAEXE1=N", "TIMILI1=1", "PECATO1=N", "DIAREN1=1", "FINIQ1=3", "FALTAS=3", "FALTAS1=1",
                          "PERCEA1=PRE.ASIST   FESTIVO     GRATIFIC.   PRE.PUNT.   DESPE.      COMISION   .",
                          "PERCEB1=Premio Asistencia   Dia Festivo         Gratificaciones     Premio Puntualidad  Despensa            Comisiones         .",
                          "DEDUCA1=DES.PRE.    HERRAMIEN   DES.VALE    APO.CAJA    FONACOT2    UNIFORMES   PRE.CAJA   .",
@@ -140,6 +140,7 @@ Public Class PartDTests
         f.Show()
         Assert.AreEqual(prog.TrimEnd("/"c), f.TextBox1.Text)
         Assert.AreEqual(prog.TrimEnd("/"c) & "\", f.TextBox2.Text)
+        StringAssert.IsMatch("^[0-9A-F]{1,4}-[0-9A-F]{1,4}$", f.Label1.Text)
         f.Command3.PerformClick()
     End Sub
 
