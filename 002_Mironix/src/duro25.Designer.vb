@@ -56,7 +56,7 @@
         Me.Frame1.Name = "Frame1"
         Me.Frame1.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame1.Size = New System.Drawing.Size(626, 111)
+        Me.Frame1.Size = New System.Drawing.Size(666, 111)
         Me.Frame1.TabIndex = 6
         Me.Frame1.TabStop = False
         Me.Frame1.Text = "Esta Computadora"
@@ -70,7 +70,7 @@
         Me.Label2.Location = New System.Drawing.Point(10, 24)
         Me.Label2.Name = "Label2"
         Me.Label2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label2.Size = New System.Drawing.Size(220, 22)
+        Me.Label2.Size = New System.Drawing.Size(260, 22)
         Me.Label2.TabIndex = 0
         Me.Label2.Text = "Clave de la computadora"
         '
@@ -80,7 +80,7 @@
         Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label1.Location = New System.Drawing.Point(235, 24)
+        Me.Label1.Location = New System.Drawing.Point(275, 24)
         Me.Label1.Name = "Label1"
         Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.Label1.Size = New System.Drawing.Size(200, 22)
@@ -96,7 +96,7 @@
         Me.Label3.Location = New System.Drawing.Point(10, 51)
         Me.Label3.Name = "Label3"
         Me.Label3.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label3.Size = New System.Drawing.Size(220, 22)
+        Me.Label3.Size = New System.Drawing.Size(260, 22)
         Me.Label3.TabIndex = 2
         Me.Label3.Text = "Carpeta del programa"
         '
@@ -107,7 +107,7 @@
         Me.TextBox1.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.TextBox1.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TextBox1.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.TextBox1.Location = New System.Drawing.Point(235, 51)
+        Me.TextBox1.Location = New System.Drawing.Point(275, 51)
         Me.TextBox1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.TextBox1.MaxLength = 0
         Me.TextBox1.Name = "TextBox1"
@@ -124,7 +124,7 @@
         Me.Label4.Location = New System.Drawing.Point(10, 78)
         Me.Label4.Name = "Label4"
         Me.Label4.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label4.Size = New System.Drawing.Size(220, 22)
+        Me.Label4.Size = New System.Drawing.Size(260, 22)
         Me.Label4.TabIndex = 4
         Me.Label4.Text = "Carpeta de los datos"
         '
@@ -135,7 +135,7 @@
         Me.TextBox2.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.TextBox2.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TextBox2.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.TextBox2.Location = New System.Drawing.Point(235, 78)
+        Me.TextBox2.Location = New System.Drawing.Point(275, 78)
         Me.TextBox2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.TextBox2.MaxLength = 0
         Me.TextBox2.Name = "TextBox2"
@@ -150,7 +150,7 @@
         Me.Command3.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Command3.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command3.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command3.Location = New System.Drawing.Point(274, 137)
+        Me.Command3.Location = New System.Drawing.Point(294, 137)
         Me.Command3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command3.Name = "Command3"
         Me.Command3.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -176,7 +176,7 @@
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.BackColor = System.Drawing.SystemColors.Highlight
         Me.CancelButton = Me.Command3
-        Me.ClientSize = New System.Drawing.Size(640, 187)
+        Me.ClientSize = New System.Drawing.Size(680, 187)
         Me.Controls.Add(Me.La400)
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Command3)

@@ -83,7 +83,7 @@
         Me.Frame1.Name = "Frame1"
         Me.Frame1.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame1.Size = New System.Drawing.Size(466, 138)
+        Me.Frame1.Size = New System.Drawing.Size(526, 138)
         Me.Frame1.TabIndex = 8
         Me.Frame1.TabStop = False
         Me.Frame1.Text = "Renglones de los Recibos"
@@ -97,7 +97,7 @@
         Me.Label1.Location = New System.Drawing.Point(10, 24)
         Me.Label1.Name = "Label1"
         Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label1.Size = New System.Drawing.Size(300, 22)
+        Me.Label1.Size = New System.Drawing.Size(360, 22)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Renglones de detalle, recibo corto"
         '
@@ -108,7 +108,7 @@
         Me.Text1.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text1.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text1.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text1.Location = New System.Drawing.Point(315, 24)
+        Me.Text1.Location = New System.Drawing.Point(375, 24)
         Me.Text1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text1.MaxLength = 5
         Me.Text1.Name = "Text1"
@@ -125,7 +125,7 @@
         Me.Label2.Location = New System.Drawing.Point(10, 51)
         Me.Label2.Name = "Label2"
         Me.Label2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label2.Size = New System.Drawing.Size(300, 22)
+        Me.Label2.Size = New System.Drawing.Size(360, 22)
         Me.Label2.TabIndex = 2
         Me.Label2.Text = "Renglones de detalle, recibo largo"
         '
@@ -136,7 +136,7 @@
         Me.Text2.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text2.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text2.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text2.Location = New System.Drawing.Point(315, 51)
+        Me.Text2.Location = New System.Drawing.Point(375, 51)
         Me.Text2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text2.MaxLength = 5
         Me.Text2.Name = "Text2"
@@ -153,7 +153,7 @@
         Me.Label3.Location = New System.Drawing.Point(10, 78)
         Me.Label3.Name = "Label3"
         Me.Label3.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label3.Size = New System.Drawing.Size(300, 22)
+        Me.Label3.Size = New System.Drawing.Size(360, 22)
         Me.Label3.TabIndex = 4
         Me.Label3.Text = "Renglones en blanco arriba"
         '
@@ -164,7 +164,7 @@
         Me.Text3.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text3.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text3.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text3.Location = New System.Drawing.Point(315, 78)
+        Me.Text3.Location = New System.Drawing.Point(375, 78)
         Me.Text3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text3.MaxLength = 5
         Me.Text3.Name = "Text3"
@@ -181,7 +181,7 @@
         Me.Label4.Location = New System.Drawing.Point(10, 105)
         Me.Label4.Name = "Label4"
         Me.Label4.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label4.Size = New System.Drawing.Size(300, 22)
+        Me.Label4.Size = New System.Drawing.Size(360, 22)
         Me.Label4.TabIndex = 6
         Me.Label4.Text = "Margen izquierdo (espacios)"
         '
@@ -192,7 +192,7 @@
         Me.Text4.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text4.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text4.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text4.Location = New System.Drawing.Point(315, 105)
+        Me.Text4.Location = New System.Drawing.Point(375, 105)
         Me.Text4.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text4.MaxLength = 5
         Me.Text4.Name = "Text4"
@@ -217,7 +217,7 @@
         Me.Frame2.Name = "Frame2"
         Me.Frame2.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame2.Size = New System.Drawing.Size(466, 138)
+        Me.Frame2.Size = New System.Drawing.Size(526, 138)
         Me.Frame2.TabIndex = 17
         Me.Frame2.TabStop = False
         Me.Frame2.Text = "Recibos en Hoja"
@@ -231,7 +231,7 @@
         Me.Label5.Location = New System.Drawing.Point(10, 24)
         Me.Label5.Name = "Label5"
         Me.Label5.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label5.Size = New System.Drawing.Size(300, 22)
+        Me.Label5.Size = New System.Drawing.Size(360, 22)
         Me.Label5.TabIndex = 9
         Me.Label5.Text = "Tamaño de letra 2"
         '
@@ -242,7 +242,7 @@
         Me.Text5.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text5.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text5.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text5.Location = New System.Drawing.Point(315, 24)
+        Me.Text5.Location = New System.Drawing.Point(375, 24)
         Me.Text5.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text5.MaxLength = 5
         Me.Text5.Name = "Text5"
@@ -259,7 +259,7 @@
         Me.Label6.Location = New System.Drawing.Point(10, 51)
         Me.Label6.Name = "Label6"
         Me.Label6.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label6.Size = New System.Drawing.Size(300, 22)
+        Me.Label6.Size = New System.Drawing.Size(360, 22)
         Me.Label6.TabIndex = 11
         Me.Label6.Text = "Tamaño de letra 1"
         '
@@ -270,7 +270,7 @@
         Me.Text6.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text6.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text6.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text6.Location = New System.Drawing.Point(315, 51)
+        Me.Text6.Location = New System.Drawing.Point(375, 51)
         Me.Text6.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text6.MaxLength = 5
         Me.Text6.Name = "Text6"
@@ -287,7 +287,7 @@
         Me.Label7.Location = New System.Drawing.Point(10, 78)
         Me.Label7.Name = "Label7"
         Me.Label7.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label7.Size = New System.Drawing.Size(300, 22)
+        Me.Label7.Size = New System.Drawing.Size(360, 22)
         Me.Label7.TabIndex = 13
         Me.Label7.Text = "Renglones"
         '
@@ -298,7 +298,7 @@
         Me.Text7.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text7.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text7.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text7.Location = New System.Drawing.Point(315, 78)
+        Me.Text7.Location = New System.Drawing.Point(375, 78)
         Me.Text7.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text7.MaxLength = 5
         Me.Text7.Name = "Text7"
@@ -315,7 +315,7 @@
         Me.Label8.Location = New System.Drawing.Point(10, 105)
         Me.Label8.Name = "Label8"
         Me.Label8.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label8.Size = New System.Drawing.Size(300, 22)
+        Me.Label8.Size = New System.Drawing.Size(360, 22)
         Me.Label8.TabIndex = 15
         Me.Label8.Text = "Renglones en blanco entre recibos"
         '
@@ -326,7 +326,7 @@
         Me.Text8.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text8.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text8.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text8.Location = New System.Drawing.Point(315, 105)
+        Me.Text8.Location = New System.Drawing.Point(375, 105)
         Me.Text8.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text8.MaxLength = 5
         Me.Text8.Name = "Text8"
@@ -340,7 +340,7 @@
         Me.Command2.Cursor = System.Windows.Forms.Cursors.Default
         Me.Command2.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command2.Location = New System.Drawing.Point(132, 310)
+        Me.Command2.Location = New System.Drawing.Point(162, 310)
         Me.Command2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command2.Name = "Command2"
         Me.Command2.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -357,7 +357,7 @@
         Me.Command3.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Command3.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command3.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command3.Location = New System.Drawing.Point(257, 310)
+        Me.Command3.Location = New System.Drawing.Point(287, 310)
         Me.Command3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command3.Name = "Command3"
         Me.Command3.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -383,7 +383,7 @@
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.BackColor = System.Drawing.SystemColors.Highlight
         Me.CancelButton = Me.Command3
-        Me.ClientSize = New System.Drawing.Size(480, 360)
+        Me.ClientSize = New System.Drawing.Size(540, 360)
         Me.Controls.Add(Me.La400)
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Frame2)

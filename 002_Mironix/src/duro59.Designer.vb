@@ -76,7 +76,7 @@
         Me.Frame1.Name = "Frame1"
         Me.Frame1.Padding = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Frame1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Frame1.Size = New System.Drawing.Size(546, 192)
+        Me.Frame1.Size = New System.Drawing.Size(576, 192)
         Me.Frame1.TabIndex = 12
         Me.Frame1.TabStop = False
         Me.Frame1.Text = "Leyenda del Recibo"
@@ -90,7 +90,7 @@
         Me.Label1.Location = New System.Drawing.Point(10, 24)
         Me.Label1.Name = "Label1"
         Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label1.Size = New System.Drawing.Size(60, 22)
+        Me.Label1.Size = New System.Drawing.Size(80, 22)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Linea 1"
         '
@@ -101,7 +101,7 @@
         Me.Text1.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text1.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text1.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text1.Location = New System.Drawing.Point(75, 24)
+        Me.Text1.Location = New System.Drawing.Point(95, 24)
         Me.Text1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text1.MaxLength = 65
         Me.Text1.Name = "Text1"
@@ -118,7 +118,7 @@
         Me.Label2.Location = New System.Drawing.Point(10, 51)
         Me.Label2.Name = "Label2"
         Me.Label2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label2.Size = New System.Drawing.Size(60, 22)
+        Me.Label2.Size = New System.Drawing.Size(80, 22)
         Me.Label2.TabIndex = 2
         Me.Label2.Text = "Linea 2"
         '
@@ -129,7 +129,7 @@
         Me.Text2.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text2.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text2.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text2.Location = New System.Drawing.Point(75, 51)
+        Me.Text2.Location = New System.Drawing.Point(95, 51)
         Me.Text2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text2.MaxLength = 65
         Me.Text2.Name = "Text2"
@@ -146,7 +146,7 @@
         Me.Label3.Location = New System.Drawing.Point(10, 78)
         Me.Label3.Name = "Label3"
         Me.Label3.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label3.Size = New System.Drawing.Size(60, 22)
+        Me.Label3.Size = New System.Drawing.Size(80, 22)
         Me.Label3.TabIndex = 4
         Me.Label3.Text = "Linea 3"
         '
@@ -157,7 +157,7 @@
         Me.Text3.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text3.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text3.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text3.Location = New System.Drawing.Point(75, 78)
+        Me.Text3.Location = New System.Drawing.Point(95, 78)
         Me.Text3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text3.MaxLength = 65
         Me.Text3.Name = "Text3"
@@ -174,7 +174,7 @@
         Me.Label4.Location = New System.Drawing.Point(10, 105)
         Me.Label4.Name = "Label4"
         Me.Label4.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label4.Size = New System.Drawing.Size(60, 22)
+        Me.Label4.Size = New System.Drawing.Size(80, 22)
         Me.Label4.TabIndex = 6
         Me.Label4.Text = "Linea 4"
         '
@@ -185,7 +185,7 @@
         Me.Text4.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text4.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text4.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text4.Location = New System.Drawing.Point(75, 105)
+        Me.Text4.Location = New System.Drawing.Point(95, 105)
         Me.Text4.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text4.MaxLength = 65
         Me.Text4.Name = "Text4"
@@ -202,7 +202,7 @@
         Me.Label5.Location = New System.Drawing.Point(10, 132)
         Me.Label5.Name = "Label5"
         Me.Label5.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label5.Size = New System.Drawing.Size(60, 22)
+        Me.Label5.Size = New System.Drawing.Size(80, 22)
         Me.Label5.TabIndex = 8
         Me.Label5.Text = "Linea 5"
         '
@@ -213,7 +213,7 @@
         Me.Text5.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text5.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text5.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text5.Location = New System.Drawing.Point(75, 132)
+        Me.Text5.Location = New System.Drawing.Point(95, 132)
         Me.Text5.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text5.MaxLength = 65
         Me.Text5.Name = "Text5"
@@ -230,7 +230,7 @@
         Me.Label6.Location = New System.Drawing.Point(10, 159)
         Me.Label6.Name = "Label6"
         Me.Label6.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label6.Size = New System.Drawing.Size(60, 22)
+        Me.Label6.Size = New System.Drawing.Size(80, 22)
         Me.Label6.TabIndex = 10
         Me.Label6.Text = "Linea 6"
         '
@@ -241,7 +241,7 @@
         Me.Text6.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.Text6.Font = New System.Drawing.Font("Courier New", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Text6.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Text6.Location = New System.Drawing.Point(75, 159)
+        Me.Text6.Location = New System.Drawing.Point(95, 159)
         Me.Text6.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Text6.MaxLength = 65
         Me.Text6.Name = "Text6"
@@ -255,7 +255,7 @@
         Me.Command2.Cursor = System.Windows.Forms.Cursors.Default
         Me.Command2.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command2.Location = New System.Drawing.Point(172, 218)
+        Me.Command2.Location = New System.Drawing.Point(187, 218)
         Me.Command2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command2.Name = "Command2"
         Me.Command2.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -272,7 +272,7 @@
         Me.Command3.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Command3.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Command3.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Command3.Location = New System.Drawing.Point(297, 218)
+        Me.Command3.Location = New System.Drawing.Point(312, 218)
         Me.Command3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Command3.Name = "Command3"
         Me.Command3.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -298,7 +298,7 @@
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.BackColor = System.Drawing.SystemColors.Highlight
         Me.CancelButton = Me.Command3
-        Me.ClientSize = New System.Drawing.Size(560, 268)
+        Me.ClientSize = New System.Drawing.Size(590, 268)
         Me.Controls.Add(Me.La400)
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Command2)
