@@ -33,7 +33,7 @@ Public Module NominaPrueba
         uno("PERCEB" & Cia & ".TXT", "Premio Asistencia   Dia Festivo         Gratificaciones     Premio Puntualidad  Despensa            Comisiones         .")
         uno("DEDUCA" & Cia & ".TXT", "DES.PRE.    HERRAMIEN   DES.VALE    APO.CAJA    FONACOT2    UNIFORMES   PRE.CAJA   .")
         uno("DEDUCB" & Cia & ".TXT", "Descuento Prestamo  Herramienta         Descuento por Vale  Aport.Caja Ahorro   Fonacot2            Uniformes           Prest.Caja Ahorro  .")
-        uno("GENPRE" & Cia & ".TXT", 0)
+        uno("GENPRE" & Cia & ".TXT", 0) : uno("ETIQ.TXT", Space(37) & ".")
         uno("FEDIA" & Cia & ".TXT", "010120" & Anio)
         uno("MIN1" & Anio & ".TXT", 278.8) : uno("MIN2" & Anio & ".TXT", 0) : uno("MIN4" & Anio & ".TXT", 278.8)
         uno("UMA" & Anio & ".TXT", 113.14) : uno("ISS" & Anio & ".TXT", 1.8, 35)
@@ -95,8 +95,10 @@ Public Module NominaPrueba
     End Sub
 
     ' A small company: departments 01 and 02, employees 0101/0102 (dept 01) and 0201 (dept 02), and 12 monthly
-    ' payrolls each in 2025: 30 days, sueldo = 30 x daily salary, ISR a tenth of it, IMSS a fortieth.
-    ' Yearly sueldo: 0101 108,000.00; 0102 144,000.00; 0201 180,000.00; all 432,000.00 (ISR 43,200.00, IMSS 10,800.00).
+    ' payrolls each in 2025: 30 days, sueldo = 30 x daily salary, ISR a tenth of it, IMSS a fortieth; the record's
+    ' daily salary (columns 213 and 297) and integrated salary (305) as in MSTNOM.
+    ' Yearly sueldo: 0101 108,000.00; 0102 144,000.00; 0201 180,000.00; all 432,000.00 (ISR 43,200.00, IMSS 10,800.00);
+    ' savings-fund contributions (column 353, half the daily salary a month): 1,800.00, 2,400.00, 3,000.00; all 7,200.00.
     Public Function AnioDePrueba(prog As String) As List(Of String)
         Empresa(prog)
         Escribir(prog & "MSTDEP" & Cia & ".TXT", 150, {Departamento("01", "ADMINISTRACION"), Departamento("02", "PRODUCCION")})
@@ -105,13 +107,16 @@ Public Module NominaPrueba
             Empleado("0102", "GARCIA$RUIZ$LUIS", "GARL810202", "12345678902", 400, 420.25, "150320", "01"),
             Empleado("0201", "SOTO$DIAZ$EVA", "SODE820303", "12345678903", 500, 525, "010621", "02")})
         Dim nom As New List(Of String)
-        For Each e In {("0101", 300.0, "01"), ("0102", 400.0, "01"), ("0201", 500.0, "02")}
+        For Each e In {("0101", 300.0, "01", 315.5), ("0102", 400.0, "01", 420.25), ("0201", 500.0, "02", 525.0)}
             For m = 1 To 12
                 Dim ultimo = Date.DaysInMonth(2025, m)
                 nom.Add(Nomina(e.Item1, "01" & m.ToString("00") & Anio, ultimo.ToString("00") & m.ToString("00") & Anio, e.Item3, 30,
-                               e.Item2 * 30, 131, 12, e.Item2 * 3, 143, 12, e.Item2 * 0.75))
+                               e.Item2 * 30, 131, 12, e.Item2 * 3, 143, 12, e.Item2 * 0.75, 353, 8, e.Item2 / 2,
+                               213, 8, e.Item2, 297, 8, e.Item2, 305, 8, e.Item4))
             Next
         Next
+        ' 0102 took 6 days of vacation in July: vacaciones 2,400.00 (column 47) and prima vacacional 600.00 (column 95).
+        nom(18) = Poner(Poner(nom(18), 47, Num(2400, 12)), 95, Num(600, 12))
         Escribir(prog & "NOM" & Anio & Cia & ".TXT", 600, nom)
         Return nom
     End Function

@@ -69,58 +69,266 @@ Public Class PartGTests
         StringAssert.Contains("432000.00", pdf.Replace(",", ""))
     End Sub
 
+    ' The text of a data file the program wrote.
+    Private Function Leer(archivo As String) As String
+        Return File.ReadAllText(archivo, Text.Encoding.GetEncoding(1252))
+    End Function
+
+    ' A field of an employee's MSTNOM record (columns from 1).
+    Private Function Maestro(prog As String, clave As String, col As Integer, ancho As Integer) As String
+        For Each r In System.Text.RegularExpressions.Regex.Split(Leer(prog & "MSTNOM1.TXT"), "(?<=\G.{600})")
+            If r.StartsWith(clave) Then Return r.Substring(col - 1, ancho).Trim()
+        Next
+        Return Nothing
+    End Function
+
     <Test>
-    Public Sub X1()
-        Dim prog = Carpetas.Preparar("X1")
+    Public Sub M41_AcumuladoDeUnConceptoEnPantallaEImpreso()
+        Dim prog = Carpetas.Preparar("M41")
         NominaPrueba.AnioDePrueba(prog)
         Dim f = Mironix.My.MyProject.Forms.duro54
         f.Show()
-        f.Combo1.SelectedIndex = 15
+        f.Combo1.SelectedIndex = 15   ' 16 Sueldo
         f.Combo2.Text = "010125"
         f.Combo3.Text = "311225"
         f.Combo4.Text = "A"
         f.Button1.PerformClick()
-        TestContext.Progress.WriteLine("duro54:" & String.Join("|", Dialogos.Mensajes) & vbLf & Lineas(f.List1))
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command2.PerformClick()
         f.Close()
-        Dim g = Mironix.My.MyProject.Forms.duro36
+        ' The employee's name comes from MSTNOM: its record buffer must be sized before FileGet reads it.
+        StringAssert.Contains("0102 GARCIA RUIZ LUIS", pantalla)
+        StringAssert.Contains("SUB-TOTAL                                   144000.00", pantalla)
+        StringAssert.Contains("TOTAL                                       432000.00", pantalla)
+        Assert.IsFalse(Dialogos.Dijo("NO EXISTE"))
+        StringAssert.Contains("SUB-TOTAL                                   180000.00", Impreso(desde))
+    End Sub
+
+    <Test>
+    Public Sub M42_VacacionesPagadasEnElEjercicio()
+        Dim prog = Carpetas.Preparar("M42")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro36
+        f.Show()
+        f.Combo2.Text = "010125"
+        f.Combo3.Text = "311225"
+        f.Combo4.Text = "A"
+        f.Button1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.Contains("01            010725    310725", pantalla)
+        StringAssert.Contains("TOTAL                                         2400.00       6.000", pantalla)
+        ' The printed report takes the company lock with a 5-byte record and copies the year into NOMAS (600-byte records).
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
+        StringAssert.Contains("2400.00", Impreso(desde))
+    End Sub
+
+    <Test>
+    Public Sub M43_ResumenParaPolizaImpresoYEnArchivo()
+        ' The data folder is not the program folder: LETRAS, FONTS and LINEAS must be read from the data folder.
+        Dim prog = Carpetas.Preparar("M43")
+        Dim datos = prog & "datos/"
+        Directory.CreateDirectory(datos)
+        File.WriteAllText(prog & "PATH5.TXT", """" & datos.TrimEnd("/"c) & "\""" & vbCrLf)
+        NominaPrueba.AnioDePrueba(datos)
+        Dim f = Mironix.My.MyProject.Forms.duro39
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        Dim desde = Now
+        f.Command8.PerformClick()
+        f.Close()
+        StringAssert.Contains("TOTAL PERCEPCIONES             435000.00", visto)
+        StringAssert.Contains("TOTAL DEDUCCIONES               61200.00", visto)
+        Dim pdf = Impreso(desde)
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
+        StringAssert.Contains("RESUMEN GLOBAL PARA POLIZA CONTABLE", pdf)
+        StringAssert.Contains("373800.00", pdf)
+    End Sub
+
+    <Test>
+    Public Sub M44_ConstanciasDeRetencion()
+        Dim prog = Carpetas.Preparar("M44")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro30
+        f.Show()
+        f.Button1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.Contains("TOTAL DE PERCEPCIONES PAGADAS                      180000.00", pantalla)
+        StringAssert.Contains("IMPUESTO RETENIDO Y ENTERADO                        18000.00", pantalla)
+        StringAssert.Contains("180000.00", Impreso(desde))
+    End Sub
+
+    <Test>
+    Public Sub M45_SaldosDeCajaDeAhorro()
+        Dim prog = Carpetas.Preparar("M45")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro31
+        f.Show()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command1.PerformClick()
+        f.Close()
+        ' On opening, the savings in MSTNOM are recomputed from the year's contributions (CAJAHO.TXT "N").
+        StringAssert.Contains("0201 SOTO DIAZ EVA", pantalla)
+        StringAssert.Contains("7200.00", pantalla)
+        Assert.AreEqual("3000.00", Maestro(prog, "0201", 227, 8))
+        StringAssert.Contains("SALDOS DE EMPLEADOS", Impreso(desde))
+    End Sub
+
+    <Test>
+    Public Sub M46_CatalogoDeNominasArchivoYVisor()
+        Dim prog = Carpetas.Preparar("M46")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro32
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Command4.PerformClick()
+        Dim desde = Now
+        f.Command2.PerformClick()
+        f.Close()
+        ' The export takes the company lock first (a 5-byte record): it must not report the company busy.
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
+        StringAssert.Contains("01-07-25 A 31-07-25 01        ADMINISTRACION                    21000.00", visto)
+        StringAssert.Contains("01-12-25 A 31-12-25 02        PRODUCCION                        15000.00", Leer(prog & "CATALOGO1.TXT"))
+        StringAssert.Contains("21000.00", Impreso(desde))
+    End Sub
+
+    <Test>
+    Public Sub M47_IntegracionDeSalarioImpresaYActualizada()
+        Dim prog = Carpetas.Preparar("M47")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro34
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        Dim desde = Now
+        f.Command2.PerformClick()
+        Dim pdf = Impreso(desde)
+        f.Command6.PerformClick()
+        f.Close()
+        StringAssert.Contains("INTEGRACION DE SALARIO", pdf)
+        StringAssert.Contains("NUMERO DE EMPLEADOS =   3", pdf)
+        Assert.IsTrue(Dialogos.Dijo("Se genero Archivo idse1.TXT"))
+        Assert.AreNotEqual("315.50", Maestro(prog, "0101", 61, 12))
+    End Sub
+
+    <Test>
+    Public Sub M48_ReporteDeImssEnArchivo()
+        Dim prog = Carpetas.Preparar("M48")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro43
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Command7.PerformClick()
+        f.Close()
+        Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS11.TXT SE GUARDO"))
+        StringAssert.Contains("0201  SOTO DIAZ EVA", visto)
+        StringAssert.Contains("180000.00", visto)
+    End Sub
+
+    <Test>
+    Public Sub M49_DesgloceDeRemuneraciones()
+        Dim prog = Carpetas.Preparar("M49")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro64
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Button1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        f.Close()
+        StringAssert.Contains("TRABAJADORES             0.00          0.00          0.00          0.00          3.00", pantalla)
+        StringAssert.Contains("432000.00", pantalla)
+    End Sub
+
+    <Test>
+    Public Sub M50_CatalogoDeEmpleadosEnArchivoYVisor()
+        Dim prog = Carpetas.Preparar("M50")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro41
+        f.Show()
+        f.Command1.PerformClick()
+        f.Close()
+        StringAssert.Contains("0102  GARCIA RUIZ LUIS", visto)
+        StringAssert.Contains("NUMERO DE EMPLEADOS =  3", visto)
+        StringAssert.Contains("SODE820303", Leer(prog & "EMPLEAD1.TXT"))
+    End Sub
+
+    <Test>
+    Public Sub M52_CalculoAnualPersonasFisicas()
+        Dim prog = Carpetas.Preparar("M52")
+        NominaPrueba.Empresa(prog)
+        ' Annual ISR tariff (lower limit, upper limit, fixed fee, rate %), 48-byte records as duro10 keeps them.
+        Dim tarifa = {"0.01 8952.49 0.00 1.92", "8952.50 75984.55 171.88 6.40", "75984.56 133536.07 4461.94 10.88",
+                      "133536.08 155229.80 10723.55 16.00", "155229.81 999999999.00 14194.54 17.92"}
+        NominaPrueba.Escribir(prog & "TAR325.TXT", 48, tarifa.Select(Function(t) String.Concat(t.Split(" "c).Select(Function(c) Right(Space(12) & c, 12)))))
+        Dim f = Mironix.My.MyProject.Forms.duro73
+        f.Show()
+        f.Text1.Text = "144000"
+        f.Text3.Text = "0"
+        f.Command1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        f.Close()
+        ' (144,000.00 - 133,536.08) x 16% + 10,723.55 = 12,397.77 (cents cut).
+        StringAssert.Contains("12397.77", pantalla)
+    End Sub
+
+    <Test>
+    Public Sub M53_RecuperarSalariosYPromedios()
+        Dim prog = Carpetas.Preparar("M53")
+        NominaPrueba.AnioDePrueba(prog)
+        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, {
+            NominaPrueba.Empleado("0101", "PEREZ$LOPEZ$ANA", "PELA800101", "12345678901", 250, 260, "010120", "01")})
+        Dim f = Mironix.My.MyProject.Forms.duro06
+        f.Show()
+        f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
+        f.Command6.PerformClick()
+        f.Close()
+        Assert.AreEqual("300.00", Maestro(prog, "0101", 49, 12))
+        Assert.AreEqual("315.50", Maestro(prog, "0101", 61, 12))
+        Dim g = Mironix.My.MyProject.Forms.duro07
         g.Show()
-        g.Combo2.Text = "010125"
-        g.Combo3.Text = "311225"
-        g.Combo4.Text = "A"
-        g.Button1.PerformClick()
-        TestContext.Progress.WriteLine("duro36:" & String.Join("|", Dialogos.Mensajes) & vbLf & Lineas(g.List1))
+        g.Combo1.Text = "010125" : g.Combo2.Text = "311225" : g.Combo3.Text = "A"
+        g.Command10.PerformClick()
         g.Close()
-        Dim h = Mironix.My.MyProject.Forms.duro30
-        h.Show()
-        h.Button1.PerformClick()
-        TestContext.Progress.WriteLine("duro30:" & h.Combo1.Text & h.Combo2.Text & String.Join("|", Dialogos.Mensajes) & vbLf & Lineas(h.List1))
-        h.Close()
-        Dim i = Mironix.My.MyProject.Forms.duro31
-        i.Show()
-        TestContext.Progress.WriteLine("duro31:" & String.Join("|", Dialogos.Mensajes) & vbLf & Lineas(i.List1))
-        i.Close()
-        Dim j = Mironix.My.MyProject.Forms.duro64
-        j.Show()
-        j.Combo1.Text = "010125"
-        j.Combo2.Text = "311225"
-        j.Button1.PerformClick()
-        TestContext.Progress.WriteLine("duro64:" & String.Join("|", Dialogos.Mensajes) & vbLf & Lineas(j.List1))
-        j.Close()
-        Dim k = Mironix.My.MyProject.Forms.duro32
-        k.Show()
-        k.Combo1.Text = "010125"
-        k.Combo2.Text = "311225"
-        k.Button2.PerformClick()
-        TestContext.Progress.WriteLine("duro32:" & String.Join("|", Dialogos.Mensajes) & vbLf & Lineas(k.List1))
-        k.Command4.PerformClick()
-        TestContext.Progress.WriteLine("duro32 file:" & String.Join("|", Dialogos.Mensajes) & vbLf & visto)
-        k.Close()
-        Dim m = Mironix.My.MyProject.Forms.duro43
-        m.Show()
-        m.Combo1.Text = "010125"
-        m.Combo2.Text = "311225"
-        m.Command7.PerformClick()
-        TestContext.Progress.WriteLine("duro43:" & String.Join("|", Dialogos.Mensajes) & vbLf & visto)
-        m.Close()
+        ' 108,000.00 of sueldo over 420 days (30 a month and the 5 rest days of each).
+        Assert.AreEqual("257.14", Maestro(prog, "0101", 344, 8))
+    End Sub
+
+    <Test>
+    Public Sub M53_EnterEnLaFechaFinalNoFalla()
+        Dim prog = Carpetas.Preparar("M53b")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim metodo = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each f As Form In {Mironix.My.MyProject.Forms.duro06, Mironix.My.MyProject.Forms.duro07}
+            f.Show()
+            Dim combo2 = CType(f.GetType().GetProperty("Combo2").GetValue(f), ComboBox)
+            combo2.Text = "311225"
+            Assert.DoesNotThrow(Sub() metodo.Invoke(combo2, {New KeyPressEventArgs(ChrW(13))}))
+            f.Close()
+        Next
+    End Sub
+
+    <Test>
+    Public Sub M54_SumarAportacionesDeCajaDeAhorro()
+        Dim prog = Carpetas.Preparar("M54")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro47
+        f.Show()
+        f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
+        f.Command10.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        f.Close()
+        StringAssert.Contains("0102 GARCIA RUIZ LUIS                          0.00  2400.00", pantalla)
+        Assert.AreEqual("2400.00", Maestro(prog, "0102", 227, 8))
     End Sub
 End Class

@@ -78,10 +78,10 @@ Partial Public Class duro36
         ' file names with no separator, so it must end with one.
         Do
             FileOpen(1, La400.Text + "errorred" + TRI + ".txt", OpenMode.Random, , , 5)
-            FilePut(1, nootro, 1)
+            FilePut(1, nootro, 1, True)
             FileClose(1)
             FileOpen(1, La400.Text + "errorred1" + TRI + ".txt", OpenMode.Random, , , 5)
-            FilePut(1, nootro, 1)
+            FilePut(1, nootro, 1, True)
             FileClose(1)
             Kill(La400.Text + "errorred" + TRI + ".txt")
             Rename(La400.Text + "errorred1" + TRI + ".txt", La400.Text + "errorred" + TRI + ".txt")
@@ -515,7 +515,7 @@ Partial Public Class duro36
             If Mid(CAMPOPRE, 500, 1) = "9" Then
             Else
 1690:
-                FilePut(1, LINEA, CInt(XX2))
+                FilePut(1, LINEA, CInt(XX2), True)
                 XX2 = XX2 + 1
             End If
 1700:
