@@ -40,8 +40,8 @@ Public Class PartETests
     ' A movement of the payroll in process: key, period, days, salary, ISR, IMSS, department, index, type.
     Private Function Movimiento(cve As String, ini As String, fin As String, sueldo As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
-        Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00") : Poner(r, 36, sueldo.ToString("0.00").PadLeft(11))
-        Poner(r, 131, "10.00".PadLeft(12)) : Poner(r, 144, "5.00".PadLeft(11))
+        Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00") : Poner(r, 119, sueldo.ToString("0.00").PadLeft(12))
+        Poner(r, 131, "10.00".PadLeft(12)) : Poner(r, 143, "5.00".PadLeft(12))
         Poner(r, 191, dep) : Poner(r, 489, " 1") : Poner(r, 500, "1") : Poner(r, 600, "$")
         Return New String(r)
     End Function
@@ -79,15 +79,15 @@ Public Class PartETests
         Empresa("M22")
         Dim f = Mironix.My.MyProject.Forms.duro16
         f.Show()
-        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Text6.Text = "7"
+        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Text5.Text = "1" : f.Text6.Text = "7"
         f.Command1.PerformClick()
         Dim movs = Leer("MOVNOM01.TXT", 600)
         Assert.AreEqual(2, movs.Count, String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual("00010071226131226", movs(0).Substring(0, 17))
-        Assert.AreEqual(3500.0, Val(movs(0).Substring(35, 11)))
-        Assert.AreEqual(2453.5, Val(movs(1).Substring(35, 11)))
+        Assert.AreEqual(3500.0, Val(movs(0).Substring(118, 12)))
+        Assert.AreEqual(2453.5, Val(movs(1).Substring(118, 12)))
         Assert.AreEqual("02", movs(1).Substring(190, 2))
-        Assert.AreEqual(" 2", movs(1).Substring(488, 2))
+        Assert.AreEqual(" 1", movs(1).Substring(488, 2))
         Assert.AreEqual("1", movs(1).Substring(499, 1))
         Assert.IsFalse(File.Exists(prog & "MOVTOS01.TXT"))
     End Sub

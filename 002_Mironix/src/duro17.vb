@@ -12,6 +12,7 @@ Friend Class duro17
     Private RC As Integer
     Private HOJA As Integer
     Private TOTALES(4) As Double
+    Private INCLUYE As String = "S"
 
     Private Sub duro17_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim AC As String
@@ -61,6 +62,11 @@ Friend Class duro17
             NOMBRES(Mid(REG, 1, 4)) = Replace(Mid(REG, 6, 22) & Mid(REG, 127, 15), "$", " ")
         Next N
         FileClose(1)
+        If Dir(La400.Text & "INCDESP.TXT") <> "" Then
+            FileOpen(1, La400.Text & "INCDESP.TXT", OpenMode.Input)
+            Input(1, INCLUYE)
+            FileClose(1)
+        End If
         LEER = CIA
     End Function
 
@@ -88,17 +94,19 @@ Friend Class duro17
         prtDoc.Print()
     End Sub
 
-    ' One register line: key, name, days, salary (36), other earnings (48, 60, 72, 96, 180), ISR
-    ' (131-142, a leading "-" is employment subsidy), IMSS (144 and 361), other deductions (108,
-    ' 156, 168) and net, the columns duro18's receipts use.
+    ' One register line: key, name, days, earnings, ISR (131-142, a leading "-" is employment
+    ' subsidy), IMSS (143-154), other deductions and net, with the concepts and net of the bank
+    ' report (duro55): sueldo 120 plus the other earnings, less the deductions.
     Private Function RENGLON(ByVal R As String) As String
         Dim PER, ISR, IMS, DED, NETO As Double
         Dim NOM As String = ""
+        Dim VALES As Double = Val(Mid(R, 84, 11))
         NOMBRES.TryGetValue(Mid(R, 1, 4), NOM)
-        PER = Val(Mid(R, 36, 11)) + Val(Mid(R, 48, 11)) + Val(Mid(R, 60, 11)) + Val(Mid(R, 72, 11)) + Val(Mid(R, 96, 11)) + Val(Mid(R, 180, 11))
+        If INCLUYE <> "S" Then VALES = 0
+        PER = Val(Mid(R, 120, 11)) + Val(Mid(R, 180, 11)) + Val(Mid(R, 222, 11)) + Val(Mid(R, 234, 11)) + Val(Mid(R, 36, 11)) + Val(Mid(R, 246, 11)) + Val(Mid(R, 438, 11)) + Val(Mid(R, 258, 11)) + Val(Mid(R, 60, 11)) + Val(Mid(R, 48, 11)) + Val(Mid(R, 96, 11)) + Val(Mid(R, 72, 11)) + Val(Mid(R, 501, 8)) + Val(Mid(R, 509, 8)) + Val(Mid(R, 517, 8)) + VALES + Val(Mid(R, 270, 11)) + Val(Mid(R, 374, 11))
         ISR = Val(Mid(R, 131, 12))
-        IMS = Val(Mid(R, 144, 11)) + Val(Mid(R, 361, 8))
-        DED = Val(Mid(R, 108, 11)) + Val(Mid(R, 156, 11)) + Val(Mid(R, 168, 11))
+        IMS = Val(Mid(R, 144, 11))
+        DED = Val(Mid(R, 156, 11)) + Val(Mid(R, 353, 8)) + Val(Mid(R, 345, 8)) + Val(Mid(R, 361, 8)) + Val(Mid(R, 449, 8)) + Val(Mid(R, 525, 8)) + Val(Mid(R, 533, 8)) + Val(Mid(R, 541, 8)) + Val(Mid(R, 417, 8)) + Val(Mid(R, 337, 8)) + Val(Mid(R, 281, 8)) + Val(Mid(R, 289, 8)) + Val(Mid(R, 168, 11)) + Val(Mid(R, 108, 11)) + Val(Mid(R, 409, 8))
         NETO = PER - ISR - IMS - DED
         TOTALES(0) += PER
         TOTALES(1) += ISR
