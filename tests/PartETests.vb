@@ -277,4 +277,26 @@ Public Class PartETests
         StringAssert.Contains("000000000348500", t(0))
         StringAssert.Contains("GARCIA RUIZ ANA", t(1))
     End Sub
+
+    <Test>
+    Public Sub M24_CartaDeFiniquitoDelMovimientoDelEmpleado()
+        Empresa("M24f")
+        File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
+        File.WriteAllText(prog & "FINIQ01.TXT", "3" & vbCrLf)
+        Dim fin = Movimiento("0002", "071226", "131226", 2453.5, "02").ToCharArray()
+        fin(499) = "6"c
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), New String(fin))
+        Dim visto = ""
+        Cuando("duro42", Sub(d)
+                             visto = CType(d.Controls("Text2"), TextBox).Text & CType(d.Controls("Label34"), Label).Text
+                             d.DialogResult = DialogResult.Cancel
+                         End Sub)
+        Dim f = Mironix.My.MyProject.Forms.duro17
+        f.Show()
+        Dialogos.Responder("=0002")
+        f.Command8.PerformClick()
+        f.Close()
+        Assert.AreEqual("00023", visto, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(2, Val(File.ReadAllText(prog & "RECORD13.TXT")))
+    End Sub
 End Class

@@ -28,6 +28,7 @@ Partial Class duro17
     Friend WithEvents Command2 As System.Windows.Forms.Button
     Friend WithEvents Command7 As System.Windows.Forms.Button
     Friend WithEvents Command6 As System.Windows.Forms.Button
+    Friend WithEvents Command8 As System.Windows.Forms.Button
     Friend WithEvents Command3 As System.Windows.Forms.Button
     Friend WithEvents Command4 As System.Windows.Forms.Button
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
@@ -42,6 +43,7 @@ Partial Class duro17
         Me.Command2 = New System.Windows.Forms.Button
         Me.Command7 = New System.Windows.Forms.Button
         Me.Command6 = New System.Windows.Forms.Button
+        Me.Command8 = New System.Windows.Forms.Button
         Me.Command3 = New System.Windows.Forms.Button
         Me.Command4 = New System.Windows.Forms.Button
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
@@ -109,6 +111,14 @@ Partial Class duro17
         Me.Command6.Size = New System.Drawing.Size(200, 30)
         Me.Command6.Text = "ISR &Mensual"
         Me.Controls.Add(Me.Command6)
+        '
+        'Command8
+        '
+        Me.Command8.Location = New System.Drawing.Point(18, 156)
+        Me.Command8.Name = "Command8"
+        Me.Command8.Size = New System.Drawing.Size(200, 30)
+        Me.Command8.Text = "Carta de &Finiquito"
+        Me.Controls.Add(Me.Command8)
         '
         'Command3
         '

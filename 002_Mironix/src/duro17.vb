@@ -29,6 +29,7 @@ Friend Class duro17
         Command2.Visible = MODO <> 1
         Command6.Visible = MODO <> 1
         Command7.Visible = MODO <> 1
+        Command8.Visible = MODO <> 1
         If Text1.Text = "" Then Text1.Text = "00"
         ProgressBar1.Visible = False
     End Sub
@@ -156,6 +157,29 @@ Friend Class duro17
         duro55.ShowDialog()
         duro55.Close()
     End Sub
+    ' Finiquito letter and receipt (duro42) of an employee's type 6 or D movement: duro42 reads
+    ' the key from RECORD1 and starts at the MOVNOM record in RECORD13.
+    Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
+        Dim CLA As String = InputBox("Teclear con cuatro digitos la Clave del Empleado.", "BUSQUEDA DE CLAVE")
+        If CLA = "" Then Exit Sub
+        CLA = Strings.Left(CLA & Space(4), 4)
+        LEER(False)
+        For N As Integer = 0 To REGS.Count - 1
+            If Mid(REGS(N), 1, 4) = CLA And (Mid(REGS(N), 500, 1) = "6" Or Mid(REGS(N), 500, 1) = "D") Then
+                FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
+                PrintLine(1, CLA)
+                FileClose(1)
+                FileOpen(1, CurDir() & "\RECORD13.TXT", OpenMode.Output)
+                PrintLine(1, N + 1)
+                FileClose(1)
+                duro42.ShowDialog()
+                duro42.Close()
+                Exit Sub
+            End If
+        Next N
+        MsgBox("Esta Clave del Trabajador no existe")
+    End Sub
+
     ' Monthly ISR (duro62) over every movement of the payroll in process.
     Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)

@@ -59,6 +59,8 @@ Partial Public Class duro42
 	End Sub
 
 	Private Sub ResizeControls()
+		' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+		If m_ControlPositions Is Nothing Then Exit Sub
 
 
 		Dim i As Short
