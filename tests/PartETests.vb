@@ -299,4 +299,21 @@ Public Class PartETests
         Assert.AreEqual("00023", visto, String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual(2, Val(File.ReadAllText(prog & "RECORD13.TXT")))
     End Sub
+
+    ' The import (duro52, opened from duro16's Importar) reads a text file of movements and keeps
+    ' its lines in MOVITOS.TXT, warning of keys (columns 37-40) that are not in the master.
+    <Test>
+    Public Sub M34_ImportarMovimientosAvisaClavesQueNoExisten()
+        Empresa("M34i")
+        File.WriteAllText(prog & "entrada.txt", "X" & Space(36) & "0001" & Space(10) & "7" & vbCrLf & Space(36) & "0009" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro52
+        f.Show()
+        f.Text1.Text = prog & "entrada.txt"
+        f.Command1.PerformClick()
+        Dim lineas = Leer("MOVITOS.TXT", 86)
+        Assert.AreEqual(2, lineas.Count)
+        Assert.AreEqual("0001", lineas(0).Substring(36, 4))
+        Assert.IsTrue(Dialogos.Dijo("La clave 0009 no existe"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(Dialogos.Dijo("La clave 0001"))
+    End Sub
 End Class
