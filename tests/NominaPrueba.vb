@@ -121,16 +121,17 @@ Public Module NominaPrueba
         Return nom
     End Function
 
-    ' The PDFs cups-pdf wrote since a moment, as text (pdftotext -layout).
-    Public Function PdfsDesde(desde As DateTime) As String
+    ' The PDFs cups-pdf wrote since a moment that contain a text (e.g. the company's registro patronal), as text (pdftotext -layout).
+    Public Function PdfsDesde(desde As DateTime, contiene As String) As String
         Dim texto As New Text.StringBuilder
         For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
             If Not Directory.Exists(carpeta) Then Continue For
             For Each pdf In Directory.GetFiles(carpeta, "*.pdf")
                 If File.GetLastWriteTime(pdf) < desde Then Continue For
                 Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                texto.Append(p.StandardOutput.ReadToEnd())
+                Dim t = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
+                If t.Contains(contiene) Then texto.Append(t)
             Next
         Next
         Return texto.ToString()

@@ -42,12 +42,13 @@ Public Class PartGTests
     End Sub
 
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
-    Private Function Impreso(desde As DateTime) As String
+    ' Other programs may print to the same printer: only PDFs with the report's title count.
+    Private Function Impreso(desde As DateTime, titulo As String) As String
         Dim texto = ""
         For i = 1 To 60
             Threading.Thread.Sleep(500)
-            texto = NominaPrueba.PdfsDesde(desde)
-            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde)
+            texto = NominaPrueba.PdfsDesde(desde, titulo)
+            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, titulo)
         Next
         Return texto
     End Function
@@ -64,7 +65,7 @@ Public Class PartGTests
         Dim desde = Now
         f.Command2.PerformClick()
         f.Close()
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "ACUMULADO DE PERCEPCIONES")
         StringAssert.Contains("ACUMULADO DE PERCEPCIONES", pdf)
         StringAssert.Contains("432000.00", pdf.Replace(",", ""))
     End Sub
@@ -102,7 +103,7 @@ Public Class PartGTests
         StringAssert.Contains("SUB-TOTAL                                   144000.00", pantalla)
         StringAssert.Contains("TOTAL                                       432000.00", pantalla)
         Assert.IsFalse(Dialogos.Dijo("NO EXISTE"))
-        StringAssert.Contains("SUB-TOTAL                                   180000.00", Impreso(desde))
+        StringAssert.Contains("SUB-TOTAL                                   180000.00", Impreso(desde, "REPORTE DE CONCEPTOS DE NOMINA"))
     End Sub
 
     <Test>
@@ -123,7 +124,7 @@ Public Class PartGTests
         StringAssert.Contains("TOTAL                                         2400.00       6.000", pantalla)
         ' The printed report takes the company lock with a 5-byte record and copies the year into NOMAS (600-byte records).
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
-        StringAssert.Contains("2400.00", Impreso(desde))
+        StringAssert.Contains("2400.00", Impreso(desde, "REPORTE DE VACACIONES"))
     End Sub
 
     <Test>
@@ -143,7 +144,7 @@ Public Class PartGTests
         f.Close()
         StringAssert.Contains("TOTAL PERCEPCIONES             435000.00", visto)
         StringAssert.Contains("TOTAL DEDUCCIONES               61200.00", visto)
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "RESUMEN GLOBAL PARA POLIZA")
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
         StringAssert.Contains("RESUMEN GLOBAL PARA POLIZA CONTABLE", pdf)
         StringAssert.Contains("373800.00", pdf)
@@ -162,7 +163,7 @@ Public Class PartGTests
         f.Close()
         StringAssert.Contains("TOTAL DE PERCEPCIONES PAGADAS                      180000.00", pantalla)
         StringAssert.Contains("IMPUESTO RETENIDO Y ENTERADO                        18000.00", pantalla)
-        StringAssert.Contains("180000.00", Impreso(desde))
+        StringAssert.Contains("180000.00", Impreso(desde, "CONSTANCIA DE PERCEPCIONES"))
     End Sub
 
     <Test>
@@ -179,7 +180,7 @@ Public Class PartGTests
         StringAssert.Contains("0201 SOTO DIAZ EVA", pantalla)
         StringAssert.Contains("7200.00", pantalla)
         Assert.AreEqual("3000.00", Maestro(prog, "0201", 227, 8))
-        StringAssert.Contains("SALDOS DE EMPLEADOS", Impreso(desde))
+        StringAssert.Contains("SALDOS DE EMPLEADOS", Impreso(desde, "SALDOS DE EMPLEADOS"))
     End Sub
 
     <Test>
@@ -198,7 +199,7 @@ Public Class PartGTests
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
         StringAssert.Contains("01-07-25 A 31-07-25 01        ADMINISTRACION                    21000.00", visto)
         StringAssert.Contains("01-12-25 A 31-12-25 02        PRODUCCION                        15000.00", Leer(prog & "CATALOGO1.TXT"))
-        StringAssert.Contains("21000.00", Impreso(desde))
+        StringAssert.Contains("21000.00", Impreso(desde, "CATALAGO DE NOMINAS"))
     End Sub
 
     <Test>
@@ -211,7 +212,7 @@ Public Class PartGTests
         f.Combo2.Text = "311225"
         Dim desde = Now
         f.Command2.PerformClick()
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "INTEGRACION DE SALARIO")
         f.Command6.PerformClick()
         f.Close()
         StringAssert.Contains("INTEGRACION DE SALARIO", pdf)
@@ -286,8 +287,10 @@ Public Class PartGTests
     Public Sub M53_RecuperarSalariosYPromedios()
         Dim prog = Carpetas.Preparar("M53")
         NominaPrueba.AnioDePrueba(prog)
-        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, {
-            NominaPrueba.Empleado("0101", "PEREZ$LOPEZ$ANA", "PELA800101", "12345678901", 250, 260, "010120", "01")})
+        ' 0101's salaries in MSTNOM are older than the ones its payrolls carry (300.00 and 315.50).
+        Dim anterior = Leer(prog & "MSTNOM1.TXT")
+        File.WriteAllText(prog & "MSTNOM1.TXT", NominaPrueba.Empleado("0101", "PEREZ$LOPEZ$ANA", "PELA800101", "12345678901", 250, 260, "010120", "01") &
+                          anterior.Substring(600), Text.Encoding.GetEncoding(1252))
         Dim f = Mironix.My.MyProject.Forms.duro06
         f.Show()
         f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
