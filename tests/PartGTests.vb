@@ -3,15 +3,21 @@
 Public Class PartGTests
     Private WithEvents reloj As Timer
     Private abierto As DateTime
+    Private dibujado As Boolean
     ' What the text viewer duro63 showed, the last time it opened.
     Private visto As String
 
-    ' Closes the print preview once it has drawn its pages (the PrintPage handler runs while it draws).
+    ' Closes the print preview once it has drawn its pages (the PrintPage handler runs while it draws, until EndPrint).
     Private Sub CerrarPrevio(sender As Object, e As EventArgs) Handles reloj.Tick
         For Each f As Form In Application.OpenForms
             If TypeOf f Is PrintPreviewDialog Then
-                If abierto = Nothing Then abierto = Now
-                If (Now - abierto).TotalMilliseconds > 500 Then abierto = Nothing : f.Close() : Exit For
+                Dim previo = CType(f, PrintPreviewDialog)
+                If abierto = Nothing Then
+                    abierto = Now
+                    dibujado = False
+                    AddHandler previo.Document.EndPrint, Sub() dibujado = True
+                End If
+                If dibujado OrElse (Now - abierto).TotalSeconds > 20 Then abierto = Nothing : f.Close() : Exit For
             ElseIf TypeOf f Is Mironix.duro63 AndAlso f.Visible Then
                 visto = CType(f, Mironix.duro63).RichTextBox1.Text
                 f.Close()
@@ -191,15 +197,16 @@ Public Class PartGTests
         f.Show()
         f.Combo1.Text = "010125"
         f.Combo2.Text = "311225"
-        f.Command4.PerformClick()
         Dim desde = Now
         f.Command2.PerformClick()
+        Dim pdf = Impreso(desde, "CATALAGO DE NOMINAS")
+        f.Command4.PerformClick()
         f.Close()
         ' The export takes the company lock first (a 5-byte record): it must not report the company busy.
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
         StringAssert.Contains("01-07-25 A 31-07-25 01        ADMINISTRACION                    21000.00", visto)
         StringAssert.Contains("01-12-25 A 31-12-25 02        PRODUCCION                        15000.00", Leer(prog & "CATALOGO1.TXT"))
-        StringAssert.Contains("21000.00", Impreso(desde, "CATALAGO DE NOMINAS"))
+        StringAssert.Contains("21000.00", pdf)
     End Sub
 
     <Test>

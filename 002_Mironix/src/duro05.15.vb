@@ -129,10 +129,10 @@ Partial Public Class duro05
         ' rewrite the same files.
         For uu = 1 To 5
             FileOpen(1, La400.Text & "errorred" & dato & ".txt", OpenMode.Random, , , 5)
-            FilePut(1, errorred, 1)
+            FilePut(1, errorred, 1, True)
             FileClose(1)
             FileOpen(1, La400.Text & "errorred1" & dato & ".txt", OpenMode.Random, , , 5)
-            FilePut(1, errorred, 1)
+            FilePut(1, errorred, 1, True)
             FileClose(1)
             Kill(La400.Text & "errorred" & dato & ".txt")
             Rename(La400.Text & "errorred1" & dato & ".txt", La400.Text & "errorred" & dato & ".txt")
@@ -189,7 +189,7 @@ errorr:
                 FileClose()
                 Exit Do
             End If
-1510:       FileGet(3, tira, i)
+1510:       FileGet(3, tira, i, True)
             cvek = Mid(tira, 6, 6)
             ' Reverses the three 2-character pairs, so "311224" becomes "241231".
             cvek = Microsoft.VisualBasic.Right(cvek, 2) & Mid(cvek, 3, 2) & Microsoft.VisualBasic.Left(cvek, 2)
@@ -207,7 +207,7 @@ errorr:
             Else
                 If patron1 = patron Then GoTo 1692
             End If
-1690:       FilePut(1, tira, ct)
+1690:       FilePut(1, tira, ct, True)
             ct = ct + 1
             patron = patron1
             ProgressBar1.Value = i
@@ -243,7 +243,7 @@ errorr:
                 FileClose()
                 Exit Do
             End If
-2510:       FileGet(3, tira1, i1)
+2510:       FileGet(3, tira1, i1, True)
 
             ' Employee records count as duplicates when their first 4 characters match the
             ' previous kept record.
@@ -254,7 +254,7 @@ errorr:
                 If renglon = patron Then GoTo 2692
             End If
 
-2690:       FilePut(1, tira1, ct1)
+2690:       FilePut(1, tira1, ct1, True)
             ct1 = ct1 + 1
             patron = renglon
             ProgressBar1.Value = i1
@@ -289,7 +289,7 @@ errorr:
                 FileClose()
                 Exit Do
             End If
-3510:       FileGet(3, tira2, i2)
+3510:       FileGet(3, tira2, i2, True)
 
             ' Department records are 150 bytes, and their key is also the first 4 characters.
             renglon3 = Mid(tira2, 1, 4)
@@ -299,7 +299,7 @@ errorr:
                 If renglon3 = patron Then GoTo 3692
             End If
 
-3690:       FilePut(1, tira2, ct2)
+3690:       FilePut(1, tira2, ct2, True)
             ct2 = ct2 + 1
             patron = renglon3
             ProgressBar1.Value = i2
