@@ -23,6 +23,8 @@ Partial Public Class duro13
 		' A minimized form reports an empty client area, which would scale every control down to
 		' nothing.
 		If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
+		' Mono raises Resize while InitializeComponent is still running, before SaveSizes.
+		If m_ControlPositions Is Nothing Then Exit Sub
 		Dim i As Short
 		Dim ctl As System.Windows.Forms.Control
 		Dim sx As Single
@@ -158,7 +160,7 @@ Partial Public Class duro13
 ERROR_HANDLER: 
 	End Sub
 	
-	Private Sub form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
 		ResizeControls()
 	End Sub
 	
