@@ -60,7 +60,7 @@ Public Class PartGTests
     End Function
 
     <Test>
-    Public Sub M40_AcumuladoDePercepcionesImpreso()
+    Public Sub M40_AcumuladosImpresoEnArchivoYEnPantalla()
         Dim prog = Carpetas.Preparar("M40")
         NominaPrueba.AnioDePrueba(prog)
         Dim f = Mironix.My.MyProject.Forms.duro28
@@ -70,10 +70,19 @@ Public Class PartGTests
         f.Combo3.Text = "A"
         Dim desde = Now
         f.Command2.PerformClick()
-        f.Close()
         Dim pdf = Impreso(desde, "ACUMULADO DE PERCEPCIONES")
+        f.Command7.PerformClick()
+        Dim archivo = visto
+        f.Command4.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        f.Close()
         StringAssert.Contains("ACUMULADO DE PERCEPCIONES", pdf)
-        StringAssert.Contains("432000.00", pdf.Replace(",", ""))
+        StringAssert.Contains("432000.00", pdf)
+        ' Text export (DATOS<cia>.TXT in duro63): the year's sueldo, ISR and IMSS.
+        StringAssert.IsMatch("TOTAL .* 432000\.00 .* 43200\.00 +10800\.00", archivo)
+        ' Deductions on screen and the monthly IMPNOM file.
+        StringAssert.Contains("TOTALES =         0.00 10800.00 43200.00", pantalla)
+        StringAssert.Contains("|PEREZ LOPEZ ANA|108000|", Leer(prog & "IMPNOM1.TXT"))
     End Sub
 
     ' The text of a data file the program wrote.
