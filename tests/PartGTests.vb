@@ -3,15 +3,21 @@
 Public Class PartGTests
     Private WithEvents reloj As Timer
     Private abierto As DateTime
+    Private dibujado As Boolean
     ' What the text viewer duro63 showed, the last time it opened.
     Private visto As String
 
-    ' Closes the print preview once it has drawn its pages (the PrintPage handler runs while it draws).
+    ' Closes the print preview once it has drawn its pages (the PrintPage handler runs while it draws, until EndPrint).
     Private Sub CerrarPrevio(sender As Object, e As EventArgs) Handles reloj.Tick
         For Each f As Form In Application.OpenForms
             If TypeOf f Is PrintPreviewDialog Then
-                If abierto = Nothing Then abierto = Now
-                If (Now - abierto).TotalMilliseconds > 500 Then abierto = Nothing : f.Close() : Exit For
+                Dim previo = CType(f, PrintPreviewDialog)
+                If abierto = Nothing Then
+                    abierto = Now
+                    dibujado = False
+                    AddHandler previo.Document.EndPrint, Sub() dibujado = True
+                End If
+                If dibujado OrElse (Now - abierto).TotalSeconds > 20 Then abierto = Nothing : f.Close() : Exit For
             ElseIf TypeOf f Is Mironix.duro63 AndAlso f.Visible Then
                 visto = CType(f, Mironix.duro63).RichTextBox1.Text
                 f.Close()
@@ -42,18 +48,19 @@ Public Class PartGTests
     End Sub
 
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
-    Private Function Impreso(desde As DateTime) As String
+    ' Other programs may print to the same printer: only PDFs with the report's title count.
+    Private Function Impreso(desde As DateTime, titulo As String) As String
         Dim texto = ""
         For i = 1 To 60
             Threading.Thread.Sleep(500)
-            texto = NominaPrueba.PdfsDesde(desde)
-            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde)
+            texto = NominaPrueba.PdfsDesde(desde, titulo)
+            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, titulo)
         Next
         Return texto
     End Function
 
     <Test>
-    Public Sub M40_AcumuladoDePercepcionesImpreso()
+    Public Sub M40_AcumuladosImpresoEnArchivoYEnPantalla()
         Dim prog = Carpetas.Preparar("M40")
         NominaPrueba.AnioDePrueba(prog)
         Dim f = Mironix.My.MyProject.Forms.duro28
@@ -63,10 +70,19 @@ Public Class PartGTests
         f.Combo3.Text = "A"
         Dim desde = Now
         f.Command2.PerformClick()
+        Dim pdf = Impreso(desde, "ACUMULADO DE PERCEPCIONES")
+        f.Command7.PerformClick()
+        Dim archivo = visto
+        f.Command4.PerformClick()
+        Dim pantalla = Lineas(f.List1)
         f.Close()
-        Dim pdf = Impreso(desde)
         StringAssert.Contains("ACUMULADO DE PERCEPCIONES", pdf)
-        StringAssert.Contains("432000.00", pdf.Replace(",", ""))
+        StringAssert.Contains("432000.00", pdf)
+        ' Text export (DATOS<cia>.TXT in duro63): the year's sueldo, ISR and IMSS.
+        StringAssert.IsMatch("TOTAL .* 432000\.00 .* 43200\.00 +10800\.00", archivo)
+        ' Deductions on screen and the monthly IMPNOM file.
+        StringAssert.Contains("TOTALES =         0.00 10800.00 43200.00", pantalla)
+        StringAssert.Contains("|PEREZ LOPEZ ANA|108000|", Leer(prog & "IMPNOM1.TXT"))
     End Sub
 
     ' The text of a data file the program wrote.
@@ -102,7 +118,7 @@ Public Class PartGTests
         StringAssert.Contains("SUB-TOTAL                                   144000.00", pantalla)
         StringAssert.Contains("TOTAL                                       432000.00", pantalla)
         Assert.IsFalse(Dialogos.Dijo("NO EXISTE"))
-        StringAssert.Contains("SUB-TOTAL                                   180000.00", Impreso(desde))
+        StringAssert.Contains("SUB-TOTAL                                   180000.00", Impreso(desde, "REPORTE DE CONCEPTOS DE NOMINA"))
     End Sub
 
     <Test>
@@ -123,7 +139,7 @@ Public Class PartGTests
         StringAssert.Contains("TOTAL                                         2400.00       6.000", pantalla)
         ' The printed report takes the company lock with a 5-byte record and copies the year into NOMAS (600-byte records).
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
-        StringAssert.Contains("2400.00", Impreso(desde))
+        StringAssert.Contains("2400.00", Impreso(desde, "REPORTE DE VACACIONES"))
     End Sub
 
     <Test>
@@ -143,7 +159,7 @@ Public Class PartGTests
         f.Close()
         StringAssert.Contains("TOTAL PERCEPCIONES             435000.00", visto)
         StringAssert.Contains("TOTAL DEDUCCIONES               61200.00", visto)
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "RESUMEN GLOBAL PARA POLIZA")
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
         StringAssert.Contains("RESUMEN GLOBAL PARA POLIZA CONTABLE", pdf)
         StringAssert.Contains("373800.00", pdf)
@@ -162,7 +178,7 @@ Public Class PartGTests
         f.Close()
         StringAssert.Contains("TOTAL DE PERCEPCIONES PAGADAS                      180000.00", pantalla)
         StringAssert.Contains("IMPUESTO RETENIDO Y ENTERADO                        18000.00", pantalla)
-        StringAssert.Contains("180000.00", Impreso(desde))
+        StringAssert.Contains("180000.00", Impreso(desde, "CONSTANCIA DE PERCEPCIONES"))
     End Sub
 
     <Test>
@@ -179,7 +195,7 @@ Public Class PartGTests
         StringAssert.Contains("0201 SOTO DIAZ EVA", pantalla)
         StringAssert.Contains("7200.00", pantalla)
         Assert.AreEqual("3000.00", Maestro(prog, "0201", 227, 8))
-        StringAssert.Contains("SALDOS DE EMPLEADOS", Impreso(desde))
+        StringAssert.Contains("SALDOS DE EMPLEADOS", Impreso(desde, "SALDOS DE EMPLEADOS"))
     End Sub
 
     <Test>
@@ -190,15 +206,16 @@ Public Class PartGTests
         f.Show()
         f.Combo1.Text = "010125"
         f.Combo2.Text = "311225"
-        f.Command4.PerformClick()
         Dim desde = Now
         f.Command2.PerformClick()
+        Dim pdf = Impreso(desde, "CATALAGO DE NOMINAS")
+        f.Command4.PerformClick()
         f.Close()
         ' The export takes the company lock first (a 5-byte record): it must not report the company busy.
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
         StringAssert.Contains("01-07-25 A 31-07-25 01        ADMINISTRACION                    21000.00", visto)
         StringAssert.Contains("01-12-25 A 31-12-25 02        PRODUCCION                        15000.00", Leer(prog & "CATALOGO1.TXT"))
-        StringAssert.Contains("21000.00", Impreso(desde))
+        StringAssert.Contains("21000.00", pdf)
     End Sub
 
     <Test>
@@ -211,7 +228,7 @@ Public Class PartGTests
         f.Combo2.Text = "311225"
         Dim desde = Now
         f.Command2.PerformClick()
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "INTEGRACION DE SALARIO")
         f.Command6.PerformClick()
         f.Close()
         StringAssert.Contains("INTEGRACION DE SALARIO", pdf)
@@ -286,8 +303,10 @@ Public Class PartGTests
     Public Sub M53_RecuperarSalariosYPromedios()
         Dim prog = Carpetas.Preparar("M53")
         NominaPrueba.AnioDePrueba(prog)
-        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, {
-            NominaPrueba.Empleado("0101", "PEREZ$LOPEZ$ANA", "PELA800101", "12345678901", 250, 260, "010120", "01")})
+        ' 0101's salaries in MSTNOM are older than the ones its payrolls carry (300.00 and 315.50).
+        Dim anterior = Leer(prog & "MSTNOM1.TXT")
+        File.WriteAllText(prog & "MSTNOM1.TXT", NominaPrueba.Empleado("0101", "PEREZ$LOPEZ$ANA", "PELA800101", "12345678901", 250, 260, "010120", "01") &
+                          anterior.Substring(600), Text.Encoding.GetEncoding(1252))
         Dim f = Mironix.My.MyProject.Forms.duro06
         f.Show()
         f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
