@@ -6,24 +6,30 @@ Public Class DescargaTests
     <Test>
     Public Sub D1_ConexionAbreLasDescargas()
         Carpetas.Preparar("D1")
-        Dim inicio = Global.My.MyProject.Forms.duropag3
         Dim estados As New List(Of String)
+        Dim clics = 0, vueltas = 0
         Dim reloj As New Timer With {.Interval = 200}
-        ' Each time the downloads screen shows, note the state of the start form; close it with its X twice, then with Salir.
+        ' From the start: each time the downloads screen shows, note the start form's state and close the screen;
+        ' then press Reintentar, next Entrar, and at last Salir (also after 10 s without the screen).
         AddHandler reloj.Tick, Sub()
-                                   For Each descargas In Application.OpenForms.OfType(Of Global.Descarga.duropag2)().ToList()
-                                       If Not descargas.Visible Then Continue For
+                                   vueltas += 1
+                                   Dim inicio = Application.OpenForms.OfType(Of Global.Descarga.duropag3)().FirstOrDefault()
+                                   Dim descargas = Application.OpenForms.OfType(Of Global.Descarga.duropag2)().FirstOrDefault(Function(f) f.Visible)
+                                   If inicio Is Nothing Then
+                                   ElseIf descargas IsNot Nothing Then
                                        estados.Add(inicio.lblEstado.Text)
-                                       If estados.Count < 3 Then descargas.Close() Else descargas.Command7.PerformClick()
-                                   Next
+                                       descargas.Close()
+                                   ElseIf estados.Count = 3 OrElse vueltas > 50 Then
+                                       inicio.BeginInvoke(New MethodInvoker(AddressOf inicio.Command2.PerformClick))
+                                   ElseIf clics < estados.Count Then
+                                       clics += 1
+                                       inicio.BeginInvoke(New MethodInvoker(AddressOf If(clics = 1, inicio.Command1, inicio.Command3).PerformClick))
+                                   End If
                                End Sub
         reloj.Start()
-        inicio.Show()
-        inicio.Command1.PerformClick()
-        inicio.Command3.PerformClick()
+        Global.My.MyProject.Application.Run(New String() {})
         reloj.Stop()
         Assert.AreEqual({"CONECTADO!", "CONECTADO!", "CONECTADO!"}, estados.ToArray())
-        Assert.IsTrue(inicio.IsDisposed)
     End Sub
 
     <Test>

@@ -220,8 +220,9 @@ Partial Friend Class duropag2
 
   Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
 
-    duropag3.Close()
+    ' Mono ignores Close on duropag3 while this modal form keeps it disabled, so this one closes first.
     Me.Close()
+    duropag3.Close()
 
   End Sub
 
