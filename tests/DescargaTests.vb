@@ -93,13 +93,29 @@ Public Class DescargaTests
         Using zip = Compression.ZipFile.Open(Servidas & "/insnp.zip", Compression.ZipArchiveMode.Update)
             Compression.ZipFileExtensions.CreateEntryFromFile(zip, Instalador(prog & "fuente", marca), "insnp.exe")
         End Using
-        Dim f = Global.My.MyProject.Forms.duropag2
-        f.Show()
-        f.Button5.PerformClick()
+        Dim pulsado = False, vueltas = 0
+        Dim reloj As New Timer With {.Interval = 200}
+        ' From the start: press Descargar Instalador on the downloads screen; the program then ends by itself
+        ' (else its start form is closed after 20 s).
+        AddHandler reloj.Tick, Sub()
+                                   vueltas += 1
+                                   Dim inicio = Application.OpenForms.OfType(Of Global.Descarga.duropag3)().FirstOrDefault()
+                                   Dim descargas = Application.OpenForms.OfType(Of Global.Descarga.duropag2)().FirstOrDefault(Function(f) f.Visible)
+                                   If descargas IsNot Nothing AndAlso Not pulsado Then
+                                       pulsado = True
+                                       descargas.BeginInvoke(New MethodInvoker(AddressOf descargas.Button5.PerformClick))
+                                   ElseIf vueltas = 100 AndAlso inicio IsNot Nothing Then
+                                       inicio.Close()
+                                   End If
+                               End Sub
+        reloj.Start()
+        Global.My.MyProject.Application.Run(New String() {})
+        reloj.Stop()
         For espera = 1 To 100
             If File.Exists(marca) Then Exit For
             Threading.Thread.Sleep(100)
         Next
+        Assert.Less(vueltas, 100, "the program stayed open")
         StringAssert.Contains("descargas\insnp.exe", Dialogos.Mensajes(0))
         FileAssert.Exists(marca)
     End Sub
