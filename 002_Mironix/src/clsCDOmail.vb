@@ -67,4 +67,96 @@ Public Class clsCDOmail
         End If
         Return lista
     End Function
+    ' The server, port and security of the sender's mailbox, chosen by its domain (the forms that mail share it).
+    ' USU may come back rewritten to the login that server takes.
+    Public Sub Servidor_Del_Remitente(ByRef USU As String)
+        With Me
+            Dim DOMIN As String
+            Dim NOMU As String
+            Dim i As Integer
+            ' Splits at the first "@". Without an "@", DOMIN and NOMU stay empty, every check
+            ' below fails, and the default server is used.
+            For i = 1 To Len(USU)
+                If Mid(USU, i, 1) = "@" Then
+                    DOMIN = Microsoft.VisualBasic.Right(USU, Len(USU) - i)
+                    NOMU = Mid(USU, 1, i - 1)
+                    Exit For
+                End If
+            Next
+
+1:          If DOMIN = "gmail.com" Then
+            ElseIf Microsoft.VisualBasic.Left(DOMIN, 5) = "grupo" Then
+                ' Domains starting with "grupo" are sent through the Gmail server. The login is
+                ' rewritten to the corporate domain, and the caller sees the change because USU is
+                ' ByRef.
+                DOMIN = "gmail.com"
+                USU = NOMU & "@corporativo.example"
+            Else
+                ' An empty Then branch means a match, and execution falls through to the settings
+                ' under the next label. Any other domain jumps on to the next check.
+                GoTo 5
+            End If
+
+3:          .servidor = "smtp." & DOMIN
+            .puerto = 465
+            .UseAuntentificacion = True
+            .ssl = True
+            GoTo 10
+
+5:          If DOMIN = "prodigy.net.mx" Then
+            ElseIf Microsoft.VisualBasic.Left(DOMIN, 7) = "prodigy" Then
+            Else
+                GoTo 7
+            End If
+
+6:          .servidor = "smtp.prodigy.net.mx"
+            .puerto = 587
+            .UseAuntentificacion = True
+            .ssl = False
+            ' Any domain starting with "prodigy" is normalized, so the caller's USU also changes.
+            USU = NOMU & "@prodigy.net.mx"
+            GoTo 10
+
+7:          If DOMIN = "yahoo.com.mx" Then
+            ElseIf DOMIN = "yahoo.com" Then
+            Else
+                GoTo 71
+            End If
+
+8:          .servidor = "smtp.mail.yahoo.com"
+            .puerto = 465
+            .UseAuntentificacion = True
+            .ssl = True
+            GoTo 10
+
+71:         If DOMIN = "hotmail.com" Then
+            Else
+                GoTo 91
+            End If
+
+9:          .servidor = "smtp.office365.com"
+            .puerto = 25
+            .UseAuntentificacion = True
+            .ssl = True
+            GoTo 10
+
+91:         If DOMIN = "mironixos.example" Then
+            ElseIf Microsoft.VisualBasic.Left(DOMIN, 7) = "mironix" Then
+            Else
+                GoTo 92
+            End If
+
+911:        .servidor = "smtp.hostinger.com"
+            .puerto = 465
+            .UseAuntentificacion = True
+            .ssl = True
+            GoTo 10
+
+92:         .servidor = "smtp.infinitummail.com"
+            .puerto = 465
+            .UseAuntentificacion = True
+            .ssl = True
+10:
+        End With
+    End Sub
 End Class
