@@ -13,7 +13,7 @@ carpeta = sys.argv[1] if len(sys.argv) > 1 else "/tmp/ftp-mironix"
 os.makedirs(carpeta, exist_ok=True)
 
 # The download users, as the code names them (user, password); read-only.
-USUARIOS = [("YOUR_FTP_USER", "YOUR_FTP_PASSWORD")]
+USUARIOS = [("YOUR_FTP_USER", "YOUR_FTP_PASSWORD"), ("<ftp-user>", "<ftp-password>"), ("FTP_USER", "FTP_PASSWORD")]
 
 autorizador = DummyAuthorizer()
 for usuario, clave in USUARIOS:

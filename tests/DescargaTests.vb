@@ -99,7 +99,7 @@ Public Class DescargaTests
     End Sub
 
     ' Puts a zip on the FTP stand-in, with these files (name, then text), starting the stand-in if it isn't running.
-    Private Shared Sub Publicar(nombre As String, ParamArray nombresYTextos() As String)
+    Friend Shared Sub Publicar(nombre As String, ParamArray nombresYTextos() As String)
         Directory.CreateDirectory(Servidas)
         File.Delete(Path.Combine(Servidas, nombre))
         Using zip = Compression.ZipFile.Open(Path.Combine(Servidas, nombre), Compression.ZipArchiveMode.Create)
@@ -122,7 +122,7 @@ Public Class DescargaTests
     End Sub
 
     ' A tiny installer (a .NET program, run by Mono) that only writes "instalado" into the file marca.
-    Private Shared Function Instalador(carpeta As String, marca As String) As String
+    Friend Shared Function Instalador(carpeta As String, marca As String) As String
         Directory.CreateDirectory(carpeta)
         Dim ensamblado = AppDomain.CurrentDomain.DefineDynamicAssembly(New Reflection.AssemblyName("insnp"), Reflection.Emit.AssemblyBuilderAccess.Save, carpeta)
         Dim tipo = ensamblado.DefineDynamicModule("insnp", "insnp.exe").DefineType("Instalador")

@@ -143,7 +143,7 @@ Partial Public Class duro05
         FileClose()
         My.Computer.Network.DownloadFile("FTP://updates.example/descarga.zip", "descarga.zip", "FTP_USER", "FTP_PASSWORD", False, 10000, True, FileIO.UICancelOption.DoNothing)
         Dim gg As New CGZipLibrary.CGUnzipFiles
-        gg.ZipFileName = CurDir$() & "\descarga.Zip"
+        gg.ZipFileName = CurDir$() & "\descarga.zip"
         gg.ExtractDir = CurDir$() & "\"   'Pongo el dir donde descomprimir
         gg.HonorDirectories = True          'Toma encuenta el directorio a descomprimir
         Dim ggx As Long

@@ -86,7 +86,7 @@ Public Class duro60
         La400.Text = local
         AutoSize = True
         SaveSizes()
-        FileOpen(1, CurDir() & "\SIZE.TXT", OpenMode.Input)
+        FileOpen(1, La400.Text & "SIZE.TXT", OpenMode.Input)
         Dim heightFactor, widthFactor As Double
         Input(1, heightFactor)
         Input(1, widthFactor)
@@ -234,7 +234,7 @@ Public Class duro60
 
             With objUnZip
 5:
-                .ZipFileName = CurDir() & "\descarga.Zip"
+                .ZipFileName = CurDir() & "\descarga.zip"
                 .ExtractDir = CurDir() & "\"
                 .HonorDirectories = True
                 If .Unzip() <> 0 Then
