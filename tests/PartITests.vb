@@ -48,4 +48,46 @@ Public Class PartITests
         Assert.AreEqual("tarifa 2025", File.ReadAllText(prog & "TAR125.TXT"))
         Assert.AreEqual({"Descarga finalizada.", "Descarga finalizada."}, Dialogos.Mensajes.ToArray())
     End Sub
+
+    <Test>
+    Public Sub M58_ImportarDatosDelSua()
+        Dim prog = Carpetas.Preparar("M58")
+        NominaPrueba.AnioDePrueba(prog)
+        ' The employer registration SUA files the workers under goes at column 86 of CIA (duro04's Text5).
+        Dim cia = File.ReadAllText(prog & "CIA1.TXT")
+        File.WriteAllText(prog & "CIA1.TXT", cia.Substring(0, 85) & "Y5410001101         " & cia.Substring(105))
+        File.WriteAllText(prog & "VERSUA.TXT", " 2 " & vbCrLf)
+        File.WriteAllText(prog & "INFO.TXT", "S" & vbCrLf)
+        File.WriteAllText(prog & "SUADOS1.TXT", prog.Replace("/", "\") & "sua\" & vbCrLf)
+        SuaPrueba.Crear(prog & "sua/",
+            "INSERT INTO PATRON VALUES ('Y5410001101','EMPRESA DE PRUEBA','CALLE UNO 1','MONTERREY','EPR850101AAA','II')",
+            "INSERT INTO Asegura VALUES ('Y5410001101','12345678901','PELA800101XX1','1','PELA800101MNLRPN01','PEREZ LOPEZ ANA MARIA',330.25,'2020-01-01','C1')",
+            "INSERT INTO Asegura VALUES ('Y5410001101','12345678902','GARL810202XX2','1','GARL810202HNLRZS02','GARCIA RUIZ LUIS',420.25,'2020-03-15','C1')",
+            "INSERT INTO Asegura VALUES ('Y5410001101','12345678903','SODE820303XX3','1','SODE820303MNLTZV03','SOTO DIAZ EVA',525,'2021-06-01','C1')",
+            "INSERT INTO Asegura VALUES ('Y5410001101','98765432109','NUEV900909XX9','2','NUEV900909HNLVVN09','NUEVO INGRESO PEDRO',280.5,'2025-03-15','C2')",
+            "INSERT INTO Afiliacion VALUES ('Y5410001101','98765432109','64000')",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678902','07','2025-06-01',0,450.5,'',0,'')",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678903','02','2025-07-31',0,0,'',0,'')")
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        ' The new worker's key and department.
+        Dialogos.Responder("=0301", "=02")
+        f.NOM6_Click()
+        f.Close()
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT")
+        Assert.AreEqual(2400, mst.Length)
+        Dim r = Function(n As Integer) mst.Substring(600 * n, 600)
+        Assert.AreEqual({"0101", "0102", "0201", "0301"}, Enumerable.Range(0, 4).Select(Function(n) r(n).Substring(0, 4)).ToArray())
+        StringAssert.StartsWith("PEREZ LOPEZ ANA MARIA", r(0).Substring(5, 22) & r(0).Substring(126, 15))
+        Assert.AreEqual("      330.25", r(0).Substring(60, 12))
+        Assert.AreEqual("      450.50", r(1).Substring(60, 12))
+        Assert.AreEqual("I", r(2).Substring(4, 1))
+        Assert.AreEqual("310725", r(2).Substring(116, 6))
+        StringAssert.StartsWith("0301ANUEVO INGRESO PEDRO", r(3))
+        Assert.AreEqual("98765432109", r(3).Substring(37, 11))
+        Assert.AreEqual("02", r(3).Substring(141, 2))
+        Assert.AreEqual("64000", r(3).Substring(500, 5))
+        ' The merge's busy marker (duro05<cia>) is gone, so the next import doesn't wait on it.
+        Assert.IsEmpty(Directory.GetFiles(prog, "duro051.*"))
+    End Sub
 End Class

@@ -45,7 +45,7 @@ Partial Public Class duro05
         ' Spins with no pause until no other run's duro05 lock file exists for this company, then
         ' creates it; it is removed only at label 20.
         If Dir(La400.Text & "duro05" & u3 & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro05" & u3 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro05" & u3 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

@@ -210,25 +210,6 @@ FIN:
         ProgressBar1.Visible = False
     End Sub
 
-    Public Function NUMEROS(ByRef IM As String, ByRef RUT As Double, ByRef t As Double)
-        ' Rounds half up to two decimals. Str always uses "." and leaves a leading space for
-        ' positive values, which the next line strips. For a negative value it strips the minus
-        ' sign instead, which is restored in column 1 below.
-        IM = Str(Int(RUT * 100 + 0.5) / 100)
-        IM = Strings.Right(IM, Len(IM) - 1)
-        ' Right-aligns in t columns. A result wider than t keeps only its rightmost t characters.
-        IM = Strings.Right(Space(t) & IM, t)
-        If Mid(IM, t - 2, 1) = "." Then
-        ElseIf Mid(IM, t - 1, 1) = "." Then
-            IM = Strings.Right(Space(t) & IM & "0", t)
-        Else
-            IM = Strings.Right(Space(t) & IM & ".00", t)
-        End If
-
-        If RUT < 0 Then Mid(IM, 1, 1) = "-"
-
-    End Function
-
     Public Function FECHAS(ByRef FIA As String, ByRef C As Double)
 
         Dim D, E, F As String

@@ -127,7 +127,7 @@ Partial Public Class duro05
 1:      If Dir(La400.Text & "duro052" & dato6 & ".txt") <> "" Then
             GoTo 1
         Else
-            FileOpen(1, La400.Text & "duro052" & dato6 & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro052" & dato6 & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
 
@@ -137,7 +137,7 @@ Partial Public Class duro05
 
             update1()
 
-            COPIAR2()
+            duro12.COPIAR2(La400, ProgressBar1)
         End If
 30:     ProgressBar1.Visible = False
         Dim HOY45 As Double

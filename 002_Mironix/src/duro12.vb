@@ -1282,7 +1282,7 @@ Public Class duro12
         End If
         ProgressBar1.Dock = (DockStyle.Bottom)
         ProgressBar1.Visible = False
-        Call COPIAR2()
+        Call COPIAR2(La400, ProgressBar1)
         ' COLOR.TXT values are OLE colors read in file order, so the order of these Input calls
         ' must match the file.
         FileOpen(1, La400.Text & "COLOR.TXT", OpenMode.Input)
@@ -1424,7 +1424,7 @@ Public Class duro12
     ''' Copies MSTNOM to RESPALDO only when every record has "A" or "I" in column 5. Any other value
     ''' in any record skips the backup.
     ''' </summary>
-    Private Sub COPIAR2()
+    Friend Shared Sub COPIAR2(ByVal La400 As Label, ByVal ProgressBar1 As ProgressBar)
         Dim LOL As String
         Dim OTRO As String
         Dim GRI, LA, GA As Object
