@@ -142,4 +142,85 @@ Public Class PartCTests
         f.Close()
         Assert.AreEqual("0", File.ReadAllText(prog & "MCIA.TXT").Trim())
     End Sub
+    ' An employee record of MSTNOM (600 bytes): key 1-4, status 5, name 6-27 ("$" between its parts), NSS 38-48, daily salary 49-60, department 142-143.
+    Private Function Empleado(clave As String, estado As String, nombre As String, nss As String, salario As String, depto As String) As String
+        Dim r = Left(clave & estado & Left(nombre & Space(22), 22) & Space(10) & Left(nss & Space(11), 11) & Right(Space(12) & salario, 12) & Space(600), 600)
+        Return Left(r, 141) & depto & Mid(r, 144, 456) & "$"
+    End Function
+
+    <Test>
+    Public Sub M14_AltaDeEmpleadoQuedaEnMstnom()
+        Dim prog = Empresa("M14")
+        File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
+        File.WriteAllText(prog & "CAJAHO.TXT", "S" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "1", "15"))
+        Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro12
+        Dim alta = Mironix.My.MyProject.Forms.duro13
+        AddHandler alta.Shown, Sub()
+                                   alta.Text1.Text = "0002"
+                                   alta.Text2.Text = "GOMEZ"
+                                   alta.Text72.Text = "DIAZ"
+                                   alta.Text73.Text = "LUIS"
+                                   alta.Text4.Text = "98765432109"
+                                   alta.Text7.Text = "420.50"
+                                   alta.Text70.Text = "420.50"
+                                   alta.Text8.Text = "010225"
+                                   alta.Text23.Text = "A"
+                                   alta.Text48.Text = "01"
+                                   alta.Text47.Text = "2"
+                                   alta.Text57.Text = "1"
+                                   alta.Text58.Text = "1"
+                                   alta.Text59.Text = "1"
+                                   alta.Button1.PerformClick()
+                               End Sub
+        f.Show()
+        f.Command1.PerformClick()
+        f.Close()
+        Console.WriteLine(String.Join("|", Dialogos.Mensajes))
+        Dim empleados = Leer(prog & "MSTNOM1.TXT", 600)
+        Assert.AreEqual({"0001", "0002"}, empleados.Select(Function(r) r.Substring(0, 4)).ToArray())
+        StringAssert.StartsWith("GOMEZ$DIAZ$LUIS", empleados(1).Substring(5))
+        Assert.AreEqual(420.5, Val(empleados(1).Substring(48, 12)))
+        Assert.AreEqual("01", empleados(1).Substring(141, 2))
+    End Sub
+    <Test>
+    Public Sub M14_CambiosMuestraLosMovimientosDelSua()
+        Dim prog = Empresa("M14b")
+        File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
+        File.WriteAllText(prog & "CAJAHO.TXT", "S" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        Registros(prog & "CIA1.TXT", 325, Left("EMPRESA M14b PARTE C" & Space(85), 85) & "Y5410001101")
+        File.WriteAllText(prog & "SUADOS1.TXT", """" & prog & "sua/""" & vbCrLf)
+        For Each cero In {"FALTAS", "FALTAS1"}
+            File.WriteAllText(prog & cero & ".TXT", "0" & vbCrLf)
+        Next
+        SuaPrueba.Crear(prog & "sua/",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','01','2024-03-01',0,350.0,'',0,'')",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','07','2025-01-15',0,380.5,'',0,'')",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','99999999999','02','2025-02-01',0,0,'',0,'')")
+        Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "1", "15"))
+        Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro12
+        Dim cambio = Mironix.My.MyProject.Forms.duro13
+        Dim historia As New List(Of String)
+        AddHandler cambio.Shown, Sub()
+                                     historia.AddRange(cambio.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+                                     Dim cerrar As New Timer With {.Interval = 100}
+                                     AddHandler cerrar.Tick, Sub()
+                                                                 cerrar.Stop()
+                                                                 cambio.Close()
+                                                             End Sub
+                                     cerrar.Start()
+                                 End Sub
+        f.Show()
+        f.List1.SelectedIndex = 0
+        f.Command3.PerformClick()
+        f.Close()
+        Assert.AreEqual(2, historia.Count, String.Join("|", Dialogos.Mensajes))
+        StringAssert.StartsWith("ALTA", historia(0))
+        StringAssert.StartsWith("CAMBIO SALARIO", historia(1))
+        StringAssert.Contains("380.50", historia(1))
+    End Sub
 End Class

@@ -517,13 +517,13 @@ Partial Public Class duro13
         Text1.Text = Mid(linea__990_24, 1, 4)
         ' If the per-employee picture ("ima" + key + company + ".bmp") cannot be loaded, the
         ' shared ima.bmp is shown instead. This handler is never reset, so it stays in force for
-        ' the rest of the method.
+        ' the rest of the method. Mono's native image loader takes "/" only, whatever MONO_IOMAP maps.
         On Error GoTo 27471
-        Me.Picture1.Image = Image.FromFile(La400.Text & "ima" & Text1.Text & CIA & ".bmp")
+        Me.Picture1.Image = Image.FromFile(Replace(La400.Text, "\", "/") & "ima" & Text1.Text & CIA & ".bmp")
 
         GoTo 27472
 27471:
-        Me.Picture1.Image = Image.FromFile(La400.Text & "ima.bmp")
+        Me.Picture1.Image = Image.FromFile(Replace(La400.Text, "\", "/") & "ima.bmp")
 27472:
         ' The three addresses share one 50-character area (22 + 15 + 13 characters from three
         ' places in the record), split on "$". Example: "a@x$b@y$c@z" gives "a@x", "b@y" and
