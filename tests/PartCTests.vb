@@ -148,14 +148,22 @@ Public Class PartCTests
         Return Left(r, 141) & depto & Mid(r, 144, 456) & "$"
     End Function
 
-    <Test>
-    Public Sub M14_AltaDeEmpleadoQuedaEnMstnom()
-        Dim prog = Empresa("M14")
+    ' One department and one employee, with the files duro01 and duro05 leave for the employee screens.
+    Private Sub Plantilla(prog As String)
         File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
         File.WriteAllText(prog & "CAJAHO.TXT", "S" & vbCrLf)
         File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        For Each cero In {"FALTAS", "FALTAS1"}
+            File.WriteAllText(prog & cero & ".TXT", "0" & vbCrLf)
+        Next
         Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "1", "15"))
         Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"))
+    End Sub
+
+    <Test>
+    Public Sub M14_AltaDeEmpleadoQuedaEnMstnom()
+        Dim prog = Empresa("M14")
+        Plantilla(prog)
         Dim f = Mironix.My.MyProject.Forms.duro12
         Dim alta = Mironix.My.MyProject.Forms.duro13
         AddHandler alta.Shown, Sub()
@@ -188,20 +196,13 @@ Public Class PartCTests
     <Test>
     Public Sub M14_CambiosMuestraLosMovimientosDelSua()
         Dim prog = Empresa("M14b")
-        File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
-        File.WriteAllText(prog & "CAJAHO.TXT", "S" & vbCrLf)
-        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        Plantilla(prog)
         Registros(prog & "CIA1.TXT", 325, Left("EMPRESA M14b PARTE C" & Space(85), 85) & "Y5410001101")
         File.WriteAllText(prog & "SUADOS1.TXT", """" & prog & "sua/""" & vbCrLf)
-        For Each cero In {"FALTAS", "FALTAS1"}
-            File.WriteAllText(prog & cero & ".TXT", "0" & vbCrLf)
-        Next
         SuaPrueba.Crear(prog & "sua/",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','01','2024-03-01',0,350.0,'',0,'')",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','07','2025-01-15',0,380.5,'',0,'')",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','99999999999','02','2025-02-01',0,0,'',0,'')")
-        Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "1", "15"))
-        Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"))
         Dim f = Mironix.My.MyProject.Forms.duro12
         Dim cambio = Mironix.My.MyProject.Forms.duro13
         Dim historia As New List(Of String)
@@ -222,5 +223,27 @@ Public Class PartCTests
         StringAssert.StartsWith("ALTA", historia(0))
         StringAssert.StartsWith("CAMBIO SALARIO", historia(1))
         StringAssert.Contains("380.50", historia(1))
+    End Sub
+    ' Each box of the employee screen notes its own field number in RECORD5 (the field to return to).
+    <Test>
+    Public Sub M14_CadaCampoAnotaSuNumero()
+        Dim prog = Empresa("M14c")
+        Plantilla(prog)
+        For Each r In {"RECORD1", "RECORD2", "RECORD5", "RECORD6"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        Dim f = Mironix.My.MyProject.Forms.duro13
+        f.Show()
+        Dim campo = Function(caja As Control, evento As String, e As EventArgs) As String
+                        GetType(Control).GetMethod(evento, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caja, {e})
+                        Return File.ReadAllText(prog & "RECORD5.TXT").Trim()
+                    End Function
+        Assert.AreEqual("69", campo(f.Text69, "OnClick", EventArgs.Empty))
+        Assert.AreEqual("40", campo(f.Text40, "OnKeyPress", New KeyPressEventArgs("1"c)))
+        Assert.AreEqual("69", campo(f.Text69, "OnKeyPress", New KeyPressEventArgs("1"c)))
+        Assert.AreEqual("65", campo(f.Text65, "OnKeyPress", New KeyPressEventArgs("1"c)))
+        File.WriteAllText(prog & "RECORD5.TXT", "0" & vbCrLf)
+        Assert.AreEqual("0", campo(f.Text40, "OnClick", EventArgs.Empty))
+        f.Close()
     End Sub
 End Class
