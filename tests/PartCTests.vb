@@ -246,4 +246,35 @@ Public Class PartCTests
         Assert.AreEqual("0", campo(f.Text40, "OnClick", EventArgs.Empty))
         f.Close()
     End Sub
+    <Test>
+    Public Sub M51_SueldoLiquidoDaElBrutoQueLoProduce()
+        Dim prog = Empresa("M51")
+        File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        Registros(prog & "TAR125.TXT", 48, Renglon("0.01", "746.04", "0.00", "1.92"), Renglon("746.05", "6332.05", "14.32", "6.40"), Renglon("6332.06", "11128.01", "371.83", "10.88"), Renglon("11128.02", "999999.99", "893.63", "16.00"))
+        Registros(prog & "TAR225.TXT", 48, Renglon("0.01", "10171.00", "474.65", "0.00"))
+        Dim f = Mironix.My.MyProject.Forms.duro35
+        f.Show()
+        f.Combo1.Text = "Q"
+        f.Text3.Text = "4700"
+        f.Combo2.Text = "S"
+        f.Combo3.Text = "S"
+        f.Text7.Text = "0.5"
+        f.Text9.Text = "010120"
+        f.Button1.PerformClick()
+        ' The LIQUIDO breakdown: the period's gross salary, less the worker's IMSS and ISR, leaves the net asked for.
+        Dim lineas = f.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).ToList()
+        Dim liquido = lineas.FindIndex(Function(l) l.Contains("QUINCENAL LIQUIDO"))
+        Assert.That(liquido, [Is].GreaterThan(-1))
+        Dim importe = Function(texto As String, columna As Integer) Val(texto.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Reverse().ElementAt(columna))
+        Dim bruto = importe(lineas(liquido + 1), 0)
+        Dim isr = importe(lineas.Skip(liquido).First(Function(l) l.Trim().StartsWith("ISR ")), 2)
+        Dim trabajador = importe(lineas.Skip(liquido).First(Function(l) l.Trim().StartsWith("TOTALES")), 2)
+        Assert.That(isr, [Is].GreaterThan(0))
+        Assert.AreEqual(4700, bruto - trabajador, 0.05)
+        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.Contains("LIQUIDO", PdfNuevo(antes, lineas(liquido + 1).Trim().Split(" "c).Last()))
+    End Sub
 End Class
