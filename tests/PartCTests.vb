@@ -277,4 +277,22 @@ Public Class PartCTests
         f.Close()
         StringAssert.Contains("LIQUIDO", PdfNuevo(antes, lineas(liquido + 1).Trim().Split(" "c).Last()))
     End Sub
+    <Test>
+    Public Sub M16_CambioDeClaveEnMaestroYNominas()
+        Dim prog = Empresa("M16")
+        Plantilla(prog)
+        Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"), Empleado("0003", "A", "RUIZ$SOSA$EVA", "22222222222", "300.00", "01"))
+        Dim nomina = Function(clave As String, periodo As String) Left(clave & "0" & periodo & Space(600), 599) & "$"
+        Registros(prog & "NOM251.TXT", 600, nomina("0001", "010125150125"), nomina("0003", "010125150125"), nomina("0001", "160125310125"))
+        Dim f = Mironix.My.MyProject.Forms.duro46
+        f.Show()
+        Dim fila = f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith("0001"))
+        f.List1.SelectedIndex = fila
+        Dialogos.Responder("=0005", "OK")
+        f.Command1.PerformClick()
+        f.Close()
+        Assert.AreEqual({"0003", "0005"}, Leer(prog & "MSTNOM1.TXT", 600).Select(Function(r) r.Substring(0, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
+        StringAssert.StartsWith("PEREZ$LOPEZ$ANA", Leer(prog & "MSTNOM1.TXT", 600)(1).Substring(5))
+        Assert.AreEqual({"0003", "0005", "0005"}, Leer(prog & "NOM251.TXT", 600).Select(Function(r) r.Substring(0, 4)).OrderBy(Function(c) c).ToArray())
+    End Sub
 End Class
