@@ -295,4 +295,27 @@ Public Class PartCTests
         StringAssert.StartsWith("PEREZ$LOPEZ$ANA", Leer(prog & "MSTNOM1.TXT", 600)(1).Substring(5))
         Assert.AreEqual({"0003", "0005", "0005"}, Leer(prog & "NOM251.TXT", 600).Select(Function(r) r.Substring(0, 4)).OrderBy(Function(c) c).ToArray())
     End Sub
+    <Test>
+    Public Sub M15_ListaDeAsistenciaDeUnDepartamento()
+        Dim prog = Empresa("M15")
+        Plantilla(prog)
+        For Each r In {"PERIOD1", "SEMANA1", "RECORD3", "RECORD4"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "0", "06"), Depto("02", "PLANTA", "0", "06"))
+        Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"),
+                  Empleado("0003", "I", "RUIZ$SOSA$EVA", "22222222222", "300.00", "01"), Empleado("0004", "A", "DIAZ$MORA$LUZ", "33333333333", "300.00", "02"))
+        Dim f = Mironix.My.MyProject.Forms.duro37
+        f.Show()
+        f.Text2.Text = "01"
+        f.Button1.PerformClick()
+        Dim claves = f.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).Where(Function(l) l Like "####*|*").Select(Function(l) l.Substring(0, 4)).ToArray()
+        Assert.AreEqual({"0001"}, claves)
+        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        f.Command2.PerformClick()
+        f.Close()
+        Dim lista = PdfNuevo(antes, "EMPRESA M15 PARTE C")
+        StringAssert.Contains("PEREZ LOPEZ ANA", lista)
+        StringAssert.DoesNotContain("DIAZ", lista)
+    End Sub
 End Class
