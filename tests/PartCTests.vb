@@ -318,4 +318,33 @@ Public Class PartCTests
         StringAssert.Contains("PEREZ LOPEZ ANA", lista)
         StringAssert.DoesNotContain("DIAZ", lista)
     End Sub
+    <Test>
+    Public Sub M18_ConcentraOtraEmpresa()
+        Dim prog = Empresa("M18")
+        Plantilla(prog)
+        Dim nomina = Function(clave As String, periodo As String) Left(clave & "0" & periodo & Space(600), 599) & "$"
+        Registros(prog & "MSTNOM2.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "05"), Empleado("0002", "A", "NUEVO$CANO$RAUL", "44444444444", "280.00", "05"))
+        Registros(prog & "MSTDEP2.TXT", 150, Depto("05", "VENTAS", "1", "15"))
+        Registros(prog & "NOM252.TXT", 600, nomina("0001", "010125150125"), nomina("0002", "010125150125"))
+        For Each r In {"RECORD1", "RECORD2", "RECORD5", "RECORD6"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        Dim f = Mironix.My.MyProject.Forms.duro24
+        f.Show()
+        f.TextBox1.Text = "2"
+        f.TextBox2.Text = "25"
+        Dialogos.Responder("OK")
+        f.Button1.PerformClick()
+        f.Button2.PerformClick()
+        f.Close()
+        Dim empleados = Leer(prog & "MSTNOM1.TXT", 600)
+        Assert.AreEqual({"0001", "0002"}, empleados.Select(Function(r) r.Substring(0, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
+        StringAssert.StartsWith("NUEVO$CANO$RAUL", empleados(1).Substring(5))
+        Assert.AreEqual({"0001", "0002"}, Leer(prog & "NOM251.TXT", 600).Select(Function(r) r.Substring(0, 4)).ToArray())
+        ' The imported departments are numbered on after the company's own, and the imported workers follow them.
+        Dim deptos = Leer(prog & "MSTDEP1.TXT", 150)
+        Assert.AreEqual({"01", "02"}, deptos.Select(Function(r) r.Substring(3, 2)).ToArray())
+        StringAssert.StartsWith("VENTAS", deptos(1).Substring(11))
+        Assert.AreEqual("02", empleados(1).Substring(141, 2))
+    End Sub
 End Class
