@@ -156,6 +156,7 @@ Public Class PartCTests
         For Each cero In {"FALTAS", "FALTAS1"}
             File.WriteAllText(prog & cero & ".TXT", "0" & vbCrLf)
         Next
+        File.WriteAllText(prog & "SUADOS1.TXT", """" & prog & "sua/""" & vbCrLf)
         Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "1", "15"))
         Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"))
     End Sub
@@ -198,7 +199,6 @@ Public Class PartCTests
         Dim prog = Empresa("M14b")
         Plantilla(prog)
         Registros(prog & "CIA1.TXT", 325, Left("EMPRESA M14b PARTE C" & Space(85), 85) & "Y5410001101")
-        File.WriteAllText(prog & "SUADOS1.TXT", """" & prog & "sua/""" & vbCrLf)
         SuaPrueba.Crear(prog & "sua/",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','01','2024-03-01',0,350.0,'',0,'')",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','07','2025-01-15',0,380.5,'',0,'')",
@@ -346,5 +346,32 @@ Public Class PartCTests
         Assert.AreEqual({"01", "02"}, deptos.Select(Function(r) r.Substring(3, 2)).ToArray())
         StringAssert.StartsWith("VENTAS", deptos(1).Substring(11))
         Assert.AreEqual("02", empleados(1).Substring(141, 2))
+    End Sub
+    ' The employee screen opens the net salary screen (Sueldos Netos), which finds the data folder on its own.
+    <Test>
+    Public Sub M51_DesdeLaFichaDelEmpleado()
+        Dim prog = Empresa("M51b")
+        Plantilla(prog)
+        File.WriteAllText(prog & "RECORD1.TXT", "0001" & vbCrLf)
+        For Each r In {"RECORD2", "RECORD5", "RECORD6"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        Dim ficha = Mironix.My.MyProject.Forms.duro13
+        Dim neto = Mironix.My.MyProject.Forms.duro35
+        Dim carpeta As String = Nothing
+        AddHandler neto.Shown, Sub()
+                                   carpeta = neto.La400.Text
+                                   Dim salir As New Timer With {.Interval = 100}
+                                   AddHandler salir.Tick, Sub()
+                                                              salir.Stop()
+                                                              neto.Command3.PerformClick()
+                                                          End Sub
+                                   salir.Start()
+                               End Sub
+        ficha.Show()
+        Assert.AreEqual("0001", ficha.Text1.Text)
+        ficha.Command7.PerformClick()
+        ficha.Close()
+        Assert.AreEqual(prog.TrimEnd("/"c) & "\", carpeta)
     End Sub
 End Class
