@@ -94,6 +94,18 @@ Public Class PartCTests
         Assert.AreEqual("115", deptos(1).Substring(130, 3))
         StringAssert.Contains("VENTAS", PdfNuevo(antes, "EMPRESA M13 PARTE C"))
     End Sub
+    ' duro08 backs MSTDEP up only while every record is whole (starts with "000"): a damaged record past the first keeps the last good backup.
+    <Test>
+    Public Sub M13_RespaldoNoCopiaUnMstdepDaniado()
+        Dim prog = Empresa("M13b")
+        Registros(prog & "RESPALDO/MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "0", "06"))
+        Registros(prog & "MSTDEP1.TXT", 150, Depto("01", "ADMINISTRACION", "0", "06"), "X" & Depto("05", "PLANTA", "1", "15").Substring(1))
+        Dim f = Mironix.My.MyProject.Forms.duro08
+        f.Show()
+        f.Close()
+        Assert.AreEqual(1, Leer(prog & "RESPALDO/MSTDEP1.TXT", 150).Count)
+    End Sub
+
     ' A row of an ISR table (48 bytes): lower limit, upper limit, fixed fee, percentage, 12 characters each.
     Private Function Renglon(ParamArray columnas() As String) As String
         Return String.Concat(columnas.Select(Function(c) Right(Space(12) & c, 12)))
