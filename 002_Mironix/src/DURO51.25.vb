@@ -3089,11 +3089,11 @@ bloque930:
         ' Signs cadena.TXT with SHA-256 using the private key in nocer.PEM and writes the raw
         ' signature to MD5F.TXT. The second command Base64-encodes it into SELLO.TXT. Both
         ' commands call openssl by name and use paths under CurDir.
-        aw = ShellandWait("openssl dgst -sha256 -sign " & CurDir() & "\nocer.PEM -out " & CurDir() & "\MD5F.TXT " & CurDir() & "\cadena.TXT", 0)
+        aw = ShellandWait("openssl dgst -sha256 -sign " & CurDir() & "\nocer.pem -out " & CurDir() & "\MD5F.TXT " & CurDir() & "\cadena.txt", 0)
         av = ShellandWait("openssl enc -base64 -in " & CurDir() & "\MD5F.TXT -out " & CurDir() & "\SELLO.TXT", 0)
         ' openssl enc -base64 wraps its output at 64 characters. bloque9000 drops the line breaks
         ' so the seal becomes one line.
-        jx = CurDir() & "\sello.TXT"
+        jx = CurDir() & "\SELLO.TXT"
         ju = 0
         qg = 3
         GoTo bloque9000

@@ -33,7 +33,7 @@ Partial Public Class duro51
         Dim wsalida, wleido, wprimero, wbandera, wdatos, WHOR11, RESUL6, I, DIGITOS, wsalto, wsalto2, wpag As Double
         Dim wnumhora, wnumminu, wfecaja2, wperadesp, wperapag, wvacas1, wscnom, wtotbonos, wsceqband, WNUMCY2, WCVE2, WSUE, WSUE4 As String
         Dim WEST2, wreg2, wtotdespem, WHAF2, wfonacot, winy3, WINY6, winy5, winy2, WINY, WINY1, WINY07, WINY08, WINY09 As String
-        Dim wfec4, wvacpend, WPTOT, wsdp, WSDP4, wimssp, wsdo3, ptu2, ptu3, sdp1, WSCREINTEG, wparfin, wmityap, LACY3 As String
+        Dim wfec4, wvacpend, WPTOT, wsdp, WSDP4, wimssp, wsdo3, ptu2, ptu3, sdp1, WSCREINTEG, wparfin, wmityap, LACY3, wicfi, wicaa, wicas As String
         Dim WSDA2, ptumi, tupc2, wimss2, SP2, sueductot, ptun, WISR, WINFON, WINYA3, WINY4, WHOR12, stri1, wnumant As String
         Dim wsf8, WHOR2, WMINU2, WHORAS As Double
         Dim WFR10, wur, WFR8, WFR5, WFR4, WFR3, WSDA, WMESAH, wfec1, WHAI2, WSDSUMI, WHOR10, WHOR13 As String

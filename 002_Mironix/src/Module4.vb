@@ -21,6 +21,9 @@ Module Module4
 
         StartOre = DateAndTime.Timer
         ProcessName = ExeFullPath
+        ' Windows reads "\" in a command line as the folder separator and runs a .bat through cmd (the stand-in on PATH here).
+        ProcessName = Replace(ProcessName, "\", "/")
+        If LCase(Split(ProcessName, " ")(0)) Like "*.bat" Then ProcessName = "cmd /c " & ProcessName
 
 
         If TimeOutValue > 0 Then

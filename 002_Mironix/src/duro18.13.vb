@@ -273,7 +273,7 @@ Partial Public Class duro18
         EXE1 = "openssl x509 -inform DER -in " & Replace(ArgumentoCmd(Trim(carpeta)), "%", "%%") + " -serial -noout > " & CurDir() & "\serial.txt"
         PrintLine(1, EXE1)
         FileClose(1)
-        ExeCmd = "serial.bat"
+        ExeCmd = "SERIAL.BAT"
         WindowState = 0
         T1 = ShellandWait(ExeCmd, WindowState)
 

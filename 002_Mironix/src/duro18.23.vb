@@ -686,7 +686,7 @@ Partial Public Class duro18
 4120:
         ' File names are not case-sensitive on Windows, so this opens the cfdi2.txt written above.
         ' The record length must stay 108.
-        FileOpen(8, CurDir() & "\CFDI2.TXT", OpenMode.Random, , , 108)
+        FileOpen(8, CurDir() & "\cfdi2.txt", OpenMode.Random, , , 108)
         CLL = 1
         FECHIMPRE = 1
         Do

@@ -2692,7 +2692,7 @@ CortaBanco:
 		' Signs cadena.TXT with SHA-256 using the key in nocer.PEM and writes the raw binary
 		' signature to MD5F.TXT. The second command base64-encodes that file into SELLO.TXT, so it
 		' relies on the first having finished.
-		comando = "openssl dgst -sha256 -sign " & CurDir() & "\nocer.PEM -out " & CurDir() & "\MD5F.TXT " & CurDir() & "\cadena.TXT"
+		comando = "openssl dgst -sha256 -sign " & CurDir() & "\nocer.pem -out " & CurDir() & "\MD5F.TXT " & CurDir() & "\cadena.txt"
 		estiloVentana = 0
 		resShell1 = Module4.ShellandWait(comando, estiloVentana)
 		comando = "openssl enc -base64 -in " & CurDir() & "\MD5F.TXT -out " & CurDir() & "\SELLO.TXT"
@@ -2700,7 +2700,7 @@ CortaBanco:
 		resShell2 = Module4.ShellandWait(comando, estiloVentana)
 		' openssl wraps base64 output in lines. The reader at 9000 removes the line breaks, so the
 		' Sello is a single line.
-		archivoLeer = CurDir() & "\sello.TXT"
+		archivoLeer = CurDir() & "\SELLO.TXT"
 		saltaPrimero = 0
 		proceso = 3
 		GoTo 9000

@@ -235,7 +235,7 @@ FileOpen(1, "SERIAL.BAT", OpenMode.Output)
 LINEA1 = "openssl x509 -inform DER -in " + Trim(P4) + " -serial -noout > " + CurDir() + "\" + "serial.txt"
 PrintLine(1, LINEA1)
 FileClose(1)
-COMANDO = "serial.bat"
+COMANDO = "SERIAL.BAT"
 B1 = 0
 TI3 = ShellandWait(COMANDO, B1)
 FileOpen(1, CurDir() + "\" + "VENCIMIENTO.BAT", OpenMode.Output)

@@ -971,7 +971,7 @@ Partial Public Class duro51
 4120:
             ' The record length must stay 108 to match the writes, or lines would be read from
             ' shifted offsets.
-            FileOpen(8, CurDir() & "\CFDI2.TXT", OpenMode.Random, , , 108)
+            FileOpen(8, CurDir() & "\cfdi2.txt", OpenMode.Random, , , 108)
             Dim KJ As Double
             Dim rengl2 As Object
             KJ = 1

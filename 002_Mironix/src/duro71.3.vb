@@ -89,21 +89,21 @@ Partial Friend Class duro71
     Function FECHAS(ByRef FUA As String, ByRef CU As Double)
         Dim AÑO1, MES1, DIA1 As String
         Dim AÑO, MES As Short
-        Dim DIA As Short = Val(Left(FUA, 2))
+        Dim DIA As Short = Val(Strings.Left(FUA, 2))
         MES = Val(Mid(FUA, 3, 2))
-        AÑO = Val(Right(FUA, 2))
+        AÑO = Val(Strings.Right(FUA, 2))
         ' Str puts a leading space before a non-negative number. That space is cut off, and the
         ' value is padded to two digits so the string comparisons below follow numeric order. For
         ' example, "150324" gives "15", "03" and "24".
         DIA1 = Str(DIA)
-        DIA1 = Right(DIA1, Len(DIA1) - 1)
-        DIA1 = Right("00" & DIA1, 2)
+        DIA1 = Strings.Right(DIA1, Len(DIA1) - 1)
+        DIA1 = Strings.Right("00" & DIA1, 2)
         MES1 = Str(MES)
-        MES1 = Right(MES1, Len(MES1) - 1)
-        MES1 = Right("00" & MES1, 2)
+        MES1 = Strings.Right(MES1, Len(MES1) - 1)
+        MES1 = Strings.Right("00" & MES1, 2)
         AÑO1 = Str(AÑO)
-        AÑO1 = Right(AÑO1, Len(AÑO1) - 1)
-        AÑO1 = Right("00" & AÑO1, 2)
+        AÑO1 = Strings.Right(AÑO1, Len(AÑO1) - 1)
+        AÑO1 = Strings.Right("00" & AÑO1, 2)
         ' The length is checked only after parsing, so a short or long FUA still yields parts here
         ' but is always rejected.
         If Len(FUA) <> 6 Then
@@ -166,15 +166,15 @@ Partial Friend Class duro71
         ' Int(x*100+0.5) rounds halves upward to two decimals. Str always uses "." as the decimal
         ' point.
         IM = Str(Int(RUT * 100 + 0.5) / 100)
-        IM = Right(IM, Len(IM) - 1)
+        IM = Strings.Right(IM, Len(IM) - 1)
         ' The value is right-aligned in width t, then the decimals are padded out to two. For
         ' example, RUT = 5.5 and t = 8 give "    5.50".
-        IM = Right(Space(t) & IM, t)
+        IM = Strings.Right(Space(t) & IM, t)
         If Mid(IM, t - 2, 1) = "." Then
         ElseIf Mid(IM, t - 1, 1) = "." Then
-            IM = Right(Space(t) & IM & "0", t)
+            IM = Strings.Right(Space(t) & IM & "0", t)
         Else
-            IM = Right(Space(t) & IM & ".00", t)
+            IM = Strings.Right(Space(t) & IM & ".00", t)
         End If
         ' The trimmed Str output carries no sign, so the minus goes into column 1. This needs t to
         ' be wider than the digits.
@@ -186,15 +186,15 @@ Partial Friend Class duro71
         ' This is the same layout as NUMEROS but with three decimals. For example, 2.5 with t = 8
         ' gives "   2.500".
         IM = Str(Int(RUT * 1000 + 0.5) / 1000)
-        IM = Right(IM, Len(IM) - 1)
-        IM = Right(Space(t) & IM, t)
+        IM = Strings.Right(IM, Len(IM) - 1)
+        IM = Strings.Right(Space(t) & IM, t)
         If Mid(IM, t - 3, 1) = "." Then
         ElseIf Mid(IM, t - 2, 1) = "." Then
-            IM = Right(Space(t) & IM & "0", t)
+            IM = Strings.Right(Space(t) & IM & "0", t)
         ElseIf Mid(IM, t - 1, 1) = "." Then
-            IM = Right(Space(t) & IM & "00", t)
+            IM = Strings.Right(Space(t) & IM & "00", t)
         Else
-            IM = Right(Space(t) & IM & ".000", t)
+            IM = Strings.Right(Space(t) & IM & ".000", t)
         End If
     End Function
     Private Sub Combo3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo3.SelectedIndexChanged
@@ -209,44 +209,44 @@ Partial Friend Class duro71
         FileClose(1)
         ' The month names are compared padded to 11 characters. Text that matches no case leaves
         ' both dates unchanged.
-        Select Case Left(Combo3.Text, 11)
+        Select Case Strings.Left(Combo3.Text, 11)
             Case "ENERO      "
-                Combo1.Text = "0101" & Right(IM, 2)
-                Combo2.Text = "3101" & Right(IM, 2)
+                Combo1.Text = "0101" & Strings.Right(IM, 2)
+                Combo2.Text = "3101" & Strings.Right(IM, 2)
             Case "FEBRERO    "
-                Combo1.Text = "0102" & Right(IM, 2)
+                Combo1.Text = "0102" & Strings.Right(IM, 2)
                 ' This period always ends on the 29th, a date that FECHAS accepts.
-                Combo2.Text = "2902" & Right(IM, 2)
+                Combo2.Text = "2902" & Strings.Right(IM, 2)
             Case "MARZO      "
-                Combo1.Text = "0103" & Right(IM, 2)
-                Combo2.Text = "3103" & Right(IM, 2)
+                Combo1.Text = "0103" & Strings.Right(IM, 2)
+                Combo2.Text = "3103" & Strings.Right(IM, 2)
             Case "ABRIL      "
-                Combo1.Text = "0104" & Right(IM, 2)
-                Combo2.Text = "3004" & Right(IM, 2)
+                Combo1.Text = "0104" & Strings.Right(IM, 2)
+                Combo2.Text = "3004" & Strings.Right(IM, 2)
             Case "MAYO       "
-                Combo1.Text = "0105" & Right(IM, 2)
-                Combo2.Text = "3105" & Right(IM, 2)
+                Combo1.Text = "0105" & Strings.Right(IM, 2)
+                Combo2.Text = "3105" & Strings.Right(IM, 2)
             Case "JUNIO      "
-                Combo1.Text = "0106" & Right(IM, 2)
-                Combo2.Text = "3006" & Right(IM, 2)
+                Combo1.Text = "0106" & Strings.Right(IM, 2)
+                Combo2.Text = "3006" & Strings.Right(IM, 2)
             Case "JULIO      "
-                Combo1.Text = "0107" & Right(IM, 2)
-                Combo2.Text = "3107" & Right(IM, 2)
+                Combo1.Text = "0107" & Strings.Right(IM, 2)
+                Combo2.Text = "3107" & Strings.Right(IM, 2)
             Case "AGOSTO     "
-                Combo1.Text = "0108" & Right(IM, 2)
-                Combo2.Text = "3108" & Right(IM, 2)
+                Combo1.Text = "0108" & Strings.Right(IM, 2)
+                Combo2.Text = "3108" & Strings.Right(IM, 2)
             Case "SEPTIEMBRE "
-                Combo1.Text = "0109" & Right(IM, 2)
-                Combo2.Text = "3009" & Right(IM, 2)
+                Combo1.Text = "0109" & Strings.Right(IM, 2)
+                Combo2.Text = "3009" & Strings.Right(IM, 2)
             Case "OCTUBRE    "
-                Combo1.Text = "0110" & Right(IM, 2)
-                Combo2.Text = "3110" & Right(IM, 2)
+                Combo1.Text = "0110" & Strings.Right(IM, 2)
+                Combo2.Text = "3110" & Strings.Right(IM, 2)
             Case "NOVIEMBRE  "
-                Combo1.Text = "0111" & Right(IM, 2)
-                Combo2.Text = "3011" & Right(IM, 2)
+                Combo1.Text = "0111" & Strings.Right(IM, 2)
+                Combo2.Text = "3011" & Strings.Right(IM, 2)
             Case "DICIEMBRE  "
-                Combo1.Text = "0112" & Right(IM, 2)
-                Combo2.Text = "3112" & Right(IM, 2)
+                Combo1.Text = "0112" & Strings.Right(IM, 2)
+                Combo2.Text = "3112" & Strings.Right(IM, 2)
         End Select
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -255,7 +255,7 @@ Partial Friend Class duro71
         Dim prtDialog As New PrintDialog
         Dim prtPreviewDlg As New PrintPreviewDialog
         ' Text3 is stored as two digits, so "5" becomes "05".
-        IM2 = Right("00" & Text3.Text, 2)
+        IM2 = Strings.Right("00" & Text3.Text, 2)
         ' These RECORD files are written before imprimir and LEE run.
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 2)

@@ -179,7 +179,7 @@ Partial Friend Class duro71
 
         ' Dates are DDMMYY, so the last four characters are month and year. For example, "010324"
         ' and "310324" both give "0324".
-        If Right(Combo1.Text, 4) = Right(Combo2.Text, 4) Then
+        If Strings.Right(Combo1.Text, 4) = Strings.Right(Combo2.Text, 4) Then
         Else
             Dim decisionmes As String
             decisionmes = (MsgBox("¡¡ESTA MEZCLANDO VARIOS MESES. PARA TIMBRAR MENSUALMENTE LA FECHA INICIAL Y LA FINAL DEBEN TENER EL MISMO MES Y AÑO¡¡", MsgBoxStyle.OKCancel))
@@ -200,7 +200,7 @@ Partial Friend Class duro71
         'PARA REALIZAR EL TIMBRADOR MENSUAL Y CATORCENAL
 
         shhora = "00"
-        periodicidad = Left(shora + "  ", 2)
+        periodicidad = Strings.Left(shora + "  ", 2)
 
         FileOpen(1, CurDir() & "\RECORD2.TXT", OpenMode.Output)
         PrintLine(1, shhora)
@@ -215,7 +215,7 @@ Partial Friend Class duro71
         FileOpen(1, CurDir() & "\RECORD12.TXT", OpenMode.Output)
         ' Each DDMMYY date is written as YYMMDD, start date first. "010324" and "310324" give
         ' "240301240331".
-        PrintLine(1, Right(Combo1.Text, 2) + Mid(Combo1.Text, 3, 2) + Left(Combo1.Text, 2) + Right(Combo2.Text, 2) + Mid(Combo2.Text, 3, 2) + Left(Combo2.Text, 2))
+        PrintLine(1, Strings.Right(Combo1.Text, 2) + Mid(Combo1.Text, 3, 2) + Strings.Left(Combo1.Text, 2) + Strings.Right(Combo2.Text, 2) + Mid(Combo2.Text, 3, 2) + Strings.Left(Combo2.Text, 2))
         FileClose()
 
 
@@ -365,23 +365,23 @@ Partial Friend Class duro71
 
         ' Start dates are day 01 of each month, and end dates below use a fixed last day per
         ' month. Both take the year from the last two characters of FEDIA.
-        Combo1.Items.Add("0101" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0102" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0103" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0104" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0105" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0106" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0107" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0108" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0109" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0110" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0111" + Right(MESCAR1, 2))
-        Combo1.Items.Add("0112" + Right(MESCAR1, 2))
+        Combo1.Items.Add("0101" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0102" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0103" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0104" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0105" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0106" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0107" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0108" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0109" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0110" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0111" + Strings.Right(MESCAR1, 2))
+        Combo1.Items.Add("0112" + Strings.Right(MESCAR1, 2))
 
         For fechahoy = 0 To (Combo1.Items.Count - 1) Step 1
             ' DateString begins with MM, so one of the twelve months always matches and fechahoy
             ' stays within range.
-            If Mid(Combo1.Items(fechahoy), 3, 2) = Left(DateString, 2) Then
+            If Mid(Combo1.Items(fechahoy), 3, 2) = Strings.Left(DateString, 2) Then
                 Exit For
             End If
         Next
@@ -389,38 +389,38 @@ Partial Friend Class duro71
         'FIN DE FECHA HOY
 
 
-        Combo2.Items.Add("3101" + Right(MESCAR1, 2))
-        Combo2.Items.Add("2902" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3103" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3004" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3105" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3006" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3107" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3108" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3009" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3110" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3011" + Right(MESCAR1, 2))
-        Combo2.Items.Add("3112" + Right(MESCAR1, 2))
+        Combo2.Items.Add("3101" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("2902" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3103" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3004" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3105" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3006" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3107" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3108" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3009" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3110" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3011" + Strings.Right(MESCAR1, 2))
+        Combo2.Items.Add("3112" + Strings.Right(MESCAR1, 2))
         For fechahoy = 0 To (Combo2.Items.Count - 1) Step 1
-            If Mid(Combo2.Items(fechahoy), 3, 2) = Left(DateString, 2) Then
+            If Mid(Combo2.Items(fechahoy), 3, 2) = Strings.Left(DateString, 2) Then
                 Exit For
             End If
         Next
 
         Combo2.Text = Combo2.Items(fechahoy)
 
-        Combo3.Items.Add("ENERO      " + Right(MESCAR1, 2))
-        Combo3.Items.Add("FEBRERO    " + Right(MESCAR1, 2))
-        Combo3.Items.Add("MARZO      " + Right(MESCAR1, 2))
-        Combo3.Items.Add("ABRIL      " + Right(MESCAR1, 2))
-        Combo3.Items.Add("MAYO       " + Right(MESCAR1, 2))
-        Combo3.Items.Add("JUNIO      " + Right(MESCAR1, 2))
-        Combo3.Items.Add("JULIO      " + Right(MESCAR1, 2))
-        Combo3.Items.Add("AGOSTO     " + Right(MESCAR1, 2))
-        Combo3.Items.Add("SEPTIEMBRE " + Right(MESCAR1, 2))
-        Combo3.Items.Add("OCTUBRE    " + Right(MESCAR1, 2))
-        Combo3.Items.Add("NOVIEMBRE  " + Right(MESCAR1, 2))
-        Combo3.Items.Add("DICIEMBRE  " + Right(MESCAR1, 2))
+        Combo3.Items.Add("ENERO      " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("FEBRERO    " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("MARZO      " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("ABRIL      " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("MAYO       " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("JUNIO      " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("JULIO      " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("AGOSTO     " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("SEPTIEMBRE " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("OCTUBRE    " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("NOVIEMBRE  " + Strings.Right(MESCAR1, 2))
+        Combo3.Items.Add("DICIEMBRE  " + Strings.Right(MESCAR1, 2))
         ' fechahoy still holds the index found in the Combo2 loop, so the month name matches the
         ' selected dates.
         Combo3.Text = Combo3.Items(fechahoy)

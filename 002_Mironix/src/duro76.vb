@@ -2049,7 +2049,7 @@ Public Class duro76
 4120:
 		' Reads cfdi2.txt back. LOF / 108 is the number of records, and Renglon counts them from
 		' 1.
-		FileOpen(8, CurDir() & "\CFDI2.TXT", OpenMode.Random, , , 108)
+		FileOpen(8, CurDir() & "\cfdi2.txt", OpenMode.Random, , , 108)
 		Renglon = 1
 		y = 1
 2020:
