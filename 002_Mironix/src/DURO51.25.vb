@@ -456,7 +456,7 @@ bloque1:
         If Dir(La400.Text & "duro51" & pl & ".txt") <> "" Then
             GoTo bloque1
         End If
-        FileOpen(1, La400.Text & "duro51" & pl & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro51" & pl & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 bloque304:

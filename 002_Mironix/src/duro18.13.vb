@@ -280,18 +280,17 @@ Partial Public Class duro18
         FileOpen(1, CurDir() & "\VENCIMIENTO.BAT", OpenMode.Output)
         EXE2 = "openssl x509 -inform DER -in " & Replace(ArgumentoCmd(Trim(carpeta)), "%", "%%") + " -dates -noout > " & CurDir() & "\vencimiento.txt"
         PrintLine(1, EXE2)
-        EXE2 = "openssl x509 -inform DER -in " & Replace(ArgumentoCmd(Trim(carpeta)), "%", "%%") + " -subject -noout > " & CurDir() & "\rfc.txt"
+        EXE2 = "openssl x509 -inform DER -in " & Replace(ArgumentoCmd(Trim(carpeta)), "%", "%%") + " -subject -nameopt compat -noout > " & CurDir() & "\rfc.txt"
         PrintLine(1, EXE2)
         FileClose(1)
         ExeCmd = CurDir() & "\VENCIMIENTO.BAT"
         WindowState = 0
         T1 = ShellandWait(ExeCmd, WindowState)
         FileOpen(1, CurDir() & "\vencimiento.txt", OpenMode.Input)
-        Input(1, a1)
+        Input(1, a1) : Label17.Text = Mid(a1, 11, 24) : Input(1, a1)
         FileClose(1)
-        ' openssl prints "notBefore=" before the date. That label is 10 characters, so the date
-        ' starts at position 11.
-        Label17.Text = Mid(a1, 11, 24) & " AL " & Strings.Right(a1, 25)
+        ' openssl prints "notBefore=" (10 characters) before the start date, then "notAfter=" before the end date on the next line.
+        Label17.Text = Label17.Text & " AL " & Strings.Right(a1, 24)
         FileOpen(1, CurDir() & "\rfc.txt", OpenMode.Input)
         Input(1, b1)
         FileClose(1)

@@ -241,16 +241,16 @@ TI3 = ShellandWait(COMANDO, B1)
 FileOpen(1, CurDir() + "\" + "VENCIMIENTO.BAT", OpenMode.Output)
 LINEA2 = "openssl x509 -inform DER -in " + Trim(P4) + " -dates -noout > " + CurDir() + "\vencimiento.txt"
 PrintLine(1, LINEA2)
-LINEA2 = "openssl x509 -inform DER -in " + Trim(P4) + " -subject -noout > " + CurDir() + "\rfc.txt"
+LINEA2 = "openssl x509 -inform DER -in " + Trim(P4) + " -subject -nameopt compat -noout > " + CurDir() + "\rfc.txt"
 PrintLine(1, LINEA2)
 FileClose(1)
 COMANDO = CurDir() + "\" + "VENCIMIENTO.BAT"
 B1 = 0
 TI3 = ShellandWait(COMANDO, B1)
 FileOpen(1, CurDir() + "\" + "vencimiento.txt", OpenMode.Input)
-Input(1, VENCE)
+Input(1, VENCE) : Label17.Text = Mid(VENCE, 11, 24) : Input(1, VENCE)
 FileClose(1)
-Label17.Text = Mid(VENCE, 11, 24) + " AL " + Strings.Right(VENCE, 25)
+Label17.Text = Label17.Text + " AL " + Strings.Right(VENCE, 24)
 FileOpen(1, CurDir() + "\" + "rfc.txt", OpenMode.Input)
 Dim rfcs As String
 Input(1, rfcs)

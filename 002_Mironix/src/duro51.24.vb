@@ -217,7 +217,7 @@ Partial Public Class duro51
             ' deletes it before finishing.
             If Dir(La400.Text & "duro513" & guante & ".txt") <> "" Then GoTo 1
 
-            FileOpen(1, La400.Text & "duro513" & guante & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro513" & guante & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
 

@@ -54,7 +54,7 @@ Partial Public Class duro51
         ' Loops with no delay until no duro51 lock file exists.
         If pathsis <> "" Then GoTo 1
         ' This lock file is deleted only when the sort completes.
-        FileOpen(1, La400.Text & "duro51" & nomempr & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro51" & nomempr & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

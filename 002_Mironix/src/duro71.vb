@@ -173,7 +173,7 @@ Partial Friend Class duro71
         While Dir(La400.Text + "duro712" + peri + ".txt") <> ""
 
         End While
-        FileOpen(1, La400.Text + "duro712" + peri + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro712" + peri + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -255,7 +255,7 @@ Public Class duro76
 		' below and deleted at 7000. Windows file names ignore case, so the ".txt" check and the
 		' ".TXT" creation refer to the same file.
 		If Dir(La400.Text & "duro761" & prop & ".txt") <> "" Then GoTo 1
-		FileOpen(1, La400.Text & "duro761" & prop & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro761" & prop & ".txt", OpenMode.Output)
 		' The marker holds a single line; only its existence matters.
 		PrintLine(1, 1)
 		FileClose(1)
@@ -1278,7 +1278,7 @@ Public Class duro76
 		' Same wait as in Command1_Click, but on a separate duro762 marker, so the screen view and
 		' the PDF export do not wait on each other.
 		If Dir(La400.Text & "duro762" & prop & ".txt") <> "" Then GoTo 1
-		FileOpen(1, La400.Text & "duro762" & prop & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro762" & prop & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 
