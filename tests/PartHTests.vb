@@ -18,6 +18,65 @@ Public Class PartHTests
         Return prog
     End Function
 
+    ' A company "01" from the demo templates the program ships (PRCIA, PRCFCIA, PRMSTDEP, PRMSTNOM), with the
+    ' test certificate and key (made with Debian's openssl: SAT-like serial, key under password "12345678a"),
+    ' PAC 1 (Comercio Digital), a gmail sender (the SMTP stand-in answers for smtp.gmail.com), employee 0001's
+    ' address, and the settings the receipt forms read. duro51 reads the year's payroll NOMyy
+    ' through NOMAS01.TXT; RECORD2/3/12 are what duro71 hands on (department, index, period).
+    Private Shared Function Empresa(nombre As String, ParamArray movimientos() As String) As String
+        Dim prog = Programa(nombre)
+        For Each a In {"prueba.cer", "prueba.key"}
+            File.Copy(Path.Combine(Datos, a), prog & a)
+        Next
+        File.Copy(prog & "PRCIA.TXT", prog & "CIA01.TXT")
+        File.Copy(prog & "PRMSTDEP.TXT", prog & "MSTDEP01.TXT")
+        Dim mst = File.ReadAllText(prog & "PRMSTNOM.TXT", Latin).ToCharArray()
+        For i = 0 To mst.Length - 600 Step 600
+            Poner(mst, i + 157, "0800")
+        Next
+        Poner(mst, 437, "maria@gmail.com")
+        File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
+        Dim cf = File.ReadAllText(prog & "PRCFCIA.TXT", Latin).ToCharArray()
+        Poner(cf, 504, (prog & "prueba.key").PadRight(55)) : Poner(cf, 559, (prog & "prueba.cer").PadRight(55))
+        Poner(cf, 614, "12345678a".PadRight(35)) : Poner(cf, 649, "usuario@pac".PadRight(35)) : Poner(cf, 684, "clavepac".PadRight(25))
+        Poner(cf, 709, "secreto".PadRight(20)) : Poner(cf, 729, "recibos@gmail.com".PadRight(30))
+        File.WriteAllText(prog & "CFCIA01.TXT", New String(cf), Latin)
+        For Each r In {"TIMILI01", "RECIBO", "GRAEXE01", "FALTAS", "FALTAS1", "GENPRE01", "LETRAS"}
+            File.WriteAllText(prog & r & ".TXT", If(r = "TIMILI01", "1", "0") & vbCrLf)
+        Next
+        File.WriteAllText(prog & "INCDESP.TXT", """N""" & vbCrLf)
+        File.WriteAllText(prog & "FONTS.TXT", "8.4,8.9,8.9,6.9,9.9,9.3,9.3,0,9,9.9" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA01.TXT", """151226""" & vbCrLf)
+        File.WriteAllText(prog & "MIN126.TXT", "278.80" & vbCrLf)
+        File.WriteAllText(prog & "PERCEA01.TXT", New String(" "c, 72), Latin)
+        File.WriteAllText(prog & "PERCEB01.TXT", "Sueldo".PadRight(140), Latin)
+        File.WriteAllText(prog & "DEDUCA01.TXT", New String(" "c, 84), Latin)
+        File.WriteAllText(prog & "DEDUCB01.TXT", New String(" "c, 140), Latin)
+        File.WriteAllText(prog & "RECORD2.TXT", "00" & vbCrLf)
+        File.WriteAllText(prog & "RECORD3.TXT", """ 1""" & vbCrLf)
+        File.WriteAllText(prog & "RECORD12.TXT", "261201261231" & vbCrLf)
+        File.WriteAllText(prog & "NOM2601.TXT", String.Join("", movimientos), Latin)
+        File.WriteAllText(prog & "NOMAS01.TXT", String.Join("", movimientos), Latin)
+        Directory.CreateDirectory(prog & "RECCFD01")
+        Return prog
+    End Function
+
+    Private Shared ReadOnly Latin As Text.Encoding = Text.Encoding.GetEncoding(1252)
+
+    ' A payroll record of the year (NOMyy, the layout of the payroll in process): key, period, days, salary,
+    ' ISR (131), IMSS (144), department, start of employment (425), index.
+    Private Shared Function Movimiento(cve As String, ini As String, fin As String, sueldo As Double, isr As Double, imss As Double, dep As String) As String
+        Dim r = New String(" "c, 600).ToCharArray()
+        Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00")
+        Poner(r, 36, sueldo.ToString("0.00").PadLeft(11))
+        Poner(r, 131, isr.ToString("0.00").PadLeft(12)) : Poner(r, 144, imss.ToString("0.00").PadLeft(11)) : Poner(r, 191, dep) : Poner(r, 425, "150120") : Poner(r, 489, " 1") : Poner(r, 500, "1") : Poner(r, 600, "$")
+        Return New String(r)
+    End Function
+
+    Private Shared Sub Poner(r As Char(), col As Integer, s As String)
+        s.CopyTo(0, r, col - 1, s.Length)
+    End Sub
+
     Private Shared Function TextoPdf(pdf As String) As String
         Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim texto = p.StandardOutput.ReadToEnd()
@@ -41,5 +100,46 @@ Public Class PartHTests
         StringAssert.Contains("6F0C1C1E-2B55-4C5A-9D8E-0E1F2A3B4C5D", texto)
         StringAssert.Contains("3120.50", texto)
         StringAssert.Contains("/DCTDecode", File.ReadAllText(pdf, Text.Encoding.GetEncoding(1252)))
+    End Sub
+
+    ' Where the SMTP stand-in (stubs/smtp_prueba.py) keeps the messages it receives.
+    Const Buzon As String = "/tmp/correo-prueba"
+
+    Private Shared Function Correos() As String()
+        Return If(Directory.Exists(Buzon), Directory.GetFiles(Buzon, "*.eml"), {})
+    End Function
+
+    <Test>
+    Public Sub M35_TimbrarCfdiGuardaXmlYPdfConQrYLosEnvia()
+        Dim prog = Empresa("M35", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        Dim antes = Correos()
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        StringAssert.Contains("AL Dec", f.Label17.Text)
+        StringAssert.DoesNotContain(Strings.Left(f.Label17.Text, 24) & " AL " & Strings.Left(f.Label17.Text, 24), f.Label17.Text)
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        f.Close()
+        Dim xml = prog & "RECCFD01/0001_2026-12_1.xml"
+        Assert.That(File.Exists(xml), String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(xml)
+        Dim c = doc.DocumentElement
+        Assert.AreEqual("1889.65", c.GetAttribute("Total"))
+        Dim tfd = CType(c.GetElementsByTagName("tfd:TimbreFiscalDigital")(0), Xml.XmlElement)
+        Assert.AreEqual(36, tfd.GetAttribute("UUID").Length)
+        Assert.AreEqual(c.GetAttribute("Sello"), tfd.GetAttribute("SelloCFD"))
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.xml"))
+        Dim pdf = prog & "RECCFD01/0001_2026-12_1.pdf"
+        StringAssert.Contains(tfd.GetAttribute("UUID"), TextoPdf(pdf))
+        StringAssert.Contains("/DCTDecode", File.ReadAllText(pdf, Latin))
+        ' The next folio is kept, and the stamped records carry the mark that keeps a rerun from stamping them again.
+        StringAssert.StartsWith("3", File.ReadAllText(prog & "NUCFD01.TXT"))
+        Dim nom = File.ReadAllText(prog & "NOM2601.TXT", Latin)
+        Assert.AreEqual("TT", nom.Substring(498, 1) & nom.Substring(600 + 498, 1))
+        Dim nuevos = Correos().Except(antes).Select(Function(a) File.ReadAllText(a)).Where(Function(t) t.Contains("maria@gmail.com")).ToList()
+        Assert.AreEqual(1, nuevos.Count)
+        StringAssert.Contains("0001_2026-12_1.xml", nuevos(0))
+        StringAssert.Contains("0001_2026-12_1.pdf", nuevos(0))
     End Sub
 End Class

@@ -3106,7 +3106,9 @@ bloque203:
         sn = My.Computer.FileSystem.ReadAllText(CurDir() & "\cfdi.xml", System.Text.Encoding.UTF8)
         ' Only provider setting "1" from TIMILI is sent through timbrar1. Any other value shows a
         ' message and ends the run at bloque7500.
-        If ri = "1" Then
+        If timbrarCfdi Then
+            wh = TimbrarConPac(ri, Trim(jb), Trim(ja), sn)
+        ElseIf ri = "1" Then
             wh = timbrar1(Trim(jb), Trim(ja), sn, True)
         Else
             MsgBox("!! Prueba Timbrado NO esta habilitada para este PAC. Debe usar Timbrar CFDI.!!")
@@ -3149,6 +3151,7 @@ bloque203:
             List2.Items.Add("Comprobante validado Empleado no. " & Mid(vp, 1, 4))
             Label22.Text = wh(6)
             rl = rl + 1
+            If timbrarCfdi Then GuardarTimbre(vc, If(ri = "2" Or ri = "4", rh, wk), ri, np, im, io, pl, tb, sz, ta)
             io = io + 1
         Else
             List2.Items.Add("Error comprobante: " & wi & " Empleado no. " & Mid(vp, 1, 4))
