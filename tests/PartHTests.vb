@@ -142,4 +142,36 @@ Public Class PartHTests
         StringAssert.Contains("0001_2026-12_1.xml", nuevos(0))
         StringAssert.Contains("0001_2026-12_1.pdf", nuevos(0))
     End Sub
+    ' Stamps the two receipts of the payroll through Timbrar CFDI, then leaves duro51 open.
+    Private Shared Function Timbrados(nombre As String) As String
+        Dim prog = Empresa(nombre, Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        Assert.That(File.Exists(prog & "RECCFD01/0001_2026-12_1.xml"))
+        Return prog
+    End Function
+
+    Private Shared Sub Elegir(f As Mironix.duro51, empleado As String)
+        f.List1.SelectedIndex = f.List1.Items.Cast(Of String)().ToList().FindIndex(Function(i) i.EndsWith(empleado))
+    End Sub
+
+    <Test>
+    Public Sub M36_CancelacionEnProduccionGuardaAcuseYQuitaLaMarca()
+        Dim prog = Timbrados("M36")
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        Elegir(f, "0001")
+        Dialogos.Responder("Yes")
+        f.Command24.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Dim acuse = prog & "RECCFD01/0001_2026-12_1_CANCEL.xml"
+        Assert.That(File.Exists(acuse), lista)
+        Dim uuid = New Xml.XmlDocument()
+        uuid.Load(prog & "RECCFD01/0001_2026-12_1.xml")
+        StringAssert.Contains(CType(uuid.GetElementsByTagName("tfd:TimbreFiscalDigital")(0), Xml.XmlElement).GetAttribute("UUID"), File.ReadAllText(acuse))
+        Dim nom = File.ReadAllText(prog & "NOM2601.TXT", Latin)
+        Assert.AreEqual(" T", nom.Substring(498, 1) & nom.Substring(600 + 498, 1))
+    End Sub
 End Class
