@@ -174,4 +174,25 @@ Public Class PartHTests
         Dim nom = File.ReadAllText(prog & "NOM2601.TXT", Latin)
         Assert.AreEqual(" T", nom.Substring(498, 1) & nom.Substring(600 + 498, 1))
     End Sub
+    <Test>
+    Public Sub M37_ReenvioPorCorreoYReporteDeTimbrados()
+        Dim prog = Timbrados("M37")
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        Dim antes = Correos()
+        Elegir(f, "0001")
+        Dialogos.Responder("OK")
+        f.Command23.PerformClick()
+        Dim nuevos = Correos().Except(antes).Select(Function(a) File.ReadAllText(a)).Where(Function(t) t.Contains("maria@gmail.com")).ToList()
+        Assert.AreEqual(1, nuevos.Count, String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        StringAssert.Contains("0001_2026-12_1.pdf", nuevos(0))
+        File.Delete(prog & "RECCFD01/0002_2026-12_2.pdf")
+        f.List1.SelectedIndex = -1
+        Dialogos.Responder("OK")
+        f.Command25.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        StringAssert.Contains("1889.65", lista)
+        StringAssert.Contains("2189.3", lista)
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.pdf"), lista)
+    End Sub
 End Class
