@@ -200,7 +200,7 @@ Partial Friend Class duro71
         'PARA REALIZAR EL TIMBRADOR MENSUAL Y CATORCENAL
 
         shhora = "00"
-        periodicidad = Strings.Left(shora + "  ", 2)
+        periodicidad = Strings.Left(shhora + "  ", 2)
 
         FileOpen(1, CurDir() & "\RECORD2.TXT", OpenMode.Output)
         PrintLine(1, shhora)
