@@ -259,13 +259,13 @@ Partial Class duro13
         Me.TabPage1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Label31
+        'Label34
         '
-        Me.Label31.Location = New System.Drawing.Point(8, 12)
-        Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(145, 20)
-        Me.Label31.Text = "Apellido Paterno"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label31)
+        Me.Label34.Location = New System.Drawing.Point(8, 12)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(145, 20)
+        Me.Label34.Text = "Apellido Paterno"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label34)
         '
         'Text2
         '
@@ -276,13 +276,13 @@ Partial Class duro13
         Me.Text2.TabIndex = 0
         Me._SSTab1_TabPage0.Controls.Add(Me.Text2)
         '
-        'Label32
+        'Label35
         '
-        Me.Label32.Location = New System.Drawing.Point(308, 12)
-        Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(145, 20)
-        Me.Label32.Text = "Apellido Materno"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label32)
+        Me.Label35.Location = New System.Drawing.Point(308, 12)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(145, 20)
+        Me.Label35.Text = "Apellido Materno"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label35)
         '
         'Text72
         '
@@ -293,13 +293,13 @@ Partial Class duro13
         Me.Text72.TabIndex = 1
         Me._SSTab1_TabPage0.Controls.Add(Me.Text72)
         '
-        'Label33
+        'Label42
         '
-        Me.Label33.Location = New System.Drawing.Point(608, 12)
-        Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(145, 20)
-        Me.Label33.Text = "Nombre(s)"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label33)
+        Me.Label42.Location = New System.Drawing.Point(608, 12)
+        Me.Label42.Name = "Label42"
+        Me.Label42.Size = New System.Drawing.Size(145, 20)
+        Me.Label42.Text = "Nombre(s)"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label42)
         '
         'Text73
         '
@@ -310,13 +310,13 @@ Partial Class duro13
         Me.Text73.TabIndex = 2
         Me._SSTab1_TabPage0.Controls.Add(Me.Text73)
         '
-        'Label34
+        'Label55
         '
-        Me.Label34.Location = New System.Drawing.Point(8, 40)
-        Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(145, 20)
-        Me.Label34.Text = "CURP"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label34)
+        Me.Label55.Location = New System.Drawing.Point(8, 40)
+        Me.Label55.Name = "Label55"
+        Me.Label55.Size = New System.Drawing.Size(145, 20)
+        Me.Label55.Text = "CURP"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label55)
         '
         'Text21
         '
@@ -327,13 +327,13 @@ Partial Class duro13
         Me.Text21.TabIndex = 3
         Me._SSTab1_TabPage0.Controls.Add(Me.Text21)
         '
-        'Label35
+        'Label56
         '
-        Me.Label35.Location = New System.Drawing.Point(308, 40)
-        Me.Label35.Name = "Label35"
-        Me.Label35.Size = New System.Drawing.Size(145, 20)
-        Me.Label35.Text = "R.F.C."
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label35)
+        Me.Label56.Location = New System.Drawing.Point(308, 40)
+        Me.Label56.Name = "Label56"
+        Me.Label56.Size = New System.Drawing.Size(145, 20)
+        Me.Label56.Text = "R.F.C."
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label56)
         '
         'Text3
         '
@@ -344,13 +344,13 @@ Partial Class duro13
         Me.Text3.TabIndex = 4
         Me._SSTab1_TabPage0.Controls.Add(Me.Text3)
         '
-        'Label42
+        'Label50
         '
-        Me.Label42.Location = New System.Drawing.Point(608, 40)
-        Me.Label42.Name = "Label42"
-        Me.Label42.Size = New System.Drawing.Size(145, 20)
-        Me.Label42.Text = "Numero de Seguro Social"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label42)
+        Me.Label50.Location = New System.Drawing.Point(608, 40)
+        Me.Label50.Name = "Label50"
+        Me.Label50.Size = New System.Drawing.Size(145, 20)
+        Me.Label50.Text = "Numero de Seguro Social"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label50)
         '
         'Text4
         '
@@ -361,13 +361,13 @@ Partial Class duro13
         Me.Text4.TabIndex = 5
         Me._SSTab1_TabPage0.Controls.Add(Me.Text4)
         '
-        'Label55
+        'Label20
         '
-        Me.Label55.Location = New System.Drawing.Point(8, 68)
-        Me.Label55.Name = "Label55"
-        Me.Label55.Size = New System.Drawing.Size(145, 20)
-        Me.Label55.Text = "Domicilio"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label55)
+        Me.Label20.Location = New System.Drawing.Point(8, 68)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(145, 20)
+        Me.Label20.Text = "Domicilio"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label20)
         '
         'Text6
         '
@@ -378,13 +378,13 @@ Partial Class duro13
         Me.Text6.TabIndex = 6
         Me._SSTab1_TabPage0.Controls.Add(Me.Text6)
         '
-        'Label56
+        'Label29
         '
-        Me.Label56.Location = New System.Drawing.Point(308, 68)
-        Me.Label56.Name = "Label56"
-        Me.Label56.Size = New System.Drawing.Size(145, 20)
-        Me.Label56.Text = "Numero de Cuenta"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label56)
+        Me.Label29.Location = New System.Drawing.Point(308, 68)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(145, 20)
+        Me.Label29.Text = "Numero de Cuenta"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label29)
         '
         'Text25
         '
@@ -395,13 +395,13 @@ Partial Class duro13
         Me.Text25.TabIndex = 7
         Me._SSTab1_TabPage0.Controls.Add(Me.Text25)
         '
-        'Label50
+        'Label30
         '
-        Me.Label50.Location = New System.Drawing.Point(608, 68)
-        Me.Label50.Name = "Label50"
-        Me.Label50.Size = New System.Drawing.Size(145, 20)
-        Me.Label50.Text = "Cuenta (cont.)"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label50)
+        Me.Label30.Location = New System.Drawing.Point(608, 68)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(145, 20)
+        Me.Label30.Text = "Cuenta (cont.)"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label30)
         '
         'Text15
         '
@@ -412,13 +412,13 @@ Partial Class duro13
         Me.Text15.TabIndex = 8
         Me._SSTab1_TabPage0.Controls.Add(Me.Text15)
         '
-        'Label20
+        'Label4
         '
-        Me.Label20.Location = New System.Drawing.Point(8, 96)
-        Me.Label20.Name = "Label20"
-        Me.Label20.Size = New System.Drawing.Size(145, 20)
-        Me.Label20.Text = "Numero de Banco"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label20)
+        Me.Label4.Location = New System.Drawing.Point(8, 96)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(145, 20)
+        Me.Label4.Text = "Numero de Banco"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label4)
         '
         'Text60
         '
@@ -429,14 +429,6 @@ Partial Class duro13
         Me.Text60.TabIndex = 9
         Me._SSTab1_TabPage0.Controls.Add(Me.Text60)
         '
-        'Label29
-        '
-        Me.Label29.Location = New System.Drawing.Point(308, 96)
-        Me.Label29.Name = "Label29"
-        Me.Label29.Size = New System.Drawing.Size(145, 20)
-        Me.Label29.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label29)
-        '
         'Combo1
         '
         Me.Combo1.Location = New System.Drawing.Point(458, 94)
@@ -446,13 +438,13 @@ Partial Class duro13
         Me.Combo1.TabIndex = 10
         Me._SSTab1_TabPage0.Controls.Add(Me.Combo1)
         '
-        'Label30
+        'Label5
         '
-        Me.Label30.Location = New System.Drawing.Point(608, 96)
-        Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(145, 20)
-        Me.Label30.Text = "Correo Electronico"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label30)
+        Me.Label5.Location = New System.Drawing.Point(608, 96)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(145, 20)
+        Me.Label5.Text = "Correo Electronico"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label5)
         '
         'Text64
         '
@@ -463,13 +455,13 @@ Partial Class duro13
         Me.Text64.TabIndex = 11
         Me._SSTab1_TabPage0.Controls.Add(Me.Text64)
         '
-        'Label4
+        'Label7
         '
-        Me.Label4.Location = New System.Drawing.Point(8, 124)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(145, 20)
-        Me.Label4.Text = "Salario Diario"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label4)
+        Me.Label7.Location = New System.Drawing.Point(8, 124)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(145, 20)
+        Me.Label7.Text = "Salario Diario"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label7)
         '
         'Text7
         '
@@ -480,13 +472,13 @@ Partial Class duro13
         Me.Text7.TabIndex = 12
         Me._SSTab1_TabPage0.Controls.Add(Me.Text7)
         '
-        'Label5
+        'Label19
         '
-        Me.Label5.Location = New System.Drawing.Point(308, 124)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(145, 20)
-        Me.Label5.Text = "Fecha de Ingreso"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label5)
+        Me.Label19.Location = New System.Drawing.Point(308, 124)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(145, 20)
+        Me.Label19.Text = "Fecha de Ingreso"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label19)
         '
         'Text8
         '
@@ -497,13 +489,13 @@ Partial Class duro13
         Me.Text8.TabIndex = 13
         Me._SSTab1_TabPage0.Controls.Add(Me.Text8)
         '
-        'Label7
+        'Label23
         '
-        Me.Label7.Location = New System.Drawing.Point(608, 124)
-        Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(145, 20)
-        Me.Label7.Text = "Salario Base"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label7)
+        Me.Label23.Location = New System.Drawing.Point(608, 124)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(145, 20)
+        Me.Label23.Text = "Salario Base"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label23)
         '
         'Text70
         '
@@ -514,13 +506,13 @@ Partial Class duro13
         Me.Text70.TabIndex = 14
         Me._SSTab1_TabPage0.Controls.Add(Me.Text70)
         '
-        'Label19
+        'Label25
         '
-        Me.Label19.Location = New System.Drawing.Point(8, 152)
-        Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(145, 20)
-        Me.Label19.Text = "Salario Diario Integrado (F1)"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label19)
+        Me.Label25.Location = New System.Drawing.Point(8, 152)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(145, 20)
+        Me.Label25.Text = "Salario Diario Integrado (F1)"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label25)
         '
         'Text11
         '
@@ -531,13 +523,13 @@ Partial Class duro13
         Me.Text11.TabIndex = 15
         Me._SSTab1_TabPage0.Controls.Add(Me.Text11)
         '
-        'Label23
+        'Label24
         '
-        Me.Label23.Location = New System.Drawing.Point(308, 152)
-        Me.Label23.Name = "Label23"
-        Me.Label23.Size = New System.Drawing.Size(145, 20)
-        Me.Label23.Text = "Tipo de Salario"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label23)
+        Me.Label24.Location = New System.Drawing.Point(308, 152)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(145, 20)
+        Me.Label24.Text = "Tipo de Salario"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label24)
         '
         'Text14
         '
@@ -548,13 +540,13 @@ Partial Class duro13
         Me.Text14.TabIndex = 16
         Me._SSTab1_TabPage0.Controls.Add(Me.Text14)
         '
-        'Label25
+        'Label18
         '
-        Me.Label25.Location = New System.Drawing.Point(608, 152)
-        Me.Label25.Name = "Label25"
-        Me.Label25.Size = New System.Drawing.Size(145, 20)
-        Me.Label25.Text = "Departamento"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label25)
+        Me.Label18.Location = New System.Drawing.Point(608, 152)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(145, 20)
+        Me.Label18.Text = "Departamento"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label18)
         '
         'Text48
         '
@@ -564,14 +556,6 @@ Partial Class duro13
         Me.Text48.Text = ""
         Me.Text48.TabIndex = 17
         Me._SSTab1_TabPage0.Controls.Add(Me.Text48)
-        '
-        'Label24
-        '
-        Me.Label24.Location = New System.Drawing.Point(8, 180)
-        Me.Label24.Name = "Label24"
-        Me.Label24.Size = New System.Drawing.Size(145, 20)
-        Me.Label24.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label24)
         '
         'Combo6
         '
@@ -590,13 +574,13 @@ Partial Class duro13
         Me.Label43.Text = ""
         Me._SSTab1_TabPage0.Controls.Add(Me.Label43)
         '
-        'Label18
+        'Label17
         '
-        Me.Label18.Location = New System.Drawing.Point(608, 180)
-        Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(145, 20)
-        Me.Label18.Text = "Tipo de Regimen"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label18)
+        Me.Label17.Location = New System.Drawing.Point(608, 180)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(145, 20)
+        Me.Label17.Text = "Tipo de Regimen"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label17)
         '
         'Text47
         '
@@ -606,14 +590,6 @@ Partial Class duro13
         Me.Text47.Text = ""
         Me.Text47.TabIndex = 19
         Me._SSTab1_TabPage0.Controls.Add(Me.Text47)
-        '
-        'Label17
-        '
-        Me.Label17.Location = New System.Drawing.Point(8, 208)
-        Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(145, 20)
-        Me.Label17.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label17)
         '
         'Combo2
         '
@@ -641,14 +617,6 @@ Partial Class duro13
         Me.Text57.TabIndex = 21
         Me._SSTab1_TabPage0.Controls.Add(Me.Text57)
         '
-        'Label13
-        '
-        Me.Label13.Location = New System.Drawing.Point(608, 208)
-        Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(145, 20)
-        Me.Label13.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label13)
-        '
         'Combo3
         '
         Me.Combo3.Location = New System.Drawing.Point(758, 206)
@@ -658,13 +626,13 @@ Partial Class duro13
         Me.Combo3.TabIndex = 22
         Me._SSTab1_TabPage0.Controls.Add(Me.Combo3)
         '
-        'Label28
+        'Label13
         '
-        Me.Label28.Location = New System.Drawing.Point(8, 236)
-        Me.Label28.Name = "Label28"
-        Me.Label28.Size = New System.Drawing.Size(145, 20)
-        Me.Label28.Text = "Tipo de Jornada"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label28)
+        Me.Label13.Location = New System.Drawing.Point(8, 236)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(145, 20)
+        Me.Label13.Text = "Tipo de Jornada"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label13)
         '
         'Text58
         '
@@ -675,14 +643,6 @@ Partial Class duro13
         Me.Text58.TabIndex = 23
         Me._SSTab1_TabPage0.Controls.Add(Me.Text58)
         '
-        'Label27
-        '
-        Me.Label27.Location = New System.Drawing.Point(308, 236)
-        Me.Label27.Name = "Label27"
-        Me.Label27.Size = New System.Drawing.Size(145, 20)
-        Me.Label27.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label27)
-        '
         'Combo4
         '
         Me.Combo4.Location = New System.Drawing.Point(458, 234)
@@ -692,13 +652,13 @@ Partial Class duro13
         Me.Combo4.TabIndex = 24
         Me._SSTab1_TabPage0.Controls.Add(Me.Combo4)
         '
-        'Label10
+        'Label28
         '
-        Me.Label10.Location = New System.Drawing.Point(608, 236)
-        Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(145, 20)
-        Me.Label10.Text = "Riesgo del Puesto"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label10)
+        Me.Label28.Location = New System.Drawing.Point(608, 236)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(145, 20)
+        Me.Label28.Text = "Riesgo del Puesto"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label28)
         '
         'Text59
         '
@@ -709,14 +669,6 @@ Partial Class duro13
         Me.Text59.TabIndex = 25
         Me._SSTab1_TabPage0.Controls.Add(Me.Text59)
         '
-        'Label11
-        '
-        Me.Label11.Location = New System.Drawing.Point(8, 264)
-        Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(145, 20)
-        Me.Label11.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label11)
-        '
         'Combo5
         '
         Me.Combo5.Location = New System.Drawing.Point(158, 262)
@@ -726,13 +678,13 @@ Partial Class duro13
         Me.Combo5.TabIndex = 26
         Me._SSTab1_TabPage0.Controls.Add(Me.Combo5)
         '
-        'Label6
+        'Label27
         '
-        Me.Label6.Location = New System.Drawing.Point(308, 264)
-        Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(145, 20)
-        Me.Label6.Text = "Entidad"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label6)
+        Me.Label27.Location = New System.Drawing.Point(308, 264)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(145, 20)
+        Me.Label27.Text = "Entidad"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label27)
         '
         'TextBox1
         '
@@ -743,13 +695,13 @@ Partial Class duro13
         Me.TextBox1.TabIndex = 27
         Me._SSTab1_TabPage0.Controls.Add(Me.TextBox1)
         '
-        'Label8
+        'Label10
         '
-        Me.Label8.Location = New System.Drawing.Point(608, 264)
-        Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(145, 20)
-        Me.Label8.Text = "Codigo Postal"
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label8)
+        Me.Label10.Location = New System.Drawing.Point(608, 264)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(145, 20)
+        Me.Label10.Text = "Codigo Postal"
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label10)
         '
         'Text71
         '
@@ -760,13 +712,13 @@ Partial Class duro13
         Me.Text71.TabIndex = 28
         Me._SSTab1_TabPage0.Controls.Add(Me.Text71)
         '
-        'Label22
+        'Label11
         '
-        Me.Label22.Location = New System.Drawing.Point(8, 292)
-        Me.Label22.Name = "Label22"
-        Me.Label22.Size = New System.Drawing.Size(145, 20)
-        Me.Label22.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label22)
+        Me.Label11.Location = New System.Drawing.Point(8, 292)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(145, 20)
+        Me.Label11.Text = ""
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label11)
         '
         'Text74
         '
@@ -777,13 +729,13 @@ Partial Class duro13
         Me.Text74.TabIndex = 29
         Me._SSTab1_TabPage0.Controls.Add(Me.Text74)
         '
-        'Label26
+        'Label6
         '
-        Me.Label26.Location = New System.Drawing.Point(308, 292)
-        Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(145, 20)
-        Me.Label26.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label26)
+        Me.Label6.Location = New System.Drawing.Point(308, 292)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(145, 20)
+        Me.Label6.Text = ""
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label6)
         '
         'Text61
         '
@@ -794,13 +746,13 @@ Partial Class duro13
         Me.Text61.TabIndex = 30
         Me._SSTab1_TabPage0.Controls.Add(Me.Text61)
         '
-        'Label54
+        'Label8
         '
-        Me.Label54.Location = New System.Drawing.Point(608, 292)
-        Me.Label54.Name = "Label54"
-        Me.Label54.Size = New System.Drawing.Size(145, 20)
-        Me.Label54.Text = ""
-        Me._SSTab1_TabPage0.Controls.Add(Me.Label54)
+        Me.Label8.Location = New System.Drawing.Point(608, 292)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(145, 20)
+        Me.Label8.Text = ""
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label8)
         '
         'Text62
         '
@@ -811,13 +763,13 @@ Partial Class duro13
         Me.Text62.TabIndex = 31
         Me._SSTab1_TabPage0.Controls.Add(Me.Text62)
         '
-        'Label9
+        'Label22
         '
-        Me.Label9.Location = New System.Drawing.Point(8, 12)
-        Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(145, 20)
-        Me.Label9.Text = "Estatus (A/I)"
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label9)
+        Me.Label22.Location = New System.Drawing.Point(8, 12)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(145, 20)
+        Me.Label22.Text = "Estatus (A/I)"
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label22)
         '
         'Text23
         '
@@ -828,13 +780,13 @@ Partial Class duro13
         Me.Text23.TabIndex = 32
         Me._SSTab1_TabPage1.Controls.Add(Me.Text23)
         '
-        'Label12
+        'Label26
         '
-        Me.Label12.Location = New System.Drawing.Point(308, 12)
-        Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(145, 20)
-        Me.Label12.Text = "Fecha de Baja"
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label12)
+        Me.Label26.Location = New System.Drawing.Point(308, 12)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(145, 20)
+        Me.Label26.Text = "Fecha de Baja"
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label26)
         '
         'Text24
         '
@@ -845,13 +797,13 @@ Partial Class duro13
         Me.Text24.TabIndex = 33
         Me._SSTab1_TabPage1.Controls.Add(Me.Text24)
         '
-        'Label15
+        'Label54
         '
-        Me.Label15.Location = New System.Drawing.Point(608, 12)
-        Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(145, 20)
-        Me.Label15.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label15)
+        Me.Label54.Location = New System.Drawing.Point(608, 12)
+        Me.Label54.Name = "Label54"
+        Me.Label54.Size = New System.Drawing.Size(145, 20)
+        Me.Label54.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label54)
         '
         'Text12
         '
@@ -862,13 +814,13 @@ Partial Class duro13
         Me.Text12.TabIndex = 34
         Me._SSTab1_TabPage1.Controls.Add(Me.Text12)
         '
-        'Label49
+        'Label9
         '
-        Me.Label49.Location = New System.Drawing.Point(8, 40)
-        Me.Label49.Name = "Label49"
-        Me.Label49.Size = New System.Drawing.Size(145, 20)
-        Me.Label49.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label49)
+        Me.Label9.Location = New System.Drawing.Point(8, 40)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(145, 20)
+        Me.Label9.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label9)
         '
         'Text13
         '
@@ -879,13 +831,13 @@ Partial Class duro13
         Me.Text13.TabIndex = 35
         Me._SSTab1_TabPage1.Controls.Add(Me.Text13)
         '
-        'Label59
+        'Label12
         '
-        Me.Label59.Location = New System.Drawing.Point(308, 40)
-        Me.Label59.Name = "Label59"
-        Me.Label59.Size = New System.Drawing.Size(145, 20)
-        Me.Label59.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label59)
+        Me.Label12.Location = New System.Drawing.Point(308, 40)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(145, 20)
+        Me.Label12.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label12)
         '
         'Text16
         '
@@ -896,13 +848,13 @@ Partial Class duro13
         Me.Text16.TabIndex = 36
         Me._SSTab1_TabPage1.Controls.Add(Me.Text16)
         '
-        'Label60
+        'Label15
         '
-        Me.Label60.Location = New System.Drawing.Point(608, 40)
-        Me.Label60.Name = "Label60"
-        Me.Label60.Size = New System.Drawing.Size(145, 20)
-        Me.Label60.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label60)
+        Me.Label15.Location = New System.Drawing.Point(608, 40)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(145, 20)
+        Me.Label15.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label15)
         '
         'Text17
         '
@@ -913,13 +865,13 @@ Partial Class duro13
         Me.Text17.TabIndex = 37
         Me._SSTab1_TabPage1.Controls.Add(Me.Text17)
         '
-        'Label61
+        'Label49
         '
-        Me.Label61.Location = New System.Drawing.Point(8, 68)
-        Me.Label61.Name = "Label61"
-        Me.Label61.Size = New System.Drawing.Size(145, 20)
-        Me.Label61.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label61)
+        Me.Label49.Location = New System.Drawing.Point(8, 68)
+        Me.Label49.Name = "Label49"
+        Me.Label49.Size = New System.Drawing.Size(145, 20)
+        Me.Label49.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label49)
         '
         'Text20
         '
@@ -930,13 +882,13 @@ Partial Class duro13
         Me.Text20.TabIndex = 38
         Me._SSTab1_TabPage1.Controls.Add(Me.Text20)
         '
-        'Label62
+        'Label59
         '
-        Me.Label62.Location = New System.Drawing.Point(308, 68)
-        Me.Label62.Name = "Label62"
-        Me.Label62.Size = New System.Drawing.Size(145, 20)
-        Me.Label62.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label62)
+        Me.Label59.Location = New System.Drawing.Point(308, 68)
+        Me.Label59.Name = "Label59"
+        Me.Label59.Size = New System.Drawing.Size(145, 20)
+        Me.Label59.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label59)
         '
         'Text28
         '
@@ -947,13 +899,13 @@ Partial Class duro13
         Me.Text28.TabIndex = 39
         Me._SSTab1_TabPage1.Controls.Add(Me.Text28)
         '
-        'Label63
+        'Label60
         '
-        Me.Label63.Location = New System.Drawing.Point(608, 68)
-        Me.Label63.Name = "Label63"
-        Me.Label63.Size = New System.Drawing.Size(145, 20)
-        Me.Label63.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label63)
+        Me.Label60.Location = New System.Drawing.Point(608, 68)
+        Me.Label60.Name = "Label60"
+        Me.Label60.Size = New System.Drawing.Size(145, 20)
+        Me.Label60.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label60)
         '
         'Text26
         '
@@ -964,13 +916,13 @@ Partial Class duro13
         Me.Text26.TabIndex = 40
         Me._SSTab1_TabPage1.Controls.Add(Me.Text26)
         '
-        'Label64
+        'Label61
         '
-        Me.Label64.Location = New System.Drawing.Point(8, 96)
-        Me.Label64.Name = "Label64"
-        Me.Label64.Size = New System.Drawing.Size(145, 20)
-        Me.Label64.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label64)
+        Me.Label61.Location = New System.Drawing.Point(8, 96)
+        Me.Label61.Name = "Label61"
+        Me.Label61.Size = New System.Drawing.Size(145, 20)
+        Me.Label61.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label61)
         '
         'Text27
         '
@@ -981,13 +933,13 @@ Partial Class duro13
         Me.Text27.TabIndex = 41
         Me._SSTab1_TabPage1.Controls.Add(Me.Text27)
         '
-        'Label65
+        'Label62
         '
-        Me.Label65.Location = New System.Drawing.Point(308, 96)
-        Me.Label65.Name = "Label65"
-        Me.Label65.Size = New System.Drawing.Size(145, 20)
-        Me.Label65.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label65)
+        Me.Label62.Location = New System.Drawing.Point(308, 96)
+        Me.Label62.Name = "Label62"
+        Me.Label62.Size = New System.Drawing.Size(145, 20)
+        Me.Label62.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label62)
         '
         'Text9
         '
@@ -998,13 +950,13 @@ Partial Class duro13
         Me.Text9.TabIndex = 42
         Me._SSTab1_TabPage1.Controls.Add(Me.Text9)
         '
-        'Label66
+        'Label63
         '
-        Me.Label66.Location = New System.Drawing.Point(608, 96)
-        Me.Label66.Name = "Label66"
-        Me.Label66.Size = New System.Drawing.Size(145, 20)
-        Me.Label66.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label66)
+        Me.Label63.Location = New System.Drawing.Point(608, 96)
+        Me.Label63.Name = "Label63"
+        Me.Label63.Size = New System.Drawing.Size(145, 20)
+        Me.Label63.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label63)
         '
         'Text10
         '
@@ -1015,13 +967,13 @@ Partial Class duro13
         Me.Text10.TabIndex = 43
         Me._SSTab1_TabPage1.Controls.Add(Me.Text10)
         '
-        'Label70
+        'Label64
         '
-        Me.Label70.Location = New System.Drawing.Point(8, 124)
-        Me.Label70.Name = "Label70"
-        Me.Label70.Size = New System.Drawing.Size(145, 20)
-        Me.Label70.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label70)
+        Me.Label64.Location = New System.Drawing.Point(8, 124)
+        Me.Label64.Name = "Label64"
+        Me.Label64.Size = New System.Drawing.Size(145, 20)
+        Me.Label64.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label64)
         '
         'Text53
         '
@@ -1032,13 +984,13 @@ Partial Class duro13
         Me.Text53.TabIndex = 44
         Me._SSTab1_TabPage1.Controls.Add(Me.Text53)
         '
-        'Label67
+        'Label65
         '
-        Me.Label67.Location = New System.Drawing.Point(308, 124)
-        Me.Label67.Name = "Label67"
-        Me.Label67.Size = New System.Drawing.Size(145, 20)
-        Me.Label67.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label67)
+        Me.Label65.Location = New System.Drawing.Point(308, 124)
+        Me.Label65.Name = "Label65"
+        Me.Label65.Size = New System.Drawing.Size(145, 20)
+        Me.Label65.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label65)
         '
         'Text54
         '
@@ -1049,13 +1001,13 @@ Partial Class duro13
         Me.Text54.TabIndex = 45
         Me._SSTab1_TabPage1.Controls.Add(Me.Text54)
         '
-        'Label68
+        'Label66
         '
-        Me.Label68.Location = New System.Drawing.Point(608, 124)
-        Me.Label68.Name = "Label68"
-        Me.Label68.Size = New System.Drawing.Size(145, 20)
-        Me.Label68.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label68)
+        Me.Label66.Location = New System.Drawing.Point(608, 124)
+        Me.Label66.Name = "Label66"
+        Me.Label66.Size = New System.Drawing.Size(145, 20)
+        Me.Label66.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label66)
         '
         'Text55
         '
@@ -1066,13 +1018,13 @@ Partial Class duro13
         Me.Text55.TabIndex = 46
         Me._SSTab1_TabPage1.Controls.Add(Me.Text55)
         '
-        'Label69
+        'Label70
         '
-        Me.Label69.Location = New System.Drawing.Point(8, 152)
-        Me.Label69.Name = "Label69"
-        Me.Label69.Size = New System.Drawing.Size(145, 20)
-        Me.Label69.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label69)
+        Me.Label70.Location = New System.Drawing.Point(8, 152)
+        Me.Label70.Name = "Label70"
+        Me.Label70.Size = New System.Drawing.Size(145, 20)
+        Me.Label70.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label70)
         '
         'Text5
         '
@@ -1083,13 +1035,13 @@ Partial Class duro13
         Me.Text5.TabIndex = 47
         Me._SSTab1_TabPage1.Controls.Add(Me.Text5)
         '
-        'Label71
+        'Label67
         '
-        Me.Label71.Location = New System.Drawing.Point(308, 152)
-        Me.Label71.Name = "Label71"
-        Me.Label71.Size = New System.Drawing.Size(145, 20)
-        Me.Label71.Text = ""
-        Me._SSTab1_TabPage1.Controls.Add(Me.Label71)
+        Me.Label67.Location = New System.Drawing.Point(308, 152)
+        Me.Label67.Name = "Label67"
+        Me.Label67.Size = New System.Drawing.Size(145, 20)
+        Me.Label67.Text = ""
+        Me._SSTab1_TabPage1.Controls.Add(Me.Label67)
         '
         'Text63
         '
@@ -1116,13 +1068,13 @@ Partial Class duro13
         Me.Label58.Text = ""
         Me._SSTab1_TabPage1.Controls.Add(Me.Label58)
         '
-        'Label72
+        'Label68
         '
-        Me.Label72.Location = New System.Drawing.Point(8, 12)
-        Me.Label72.Name = "Label72"
-        Me.Label72.Size = New System.Drawing.Size(145, 20)
-        Me.Label72.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label72)
+        Me.Label68.Location = New System.Drawing.Point(8, 12)
+        Me.Label68.Name = "Label68"
+        Me.Label68.Size = New System.Drawing.Size(145, 20)
+        Me.Label68.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label68)
         '
         'Text31
         '
@@ -1133,13 +1085,13 @@ Partial Class duro13
         Me.Text31.TabIndex = 49
         Me._SSTab1_TabPage2.Controls.Add(Me.Text31)
         '
-        'Label73
+        'Label69
         '
-        Me.Label73.Location = New System.Drawing.Point(308, 12)
-        Me.Label73.Name = "Label73"
-        Me.Label73.Size = New System.Drawing.Size(145, 20)
-        Me.Label73.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label73)
+        Me.Label69.Location = New System.Drawing.Point(308, 12)
+        Me.Label69.Name = "Label69"
+        Me.Label69.Size = New System.Drawing.Size(145, 20)
+        Me.Label69.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label69)
         '
         'Text32
         '
@@ -1150,13 +1102,13 @@ Partial Class duro13
         Me.Text32.TabIndex = 50
         Me._SSTab1_TabPage2.Controls.Add(Me.Text32)
         '
-        'Label75
+        'Label71
         '
-        Me.Label75.Location = New System.Drawing.Point(608, 12)
-        Me.Label75.Name = "Label75"
-        Me.Label75.Size = New System.Drawing.Size(145, 20)
-        Me.Label75.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label75)
+        Me.Label71.Location = New System.Drawing.Point(608, 12)
+        Me.Label71.Name = "Label71"
+        Me.Label71.Size = New System.Drawing.Size(145, 20)
+        Me.Label71.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label71)
         '
         'Text33
         '
@@ -1167,13 +1119,13 @@ Partial Class duro13
         Me.Text33.TabIndex = 51
         Me._SSTab1_TabPage2.Controls.Add(Me.Text33)
         '
-        'Label74
+        'Label72
         '
-        Me.Label74.Location = New System.Drawing.Point(8, 40)
-        Me.Label74.Name = "Label74"
-        Me.Label74.Size = New System.Drawing.Size(145, 20)
-        Me.Label74.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label74)
+        Me.Label72.Location = New System.Drawing.Point(8, 40)
+        Me.Label72.Name = "Label72"
+        Me.Label72.Size = New System.Drawing.Size(145, 20)
+        Me.Label72.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label72)
         '
         'Text34
         '
@@ -1184,13 +1136,13 @@ Partial Class duro13
         Me.Text34.TabIndex = 52
         Me._SSTab1_TabPage2.Controls.Add(Me.Text34)
         '
-        'Label76
+        'Label73
         '
-        Me.Label76.Location = New System.Drawing.Point(308, 40)
-        Me.Label76.Name = "Label76"
-        Me.Label76.Size = New System.Drawing.Size(145, 20)
-        Me.Label76.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label76)
+        Me.Label73.Location = New System.Drawing.Point(308, 40)
+        Me.Label73.Name = "Label73"
+        Me.Label73.Size = New System.Drawing.Size(145, 20)
+        Me.Label73.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label73)
         '
         'Text35
         '
@@ -1209,13 +1161,13 @@ Partial Class duro13
         Me.Label36.Text = ""
         Me._SSTab1_TabPage2.Controls.Add(Me.Label36)
         '
-        'Label77
+        'Label75
         '
-        Me.Label77.Location = New System.Drawing.Point(8, 68)
-        Me.Label77.Name = "Label77"
-        Me.Label77.Size = New System.Drawing.Size(145, 20)
-        Me.Label77.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label77)
+        Me.Label75.Location = New System.Drawing.Point(8, 68)
+        Me.Label75.Name = "Label75"
+        Me.Label75.Size = New System.Drawing.Size(145, 20)
+        Me.Label75.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label75)
         '
         'Text36
         '
@@ -1234,13 +1186,13 @@ Partial Class duro13
         Me.Label37.Text = ""
         Me._SSTab1_TabPage2.Controls.Add(Me.Label37)
         '
-        'Label78
+        'Label74
         '
-        Me.Label78.Location = New System.Drawing.Point(608, 68)
-        Me.Label78.Name = "Label78"
-        Me.Label78.Size = New System.Drawing.Size(145, 20)
-        Me.Label78.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label78)
+        Me.Label74.Location = New System.Drawing.Point(608, 68)
+        Me.Label74.Name = "Label74"
+        Me.Label74.Size = New System.Drawing.Size(145, 20)
+        Me.Label74.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label74)
         '
         'Text37
         '
@@ -1259,13 +1211,13 @@ Partial Class duro13
         Me.Label38.Text = ""
         Me._SSTab1_TabPage2.Controls.Add(Me.Label38)
         '
-        'Label79
+        'Label76
         '
-        Me.Label79.Location = New System.Drawing.Point(308, 96)
-        Me.Label79.Name = "Label79"
-        Me.Label79.Size = New System.Drawing.Size(145, 20)
-        Me.Label79.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label79)
+        Me.Label76.Location = New System.Drawing.Point(308, 96)
+        Me.Label76.Name = "Label76"
+        Me.Label76.Size = New System.Drawing.Size(145, 20)
+        Me.Label76.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label76)
         '
         'Text38
         '
@@ -1284,13 +1236,13 @@ Partial Class duro13
         Me.Label39.Text = ""
         Me._SSTab1_TabPage2.Controls.Add(Me.Label39)
         '
-        'Label80
+        'Label77
         '
-        Me.Label80.Location = New System.Drawing.Point(8, 124)
-        Me.Label80.Name = "Label80"
-        Me.Label80.Size = New System.Drawing.Size(145, 20)
-        Me.Label80.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label80)
+        Me.Label77.Location = New System.Drawing.Point(8, 124)
+        Me.Label77.Name = "Label77"
+        Me.Label77.Size = New System.Drawing.Size(145, 20)
+        Me.Label77.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label77)
         '
         'Text39
         '
@@ -1309,13 +1261,13 @@ Partial Class duro13
         Me.Label40.Text = ""
         Me._SSTab1_TabPage2.Controls.Add(Me.Label40)
         '
-        'Label81
+        'Label78
         '
-        Me.Label81.Location = New System.Drawing.Point(608, 124)
-        Me.Label81.Name = "Label81"
-        Me.Label81.Size = New System.Drawing.Size(145, 20)
-        Me.Label81.Text = ""
-        Me._SSTab1_TabPage2.Controls.Add(Me.Label81)
+        Me.Label78.Location = New System.Drawing.Point(608, 124)
+        Me.Label78.Name = "Label78"
+        Me.Label78.Size = New System.Drawing.Size(145, 20)
+        Me.Label78.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label78)
         '
         'Text40
         '
@@ -1334,6 +1286,14 @@ Partial Class duro13
         Me.Label41.Text = ""
         Me._SSTab1_TabPage2.Controls.Add(Me.Label41)
         '
+        'Label79
+        '
+        Me.Label79.Location = New System.Drawing.Point(308, 152)
+        Me.Label79.Name = "Label79"
+        Me.Label79.Size = New System.Drawing.Size(145, 20)
+        Me.Label79.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label79)
+        '
         'Text69
         '
         Me.Text69.Location = New System.Drawing.Point(458, 150)
@@ -1343,6 +1303,14 @@ Partial Class duro13
         Me.Text69.TabIndex = 59
         Me._SSTab1_TabPage2.Controls.Add(Me.Text69)
         '
+        'Label80
+        '
+        Me.Label80.Location = New System.Drawing.Point(608, 152)
+        Me.Label80.Name = "Label80"
+        Me.Label80.Size = New System.Drawing.Size(145, 20)
+        Me.Label80.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label80)
+        '
         'Text44
         '
         Me.Text44.Location = New System.Drawing.Point(758, 150)
@@ -1351,6 +1319,14 @@ Partial Class duro13
         Me.Text44.Text = ""
         Me.Text44.TabIndex = 60
         Me._SSTab1_TabPage2.Controls.Add(Me.Text44)
+        '
+        'Label81
+        '
+        Me.Label81.Location = New System.Drawing.Point(8, 180)
+        Me.Label81.Name = "Label81"
+        Me.Label81.Size = New System.Drawing.Size(145, 20)
+        Me.Label81.Text = ""
+        Me._SSTab1_TabPage2.Controls.Add(Me.Label81)
         '
         'Text45
         '
@@ -1618,6 +1594,14 @@ Partial Class duro13
         Me.Label1.Text = ""
         Me.Controls.Add(Me.Label1)
         '
+        'Label31
+        '
+        Me.Label31.Location = New System.Drawing.Point(220, 10)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(60, 20)
+        Me.Label31.Text = "Numero"
+        Me.Controls.Add(Me.Label31)
+        '
         'Text1
         '
         Me.Text1.Location = New System.Drawing.Point(285, 8)
@@ -1627,6 +1611,14 @@ Partial Class duro13
         Me.Text1.TabIndex = 77
         Me.Controls.Add(Me.Text1)
         '
+        'Label32
+        '
+        Me.Label32.Location = New System.Drawing.Point(360, 10)
+        Me.Label32.Name = "Label32"
+        Me.Label32.Size = New System.Drawing.Size(110, 20)
+        Me.Label32.Text = "Estatus (A/I/C)"
+        Me.Controls.Add(Me.Label32)
+        '
         'Text42
         '
         Me.Text42.Location = New System.Drawing.Point(475, 8)
@@ -1635,6 +1627,14 @@ Partial Class duro13
         Me.Text42.Text = ""
         Me.Text42.TabIndex = 78
         Me.Controls.Add(Me.Text42)
+        '
+        'Label33
+        '
+        Me.Label33.Location = New System.Drawing.Point(520, 10)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(100, 20)
+        Me.Label33.Text = "Departamento"
+        Me.Controls.Add(Me.Label33)
         '
         'Text43
         '
