@@ -18,13 +18,17 @@ Public Class PartCTests
         Return prog
     End Function
 
-    ' The print preview has no button to answer: it is closed as a user would, once it has been on screen and drawn its pages.
+    ' The print preview has no button to answer: it is closed as a user would, once it has drawn its pages (EndPrint).
     Private WithEvents vistas As Timer
-    Private vistos As New List(Of Form)
+    Private dibujadas As New Dictionary(Of Form, Boolean)
     Private Sub CerrarVistas(sender As Object, e As EventArgs) Handles vistas.Tick
         For Each f In Application.OpenForms.OfType(Of PrintPreviewDialog).ToList()
-            vistos.Add(f)
-            If vistos.FindAll(Function(v) v Is f).Count > 3 Then f.Close()
+            If Not dibujadas.ContainsKey(f) Then
+                dibujadas(f) = False
+                AddHandler f.Document.EndPrint, Sub() dibujadas(f) = True
+            ElseIf dibujadas(f) Then
+                f.Close()
+            End If
         Next
     End Sub
 
@@ -199,7 +203,6 @@ Public Class PartCTests
         f.Show()
         f.Command1.PerformClick()
         f.Close()
-        Console.WriteLine(String.Join("|", Dialogos.Mensajes))
         Dim empleados = Leer(prog & "MSTNOM1.TXT", 600)
         Assert.AreEqual({"0001", "0002"}, empleados.Select(Function(r) r.Substring(0, 4)).ToArray())
         StringAssert.StartsWith("GOMEZ$DIAZ$LUIS", empleados(1).Substring(5))
