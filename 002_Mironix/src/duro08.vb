@@ -1051,8 +1051,6 @@ fin:
             prtSettings = _
             New System.Drawing.Printing.PrinterSettings
         End If
-        ' Mono's print preview leaves its preview controller on the document: print through the standard one.
-        prtDoc.PrintController = New System.Drawing.Printing.StandardPrintController()
         prtDoc.Print()
     End Sub
     ''' <summary>

@@ -750,8 +750,6 @@ Public Class duro10
             prtSettings = New System.Drawing.Printing.PrinterSettings
         End If
 
-        ' Mono's print preview leaves its preview controller on the document: print through the standard one.
-        prtDoc.PrintController = New System.Drawing.Printing.StandardPrintController()
         prtDoc.Print()
 
     End Sub

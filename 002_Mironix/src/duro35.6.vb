@@ -68,8 +68,6 @@ Partial Public Class duro35
     If prtDg.ShowDialog() <> DialogResult.OK Then Exit Sub
     prtSettings = prtDg.PrinterSettings
     prtDoc.PrinterSettings = prtSettings
-    ' Mono's print preview leaves its preview controller on the document: print through the standard one.
-    prtDoc.PrintController = New System.Drawing.Printing.StandardPrintController()
     prtDoc.Print()
   End Sub
 

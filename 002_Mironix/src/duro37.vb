@@ -738,8 +738,6 @@ prob6:
 
         End If
 
-        ' Mono's print preview leaves its preview controller on the document: print through the standard one.
-        prtDoc.PrintController = New System.Drawing.Printing.StandardPrintController()
         prtDoc.Print()
 
 
