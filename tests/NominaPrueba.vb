@@ -35,8 +35,9 @@ Public Module NominaPrueba
         uno("DEDUCB" & Cia & ".TXT", "Descuento Prestamo  Herramienta         Descuento por Vale  Aport.Caja Ahorro   Fonacot2            Uniformes           Prest.Caja Ahorro  .")
         uno("GENPRE" & Cia & ".TXT", 0) : uno("ETIQ.TXT", Space(37) & ".")
         uno("FEDIA" & Cia & ".TXT", "010120" & Anio)
-        uno("MIN1" & Anio & ".TXT", 278.8) : uno("MIN2" & Anio & ".TXT", 0) : uno("MIN4" & Anio & ".TXT", 278.8)
-        uno("UMA" & Anio & ".TXT", 113.14) : uno("ISS" & Anio & ".TXT", 1.8, 35)
+        ' Kept in hundredths as duro05.4 and duro05.3 write them: UMA 113.14 (MIN1, MIN2, UMA), minimum wage 278.80 (MIN4).
+        uno("MIN1" & Anio & ".TXT", 11314) : uno("MIN2" & Anio & ".TXT", 11314) : uno("MIN4" & Anio & ".TXT", 27880)
+        uno("UMA" & Anio & ".TXT", 11314) : uno("ISS" & Anio & ".TXT", 1.8, 35)
         For i = 1 To 4
             uno("SEG" & i & Anio & ".TXT", 0)
         Next

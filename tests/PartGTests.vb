@@ -234,7 +234,9 @@ Public Class PartGTests
         StringAssert.Contains("INTEGRACION DE SALARIO", pdf)
         StringAssert.Contains("NUMERO DE EMPLEADOS =   3", pdf)
         Assert.IsTrue(Dialogos.Dijo("Se genero Archivo idse1.TXT"))
-        Assert.AreNotEqual("315.50", Maestro(prog, "0101", 61, 12))
+        ' The new integrated salary in MSTNOM: the daily salary plus at least the aguinaldo's share (300.00 x 15 / 365 = 12.33).
+        Assert.GreaterOrEqual(Val(Maestro(prog, "0101", 61, 12)), 312.33)
+        Assert.Less(Val(Maestro(prog, "0101", 61, 12)), 330)
     End Sub
 
     <Test>
@@ -263,7 +265,8 @@ Public Class PartGTests
         f.Button1.PerformClick()
         Dim pantalla = Lineas(f.List1)
         f.Close()
-        StringAssert.Contains("TRABAJADORES             0.00          0.00          0.00          0.00          3.00", pantalla)
+        ' Daily salaries of 300.00 to 500.00 are 1 to 3 minimum wages (278.80).
+        StringAssert.Contains("TRABAJADORES             0.00          3.00          0.00          0.00          0.00", pantalla)
         StringAssert.Contains("432000.00", pantalla)
     End Sub
 
