@@ -74,6 +74,14 @@ Public Module NominaPrueba
     Public Function Nomina(clave As String, desde As String, hasta As String, depto As String, dias As Double, sueldo As Double,
                            ParamArray campos() As Object) As String
         Dim r = (Izq(clave, 4) & "0" & desde & hasta & Right(Space(8) & dias.ToString("0.000", CultureInfo.InvariantCulture), 8)).PadRight(599) & "$"
+        ' Every amount starts at 0.00, as duro15 writes them (12 and 8 characters wide).
+        For Each col In {35, 47, 59, 71, 83, 95, 107, 119, 131, 143, 155, 167, 179, 221, 233, 245, 257, 269, 373, 385, 397, 437}
+            r = Poner(r, col, Num(0, 12))
+        Next
+        For Each col In {26, 197, 205, 213, 281, 289, 297, 305, 313, 321, 329, 337, 345, 353, 361, 409, 417, 449, 457, 465, 473, 481, 491, 501, 509, 517, 525, 533, 541}
+            r = Poner(r, col, Num(0, 8))
+        Next
+        r = Poner(r, 369, " 0 0")
         r = Poner(r, 119, Num(sueldo, 12))
         r = Poner(r, 191, depto & "0")
         r = Poner(r, 500, "1")

@@ -240,7 +240,7 @@ Public Class PartGTests
     End Sub
 
     <Test>
-    Public Sub M48_ReporteDeImssEnArchivo()
+    Public Sub M48_ReportesDeImssEnArchivoYVisor()
         Dim prog = Carpetas.Preparar("M48")
         NominaPrueba.AnioDePrueba(prog)
         Dim f = Mironix.My.MyProject.Forms.duro43
@@ -248,10 +248,18 @@ Public Class PartGTests
         f.Combo1.Text = "010125"
         f.Combo2.Text = "311225"
         f.Command7.PerformClick()
+        Dim reims1 = visto
+        f.Button1.PerformClick()
+        f.Button2.PerformClick()
+        f.Button3.PerformClick()
         f.Close()
         Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS11.TXT SE GUARDO"))
-        StringAssert.Contains("0201  SOTO DIAZ EVA", visto)
-        StringAssert.Contains("180000.00", visto)
+        StringAssert.Contains("0201  SOTO DIAZ EVA", reims1)
+        StringAssert.Contains("180000.00", reims1)
+        ' The other three listings: the year's sueldo and vacations in their totals.
+        StringAssert.IsMatch("TOTAL +1260\.000 .* 432000\.00 ", Leer(prog & "REIMS21.TXT"))
+        StringAssert.IsMatch("TOTAL .* 432000\.00 .* 2400\.00", Leer(prog & "REIMS31.TXT"))
+        Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS41.TXT SE GUARDO"))
     End Sub
 
     <Test>
