@@ -55,7 +55,7 @@ Public Class DescargaTests
         Dim botones = {f.Button1, f.Button3, f.Button4, f.Command1}
         For i = 0 To 3
             Dim aa = CStr(22 + i)
-            Dim tarifa = "0.01".PadLeft(12) & "746.04".PadLeft(12) & "0.00".PadLeft(12) & aa & ".00".PadLeft(8) & vbCrLf
+            Dim tarifa = "0.01".PadLeft(12) & "746.04".PadLeft(12) & "0.00".PadLeft(12) & (aa & ".00").PadLeft(10) & vbCrLf
             Publicar("tari20" & aa & ".zip", "TAR1" & aa & ".TXT", tarifa, "SEG1" & aa & ".TXT", "0 0" & vbCrLf)
             botones(i).PerformClick()
             Assert.AreEqual(tarifa, File.ReadAllText(datos & "TAR1" & aa & ".TXT"), "datos 20" & aa)
