@@ -2,9 +2,9 @@
 Public Module Carpetas
     Public ReadOnly Binarios As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "bin"))
 
-    ' A fresh program folder named after the test, with the shipped data files; PATH5.TXT names it as the data folder too.
+    ' A fresh program folder named after the test (one set per checkout), with the shipped data files; PATH5.TXT names it as the data folder too.
     Public Function Preparar(nombre As String) As String
-        Dim prog = Path.Combine(Path.GetTempPath(), "pruebas-mironix", nombre)
+        Dim prog = Path.Combine(Path.GetTempPath(), "pruebas-mironix", Binarios.Replace("/", "_"), nombre)
         If Directory.Exists(prog) Then Directory.Delete(prog, True)
         Directory.CreateDirectory(prog)
         For Each archivo In Directory.GetFiles(Binarios)
