@@ -65,39 +65,39 @@ Partial Public Class duro02
         ' The table suffix is the last two digits of the year, so 2024 copies tar124.txt from the
         ' program folder into La400. When A is zero the loop never runs and fil2 keeps its eight
         ' spaces.
-        If Dir(CarpetaActual & "\tar1" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\tar1" & Strings.Right(fil2, 2) & ".txt", La400.Text & "tar1" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\TAR1" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\TAR1" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "TAR1" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\tar2" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\tar2" & Strings.Right(fil2, 2) & ".txt", La400.Text & "tar2" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\TAR2" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\TAR2" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "TAR2" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\tar3" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\tar3" & Strings.Right(fil2, 2) & ".txt", La400.Text & "tar3" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\TAR3" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\TAR3" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "TAR3" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\seg1" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg1" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg1" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\SEG1" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\SEG1" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "SEG1" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\seg2" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg2" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg2" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\SEG2" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\SEG2" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "SEG2" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\seg3" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg3" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg3" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\SEG3" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\SEG3" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "SEG3" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\seg4" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\seg4" & Strings.Right(fil2, 2) & ".txt", La400.Text & "seg4" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\SEG4" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\SEG4" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "SEG4" & Strings.Right(fil2, 2) & ".TXT")
         End If
 
-        If Dir(CarpetaActual & "\min1" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\min1" & Strings.Right(fil2, 2) & ".txt", La400.Text & "min1" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\MIN1" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\MIN1" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "MIN1" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\min2" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\min2" & Strings.Right(fil2, 2) & ".txt", La400.Text & "min2" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\MIN2" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\MIN2" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "MIN2" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\iss" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\iss" & Strings.Right(fil2, 2) & ".txt", La400.Text & "iss" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\ISS" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\ISS" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "ISS" & Strings.Right(fil2, 2) & ".TXT")
         End If
-        If Dir(CarpetaActual & "\UMA" & Strings.Right(fil2, 2) & ".txt") <> "" Then
-            FSO.copyfile(CarpetaActual & "\UMA" & Strings.Right(fil2, 2) & ".txt", La400.Text & "UMA" & Strings.Right(fil2, 2) & ".txt")
+        If Dir(CarpetaActual & "\UMA" & Strings.Right(fil2, 2) & ".TXT") <> "" Then
+            FSO.copyfile(CarpetaActual & "\UMA" & Strings.Right(fil2, 2) & ".TXT", La400.Text & "UMA" & Strings.Right(fil2, 2) & ".TXT")
         End If
     End Sub
 

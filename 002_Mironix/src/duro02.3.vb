@@ -248,58 +248,58 @@ SALTO:
             CRE.copyfile(ima & "\logo.bmp", La400.Text & "logo.bmp")
             ProgressBar1.Value = 5
         End If
-        If Dir(ima & "\leeme.txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\leeme.txt", La400.Text & "leeme.txt")
+        If Dir(ima & "\LEEME.TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\LEEME.TXT", La400.Text & "LEEME.TXT")
             ProgressBar1.Value = 6
         End If
         ' Each yearly table name ends in the last two digits of the current year, taken from
         ' DateString. Only the current year's tables are copied, and a missing one is skipped.
-        If Dir(ima & "\tar1" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\tar1" & Strings.Right(DateString, 2) & ".txt", La400.Text & "tar1" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\TAR1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\TAR1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 7
         End If
-        If Dir(ima & "\tar2" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\tar2" & Strings.Right(DateString, 2) & ".txt", La400.Text & "tar2" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\TAR2" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\TAR2" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR2" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 8
         End If
-        If Dir(ima & "\tar3" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\tar3" & Strings.Right(DateString, 2) & ".txt", La400.Text & "tar3" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\TAR3" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\TAR3" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR3" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 9
         End If
-        If Dir(ima & "\seg1" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\seg1" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg1" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\SEG1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\SEG1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 10
         End If
-        If Dir(ima & "\seg2" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\seg2" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg2" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\SEG2" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\SEG2" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG2" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 11
         End If
-        If Dir(ima & "\seg3" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\seg3" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg3" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\SEG3" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\SEG3" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG3" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 12
         End If
-        If Dir(ima & "\seg4" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\seg4" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg4" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\SEG4" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\SEG4" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG4" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 13
         End If
-        If Dir(ima & "\min1" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\min1" & Strings.Right(DateString, 2) & ".txt", La400.Text & "min1" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\MIN1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\MIN1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "MIN1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 14
         End If
-        If Dir(ima & "\min2" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\min2" & Strings.Right(DateString, 2) & ".txt", La400.Text & "min2" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\MIN2" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\MIN2" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "MIN2" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 15
         End If
-        If Dir(ima & "\min3" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\min3" & Strings.Right(DateString, 2) & ".txt", La400.Text & "min3" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\MIN3" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\MIN3" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "MIN3" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 15
         End If
-        If Dir(ima & "\iss" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\iss" & Strings.Right(DateString, 2) & ".txt", La400.Text & "iss" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\ISS" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\ISS" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "ISS" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 16
         End If
-        If Dir(ima & "\UMA" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            CRE.copyfile(ima & "\UMA" & Strings.Right(DateString, 2) & ".txt", La400.Text & "UMA" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(ima & "\UMA" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            CRE.copyfile(ima & "\UMA" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "UMA" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 17
         End If
 SALIR:

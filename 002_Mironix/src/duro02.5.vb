@@ -93,60 +93,60 @@ Partial Public Class duro02
             macro2.copyfile(origen & "\logo.bmp", La400.Text & "logo.bmp")
             ProgressBar1.Value = 5
         End If
-        If Dir(origen & "\leeme.txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\leeme.txt", La400.Text & "leeme.txt")
+        If Dir(origen & "\LEEME.TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\LEEME.TXT", La400.Text & "LEEME.TXT")
             ProgressBar1.Value = 6
         End If
 
         ' Strings.Right(DateString, 2) is the two-digit year, since DateString is "MM-dd-yyyy":
         ' "03-15-2024" gives "24", so the file looked for is tar124.txt.
-        If Dir(origen & "\tar1" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\tar1" & Strings.Right(DateString, 2) & ".txt", La400.Text & "tar1" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\TAR1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\TAR1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 7
         End If
-        If Dir(origen & "\tar2" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\tar2" & Strings.Right(DateString, 2) & ".txt", La400.Text & "tar2" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\TAR2" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\TAR2" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR2" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 8
         End If
-        If Dir(origen & "\tar3" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\tar3" & Strings.Right(DateString, 2) & ".txt", La400.Text & "tar3" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\TAR3" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\TAR3" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR3" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 9
         End If
 
-        If Dir(origen & "\seg1" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\seg1" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg1" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\SEG1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\SEG1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 10
         End If
-        If Dir(origen & "\seg2" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\seg2" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg2" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\SEG2" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\SEG2" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG2" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 11
         End If
-        If Dir(origen & "\seg3" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\seg3" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg3" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\SEG3" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\SEG3" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG3" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 12
         End If
-        If Dir(origen & "\seg4" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\seg4" & Strings.Right(DateString, 2) & ".txt", La400.Text & "seg4" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\SEG4" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\SEG4" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "SEG4" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 13
         End If
-        If Dir(origen & "\min1" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\min1" & Strings.Right(DateString, 2) & ".txt", La400.Text & "min1" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\MIN1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\MIN1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "MIN1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 14
         End If
-        If Dir(origen & "\min2" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\min2" & Strings.Right(DateString, 2) & ".txt", La400.Text & "min2" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\MIN2" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\MIN2" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "MIN2" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 15
         End If
-        If Dir(origen & "\min3" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\min3" & Strings.Right(DateString, 2) & ".txt", La400.Text & "min3" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\MIN3" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\MIN3" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "MIN3" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 15
         End If
-        If Dir(origen & "\iss" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\iss" & Strings.Right(DateString, 2) & ".txt", La400.Text & "iss" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\ISS" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\ISS" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "ISS" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 16
         End If
-        If Dir(origen & "\UMA" & Strings.Right(DateString, 2) & ".txt", FileAttribute.Normal) <> "" Then
-            macro2.copyfile(origen & "\UMA" & Strings.Right(DateString, 2) & ".txt", La400.Text & "UMA" & Strings.Right(DateString, 2) & ".txt")
+        If Dir(origen & "\UMA" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+            macro2.copyfile(origen & "\UMA" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "UMA" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 17
         End If
 

@@ -89,60 +89,60 @@ Partial Public Class duro02
                 fso_Renamed.copyfile(h1 & "\" & "logo.bmp", La400.Text & "logo.bmp")
                 ProgressBar1.Value = 5
             End If
-            If Dir(La400.Text & "leeme.txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "leeme.txt", La400.Text & "leeme.txt")
+            If Dir(La400.Text & "LEEME.TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "LEEME.TXT", La400.Text & "LEEME.TXT")
                 ProgressBar1.Value = 6
             End If
             ' DateString is mm-dd-yyyy, so its last two characters are the year's last two digits.
             ' The yearly tables are tar1 plus those two digits plus ".txt".
-            If Dir(La400.Text & "tar1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "tar1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "tar1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "TAR1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "TAR1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "TAR1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 7
             End If
-            If Dir(La400.Text & "tar2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "tar2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "tar2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "TAR2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "TAR2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "TAR2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 8
             End If
-            If Dir(La400.Text & "tar3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "tar3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "tar3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "TAR3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "TAR3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "TAR3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 8
             End If
-            If Dir(La400.Text & "seg1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "seg1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "seg1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "SEG1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "SEG1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "SEG1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 10
             End If
-            If Dir(La400.Text & "seg2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "seg2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "seg2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "SEG2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "SEG2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "SEG2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 11
             End If
-            If Dir(La400.Text & "seg3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "seg3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "seg3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "SEG3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "SEG3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "SEG3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 12
             End If
-            If Dir(La400.Text & "seg4" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "seg4" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "seg4" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "SEG4" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "SEG4" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "SEG4" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 13
             End If
-            If Dir(La400.Text & "min1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "min1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "min1" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "MIN1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "MIN1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "MIN1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 14
             End If
-            If Dir(La400.Text & "min2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "min2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "min2" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "MIN2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "MIN2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "MIN2" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 15
             End If
-            If Dir(La400.Text & "min3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "min3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "min3" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "MIN3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "MIN3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "MIN3" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 15
             End If
-            If Dir(La400.Text & "iss" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "iss" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "iss" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "ISS" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "ISS" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "ISS" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 16
             End If
 
 
-            If Dir(La400.Text & "UMA" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt") <> "" Then
-                fso_Renamed.copyfile(h1 & "\" & "UMA" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt", La400.Text & "UMA" & Microsoft.VisualBasic.Right(DateString, 2) & ".txt")
+            If Dir(La400.Text & "UMA" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
+                fso_Renamed.copyfile(h1 & "\" & "UMA" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "UMA" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 16
             End If
 ' Normal finish, error exit and the case with no RECORD.TXT all reach the reload below.

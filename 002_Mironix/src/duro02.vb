@@ -337,7 +337,8 @@ salicmd3:
         ' The chosen company is handed on through RECORD1.TXT in the current directory, not in the
         ' La400 folder.
         FileOpen(1, CurDir() + "\" + "RECORD1.TXT", OpenMode.Output)
-        PrintLine(1, cia)
+        ' Val: a help or blank line hands on 0 (add), as Windows' Input into a Double reads it; Mono's throws.
+        PrintLine(1, Val(cia))
         FileClose(1)
         duro04.ShowDialog()
         duro04.Close()

@@ -33,42 +33,42 @@ Partial Public Class duro05
                 FileClose()
                 ' Every table is copied only if the folder contains a file for that period; a
                 ' missing table is skipped without notice.
-                If Dir(rutaf & "\tar1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\tar1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "tar1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\TAR1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\TAR1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "TAR1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\tar2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\tar2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "tar2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\TAR2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\TAR2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "TAR2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\tar3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\tar3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "tar3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\TAR3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\TAR3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "TAR3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg4" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg4" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg4" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG4" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG4" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG4" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\min1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\min1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "min1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\MIN1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\MIN1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "MIN1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\min2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\min2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "min2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\MIN2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\MIN2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "MIN2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\min3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\min3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "min3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\MIN3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\MIN3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "MIN3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\iss" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\iss" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "iss" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\ISS" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\ISS" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "ISS" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
+                If Dir(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
 
-                    fso.copyfile(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                    fso.copyfile(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
 
 

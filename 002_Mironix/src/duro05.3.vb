@@ -636,7 +636,7 @@ Partial Public Class duro05
         ' The duro054 marker makes RESPALDO1 to RESPALDO3 run in only one instance at a time.
         ' It is deleted as soon as they return.
         If Dir(La400.Text & "duro054" & nompa & ".txt") <> "" Then GoTo 2
-        FileOpen(1, La400.Text & "duro054" & nompa & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro054" & nompa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         RESPALDO1()
