@@ -456,7 +456,7 @@ bloque1:
         If Dir(La400.Text & "duro51" & pl & ".txt") <> "" Then
             GoTo bloque1
         End If
-        FileOpen(1, La400.Text & "duro51" & pl & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro51" & pl & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 bloque304:
@@ -3089,11 +3089,11 @@ bloque930:
         ' Signs cadena.TXT with SHA-256 using the private key in nocer.PEM and writes the raw
         ' signature to MD5F.TXT. The second command Base64-encodes it into SELLO.TXT. Both
         ' commands call openssl by name and use paths under CurDir.
-        aw = ShellandWait("openssl dgst -sha256 -sign " & CurDir() & "\nocer.PEM -out " & CurDir() & "\MD5F.TXT " & CurDir() & "\cadena.TXT", 0)
+        aw = ShellandWait("openssl dgst -sha256 -sign " & CurDir() & "\nocer.pem -out " & CurDir() & "\MD5F.TXT " & CurDir() & "\cadena.txt", 0)
         av = ShellandWait("openssl enc -base64 -in " & CurDir() & "\MD5F.TXT -out " & CurDir() & "\SELLO.TXT", 0)
         ' openssl enc -base64 wraps its output at 64 characters. bloque9000 drops the line breaks
         ' so the seal becomes one line.
-        jx = CurDir() & "\sello.TXT"
+        jx = CurDir() & "\SELLO.TXT"
         ju = 0
         qg = 3
         GoTo bloque9000
@@ -3106,7 +3106,9 @@ bloque203:
         sn = My.Computer.FileSystem.ReadAllText(CurDir() & "\cfdi.xml", System.Text.Encoding.UTF8)
         ' Only provider setting "1" from TIMILI is sent through timbrar1. Any other value shows a
         ' message and ends the run at bloque7500.
-        If ri = "1" Then
+        If timbrarCfdi Then
+            wh = TimbrarConPac(ri, Trim(jb), Trim(ja), sn)
+        ElseIf ri = "1" Then
             wh = timbrar1(Trim(jb), Trim(ja), sn, True)
         Else
             MsgBox("!! Prueba Timbrado NO esta habilitada para este PAC. Debe usar Timbrar CFDI.!!")
@@ -3149,6 +3151,7 @@ bloque203:
             List2.Items.Add("Comprobante validado Empleado no. " & Mid(vp, 1, 4))
             Label22.Text = wh(6)
             rl = rl + 1
+            If timbrarCfdi Then GuardarTimbre(vc, If(ri = "2" Or ri = "4", rh, wk), ri, np, im, io, pl, tb, sz, ta)
             io = io + 1
         Else
             List2.Items.Add("Error comprobante: " & wi & " Empleado no. " & Mid(vp, 1, 4))

@@ -165,7 +165,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2025.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2025.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -176,7 +176,7 @@ Partial Friend Class duropag2
     End If
 
 
-    Unzip1.ZipFileName = la400.Text & "tari2025.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2025.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -220,8 +220,9 @@ Partial Friend Class duropag2
 
   Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
 
-    duropag3.Close()
+    ' Mono ignores Close on duropag3 while this modal form keeps it disabled, so this one closes first.
     Me.Close()
+    duropag3.Close()
 
   End Sub
 
@@ -259,7 +260,7 @@ Partial Friend Class duropag2
 
     Dim Unzip As New CGZipLibrary.CGUnzipFiles
 
-    Unzip.ZipFileName = CurDir() & "\mironix2.Zip"
+    Unzip.ZipFileName = CurDir() & "\mironix2.zip"
     Unzip.ExtractDir = CurDir()
     Unzip.HonorDirectories = True
     If Unzip.Unzip() = 0 Then
@@ -305,7 +306,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2022.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2022.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -316,7 +317,7 @@ Partial Friend Class duropag2
     End If
 
 
-    Unzip1.ZipFileName = la400.Text & "tari2022.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2022.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -363,7 +364,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2023.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2023.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -374,7 +375,7 @@ Partial Friend Class duropag2
     End If
 
 
-    Unzip1.ZipFileName = la400.Text & "tari2023.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2023.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -421,7 +422,7 @@ Partial Friend Class duropag2
 
     Dim Unzip1 As New CGZipLibrary.CGUnzipFiles
 
-    Unzip1.ZipFileName = la400.Text & "tari2024.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2024.zip"
     Unzip1.ExtractDir = la400.Text
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -431,7 +432,7 @@ Partial Friend Class duropag2
 
     End If
 
-    Unzip1.ZipFileName = la400.Text & "tari2024.Zip"
+    Unzip1.ZipFileName = la400.Text & "tari2024.zip"
     Unzip1.ExtractDir = CurDir()
     Unzip1.HonorDirectories = True
     If Unzip1.Unzip = 0 Then
@@ -480,7 +481,7 @@ Partial Friend Class duropag2
 
         Dim Unzip As New CGZipLibrary.CGUnzipFiles
 
-        Unzip.ZipFileName = CurDir() & "\mironix4.Zip"
+        Unzip.ZipFileName = CurDir() & "\mironix4.zip"
         Unzip.ExtractDir = CurDir()
         Unzip.HonorDirectories = True
         If Unzip.Unzip() = 0 Then
@@ -538,6 +539,11 @@ Partial Friend Class duropag2
         End If
 
         My.Computer.Network.DownloadFile("FTP://files.example/insnp.zip", Carpeta & "\insnp.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Dim Unzip As New CGZipLibrary.CGUnzipFiles
+        Unzip.ZipFileName = Carpeta & "\insnp.zip"
+        Unzip.ExtractDir = Carpeta
+        Unzip.HonorDirectories = True
+        If Unzip.Unzip() <> 0 Then MsgBox(Unzip.GetLastMessage())
         Me.Enabled = True
         Me.Text = "Finalizado"
 
