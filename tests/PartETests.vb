@@ -2,7 +2,24 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartETests
     Private prog As String
-    Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1"}
+    ' An error in a form's Load reaches Application.ThreadException (Mono would then end the
+    ' application, and every later form with it): each test fails on one.
+    Private fallos As New List(Of String)
+    Private Sub Fallo(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        fallos.Add(e.Exception.ToString())
+    End Sub
+    <SetUp>
+    Public Sub Vigilar()
+        fallos.Clear()
+        AddHandler Application.ThreadException, AddressOf Fallo
+    End Sub
+    <TearDown>
+    Public Sub Revisar()
+        RemoveHandler Application.ThreadException, AddressOf Fallo
+        Assert.IsEmpty(fallos, String.Join(vbLf, fallos))
+    End Sub
+    Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1",
+        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON"}
 
     ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
     ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
@@ -21,20 +38,34 @@ Public Class PartETests
         For Each r In CEROS
             File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
         Next
+        File.WriteAllText(prog & "LETRAS.TXT", """Courier New""" & vbCrLf)
+        File.WriteAllText(prog & "FONTS.TXT", "8.4,8.9,8.9,6.9,9.9,9.3,9.3,0,9,9.9" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55,44,50,80,55,13,16,0,13,9.9,0,9.9" & vbCrLf)
+        File.WriteAllText(prog & "GRAEXE01.TXT", """N""" & vbCrLf)
+        File.WriteAllText(prog & "SINDIC.TXT", "0,0" & vbCrLf)
+        File.WriteAllText(prog & "VACA.TXT", "2,2" & vbCrLf)
+        File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
+        File.WriteAllText(prog & "UMA26.TXT", "113.14" & vbCrLf)
+        Escribir("PERCEA01.TXT", 72, "PRE.ASIST   FESTIVO     GRATIFIC.   PRE.PUNT.   DESPE.      COMISION   .")
+        Escribir("PERCEB01.TXT", 120, "Premio Asistencia   Dia Festivo         Gratificaciones     Premio Puntualidad  Despensa            Comisiones         .")
+        ' ISR tariff TAR1 (48-byte rows: lower, upper, fixed amount, rate %) with one 10% bracket; no subsidy (TAR2).
+        Escribir("TAR126.TXT", 48, "        0.01   999999.99        0.00       10.00")
+        Escribir("TAR226.TXT", 48, "        0.01   999999.99        0.00        0.00")
         File.WriteAllText(prog & "COLOR.TXT", "16777215,0,0,16777215,0,16777215,0,0" & vbCrLf)
-        Escribir("MSTDEP01.TXT", 150, Depto("01", "OFICINA", " 1"), Depto("02", "PLANTA", " 2"))
+        Escribir("MSTDEP01.TXT", 150, Depto("01", "OFICINA", "07"), Depto("02", "PLANTA", "07"))
         Escribir("MSTNOM01.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$JUAN", 500, "01"),
                  Empleado("0002", "A", "GARCIA$RUIZ$ANA", 350.5, "02"), Empleado("0003", "B", "BAJA$BAJA$LUIS", 400, "01"))
     End Sub
-    Private Function Depto(cod As String, nom As String, ind As String) As String
+    ' MSTDEP (duro09): "000", code 4-5, group 6-7, name 12-51, period code 131, days worked a week 132-133.
+    Private Function Depto(cod As String, nom As String, dias As String) As String
         Dim r = New String(" "c, 150).ToCharArray()
-        Poner(r, 4, cod) : Poner(r, 6, "01") : Poner(r, 12, nom) : Poner(r, 132, ind)
+        Poner(r, 1, "000" & cod & "01" & "0000") : Poner(r, 12, nom) : Poner(r, 131, "0" & dias)
         Return New String(r)
     End Function
     Private Function Empleado(cve As String, st As String, nom As String, salario As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
         Poner(r, 1, cve) : Poner(r, 5, st) : Poner(r, 6, nom) : Poner(r, 49, salario.ToString("0.00").PadLeft(12))
-        Poner(r, 142, dep) : Poner(r, 600, "$")
+        Poner(r, 142, dep) : Poner(r, 157, "08") : Poner(r, 600, "$")
         Return New String(r)
     End Function
     ' A movement of the payroll in process: key, period, days, salary, ISR, IMSS, department, index, type.
@@ -242,10 +273,11 @@ Public Class PartETests
         Cuentas()
         File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
         File.WriteAllText(prog & "LETRAS.TXT", """Courier New""" & vbCrLf)
+        File.WriteAllText(prog & "CUBAN01.TXT", """1234567""" & vbCrLf)
         Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
         Dim dialogos = GetType(Dialogos).GetField("_reloj", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         CType(dialogos.GetValue(Nothing), Timer).Stop()
-        Dim respuestas As New Queue(Of String)({"OK"})
+        Dim respuestas As New Queue(Of String)({"Cancel", "OK"})
         Dim propio As New Timer With {.Interval = 100}
         AddHandler propio.Tick, Sub()
                                     For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -315,5 +347,24 @@ Public Class PartETests
         Assert.AreEqual("0001", lineas(0).Substring(36, 4))
         Assert.IsTrue(Dialogos.Dijo("La clave 0009 no existe"), String.Join("|", Dialogos.Mensajes))
         Assert.IsFalse(Dialogos.Dijo("La clave 0001"))
+    End Sub
+
+    ' Monthly ISR (duro62, "ISR Mensual" of duro17): the week's sueldo is taken to a month (x 365 / 12 / 7)
+    ' and taxed with the monthly tariff, here one 10% bracket.
+    <Test>
+    Public Sub M34_IsrMensualLlevaElSueldoAlMesYAplicaLaTarifa()
+        Empresa("M34m")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro62
+        f.Show()
+        Dim desde = Date.Now.AddSeconds(-1)
+        f.Command1.PerformClick()
+        f.Close()
+        Dim texto = PdfCon(desde, "PEREZ LOPEZ JUAN")
+        StringAssert.Contains("TOTAL GRAVADO                              15208.33", texto)
+        StringAssert.Contains("EXEDENTE                        1520.83", texto)
+        StringAssert.DoesNotContain("NaN", texto)
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
     End Sub
 End Class
