@@ -1,4 +1,4 @@
-Imports MSXML2
+Imports Mironix.MSXML2
 
 Partial Public Class duro18
     Inherits System.Windows.Forms.Form
