@@ -90,4 +90,89 @@ Public Class PartITests
         ' The merge's busy marker (duro05<cia>) is gone, so the next import doesn't wait on it.
         Assert.IsEmpty(Directory.GetFiles(prog, "duro051.*"))
     End Sub
+
+    <Test>
+    Public Sub M60_InstaladorSeDescargaYArranca()
+        Dim prog = Carpetas.Preparar("M60b")
+        NominaPrueba.AnioDePrueba(prog)
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        Directory.CreateDirectory(prog & "descargas")
+        Environment.SetEnvironmentVariable("USERPROFILE", prog.TrimEnd("/"c))
+        Dim marca = prog & "descargas/instalado.txt"
+        DescargaTests.Publicar("insnp.zip")
+        Using zip = Compression.ZipFile.Open("/tmp/ftp-mironix/insnp.zip", Compression.ZipArchiveMode.Update)
+            Compression.ZipFileExtensions.CreateEntryFromFile(zip, DescargaTests.Instalador(prog & "fuente", marca), "setup.exe")
+        End Using
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Button7.PerformClick()
+        For espera = 1 To 100
+            If File.Exists(marca) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        FileAssert.Exists(prog & "descargas/insnp/setup.exe")
+        FileAssert.Exists(marca)
+        Assert.IsTrue(f.IsDisposed)
+    End Sub
+
+    <Test>
+    Public Sub M57_PaginaWebYCalculadora()
+        Dim prog = Carpetas.Preparar("M57")
+        NominaPrueba.AnioDePrueba(prog)
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test/nomina3" & vbCrLf)
+        ' The desktop's browser, for xdg-open: it notes the address it was given.
+        File.WriteAllText(prog & "navegador", "#!/bin/sh" & vbLf & "echo ""$1"" > " & prog & "pagina.txt" & vbLf)
+        Process.Start("chmod", "+x " & prog & "navegador").WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", prog & "navegador")
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.ToolStripMenuItem9.PerformClick()
+        f.Close()
+        Assert.AreEqual("http://www.ejemplo.test/nomina" & vbLf, File.ReadAllText(prog & "pagina.txt"))
+        ' The calculator button waits until the calculator is closed (here, a second after it shows).
+        Dim inicio = Date.Now
+        Dim vista As Boolean
+        Dim cerrar As New Threading.Thread(Sub()
+                                               For i = 1 To 100
+                                                   Dim calc = Process.GetProcessesByName("xcalc").Where(Function(p) p.StartTime >= inicio.AddSeconds(-1)).ToArray()
+                                                   If calc.Length > 0 Then
+                                                       vista = True
+                                                       Threading.Thread.Sleep(1000)
+                                                       calc(0).Kill()
+                                                       Exit For
+                                                   End If
+                                                   Threading.Thread.Sleep(100)
+                                               Next
+                                           End Sub)
+        cerrar.Start()
+        Dim g = Mironix.My.MyProject.Forms.duro06
+        g.Show()
+        Dim reloj = Stopwatch.StartNew()
+        g.Command40.PerformClick()
+        reloj.Stop()
+        cerrar.Join()
+        g.Close()
+        Assert.IsTrue(vista)
+        Assert.GreaterOrEqual(reloj.ElapsedMilliseconds, 1000)
+    End Sub
+
+    <Test>
+    Public Sub M61_SalirEnviaElCorreoDeSalida()
+        Dim prog = Carpetas.Preparar("M61")
+        NominaPrueba.AnioDePrueba(prog)
+        ' The company's sender and its password (CFCIA columns 729 and 709: duro77's boxes).
+        File.WriteAllText(prog & "CFCIA1.TXT", Space(708) & "secreto".PadRight(20) & "nominas@gmail.com".PadRight(30) & Space(20))
+        Dim inicio = Date.Now.AddSeconds(-1)
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.Command9.PerformClick()
+        Assert.IsTrue(f.IsDisposed)
+        Dim correos = Directory.GetFiles("/tmp/correo-prueba", "*.eml").Where(Function(c) File.GetLastWriteTime(c) >= inicio).
+            Select(Function(c) File.ReadAllText(c)).Where(Function(t) t.Contains("Subject: Salida del sistema")).ToArray()
+        Assert.AreEqual(1, correos.Length)
+        StringAssert.StartsWith("X-Login: nominas@gmail.com", correos(0))
+        StringAssert.Contains("To: nominas@gmail.com", correos(0))
+        StringAssert.Contains("EMPRESA DE PRUEBA SA DE CV", correos(0))
+    End Sub
 End Class

@@ -295,7 +295,8 @@ salida:
             programa = Microsoft.VisualBasic.Left(programa, Len(programa) - 1)
         End If
 
-        System.Diagnostics.Process.Start(programa)
+        ' Mono's shell execute never reaches the desktop's opener (xdg-open) for an address, so it is handed to it here.
+        System.Diagnostics.Process.Start("xdg-open", programa)
         update1()
 
     End Sub
