@@ -6,24 +6,30 @@ Public Class DescargaTests
     <Test>
     Public Sub D1_ConexionAbreLasDescargas()
         Carpetas.Preparar("D1")
-        Dim inicio = Global.My.MyProject.Forms.duropag3
         Dim estados As New List(Of String)
+        Dim clics = 0, vueltas = 0
         Dim reloj As New Timer With {.Interval = 200}
-        ' Each time the downloads screen shows, note the state of the start form; close it with its X twice, then with Salir.
+        ' From the start: each time the downloads screen shows, note the start form's state and close the screen;
+        ' then press Reintentar, next Entrar, and at last Salir (also after 10 s without the screen).
         AddHandler reloj.Tick, Sub()
-                                   For Each descargas In Application.OpenForms.OfType(Of Global.Descarga.duropag2)().ToList()
-                                       If Not descargas.Visible Then Continue For
+                                   vueltas += 1
+                                   Dim inicio = Application.OpenForms.OfType(Of Global.Descarga.duropag3)().FirstOrDefault()
+                                   Dim descargas = Application.OpenForms.OfType(Of Global.Descarga.duropag2)().FirstOrDefault(Function(f) f.Visible)
+                                   If inicio Is Nothing Then
+                                   ElseIf descargas IsNot Nothing Then
                                        estados.Add(inicio.lblEstado.Text)
-                                       If estados.Count < 3 Then descargas.Close() Else descargas.Command7.PerformClick()
-                                   Next
+                                       descargas.Close()
+                                   ElseIf estados.Count = 3 OrElse vueltas > 50 Then
+                                       inicio.BeginInvoke(New MethodInvoker(AddressOf inicio.Command2.PerformClick))
+                                   ElseIf clics < estados.Count Then
+                                       clics += 1
+                                       inicio.BeginInvoke(New MethodInvoker(AddressOf If(clics = 1, inicio.Command1, inicio.Command3).PerformClick))
+                                   End If
                                End Sub
         reloj.Start()
-        inicio.Show()
-        inicio.Command1.PerformClick()
-        inicio.Command3.PerformClick()
+        Global.My.MyProject.Application.Run(New String() {})
         reloj.Stop()
         Assert.AreEqual({"CONECTADO!", "CONECTADO!", "CONECTADO!"}, estados.ToArray())
-        Assert.IsTrue(inicio.IsDisposed)
     End Sub
 
     <Test>
@@ -49,7 +55,7 @@ Public Class DescargaTests
         Dim botones = {f.Button1, f.Button3, f.Button4, f.Command1}
         For i = 0 To 3
             Dim aa = CStr(22 + i)
-            Dim tarifa = "0.01".PadLeft(12) & "746.04".PadLeft(12) & "0.00".PadLeft(12) & aa & ".00".PadLeft(8) & vbCrLf
+            Dim tarifa = "0.01".PadLeft(12) & "746.04".PadLeft(12) & "0.00".PadLeft(12) & (aa & ".00").PadLeft(10) & vbCrLf
             Publicar("tari20" & aa & ".zip", "TAR1" & aa & ".TXT", tarifa, "SEG1" & aa & ".TXT", "0 0" & vbCrLf)
             botones(i).PerformClick()
             Assert.AreEqual(tarifa, File.ReadAllText(datos & "TAR1" & aa & ".TXT"), "datos 20" & aa)
@@ -87,13 +93,29 @@ Public Class DescargaTests
         Using zip = Compression.ZipFile.Open(Servidas & "/insnp.zip", Compression.ZipArchiveMode.Update)
             Compression.ZipFileExtensions.CreateEntryFromFile(zip, Instalador(prog & "fuente", marca), "insnp.exe")
         End Using
-        Dim f = Global.My.MyProject.Forms.duropag2
-        f.Show()
-        f.Button5.PerformClick()
+        Dim pulsado = False, vueltas = 0
+        Dim reloj As New Timer With {.Interval = 200}
+        ' From the start: press Descargar Instalador on the downloads screen; the program then ends by itself
+        ' (else its start form is closed after 20 s).
+        AddHandler reloj.Tick, Sub()
+                                   vueltas += 1
+                                   Dim inicio = Application.OpenForms.OfType(Of Global.Descarga.duropag3)().FirstOrDefault()
+                                   Dim descargas = Application.OpenForms.OfType(Of Global.Descarga.duropag2)().FirstOrDefault(Function(f) f.Visible)
+                                   If descargas IsNot Nothing AndAlso Not pulsado Then
+                                       pulsado = True
+                                       descargas.BeginInvoke(New MethodInvoker(AddressOf descargas.Button5.PerformClick))
+                                   ElseIf vueltas = 100 AndAlso inicio IsNot Nothing Then
+                                       inicio.Close()
+                                   End If
+                               End Sub
+        reloj.Start()
+        Global.My.MyProject.Application.Run(New String() {})
+        reloj.Stop()
         For espera = 1 To 100
             If File.Exists(marca) Then Exit For
             Threading.Thread.Sleep(100)
         Next
+        Assert.Less(vueltas, 100, "the program stayed open")
         StringAssert.Contains("descargas\insnp.exe", Dialogos.Mensajes(0))
         FileAssert.Exists(marca)
     End Sub

@@ -33,42 +33,42 @@ Partial Public Class duro05
                 FileClose()
                 ' Every table is copied only if the folder contains a file for that period; a
                 ' missing table is skipped without notice.
-                If Dir(rutaf & "\tar1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\tar1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "tar1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\TAR1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\TAR1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "TAR1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\tar2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\tar2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "tar2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\TAR2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\TAR2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "TAR2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\tar3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\tar3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "tar3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\TAR3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\TAR3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "TAR3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\seg4" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\seg4" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "seg4" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\SEG4" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\SEG4" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "SEG4" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\min1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\min1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "min1" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\MIN1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\MIN1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "MIN1" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\min2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\min2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "min2" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\MIN2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\MIN2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "MIN2" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\min3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\min3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "min3" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\MIN3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\MIN3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "MIN3" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\iss" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
-                    fso.copyfile(rutaf & "\iss" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "iss" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                If Dir(rutaf & "\ISS" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
+                    fso.copyfile(rutaf & "\ISS" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "ISS" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
-                If Dir(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", FileAttribute.Normal) <> "" Then
+                If Dir(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", FileAttribute.Normal) <> "" Then
 
-                    fso.copyfile(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".txt", La400.Text & "UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".txt")
+                    fso.copyfile(rutaf & "\UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT", La400.Text & "UMA" & Microsoft.VisualBasic.Right(traba, 2) & ".TXT")
                 End If
 
 
@@ -129,10 +129,10 @@ Partial Public Class duro05
         ' rewrite the same files.
         For uu = 1 To 5
             FileOpen(1, La400.Text & "errorred" & dato & ".txt", OpenMode.Random, , , 5)
-            FilePut(1, errorred, 1)
+            FilePut(1, errorred, 1, True)
             FileClose(1)
             FileOpen(1, La400.Text & "errorred1" & dato & ".txt", OpenMode.Random, , , 5)
-            FilePut(1, errorred, 1)
+            FilePut(1, errorred, 1, True)
             FileClose(1)
             Kill(La400.Text & "errorred" & dato & ".txt")
             Rename(La400.Text & "errorred1" & dato & ".txt", La400.Text & "errorred" & dato & ".txt")
@@ -189,7 +189,7 @@ errorr:
                 FileClose()
                 Exit Do
             End If
-1510:       FileGet(3, tira, i)
+1510:       FileGet(3, tira, i, True)
             cvek = Mid(tira, 6, 6)
             ' Reverses the three 2-character pairs, so "311224" becomes "241231".
             cvek = Microsoft.VisualBasic.Right(cvek, 2) & Mid(cvek, 3, 2) & Microsoft.VisualBasic.Left(cvek, 2)
@@ -207,7 +207,7 @@ errorr:
             Else
                 If patron1 = patron Then GoTo 1692
             End If
-1690:       FilePut(1, tira, ct)
+1690:       FilePut(1, tira, ct, True)
             ct = ct + 1
             patron = patron1
             ProgressBar1.Value = i
@@ -243,7 +243,7 @@ errorr:
                 FileClose()
                 Exit Do
             End If
-2510:       FileGet(3, tira1, i1)
+2510:       FileGet(3, tira1, i1, True)
 
             ' Employee records count as duplicates when their first 4 characters match the
             ' previous kept record.
@@ -254,7 +254,7 @@ errorr:
                 If renglon = patron Then GoTo 2692
             End If
 
-2690:       FilePut(1, tira1, ct1)
+2690:       FilePut(1, tira1, ct1, True)
             ct1 = ct1 + 1
             patron = renglon
             ProgressBar1.Value = i1
@@ -289,7 +289,7 @@ errorr:
                 FileClose()
                 Exit Do
             End If
-3510:       FileGet(3, tira2, i2)
+3510:       FileGet(3, tira2, i2, True)
 
             ' Department records are 150 bytes, and their key is also the first 4 characters.
             renglon3 = Mid(tira2, 1, 4)
@@ -299,7 +299,7 @@ errorr:
                 If renglon3 = patron Then GoTo 3692
             End If
 
-3690:       FilePut(1, tira2, ct2)
+3690:       FilePut(1, tira2, ct2, True)
             ct2 = ct2 + 1
             patron = renglon3
             ProgressBar1.Value = i2
