@@ -33,10 +33,11 @@ Public Module NominaPrueba
         uno("PERCEB" & Cia & ".TXT", "Premio Asistencia   Dia Festivo         Gratificaciones     Premio Puntualidad  Despensa            Comisiones         .")
         uno("DEDUCA" & Cia & ".TXT", "DES.PRE.    HERRAMIEN   DES.VALE    APO.CAJA    FONACOT2    UNIFORMES   PRE.CAJA   .")
         uno("DEDUCB" & Cia & ".TXT", "Descuento Prestamo  Herramienta         Descuento por Vale  Aport.Caja Ahorro   Fonacot2            Uniformes           Prest.Caja Ahorro  .")
-        uno("GENPRE" & Cia & ".TXT", 0)
+        uno("GENPRE" & Cia & ".TXT", 0) : uno("ETIQ.TXT", Space(37) & ".")
         uno("FEDIA" & Cia & ".TXT", "010120" & Anio)
-        uno("MIN1" & Anio & ".TXT", 278.8) : uno("MIN2" & Anio & ".TXT", 0) : uno("MIN4" & Anio & ".TXT", 278.8)
-        uno("UMA" & Anio & ".TXT", 113.14) : uno("ISS" & Anio & ".TXT", 1.8, 35)
+        ' Kept in hundredths as duro05.4 and duro05.3 write them: UMA 113.14 (MIN1, MIN2, UMA), minimum wage 278.80 (MIN4).
+        uno("MIN1" & Anio & ".TXT", 11314) : uno("MIN2" & Anio & ".TXT", 11314) : uno("MIN4" & Anio & ".TXT", 27880)
+        uno("UMA" & Anio & ".TXT", 11314) : uno("ISS" & Anio & ".TXT", 1.8, 35)
         For i = 1 To 4
             uno("SEG" & i & Anio & ".TXT", 0)
         Next
@@ -73,6 +74,14 @@ Public Module NominaPrueba
     Public Function Nomina(clave As String, desde As String, hasta As String, depto As String, dias As Double, sueldo As Double,
                            ParamArray campos() As Object) As String
         Dim r = (Izq(clave, 4) & "0" & desde & hasta & Right(Space(8) & dias.ToString("0.000", CultureInfo.InvariantCulture), 8)).PadRight(599) & "$"
+        ' Every amount starts at 0.00, as duro15 writes them (12 and 8 characters wide).
+        For Each col In {35, 47, 59, 71, 83, 95, 107, 119, 131, 143, 155, 167, 179, 221, 233, 245, 257, 269, 373, 385, 397, 437}
+            r = Poner(r, col, Num(0, 12))
+        Next
+        For Each col In {26, 197, 205, 213, 281, 289, 297, 305, 313, 321, 329, 337, 345, 353, 361, 409, 417, 449, 457, 465, 473, 481, 491, 501, 509, 517, 525, 533, 541}
+            r = Poner(r, col, Num(0, 8))
+        Next
+        r = Poner(r, 369, " 0 0")
         r = Poner(r, 119, Num(sueldo, 12))
         r = Poner(r, 191, depto & "0")
         r = Poner(r, 500, "1")
@@ -95,8 +104,10 @@ Public Module NominaPrueba
     End Sub
 
     ' A small company: departments 01 and 02, employees 0101/0102 (dept 01) and 0201 (dept 02), and 12 monthly
-    ' payrolls each in 2025: 30 days, sueldo = 30 x daily salary, ISR a tenth of it, IMSS a fortieth.
-    ' Yearly sueldo: 0101 108,000.00; 0102 144,000.00; 0201 180,000.00; all 432,000.00 (ISR 43,200.00, IMSS 10,800.00).
+    ' payrolls each in 2025: 30 days, sueldo = 30 x daily salary, ISR a tenth of it, IMSS a fortieth; the record's
+    ' daily salary (columns 213 and 297) and integrated salary (305) as in MSTNOM.
+    ' Yearly sueldo: 0101 108,000.00; 0102 144,000.00; 0201 180,000.00; all 432,000.00 (ISR 43,200.00, IMSS 10,800.00);
+    ' savings-fund contributions (column 353, half the daily salary a month): 1,800.00, 2,400.00, 3,000.00; all 7,200.00.
     Public Function AnioDePrueba(prog As String) As List(Of String)
         Empresa(prog)
         Escribir(prog & "MSTDEP" & Cia & ".TXT", 150, {Departamento("01", "ADMINISTRACION"), Departamento("02", "PRODUCCION")})
@@ -105,27 +116,31 @@ Public Module NominaPrueba
             Empleado("0102", "GARCIA$RUIZ$LUIS", "GARL810202", "12345678902", 400, 420.25, "150320", "01"),
             Empleado("0201", "SOTO$DIAZ$EVA", "SODE820303", "12345678903", 500, 525, "010621", "02")})
         Dim nom As New List(Of String)
-        For Each e In {("0101", 300.0, "01"), ("0102", 400.0, "01"), ("0201", 500.0, "02")}
+        For Each e In {("0101", 300.0, "01", 315.5), ("0102", 400.0, "01", 420.25), ("0201", 500.0, "02", 525.0)}
             For m = 1 To 12
                 Dim ultimo = Date.DaysInMonth(2025, m)
                 nom.Add(Nomina(e.Item1, "01" & m.ToString("00") & Anio, ultimo.ToString("00") & m.ToString("00") & Anio, e.Item3, 30,
-                               e.Item2 * 30, 131, 12, e.Item2 * 3, 143, 12, e.Item2 * 0.75))
+                               e.Item2 * 30, 131, 12, e.Item2 * 3, 143, 12, e.Item2 * 0.75, 353, 8, e.Item2 / 2,
+                               213, 8, e.Item2, 297, 8, e.Item2, 305, 8, e.Item4))
             Next
         Next
+        ' 0102 took 6 days of vacation in July: vacaciones 2,400.00 (column 47) and prima vacacional 600.00 (column 95).
+        nom(18) = Poner(Poner(nom(18), 47, Num(2400, 12)), 95, Num(600, 12))
         Escribir(prog & "NOM" & Anio & Cia & ".TXT", 600, nom)
         Return nom
     End Function
 
-    ' The PDFs cups-pdf wrote since a moment, as text (pdftotext -layout).
-    Public Function PdfsDesde(desde As DateTime) As String
+    ' The PDFs cups-pdf wrote since a moment that contain a text (e.g. the company's registro patronal), as text (pdftotext -layout).
+    Public Function PdfsDesde(desde As DateTime, contiene As String) As String
         Dim texto As New Text.StringBuilder
         For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
             If Not Directory.Exists(carpeta) Then Continue For
             For Each pdf In Directory.GetFiles(carpeta, "*.pdf")
                 If File.GetLastWriteTime(pdf) < desde Then Continue For
                 Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                texto.Append(p.StandardOutput.ReadToEnd())
+                Dim t = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
+                If t.Contains(contiene) Then texto.Append(t)
             Next
         Next
         Return texto.ToString()
