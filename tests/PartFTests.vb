@@ -40,12 +40,12 @@ Public Class PartFTests
     End Function
 
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
-    Private Function Impreso(desde As DateTime, Optional hasta As String = "") As String
+    Private Function Impreso(desde As DateTime, hasta As String) As String
         Dim texto = ""
         For i = 1 To 60
             Threading.Thread.Sleep(500)
-            texto = NominaPrueba.PdfsDesde(desde)
-            If texto <> "" AndAlso texto.Contains(hasta) Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde)
+            texto = NominaPrueba.PdfsDesde(desde, hasta)
+            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, hasta)
         Next
         Return texto
     End Function
@@ -99,7 +99,7 @@ Public Class PartFTests
         f.Text3.Text = "15"
         Dim desde = Now
         f.Command1.PerformClick()
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "AguinaldoS EJERCICIO")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         ' Hired before the year: the whole 15 days of each one's daily salary (300, 400, 500), as bonus records ("8").
         CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
@@ -129,7 +129,7 @@ Public Class PartFTests
         f.Text3.Text = "15"
         Dim desde = Now
         f.Command1.PerformClick()
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "AguinaldoS EJERCICIO")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         ' Days paid in the year, and for 0201 projected from its last payroll to the year's end: all reach the year.
         CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
@@ -168,7 +168,7 @@ Public Class PartFTests
         f.Text2.Text = "151225"
         Dim desde = Now
         f.Command2.PerformClick()
-        Dim pdf = Impreso(desde)
+        Dim pdf = Impreso(desde, "REPARTO DE UTILIDADES")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         ' 43,200 to share: half by days (equal for the three), half by the year's income (108,000 / 144,000 / 180,000).
         CollectionAssert.AreEqual({12600.0, 14400.0, 16200.0}, mov.Select(Function(r) Val(Mid(r, 258, 11))))
@@ -196,20 +196,22 @@ Public Class PartFTests
                          End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
         Dim desde = Now
         HacerNomina("0102")
-        Dim pdf = Impreso(desde, "RECIBI de")
+        Mironix.My.MyProject.Forms.duro23.Close()
+        Dim pdf = Impreso(desde, "TRECE MIL CUATROCIENTOS VEINTIOCHO PESOS")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
-        ' Aguinaldo 15 x 349/365 days; vacations 22 days (6th year) x 276/365 plus the seventh day (7/6); premium 25 %.
+        ' Aguinaldo 15 x 349/365 days; vacations 22 days (6th year) x 276/365 plus the seventh day (7/6); premium 25 %;
+        ' net of the ISR on the settlement (2025 tariffs).
         Assert.AreEqual(1, mov.Count)
         Assert.AreEqual("01020151225151225", Left(mov(0), 17))
         Assert.AreEqual(5736.99, Val(Mid(mov(0), 60, 11)), 0.001)
         Assert.AreEqual(7763.29, Val(Mid(mov(0), 48, 11)), 0.001)
         Assert.AreEqual(1663.56, Val(Mid(mov(0), 96, 11)), 0.001)
         Assert.AreEqual("6", Mid(mov(0), 500, 1))
-        Assert.AreEqual(15163.84, Val(total), 0.001)
+        Assert.AreEqual(13428.52, Val(total), 0.001)
         StringAssert.Contains("F   I   N   I   Q    U   I     T   O", pdf)
         StringAssert.Contains("RECIBI de", pdf)
-        StringAssert.Contains("QUINCE MIL CIENTO SESENTA Y TRES PESOS 84/100", pdf)
+        StringAssert.Contains("TRECE MIL CUATROCIENTOS VEINTIOCHO PESOS", pdf)
     End Sub
 
     ' A liquidation pays three months of integrated salary and the seniority premium: 12 days a year on the integrated
@@ -230,10 +232,41 @@ Public Class PartFTests
                              d.Command1.PerformClick()
                          End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
         HacerNomina("0102")
+        Mironix.My.MyProject.Forms.duro23.Close()
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
         Assert.AreEqual(37822.5, Val(Mid(mov(0), 374, 11)), 0.001)
         Assert.AreEqual(prima, Val(Mid(mov(0), 398, 11)), 0.001)
         Assert.AreEqual("D", Mid(mov(0), 500, 1))
+    End Sub
+    <Test>
+    Public Sub M33_CalculoAnualYSaldoAFavor()
+        Dim prog = Carpetas.Preparar("M33")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro29
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        Dim desde = Now
+        f.Command2.PerformClick()
+        Dim pdf = Impreso(desde, "REPORTE DE PERCEPCIONES")
+        Dialogos.Responder("=151225")
+        Cuando("duro61", Sub(l)
+                             Dim d = CType(l, Mironix.duro61)
+                             For i = 0 To d.List1.Items.Count - 1
+                                 If Mid(CStr(d.List1.Items(i)), 40, 4) = "0102" Then d.List1.SelectedIndex = i
+                             Next
+                             d.Command1.PerformClick()
+                         End Sub)
+        f.Command8.PerformClick()
+        f.Close()
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        For Each r In mov
+            TestContext.WriteLine(r)
+        Next
+        TestContext.WriteLine(File.ReadAllText(prog & "DANOM.TXT"))
+        TestContext.WriteLine(pdf)
+        TestContext.WriteLine(String.Join("|", Dialogos.Mensajes) & String.Join("|", fallas))
+        Assert.AreEqual(1, mov.Count)
     End Sub
 End Class
