@@ -239,6 +239,8 @@ Public Class PartFTests
         Assert.AreEqual(prima, Val(Mid(mov(0), 398, 11)), 0.001)
         Assert.AreEqual("D", Mid(mov(0), 500, 1))
     End Sub
+    ' duro29: the annual report of the year's income, then "saldo a favor": DANOM with the payment date, duro61 (RECORD6 5)
+    ' for 0102, and its balance movement (type "9") in MOVNOM for duro15 to work out.
     <Test>
     Public Sub M33_CalculoAnualYSaldoAFavor()
         Dim prog = Carpetas.Preparar("M33")
@@ -261,12 +263,13 @@ Public Class PartFTests
         f.Command8.PerformClick()
         f.Close()
         Dim mov = Leer(prog & "MOVNOM1.TXT")
-        For Each r In mov
-            TestContext.WriteLine(r)
-        Next
-        TestContext.WriteLine(File.ReadAllText(prog & "DANOM.TXT"))
-        TestContext.WriteLine(pdf)
-        TestContext.WriteLine(String.Join("|", Dialogos.Mensajes) & String.Join("|", fallas))
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
         Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual("01020151225151225", Left(mov(0), 17))
+        Assert.AreEqual("9", Mid(mov(0), 500, 1))
+        Assert.AreEqual(400.0, Val(Mid(mov(0), 299, 8)))
+        StringAssert.StartsWith("1512251512250000", File.ReadAllText(prog & "DANOM.TXT"))
+        StringAssert.Contains("REPORTE DE PERCEPCIONES DEL 01/01/25 AL 31/12/25", pdf)
+        StringAssert.Contains("01-01-25 A 31-12-25  180000.00", pdf)
     End Sub
 End Class
