@@ -197,7 +197,7 @@ Public Class PartFTests
         Dim desde = Now
         HacerNomina("0102")
         Mironix.My.MyProject.Forms.duro23.Close()
-        Dim pdf = Impreso(desde, "TRECE MIL CUATROCIENTOS VEINTIOCHO PESOS")
+        Dim pdf = Impreso(desde, "F   I   N   I   Q    U   I     T   O") & Impreso(desde, "RECIBI de")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
         ' Aguinaldo 15 x 349/365 days; vacations 22 days (6th year) x 276/365 plus the seventh day (7/6); premium 25 %;
@@ -271,5 +271,46 @@ Public Class PartFTests
         StringAssert.StartsWith("1512251512250000", File.ReadAllText(prog & "DANOM.TXT"))
         StringAssert.Contains("REPORTE DE PERCEPCIONES DEL 01/01/25 AL 31/12/25", pdf)
         StringAssert.Contains("01-01-25 A 31-12-25  180000.00", pdf)
+    End Sub
+    ' duro19 (menu "Nomina de Vacaciones global"): 15 days of each one's salary and the 25 % premium, as vacation records ("5").
+    <Test>
+    Public Sub M29_VacacionesGlobal()
+        Dim prog = Carpetas.Preparar("M29")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro19
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        f.Text4.Text = ""
+        Dim desde = Now
+        f.Command1.PerformClick()
+        f.Close()
+        Dim pdf = Impreso(desde, "Vacaciones")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 48, 11))))
+        CollectionAssert.AreEqual({1125.0, 1500.0, 1875.0}, mov.Select(Function(r) Val(Mid(r, 96, 11))))
+        CollectionAssert.AreEqual({"5", "5", "5"}, mov.Select(Function(r) Mid(r, 500, 1)))
+        StringAssert.Contains("Vacaciones EJERCICIO 2025", pdf)
+        StringAssert.Contains("GARCIA RUIZ LUIS", pdf)
+    End Sub
+
+    ' duro05's "Pago de Vacaciones trabajador por trabajador" (DANOM with the payment date, RECORD6 1) -> duro61: 0102 in its
+    ' 6th year of service gets the 5th year's 20 days (VACA.TXT 2: the 2023 table) with the seventh day, and the premium on 20.
+    <Test>
+    Public Sub M29_VacacionesDeUnTrabajador()
+        Dim prog = Carpetas.Preparar("M29b")
+        NominaPrueba.AnioDePrueba(prog)
+        Banderas("RECORD6", "1")
+        File.WriteAllText(prog & "DANOM.TXT", "151225151225" & "0000" & "  " & Space(8) & vbCrLf)
+        HacerNomina("0102")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual("01020151225151225", Left(mov(0), 17))
+        Assert.AreEqual(9333.33, Val(Mid(mov(0), 48, 11)), 0.001)
+        Assert.AreEqual(2000.0, Val(Mid(mov(0), 96, 11)), 0.001)
+        Assert.AreEqual("5", Mid(mov(0), 500, 1))
     End Sub
 End Class

@@ -13,7 +13,7 @@ Partial Friend Class duro72
 	''' Enter checks the start date with FECHAS. kk = 0 counts as accepted and moves on; anything
 	''' else shows a message and keeps focus.
 	''' </summary>
-	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		Dim kk As Double
 		If KeyAscii = 13 Then
@@ -35,7 +35,7 @@ Partial Friend Class duro72
 	''' <summary>
 	''' Enter moves focus Text1, Text2, Text3, Combo1, then Command1.
 	''' </summary>
-	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			Text3.Focus()
@@ -46,7 +46,7 @@ Partial Friend Class duro72
 		End If
 	End Sub
 
-	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 13 Then
 			Combo1.Focus()
@@ -734,7 +734,7 @@ Intenta:
 		ProgressBar1.Visible = False
 	End Sub
 
-	Private Sub Text1_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text1_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyUp
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		' 38 and 40 are the Up and Down arrow key codes. They move focus and select the target's
@@ -751,7 +751,7 @@ Intenta:
 		End If
 	End Sub
 
-	Private Sub Text2_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text2_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text2.KeyUp
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		If KeyCode = 38 Then
@@ -767,7 +767,7 @@ Intenta:
 
 	End Sub
 
-	Private Sub Text3_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text3_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text3.KeyUp
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		If KeyCode = 38 Then
