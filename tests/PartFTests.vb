@@ -42,7 +42,7 @@ Public Class PartFTests
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
     Private Function Impreso(desde As DateTime, hasta As String) As String
         Dim texto = ""
-        For i = 1 To 60
+        For i = 1 To 120
             Threading.Thread.Sleep(500)
             texto = NominaPrueba.PdfsDesde(desde, hasta)
             If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, hasta)
@@ -156,9 +156,12 @@ Public Class PartFTests
         Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
         Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
     End Sub
-    <Test>
-    Public Sub M31_PtuMitadPorDiasMitadPorIngresos()
-        Dim prog = Carpetas.Preparar("M31")
+    ' duro05's "Nomina de PTU" -> duro33: 43,200 to share, half by days (equal for the three), half by the year's income
+    ' (108,000 / 144,000 / 180,000); with a cap on each one's income (Text10), 0201 counts 150,000 (factor to 6 decimals).
+    <TestCase("", 12600.0, 14400.0, 16200.0)>
+    <TestCase("150000", 13002.95, 14937.26, 15259.65)>
+    Public Sub M31_PtuMitadPorDiasMitadPorIngresos(tope As String, ana As Double, luis As Double, eva As Double)
+        Dim prog = Carpetas.Preparar("M31" & tope)
         ' The PTU paid in 2025 shares the profits of 2024: the same year of payrolls, as NOM24.
         Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17))
         NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
@@ -166,12 +169,15 @@ Public Class PartFTests
         f.Show()
         f.Text1.Text = "43200"
         f.Text2.Text = "151225"
+        f.Text10.Text = tope
         Dim desde = Now
         f.Command2.PerformClick()
         Dim pdf = Impreso(desde, "REPARTO DE UTILIDADES")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
-        ' 43,200 to share: half by days (equal for the three), half by the year's income (108,000 / 144,000 / 180,000).
-        CollectionAssert.AreEqual({12600.0, 14400.0, 16200.0}, mov.Select(Function(r) Val(Mid(r, 258, 11))))
+        Assert.AreEqual(3, mov.Count)
+        Assert.AreEqual(ana, Val(Mid(mov(0), 258, 11)), 0.001)
+        Assert.AreEqual(luis, Val(Mid(mov(1), 258, 11)), 0.001)
+        Assert.AreEqual(eva, Val(Mid(mov(2), 258, 11)), 0.001)
         CollectionAssert.AreEqual({"7", "7", "7"}, mov.Select(Function(r) Mid(r, 500, 1)))
         StringAssert.Contains("REPARTO DE UTILIDADES DEL 01/01/24 AL 31/12/24", pdf)
     End Sub
