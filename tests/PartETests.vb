@@ -19,7 +19,7 @@ Public Class PartETests
         Assert.IsEmpty(fallos, String.Join(vbLf, fallos))
     End Sub
     Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1",
-        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON"}
+        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON", "TIMILI01", "RECIBO"}
 
     ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
     ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
@@ -44,6 +44,10 @@ Public Class PartETests
         File.WriteAllText(prog & "GRAEXE01.TXT", """N""" & vbCrLf)
         File.WriteAllText(prog & "SINDIC.TXT", "0,0" & vbCrLf)
         File.WriteAllText(prog & "VACA.TXT", "2,2" & vbCrLf)
+        Escribir("CFCIA01.TXT", 778, New String(" "c, 778))
+        File.WriteAllText(prog & "LINEAS4.TXT", "5,9.9,11,3" & vbCrLf)
+        Escribir("LEYENDA1.TXT", 65, New String(" "c, 65 * 6))
+        Escribir("LEYENDA.TXT", 65, New String(" "c, 65 * 6))
         File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
         File.WriteAllText(prog & "UMA26.TXT", "113.14" & vbCrLf)
         Escribir("PERCEA01.TXT", 72, "PRE.ASIST   FESTIVO     GRATIFIC.   PRE.PUNT.   DESPE.      COMISION   .")
@@ -65,7 +69,7 @@ Public Class PartETests
     Private Function Empleado(cve As String, st As String, nom As String, salario As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
         Poner(r, 1, cve) : Poner(r, 5, st) : Poner(r, 6, nom) : Poner(r, 49, salario.ToString("0.00").PadLeft(12))
-        Poner(r, 142, dep) : Poner(r, 157, "08") : Poner(r, 600, "$")
+        Poner(r, 142, dep) : Poner(r, 157, "08") : Poner(r, 501, "64000") : Poner(r, 600, "$")
         Return New String(r)
     End Function
     ' A movement of the payroll in process: key, period, days, salary, ISR, IMSS, department, index, type.
@@ -90,14 +94,23 @@ Public Class PartETests
         Next
         Return l
     End Function
-    ' Does something with a form of the program as soon as it is open (for forms opened modally).
-    Private Sub Cuando(nombre As String, accion As Action(Of Form))
+    ' Does something with a form of the program once it is open (for forms opened modally), after
+    ' it has been on screen for the given milliseconds (a Load that waits lets the timer run).
+    Private Sub Cuando(nombre As String, accion As Action(Of Form), Optional espera As Integer = 0)
         Dim t As New Timer With {.Interval = 50}
+        Dim visto As Date = Nothing
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
                                    If (f.Name = nombre OrElse f.GetType().Name = nombre) AndAlso f.Visible Then
+                                       If visto = Nothing Then visto = Now
+                                       If (Now - visto).TotalMilliseconds < espera Then Exit For
                                        t.Stop()
-                                       accion(f)
+                                       Try
+                                           accion(f)
+                                       Catch ex As Exception
+                                           fallos.Add(ex.ToString())
+                                           f.DialogResult = DialogResult.Cancel
+                                       End Try
                                        Exit For
                                    End If
                                Next
@@ -366,5 +379,42 @@ Public Class PartETests
         StringAssert.Contains("EXEDENTE                        1520.83", texto)
         StringAssert.DoesNotContain("NaN", texto)
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
+    End Sub
+
+    ' duro17's Recibos opens duro18 on the department (RECORD2, "00" = all) and index (RECORD3);
+    ' each receipt layout (Estandar, Estandar1, Graficos, Estandar3, Estandar4) prints the
+    ' employees of the payroll in process and their pay.
+    <Test>
+    Public Sub M24_RecibosDeLaNominaEnProcesoEnCadaFormato()
+        Empresa("M24r")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        Dim visor As New Timer With {.Interval = 100}
+        AddHandler visor.Tick, Sub()
+                                   For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If d.Name = "duro63" AndAlso d.Visible Then d.DialogResult = DialogResult.Cancel
+                                   Next
+                               End Sub
+        visor.Start()
+        Dim textos As New List(Of String)
+        Cuando("duro18", Sub(d)
+                             For Each cual In {"Command1", "Command3", "Button1", "Button3", "Button4"}
+                                 Dim desde = Date.Now.AddSeconds(-1)
+                                 CType(d.Controls(cual), Button).PerformClick()
+                                 textos.Add(cual & ":" & PdfCon(desde, "PEREZ LOPEZ JUAN"))
+                                 Threading.Thread.Sleep(1000)
+                             Next
+                             d.DialogResult = DialogResult.Cancel
+                         End Sub, 1500)
+        Dim f = Mironix.My.MyProject.Forms.duro17
+        f.Show()
+        f.Command2.PerformClick()
+        f.Close()
+        visor.Stop()
+        Assert.AreEqual(5, textos.Count, String.Join("|", Dialogos.Mensajes))
+        For Each t In textos
+            StringAssert.Contains("GARCIA RUIZ ANA", t, t.Substring(0, 8))
+            StringAssert.Contains("3500.00", t, t.Substring(0, 8))
+            StringAssert.Contains("2453.50", t, t.Substring(0, 8))
+        Next
     End Sub
 End Class

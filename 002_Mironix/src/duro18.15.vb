@@ -104,11 +104,12 @@ Partial Public Class duro18
         Input(1, D9) : Input(1, Y2) : Input(1, Y1) : Input(1, DH7)
         FileClose()
         ' If logo<MCIA>.bmp cannot be loaded, logo.bmp is used instead. The handler stays active
-        ' for the rest of the procedure, so any later run-time error also branches to L.
+        ' for the rest of the procedure, so any later run-time error also branches to L. GDI+
+        ' opens the file itself, so the folder's "\" separators are given as "/" (both work on Windows).
         On Error GoTo L
-        Dim BROCHA As Object = Image.FromFile(La400.Text & "logo" & MCIA & ".bmp") : GoTo LL
+        Dim BROCHA As Object = Image.FromFile(Replace(La400.Text, "\", "/") & "logo" & MCIA & ".bmp") : GoTo LL
 L:
-27471:  BROCHA = Image.FromFile(La400.Text & "logo.bmp")
+27471:  BROCHA = Image.FromFile(Replace(La400.Text, "\", "/") & "logo.bmp")
 LL:
 27472:
         Dim XA As Single
