@@ -417,4 +417,35 @@ Public Class PartETests
             StringAssert.Contains("2453.50", t, t.Substring(0, 8))
         Next
     End Sub
+
+    ' "Todas las Nominas del Periodo" recovers every payroll inside the dates, "Una Nomina" only the one with exactly those dates.
+    <Test>
+    Public Sub M27_TodasLasNominasDelPeriodo()
+        Empresa("M27b")
+        Escribir("NOM2601.TXT", 600, Movimiento("0001", "231126", "291126", 3500, "01"), Movimiento("0001", "301126", "061226", 3500, "01"),
+                 Movimiento("0001", "071226", "131226", 3500, "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro21
+        f.Show()
+        f.Text1.Text = "301126" : f.Text2.Text = "131226" : f.Combo1.Text = "00" : f.Text4.Text = "" : f.Text5.Text = "" : f.TextBox1.Text = ""
+        f.Option13.Checked = True
+        f.Command6.PerformClick()
+        Assert.AreEqual(2, Leer("MOVNOM01.TXT", 600).Count)
+        Assert.AreEqual("231126", Leer("NOM2601.TXT", 600).Single().Substring(5, 6))
+    End Sub
+
+    ' duro20 refuses a new period that the employee already has in the year's file (the search key
+    ' takes the new start date).
+    <Test>
+    Public Sub M28_CambioDePeriodoYaCapturadoSeRechaza()
+        Empresa("M28b")
+        Escribir("NOM2601.TXT", 600, Movimiento("0001", "141226", "201226", 3500, "01"))
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro20
+        f.Show()
+        f.Text1.Text = "141226" : f.Text2.Text = "201226"
+        f.Command1.PerformClick()
+        f.Close()
+        Assert.IsTrue(Dialogos.Dijo("Esta Fecha de la Nomina ya se Capturo"), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("071226", Leer("MOVNOM01.TXT", 600)(0).Substring(5, 6))
+    End Sub
 End Class

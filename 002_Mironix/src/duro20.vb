@@ -94,7 +94,7 @@ Partial Public Class duro20
 	End Sub
 	Private Sub RUTINA()
 		Dim K As Double
-		Dim F As String
+		Dim F As String = Space(600)
 		Dim R As Double
 		Dim DS As String
 		Dim I As Double
