@@ -195,4 +195,48 @@ Public Class PartHTests
         StringAssert.Contains("2189.3", lista)
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.pdf"), lista)
     End Sub
+    ' Does something with a form of the program once it is shown, its Load done (forms opened modally; Mono
+    ' makes a form visible while its Load still runs).
+    Private Shared Sub Cuando(nombre As String, accion As Action(Of Form))
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Name = nombre Then
+                                       t.Stop()
+                                       Dim forma = f
+                                       AddHandler forma.Shown, Sub() accion(forma)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Test>
+    Public Sub M38_TimbradorMensualDeDuro71TimbraElMesEnDuro51()
+        Dim prog = Empresa("M38", Movimiento("0001", "301126", "061226", 2100, 150.25, 60.1, "01"), Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"),
+                           Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        File.Delete(prog & "NOMAS01.TXT")
+        File.WriteAllText(prog & "GRUPO.TXT", "0" & vbCrLf)
+        File.WriteAllText(prog & "HEXENT.TXT", "0" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro71
+        f.Show()
+        f.Combo1.Text = "011226"
+        f.Combo2.Text = "311226"
+        Dim lista As String = ""
+        Cuando("duro51", Sub(r)
+                             Dim d = CType(r, Mironix.duro51)
+                             Dialogos.Responder("OK")
+                             d.Command19.PerformClick()
+                             lista = String.Join(" | ", d.List2.Items.Cast(Of Object)())
+                             d.Close()
+                         End Sub)
+        f.Command8.PerformClick()
+        f.Close()
+        StringAssert.Contains("261201261231", File.ReadAllText(prog & "RECORD12.TXT"))
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.xml"), lista & " / " & String.Join(" | ", Dialogos.Mensajes))
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(prog & "RECCFD01/0001_2026-12_1.xml")
+        Assert.AreEqual(2, doc.GetElementsByTagName("nomina12:Nomina").Count, "one Nomina a payroll of the month")
+    End Sub
 End Class

@@ -3306,6 +3306,8 @@ bloque4891:
 bloque5490:
         MsgBox("El Departamento " & pn & " no se ha capturado")
         FileClose()
+        ' The reload sorts NOMAS under the same lock this run holds: it is released first.
+        If Dir(La400.Text & "duro51" & pl & ".txt") <> "" Then Kill(La400.Text & "duro51" & pl & ".txt")
         duro51_LOAD1(Me, New System.EventArgs())
         GoTo bloque6000
 ' Looks up employee ky in the NOM history by halving steps over record numbers. The file must be
