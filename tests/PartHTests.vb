@@ -195,6 +195,26 @@ Public Class PartHTests
         StringAssert.Contains("2189.3", lista)
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.pdf"), lista)
     End Sub
+    ' An employee of the payroll that is missing from MSTNOM, last in NOMAS: the report, the resend and the
+    ' cancellation each end (they used to go round at the end of the file for ever) and still do the others.
+    <Test>
+    Public Sub M37_EmpleadoQueFaltaEnMstnomNoDetieneReporteReenvioNiCancelacion()
+        Dim prog = Timbrados("M37falta")
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        File.AppendAllText(prog & "NOMAS01.TXT", Movimiento("0009", "071226", "131226", 1000, 0, 0, "01"), Latin)
+        f.List1.SelectedIndex = -1
+        Dialogos.Responder("OK")
+        f.Command25.PerformClick()
+        StringAssert.Contains("1889.65", String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        Dialogos.Responder("OK")
+        f.Command23.PerformClick()
+        Dialogos.Responder("No")
+        f.Command24.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"), lista)
+    End Sub
+
     ' Does something with a form of the program once it is shown, its Load done (forms opened modally; Mono
     ' makes a form visible while its Load still runs).
     Private Shared Sub Cuando(nombre As String, accion As Action(Of Form))

@@ -350,6 +350,7 @@ Partial Public Class duro51
                 ' relies on MSTNOM listing employees in the same order as NOMAS.
                 If cfdi9 > LOF(2) / 600 Then
                     pince = 0
+                    If estatus = 2 Then GoTo 481
                     GoTo 770
                 End If
                 FileGet(2, certifi2, cfdi9, True)

@@ -432,6 +432,7 @@ BUSCA_CORREO:
             ' When the master file runs out, control still goes on to the send step.
             If DOMI > LOF(2) / 600 Then
                 MUT = 0
+                If j3 = 2 Then GoTo FINAL1
                 GoTo REGRESO1
             End If
             FileGet(2, NUMREG, DOMI, True)

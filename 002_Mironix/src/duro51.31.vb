@@ -200,6 +200,7 @@ BUSCACORREO:
                 Do
                     If PosMaestro > LOF(2) / 600 Then
                         Pendiente = 0
+                        If Regreso = 2 Then GoTo FINNOMINA
                         GoTo GENERARECIBOS
                     End If
                     FileGet(2, RegMaestro, CLng(PosMaestro), True)
