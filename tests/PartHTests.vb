@@ -3,12 +3,6 @@
 Public Class PartHTests
     Private Shared ReadOnly Datos As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "DatosH")
 
-    ' The native stand-in (QRCodeLib.dll) is looked for beside Mironix.exe, here the tests' folder.
-    <OneTimeSetUp>
-    Public Sub CopiarNativo()
-        File.Copy(Path.Combine(Carpetas.Binarios, "libmxnativo.so"), Path.Combine(TestContext.CurrentContext.TestDirectory, "libmxnativo.so"), True)
-    End Sub
-
     ' Screen settings every form reads on load: SIZE (factors), COLOR (8 OLE colours), MCIA (company).
     Private Shared Function Programa(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)
