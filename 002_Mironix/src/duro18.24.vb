@@ -2791,8 +2791,14 @@ LeeSello:
 			mironixo = La400.Text & "RECCFD" & pa62 & "\" & RTrim(Strings.Left(nuc, 4)) & "_" & Text3.Text & Text4.Text & "_" & Trim(Str(folioin)) & ".xml"
 			docCfdi.save(La400.Text & "RECCFD" & pa62 & "\" & RTrim(Strings.Left(nuc, 4)) & "_" & Text3.Text & Text4.Text & "_" & Trim(Str(folioin)) & ".xml")
 		End If
-		' Folio advances only here, after a successful stamp.
+		' Folio advances only here, after a successful stamp; the next one is kept in NUCFD and the employee's MOVNOM records are marked stamped.
 		folioin = folioin + 1
+		FilePut(12, Strings.Left(Trim(Str(folioin)) & Space(10), 10), 1, True)
+		Dim marca As String = Space(600)
+		For regMarca As Integer = 1 To CInt(LOF(1) / 600)
+			FileGet(1, marca, regMarca, True)
+			If Strings.Left(marca, 4) = Strings.Left(nuc, 4) Then Mid(marca, 499, 1) = "T" : FilePut(1, marca, regMarca, True)
+		Next
 		PDF(mironixo)
 		' A sender starting with "no enviar" turns mail off. An employee without an address gets
 		' none.
