@@ -209,16 +209,33 @@ Public Class PartHTests
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"), lista)
     End Sub
 
+    ' A key that is not the certificate's: the PAC refuses the seal, nothing is kept, the folio does not move and
+    ' the refusal is logged in ERROR.TXT (shown through duro63).
+    <Test>
+    Public Sub M35_SelloQueNoEsDelCertificadoLoRechazaElPac()
+        Dim prog = Empresa("M35mal", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        File.Copy(Path.Combine(Datos, "otra.key"), prog & "prueba.key", True)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Cuando("duro63", Sub(v) v.Close(), False)
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        f.Close()
+        Assert.IsEmpty(Directory.GetFiles(prog & "RECCFD01"))
+        StringAssert.StartsWith("302", File.ReadAllText(prog & "ERROR.TXT"))
+        Assert.That(Not File.Exists(prog & "NUCFD01.TXT") OrElse File.ReadAllText(prog & "NUCFD01.TXT").Trim() = "")
+    End Sub
+
     ' Does something with a form of the program once it is shown, its Load done (forms opened modally; Mono
-    ' makes a form visible while its Load still runs).
-    Private Shared Sub Cuando(nombre As String, accion As Action(Of Form))
+    ' makes a form visible while its Load still runs), or, for a form whose Load waits on nothing, once visible.
+    Private Shared Sub Cuando(nombre As String, accion As Action(Of Form), Optional alMostrarse As Boolean = True)
         Dim t As New Timer With {.Interval = 20}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If f.Name = nombre Then
+                                   If f.Name = nombre AndAlso (alMostrarse OrElse f.Visible) Then
                                        t.Stop()
                                        Dim forma = f
-                                       AddHandler forma.Shown, Sub() accion(forma)
+                                       If alMostrarse Then AddHandler forma.Shown, Sub() accion(forma) Else accion(forma)
                                        Exit For
                                    End If
                                Next
