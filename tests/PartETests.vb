@@ -2,7 +2,24 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartETests
     Private prog As String
-    Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1"}
+    ' An error in a form's Load reaches Application.ThreadException (Mono would then end the
+    ' application, and every later form with it): each test fails on one.
+    Private fallos As New List(Of String)
+    Private Sub Fallo(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        fallos.Add(e.Exception.ToString())
+    End Sub
+    <SetUp>
+    Public Sub Vigilar()
+        fallos.Clear()
+        AddHandler Application.ThreadException, AddressOf Fallo
+    End Sub
+    <TearDown>
+    Public Sub Revisar()
+        RemoveHandler Application.ThreadException, AddressOf Fallo
+        Assert.IsEmpty(fallos, String.Join(vbLf, fallos))
+    End Sub
+    Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1",
+        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON"}
 
     ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
     ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
@@ -21,27 +38,41 @@ Public Class PartETests
         For Each r In CEROS
             File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
         Next
+        File.WriteAllText(prog & "LETRAS.TXT", """Courier New""" & vbCrLf)
+        File.WriteAllText(prog & "FONTS.TXT", "8.4,8.9,8.9,6.9,9.9,9.3,9.3,0,9,9.9" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55,44,50,80,55,13,16,0,13,9.9,0,9.9" & vbCrLf)
+        File.WriteAllText(prog & "GRAEXE01.TXT", """N""" & vbCrLf)
+        File.WriteAllText(prog & "SINDIC.TXT", "0,0" & vbCrLf)
+        File.WriteAllText(prog & "VACA.TXT", "2,2" & vbCrLf)
+        File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
+        File.WriteAllText(prog & "UMA26.TXT", "113.14" & vbCrLf)
+        Escribir("PERCEA01.TXT", 72, "PRE.ASIST   FESTIVO     GRATIFIC.   PRE.PUNT.   DESPE.      COMISION   .")
+        Escribir("PERCEB01.TXT", 120, "Premio Asistencia   Dia Festivo         Gratificaciones     Premio Puntualidad  Despensa            Comisiones         .")
+        ' ISR tariff TAR1 (48-byte rows: lower, upper, fixed amount, rate %) with one 10% bracket; no subsidy (TAR2).
+        Escribir("TAR126.TXT", 48, "        0.01   999999.99        0.00       10.00")
+        Escribir("TAR226.TXT", 48, "        0.01   999999.99        0.00        0.00")
         File.WriteAllText(prog & "COLOR.TXT", "16777215,0,0,16777215,0,16777215,0,0" & vbCrLf)
-        Escribir("MSTDEP01.TXT", 150, Depto("01", "OFICINA", " 1"), Depto("02", "PLANTA", " 2"))
+        Escribir("MSTDEP01.TXT", 150, Depto("01", "OFICINA", "07"), Depto("02", "PLANTA", "07"))
         Escribir("MSTNOM01.TXT", 600, Empleado("0001", "A", "PEREZ$LOPEZ$JUAN", 500, "01"),
                  Empleado("0002", "A", "GARCIA$RUIZ$ANA", 350.5, "02"), Empleado("0003", "B", "BAJA$BAJA$LUIS", 400, "01"))
     End Sub
-    Private Function Depto(cod As String, nom As String, ind As String) As String
+    ' MSTDEP (duro09): "000", code 4-5, group 6-7, name 12-51, period code 131, days worked a week 132-133.
+    Private Function Depto(cod As String, nom As String, dias As String) As String
         Dim r = New String(" "c, 150).ToCharArray()
-        Poner(r, 4, cod) : Poner(r, 6, "01") : Poner(r, 12, nom) : Poner(r, 132, ind)
+        Poner(r, 1, "000" & cod & "01" & "0000") : Poner(r, 12, nom) : Poner(r, 131, "0" & dias)
         Return New String(r)
     End Function
     Private Function Empleado(cve As String, st As String, nom As String, salario As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
         Poner(r, 1, cve) : Poner(r, 5, st) : Poner(r, 6, nom) : Poner(r, 49, salario.ToString("0.00").PadLeft(12))
-        Poner(r, 142, dep) : Poner(r, 600, "$")
+        Poner(r, 142, dep) : Poner(r, 157, "08") : Poner(r, 600, "$")
         Return New String(r)
     End Function
     ' A movement of the payroll in process: key, period, days, salary, ISR, IMSS, department, index, type.
     Private Function Movimiento(cve As String, ini As String, fin As String, sueldo As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
-        Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00") : Poner(r, 36, sueldo.ToString("0.00").PadLeft(11))
-        Poner(r, 131, "10.00".PadLeft(12)) : Poner(r, 144, "5.00".PadLeft(11))
+        Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00") : Poner(r, 119, sueldo.ToString("0.00").PadLeft(12))
+        Poner(r, 131, "10.00".PadLeft(12)) : Poner(r, 143, "5.00".PadLeft(12))
         Poner(r, 191, dep) : Poner(r, 489, " 1") : Poner(r, 500, "1") : Poner(r, 600, "$")
         Return New String(r)
     End Function
@@ -61,10 +92,10 @@ Public Class PartETests
     End Function
     ' Does something with a form of the program as soon as it is open (for forms opened modally).
     Private Sub Cuando(nombre As String, accion As Action(Of Form))
-        Dim t As New Timer With {.Interval = 200}
+        Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If f.Name = nombre AndAlso f.Visible Then
+                                   If (f.Name = nombre OrElse f.GetType().Name = nombre) AndAlso f.Visible Then
                                        t.Stop()
                                        accion(f)
                                        Exit For
@@ -79,15 +110,15 @@ Public Class PartETests
         Empresa("M22")
         Dim f = Mironix.My.MyProject.Forms.duro16
         f.Show()
-        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Text6.Text = "7"
+        f.Text1.Text = "071226" : f.Text2.Text = "131226" : f.Text5.Text = "1" : f.Text6.Text = "7"
         f.Command1.PerformClick()
         Dim movs = Leer("MOVNOM01.TXT", 600)
         Assert.AreEqual(2, movs.Count, String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual("00010071226131226", movs(0).Substring(0, 17))
-        Assert.AreEqual(3500.0, Val(movs(0).Substring(35, 11)))
-        Assert.AreEqual(2453.5, Val(movs(1).Substring(35, 11)))
+        Assert.AreEqual(3500.0, Val(movs(0).Substring(118, 12)))
+        Assert.AreEqual(2453.5, Val(movs(1).Substring(118, 12)))
         Assert.AreEqual("02", movs(1).Substring(190, 2))
-        Assert.AreEqual(" 2", movs(1).Substring(488, 2))
+        Assert.AreEqual(" 1", movs(1).Substring(488, 2))
         Assert.AreEqual("1", movs(1).Substring(499, 1))
         Assert.IsFalse(File.Exists(prog & "MOVTOS01.TXT"))
     End Sub
@@ -176,18 +207,18 @@ Public Class PartETests
         Assert.AreEqual(2, Leer("NOM2601.TXT", 600).Count)
     End Sub
 
-    ' The newest PDF the cups-pdf printer wrote since the given time, as text.
-    Private Function PdfDesde(desde As Date) As String
+    ' The text of a PDF the cups-pdf printer wrote since the given time that holds the given text
+    ' (other runs print at the same time).
+    Private Function PdfCon(desde As Date, clave As String) As String
         For intento = 1 To 60
             For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
                 If Directory.Exists(carpeta) Then
                     For Each pdf In New DirectoryInfo(carpeta).GetFiles("*.pdf")
                         If pdf.LastWriteTime >= desde AndAlso pdf.Length > 0 Then
-                            Threading.Thread.Sleep(500)
                             Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                             Dim t = p.StandardOutput.ReadToEnd()
                             p.WaitForExit()
-                            Return t
+                            If t.Contains(clave) Then Return t
                         End If
                     Next
                 End If
@@ -207,11 +238,133 @@ Public Class PartETests
         Assert.IsTrue(f.Command1.Visible)
         f.Command1.PerformClick()
         f.Close()
-        Dim texto = PdfDesde(desde)
+        Dim texto = PdfCon(desde, "REGISTRO DE NOMINA DEL 071226")
         StringAssert.Contains("PEREZ LOPEZ JUAN", texto)
         StringAssert.Contains("2,453.50", texto)
         StringAssert.Contains("5,953.50", texto)
         StringAssert.Contains("GARCIA RUIZ ANA", File.ReadAllText(prog & "NOMINA01.TXT"))
     End Sub
 
+    ' Employees' accounts (MSTNOM 302-311 and 385-394) for the bank file.
+    Private Sub Cuentas()
+        Dim l = Leer("MSTNOM01.TXT", 600)
+        For i = 0 To l.Count - 1
+            Dim r = l(i).ToCharArray()
+            Poner(r, 302, "00123456" & (i + 1).ToString("00")) : Poner(r, 385, "0000000000")
+            l(i) = New String(r)
+        Next
+        Escribir("MSTNOM01.TXT", 600, l.ToArray())
+    End Sub
+
+    Private Function Boton(c As Control, texto As String) As Button
+        For Each h As Control In c.Controls
+            If TypeOf h Is Button AndAlso (h.Text.Replace("&", "").StartsWith(texto) OrElse texto = "OK" AndAlso h.Text.Replace("&", "") = "Aceptar") Then Return CType(h, Button)
+            Dim b = Boton(h, texto)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ' The bank file is written while the print preview draws its pages: the preview is let draw, then closed;
+    ' the boxes are answered here too (Dialogos would close the preview before it draws).
+    <Test>
+    Public Sub M34_ArchivoParaBancoHsbc()
+        Empresa("M34")
+        Cuentas()
+        File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
+        File.WriteAllText(prog & "LETRAS.TXT", """Courier New""" & vbCrLf)
+        File.WriteAllText(prog & "CUBAN01.TXT", """1234567""" & vbCrLf)
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        Dim dialogos = GetType(Dialogos).GetField("_reloj", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        CType(dialogos.GetValue(Nothing), Timer).Stop()
+        Dim respuestas As New Queue(Of String)({"Cancel", "OK"})
+        Dim propio As New Timer With {.Interval = 100}
+        AddHandler propio.Tick, Sub()
+                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If TypeOf d Is PrintPreviewDialog Then
+                                            Dim doc = CType(d, PrintPreviewDialog).Document
+                                            doc.PrintController = New Printing.PreviewPrintController
+                                            doc.Print()
+                                            d.DialogResult = DialogResult.Cancel
+                                        ElseIf d.GetType().Name = "MessageBoxForm" Then
+                                            Dim r = respuestas.Dequeue()
+                                            Dim b = Boton(d, r)
+                                            b.PerformClick()
+                                        ElseIf d.Name = "duro63" AndAlso d.Visible Then
+                                            d.DialogResult = DialogResult.Cancel
+                                        End If
+                                    Next
+                                End Sub
+        propio.Start()
+        Dim f = Mironix.My.MyProject.Forms.duro55
+        f.Show()
+        f.Text36.Text = "1234567"
+        f.Command1.PerformClick()
+        f.Close()
+        propio.Stop()
+        CType(dialogos.GetValue(Nothing), Timer).Start()
+        Dim t = File.ReadAllLines(prog & "TARJETA01.TXT")
+        Assert.AreEqual(2, t.Length)
+        StringAssert.Contains("0012345601", t(0))
+        StringAssert.Contains("000000000348500", t(0))
+        StringAssert.Contains("GARCIA RUIZ ANA", t(1))
+    End Sub
+
+    <Test>
+    Public Sub M24_CartaDeFiniquitoDelMovimientoDelEmpleado()
+        Empresa("M24f")
+        File.WriteAllText(prog & "INCDESP.TXT", """S""" & vbCrLf)
+        File.WriteAllText(prog & "FINIQ01.TXT", "3" & vbCrLf)
+        Dim fin = Movimiento("0002", "071226", "131226", 2453.5, "02").ToCharArray()
+        fin(499) = "6"c
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), New String(fin))
+        Dim visto = ""
+        Cuando("duro42", Sub(d)
+                             visto = CType(d.Controls("Text2"), TextBox).Text & CType(d.Controls("Label34"), Label).Text
+                             d.DialogResult = DialogResult.Cancel
+                         End Sub)
+        Dim f = Mironix.My.MyProject.Forms.duro17
+        f.Show()
+        Dialogos.Responder("=0002")
+        f.Command8.PerformClick()
+        f.Close()
+        Assert.AreEqual("00023", visto, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(2, Val(File.ReadAllText(prog & "RECORD13.TXT")))
+    End Sub
+
+    ' The import (duro52, opened from duro16's Importar) reads a text file of movements and keeps
+    ' its lines in MOVITOS.TXT, warning of keys (columns 37-40) that are not in the master.
+    <Test>
+    Public Sub M34_ImportarMovimientosAvisaClavesQueNoExisten()
+        Empresa("M34i")
+        File.WriteAllText(prog & "entrada.txt", "X" & Space(36) & "0001" & Space(10) & "7" & vbCrLf & Space(36) & "0009" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro52
+        f.Show()
+        f.Text1.Text = prog & "entrada.txt"
+        f.Command1.PerformClick()
+        Dim lineas = Leer("MOVITOS.TXT", 86)
+        Assert.AreEqual(2, lineas.Count)
+        Assert.AreEqual("0001", lineas(0).Substring(36, 4))
+        Assert.IsTrue(Dialogos.Dijo("La clave 0009 no existe"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(Dialogos.Dijo("La clave 0001"))
+    End Sub
+
+    ' Monthly ISR (duro62, "ISR Mensual" of duro17): the week's sueldo is taken to a month (x 365 / 12 / 7)
+    ' and taxed with the monthly tariff, here one 10% bracket.
+    <Test>
+    Public Sub M34_IsrMensualLlevaElSueldoAlMesYAplicaLaTarifa()
+        Empresa("M34m")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro62
+        f.Show()
+        Dim desde = Date.Now.AddSeconds(-1)
+        f.Command1.PerformClick()
+        f.Close()
+        Dim texto = PdfCon(desde, "PEREZ LOPEZ JUAN")
+        StringAssert.Contains("TOTAL GRAVADO                              15208.33", texto)
+        StringAssert.Contains("EXEDENTE                        1520.83", texto)
+        StringAssert.DoesNotContain("NaN", texto)
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"))
+    End Sub
 End Class
