@@ -1,6 +1,6 @@
 ' Stand-in for the COM library MSXML2 (msxml3: DOMDocument and its nodes) over System.Xml; members as the program calls them.
 
-Namespace Global.MSXML2
+Namespace MSXML2
 
     ''' <summary>A node; paths in selectSingleNode/selectNodes match qualified names ("cfdi:Emisor/@Rfc") as MSXML's default selection language does.</summary>
     Public Class IXMLDOMNode
