@@ -19,6 +19,18 @@ Public Class PartBTests
         Return prog
     End Function
 
+    ' A data folder apart from the program folder (PATH5.TXT names it), with duro01's settings files.
+    Private Function DatosAparte(prog As String) As String
+        Dim datos = prog & "datos/"
+        Directory.CreateDirectory(datos)
+        File.WriteAllText(prog & "PATH5.TXT", """" & datos.TrimEnd("/"c) & "\""" & vbCrLf)
+        Using f As New duro01()
+            f.La400.Text = datos.TrimEnd("/"c) & "\"
+            GetType(duro01).GetMethod("RAMON", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+        Return datos
+    End Function
+
     ' Company n as duro04 keeps it: CIA<n> (325-byte record, name in 1-45), its SUA folder, the company count.
     Private Sub Empresa(prog As String, n As Integer, nombre As String)
         File.WriteAllText(prog & "CIA" & n & ".TXT", nombre.PadRight(325))
@@ -183,13 +195,7 @@ Public Class PartBTests
     <Test>
     Public Sub M8_EjercicioDeTodasLasEmpresasYSusTablas()
         Dim prog = Programa("M8")
-        Dim datos = prog & "datos/"
-        Directory.CreateDirectory(datos)
-        File.WriteAllText(prog & "PATH5.TXT", """" & datos.TrimEnd("/"c) & "\""" & vbCrLf)
-        Using f As New duro01()
-            f.La400.Text = datos.TrimEnd("/"c) & "\"
-            GetType(duro01).GetMethod("RAMON", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
-        End Using
+        Dim datos = DatosAparte(prog)
         Empresa(datos, 1, "EMPRESA UNO")
         Empresa(datos, 2, "EMPRESA DOS")
         Dim d = Mironix.My.MyProject.Forms.duro02
@@ -203,6 +209,25 @@ Public Class PartBTests
         Assert.AreEqual("01012025", File.ReadAllText(datos & "FEDIA2.TXT").Substring(0, 8))
         Assert.AreEqual(File.ReadAllText(prog & "TAR125.TXT"), File.ReadAllText(datos & "TAR125.TXT"))
         Assert.AreEqual(File.ReadAllText(prog & "UMA25.TXT"), File.ReadAllText(datos & "UMA25.TXT"))
+    End Sub
+
+    <Test>
+    Public Sub M8_EjercicioDesdeLaPantallaPrincipal()
+        Dim prog = Programa("M8b")
+        Dim datos = DatosAparte(prog)
+        Empresa(datos, 1, "EMPRESA UNO")
+        File.WriteAllText(datos & "FEDIA1.TXT", "01012024" & vbCrLf)
+        File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
+        Dialogos.Responder("=248.93", "OK", "=278.80")
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.Label19, {EventArgs.Empty})
+        Assert.AreEqual("2025", m.ListBox2.Items(m.ListBox2.Items.Count - 1).ToString())
+        m.ListBox2.SelectedIndex = m.ListBox2.Items.Count - 1
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.ListBox2, {EventArgs.Empty})
+        StringAssert.EndsWith("2025", File.ReadAllText(datos & "FEDIA1.TXT").TrimEnd())
+        Assert.AreEqual(File.ReadAllText(prog & "TAR125.TXT"), File.ReadAllText(datos & "TAR125.TXT"))
+        Assert.AreEqual("113.14", m.Text6.Text)
     End Sub
 
     <Test>
@@ -233,6 +258,24 @@ Public Class PartBTests
         Assert.AreEqual("3", m.Text10.Text.Trim())
         Assert.IsTrue(Directory.Exists(prog & "RESPALDO"))
         Assert.IsEmpty(Directory.GetFiles(prog, "duro05*"))
+    End Sub
+
+    <Test>
+    Public Sub M11_UmiUmaInfYZoom()
+        Dim prog = Programa("M11c")
+        Empresa(prog, 1, "EMPRESA UNO")
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        Dialogos.Responder("=101.50", "=120.00", "=2")
+        m.Button2.PerformClick()
+        m.Button1.PerformClick()
+        m.Button3.PerformClick()
+        Assert.AreEqual(10150, Val(File.ReadAllText(prog & "MIN325.TXT")))
+        Assert.AreEqual(12000, Val(File.ReadAllText(prog & "UMA25.TXT")))
+        StringAssert.StartsWith(" 1.2", File.ReadAllText(prog & "SIZE.TXT"))
+        Assert.AreEqual(CInt(467 * 1.2), m.ClientSize.Height)
     End Sub
 
     <Test>

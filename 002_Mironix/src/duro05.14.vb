@@ -242,7 +242,7 @@ Partial Public Class duro05
             Exit Sub
         End If
         TextBox2.Text = mex
-        If Val(Text6.Text) <= 1 Then
+        If Val(TextBox2.Text) <= 1 Then
             Exit Sub
         End If
         FileOpen(1, La400.Text & "MIN3" & Strings.Right(md5, 2) & ".TXT", OpenMode.Output)

@@ -126,7 +126,7 @@ Partial Public Class duro05
 
         FileOpen(1, La400.Text + "SIZE.TXT", OpenMode.Random, , , 22)
 
-        FilePut(1, registro, 1)
+        FilePut(1, registro, 1, True)
         FileClose(1)
         ' The window is sized from the values read back from the file, not from the ones just
         ' chosen.
