@@ -137,14 +137,17 @@ Public Class PartBTests
     End Sub
 
     <Test>
-    Public Sub M5_AltaDeEmpresaDesdeElMenuDeEmpresas()
+    Public Sub M5_AltaDeEmpresaConElPatronDelSua()
         Dim prog = Programa("M5")
+        Dim mdb = SuaPrueba.Crear(prog & "sua/", "INSERT INTO PATRON VALUES ('Y5410001101','COMERCIAL DEL NORTE SA','CALLE 1','MERIDA','CNO010101AB1','3')")
         Dim d = Mironix.My.MyProject.Forms.duro02
         d.Show()
         d.List1.SelectedIndex = 0
         Cuando(Of duro04)(Sub(a)
-                              a.Text1.Text = "COMERCIAL DEL NORTE SA"
-                              a.Text4.Text = "CNO010101AB1"
+                              a.Text6.Text = mdb
+                              a.Command9.PerformClick()
+                              a.List1.SelectedIndex = 0
+                              GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(a.List1, {EventArgs.Empty})
                               a.Text9.Text = "C:\Cobranza\sua\"
                               a.Command3.PerformClick()
                           End Sub)
@@ -152,6 +155,7 @@ Public Class PartBTests
         Dim cia = File.ReadAllText(prog & "CIA1.TXT")
         StringAssert.StartsWith("COMERCIAL DEL NORTE SA", cia)
         Assert.AreEqual("CNO010101AB1", cia.Substring(57, 12))
+        Assert.AreEqual("Y5410001101", cia.Substring(85, 11))
         Assert.AreEqual("1", File.ReadAllText(prog & "RECORD.TXT").Trim())
         Assert.AreEqual("1", File.ReadAllText(prog & "MCIA.TXT").Trim())
         StringAssert.StartsWith("C:\Cobranza\sua\", File.ReadAllText(prog & "SUADOS1.TXT"))
@@ -228,6 +232,22 @@ Public Class PartBTests
         StringAssert.EndsWith("2025", File.ReadAllText(datos & "FEDIA1.TXT").TrimEnd())
         Assert.AreEqual(File.ReadAllText(prog & "TAR125.TXT"), File.ReadAllText(datos & "TAR125.TXT"))
         Assert.AreEqual("113.14", m.Text6.Text)
+    End Sub
+
+    <Test>
+    Public Sub M9_VuelveALaCarpetaDeDatosLocal()
+        Dim prog = Programa("M9")
+        Dim datos = DatosAparte(prog)
+        File.WriteAllText(prog & "MCIA.TXT", "3" & vbCrLf)
+        Dim d = Mironix.My.MyProject.Forms.duro02
+        d.Show()
+        StringAssert.StartsWith(datos.TrimEnd("/"c), d.TextBox1.Text)
+        Dialogos.Responder("OK")
+        d.Button3.PerformClick()
+        Dim local = prog.TrimEnd("/"c) & "\"
+        Assert.AreEqual(local, File.ReadAllText(prog & "PATH5.TXT").Trim())
+        Assert.AreEqual(local, d.TextBox1.Text)
+        StringAssert.StartsWith("0", File.ReadAllText(prog & "MCIA.TXT"))
     End Sub
 
     <Test>
