@@ -19,6 +19,18 @@ Public Class PartBTests
         Return prog
     End Function
 
+    ' A data folder apart from the program folder (PATH5.TXT names it), with duro01's settings files.
+    Private Function DatosAparte(prog As String) As String
+        Dim datos = prog & "datos/"
+        Directory.CreateDirectory(datos)
+        File.WriteAllText(prog & "PATH5.TXT", """" & datos.TrimEnd("/"c) & "\""" & vbCrLf)
+        Using f As New duro01()
+            f.La400.Text = datos.TrimEnd("/"c) & "\"
+            GetType(duro01).GetMethod("RAMON", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+        Return datos
+    End Function
+
     ' Company n as duro04 keeps it: CIA<n> (325-byte record, name in 1-45), its SUA folder, the company count.
     Private Sub Empresa(prog As String, n As Integer, nombre As String)
         File.WriteAllText(prog & "CIA" & n & ".TXT", nombre.PadRight(325))
@@ -125,14 +137,17 @@ Public Class PartBTests
     End Sub
 
     <Test>
-    Public Sub M5_AltaDeEmpresaDesdeElMenuDeEmpresas()
+    Public Sub M5_AltaDeEmpresaConElPatronDelSua()
         Dim prog = Programa("M5")
+        Dim mdb = SuaPrueba.Crear(prog & "sua/", "INSERT INTO PATRON VALUES ('Y5410001101','COMERCIAL DEL NORTE SA','CALLE 1','MERIDA','CNO010101AB1','3')")
         Dim d = Mironix.My.MyProject.Forms.duro02
         d.Show()
         d.List1.SelectedIndex = 0
         Cuando(Of duro04)(Sub(a)
-                              a.Text1.Text = "COMERCIAL DEL NORTE SA"
-                              a.Text4.Text = "CNO010101AB1"
+                              a.Text6.Text = mdb
+                              a.Command9.PerformClick()
+                              a.List1.SelectedIndex = 0
+                              GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(a.List1, {EventArgs.Empty})
                               a.Text9.Text = "C:\Cobranza\sua\"
                               a.Command3.PerformClick()
                           End Sub)
@@ -140,6 +155,7 @@ Public Class PartBTests
         Dim cia = File.ReadAllText(prog & "CIA1.TXT")
         StringAssert.StartsWith("COMERCIAL DEL NORTE SA", cia)
         Assert.AreEqual("CNO010101AB1", cia.Substring(57, 12))
+        Assert.AreEqual("Y5410001101", cia.Substring(85, 11))
         Assert.AreEqual("1", File.ReadAllText(prog & "RECORD.TXT").Trim())
         Assert.AreEqual("1", File.ReadAllText(prog & "MCIA.TXT").Trim())
         StringAssert.StartsWith("C:\Cobranza\sua\", File.ReadAllText(prog & "SUADOS1.TXT"))
@@ -183,13 +199,7 @@ Public Class PartBTests
     <Test>
     Public Sub M8_EjercicioDeTodasLasEmpresasYSusTablas()
         Dim prog = Programa("M8")
-        Dim datos = prog & "datos/"
-        Directory.CreateDirectory(datos)
-        File.WriteAllText(prog & "PATH5.TXT", """" & datos.TrimEnd("/"c) & "\""" & vbCrLf)
-        Using f As New duro01()
-            f.La400.Text = datos.TrimEnd("/"c) & "\"
-            GetType(duro01).GetMethod("RAMON", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
-        End Using
+        Dim datos = DatosAparte(prog)
         Empresa(datos, 1, "EMPRESA UNO")
         Empresa(datos, 2, "EMPRESA DOS")
         Dim d = Mironix.My.MyProject.Forms.duro02
@@ -203,6 +213,41 @@ Public Class PartBTests
         Assert.AreEqual("01012025", File.ReadAllText(datos & "FEDIA2.TXT").Substring(0, 8))
         Assert.AreEqual(File.ReadAllText(prog & "TAR125.TXT"), File.ReadAllText(datos & "TAR125.TXT"))
         Assert.AreEqual(File.ReadAllText(prog & "UMA25.TXT"), File.ReadAllText(datos & "UMA25.TXT"))
+    End Sub
+
+    <Test>
+    Public Sub M8_EjercicioDesdeLaPantallaPrincipal()
+        Dim prog = Programa("M8b")
+        Dim datos = DatosAparte(prog)
+        Empresa(datos, 1, "EMPRESA UNO")
+        File.WriteAllText(datos & "FEDIA1.TXT", "01012024" & vbCrLf)
+        File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
+        Dialogos.Responder("=248.93", "OK", "=278.80")
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.Label19, {EventArgs.Empty})
+        Assert.AreEqual("2025", m.ListBox2.Items(m.ListBox2.Items.Count - 1).ToString())
+        m.ListBox2.SelectedIndex = m.ListBox2.Items.Count - 1
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.ListBox2, {EventArgs.Empty})
+        StringAssert.EndsWith("2025", File.ReadAllText(datos & "FEDIA1.TXT").TrimEnd())
+        Assert.AreEqual(File.ReadAllText(prog & "TAR125.TXT"), File.ReadAllText(datos & "TAR125.TXT"))
+        Assert.AreEqual("113.14", m.Text6.Text)
+    End Sub
+
+    <Test>
+    Public Sub M9_VuelveALaCarpetaDeDatosLocal()
+        Dim prog = Programa("M9")
+        Dim datos = DatosAparte(prog)
+        File.WriteAllText(prog & "MCIA.TXT", "3" & vbCrLf)
+        Dim d = Mironix.My.MyProject.Forms.duro02
+        d.Show()
+        StringAssert.StartsWith(datos.TrimEnd("/"c), d.TextBox1.Text)
+        Dialogos.Responder("OK")
+        d.Button3.PerformClick()
+        Dim local = prog.TrimEnd("/"c) & "\"
+        Assert.AreEqual(local, File.ReadAllText(prog & "PATH5.TXT").Trim())
+        Assert.AreEqual(local, d.TextBox1.Text)
+        StringAssert.StartsWith("0", File.ReadAllText(prog & "MCIA.TXT"))
     End Sub
 
     <Test>
@@ -233,6 +278,24 @@ Public Class PartBTests
         Assert.AreEqual("3", m.Text10.Text.Trim())
         Assert.IsTrue(Directory.Exists(prog & "RESPALDO"))
         Assert.IsEmpty(Directory.GetFiles(prog, "duro05*"))
+    End Sub
+
+    <Test>
+    Public Sub M11_UmiUmaInfYZoom()
+        Dim prog = Programa("M11c")
+        Empresa(prog, 1, "EMPRESA UNO")
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        Dialogos.Responder("=101.50", "=120.00", "=2")
+        m.Button2.PerformClick()
+        m.Button1.PerformClick()
+        m.Button3.PerformClick()
+        Assert.AreEqual(10150, Val(File.ReadAllText(prog & "MIN325.TXT")))
+        Assert.AreEqual(12000, Val(File.ReadAllText(prog & "UMA25.TXT")))
+        StringAssert.StartsWith(" 1.2", File.ReadAllText(prog & "SIZE.TXT"))
+        Assert.AreEqual(CInt(467 * 1.2), m.ClientSize.Height)
     End Sub
 
     <Test>
