@@ -19,7 +19,7 @@ Public Class PartETests
         Assert.IsEmpty(fallos, String.Join(vbLf, fallos))
     End Sub
     Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1",
-        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON", "TIMILI01", "RECIBO", "RETIMS01", "INFO1", "MIN326"}
+        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON", "TIMILI01", "RECIBO", "RETIMS01", "INFO1", "MIN326", "HEXENT"}
 
     ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
     ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
@@ -69,6 +69,7 @@ Public Class PartETests
     Private Function Empleado(cve As String, st As String, nom As String, salario As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
         Poner(r, 1, cve) : Poner(r, 5, st) : Poner(r, 6, nom) : Poner(r, 49, salario.ToString("0.00").PadLeft(12))
+        Poner(r, 38, "1234567890" & cve.Substring(3)) : Poner(r, 73, "010120")
         Poner(r, 142, dep) : Poner(r, 157, "08") : Poner(r, 501, "64000") : Poner(r, 600, "$")
         Return New String(r)
     End Function
@@ -447,5 +448,23 @@ Public Class PartETests
         f.Close()
         Assert.IsTrue(Dialogos.Dijo("Esta Fecha de la Nomina ya se Capturo"), String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual("071226", Leer("MOVNOM01.TXT", 600)(0).Substring(5, 6))
+    End Sub
+
+    ' With INTIMSS set, duro05 shows duro75 before duro16: the integrated salary of each employee
+    ' as of today and the IMSS modification file. Hired 01/01/2020, 6 years: 22 vacation days, so
+    ' 500.00 x (1 + (15 + 22 x 25%) / 365), factor 1.0562 = 528.10.
+    <Test>
+    Public Sub M22_IntegracionDeSalariosAntesDeLaNomina()
+        Empresa("M22i")
+        File.WriteAllText(prog & "MIN126.TXT", "27880" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro75
+        f.Show()
+        Dim lista = f.ListBox1.Items.Cast(Of Object).Select(Function(x) CStr(x)).ToList()
+        f.Close()
+        StringAssert.StartsWith("0001 PEREZ LOPEZ JUAN", lista(0))
+        StringAssert.EndsWith("528.10", lista(0).TrimEnd())
+        Dim idse = File.ReadAllLines(prog & "idse01.TXT")
+        StringAssert.StartsWith("12345678901PEREZ", idse(0))
+        StringAssert.Contains("052810", idse(0))
     End Sub
 End Class
