@@ -234,11 +234,13 @@ Public Class PartGTests
         StringAssert.Contains("INTEGRACION DE SALARIO", pdf)
         StringAssert.Contains("NUMERO DE EMPLEADOS =   3", pdf)
         Assert.IsTrue(Dialogos.Dijo("Se genero Archivo idse1.TXT"))
-        Assert.AreNotEqual("315.50", Maestro(prog, "0101", 61, 12))
+        ' The new integrated salary in MSTNOM: the daily salary plus at least the aguinaldo's share (300.00 x 15 / 365 = 12.33).
+        Assert.GreaterOrEqual(Val(Maestro(prog, "0101", 61, 12)), 312.33)
+        Assert.Less(Val(Maestro(prog, "0101", 61, 12)), 330)
     End Sub
 
     <Test>
-    Public Sub M48_ReporteDeImssEnArchivo()
+    Public Sub M48_ReportesDeImssEnArchivoYVisor()
         Dim prog = Carpetas.Preparar("M48")
         NominaPrueba.AnioDePrueba(prog)
         Dim f = Mironix.My.MyProject.Forms.duro43
@@ -246,10 +248,18 @@ Public Class PartGTests
         f.Combo1.Text = "010125"
         f.Combo2.Text = "311225"
         f.Command7.PerformClick()
+        Dim reims1 = visto
+        f.Button1.PerformClick()
+        f.Button2.PerformClick()
+        f.Button3.PerformClick()
         f.Close()
         Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS11.TXT SE GUARDO"))
-        StringAssert.Contains("0201  SOTO DIAZ EVA", visto)
-        StringAssert.Contains("180000.00", visto)
+        StringAssert.Contains("0201  SOTO DIAZ EVA", reims1)
+        StringAssert.Contains("180000.00", reims1)
+        ' The other three listings: the year's sueldo and vacations in their totals.
+        StringAssert.IsMatch("TOTAL +1260\.000 .* 432000\.00 ", Leer(prog & "REIMS21.TXT"))
+        StringAssert.IsMatch("TOTAL .* 432000\.00 .* 2400\.00", Leer(prog & "REIMS31.TXT"))
+        Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS41.TXT SE GUARDO"))
     End Sub
 
     <Test>
@@ -263,7 +273,8 @@ Public Class PartGTests
         f.Button1.PerformClick()
         Dim pantalla = Lineas(f.List1)
         f.Close()
-        StringAssert.Contains("TRABAJADORES             0.00          0.00          0.00          0.00          3.00", pantalla)
+        ' Daily salaries of 300.00 to 500.00 are 1 to 3 minimum wages (278.80).
+        StringAssert.Contains("TRABAJADORES             0.00          3.00          0.00          0.00          0.00", pantalla)
         StringAssert.Contains("432000.00", pantalla)
     End Sub
 
