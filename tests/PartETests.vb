@@ -467,4 +467,44 @@ Public Class PartETests
         StringAssert.StartsWith("12345678901PEREZ", idse(0))
         StringAssert.Contains("052810", idse(0))
     End Sub
+
+    <Test>
+    Public Sub M23_CambiosANominaEnProcesoGrabanElMovimiento()
+        Empresa("M23")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        File.WriteAllText(prog & "DANOM.TXT", """""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro15
+        f.Show()
+        Assert.AreEqual("0001", f.Text1.Text, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("1", f.Label58.Text)
+        Assert.AreEqual("7", f.Text2.Text)
+        f.Text28.Text = "3600"
+        f.Command1.PerformClick()
+        f.Command3.PerformClick()
+        Assert.AreEqual("0002", f.Text1.Text)
+        f.Close()
+        Dim movs = Leer("MOVNOM01.TXT", 600)
+        Assert.AreEqual(2, movs.Count)
+        Assert.AreEqual(3600.0, Val(movs(0).Substring(118, 12)), String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' duro15's calculation (Calcular) takes the week to a month (x 30.4 / 7), applies the monthly
+    ' tariff TAR1 (fixed amount of the bracket plus the rate on what exceeds its lower limit) and
+    ' brings the tax back to the week: (50 + (15,200 - 1,000.01) x 10%) x 7 / 30.4 = 338.49.
+    <Test>
+    Public Sub M23_IsrCuotaFijaMasExcedenteDeLaTarifaMensual()
+        Empresa("M23c")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"))
+        Escribir("TAR126.TXT", 48, "        0.01     1000.00        0.00        5.00" & "     1000.01   999999.99       50.00       10.00")
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        File.WriteAllText(prog & "DANOM.TXT", """""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro15
+        f.Show()
+        f.Command5.PerformClick()
+        f.Close()
+        Dim m = Leer("MOVNOM01.TXT", 600)(0)
+        Assert.AreEqual(338.49, Val(m.Substring(130, 12)), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(3500.0, Val(m.Substring(118, 12)))
+    End Sub
 End Class
