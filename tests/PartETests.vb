@@ -19,7 +19,7 @@ Public Class PartETests
         Assert.IsEmpty(fallos, String.Join(vbLf, fallos))
     End Sub
     Private Shared ReadOnly CEROS As String() = {"PREASI", "PREPUN", "SUA", "PREAS", "PREPU", "AYUTR", "FALTAS", "FALTAS1", "MIN126", "GENPRE01", "RAM1",
-        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON", "TIMILI01", "RECIBO", "RETIMS01", "INFO1", "MIN326"}
+        "NOCOM01", "SEG126", "SEG226", "SEG326", "ISRMIN", "MIN226", "MIN426", "MON", "TIMILI01", "RECIBO", "RETIMS01", "INFO1", "MIN326", "HEXENT"}
 
     ' A company "01" of our own: weekly payroll starting on Monday, three employees (two active)
     ' in departments 01 and 02, records in the layouts duro13 (MSTNOM) and duro08 (MSTDEP) write.
@@ -69,6 +69,7 @@ Public Class PartETests
     Private Function Empleado(cve As String, st As String, nom As String, salario As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
         Poner(r, 1, cve) : Poner(r, 5, st) : Poner(r, 6, nom) : Poner(r, 49, salario.ToString("0.00").PadLeft(12))
+        Poner(r, 38, "1234567890" & cve.Substring(3)) : Poner(r, 73, "010120")
         Poner(r, 142, dep) : Poner(r, 157, "08") : Poner(r, 501, "64000") : Poner(r, 600, "$")
         Return New String(r)
     End Function
@@ -447,5 +448,63 @@ Public Class PartETests
         f.Close()
         Assert.IsTrue(Dialogos.Dijo("Esta Fecha de la Nomina ya se Capturo"), String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual("071226", Leer("MOVNOM01.TXT", 600)(0).Substring(5, 6))
+    End Sub
+
+    ' With INTIMSS set, duro05 shows duro75 before duro16: the integrated salary of each employee
+    ' as of today and the IMSS modification file. Hired 01/01/2020, 6 years: 22 vacation days, so
+    ' 500.00 x (1 + (15 + 22 x 25%) / 365), factor 1.0562 = 528.10.
+    <Test>
+    Public Sub M22_IntegracionDeSalariosAntesDeLaNomina()
+        Empresa("M22i")
+        File.WriteAllText(prog & "MIN126.TXT", "27880" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro75
+        f.Show()
+        Dim lista = f.ListBox1.Items.Cast(Of Object).Select(Function(x) CStr(x)).ToList()
+        f.Close()
+        StringAssert.StartsWith("0001 PEREZ LOPEZ JUAN", lista(0))
+        StringAssert.EndsWith("528.10", lista(0).TrimEnd())
+        Dim idse = File.ReadAllLines(prog & "idse01.TXT")
+        StringAssert.StartsWith("12345678901PEREZ", idse(0))
+        StringAssert.Contains("052810", idse(0))
+    End Sub
+
+    <Test>
+    Public Sub M23_CambiosANominaEnProcesoGrabanElMovimiento()
+        Empresa("M23")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        File.WriteAllText(prog & "DANOM.TXT", """""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro15
+        f.Show()
+        Assert.AreEqual("0001", f.Text1.Text, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("1", f.Label58.Text)
+        Assert.AreEqual("7", f.Text2.Text)
+        f.Text28.Text = "3600"
+        f.Command1.PerformClick()
+        f.Command3.PerformClick()
+        Assert.AreEqual("0002", f.Text1.Text)
+        f.Close()
+        Dim movs = Leer("MOVNOM01.TXT", 600)
+        Assert.AreEqual(2, movs.Count)
+        Assert.AreEqual(3600.0, Val(movs(0).Substring(118, 12)), String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' duro15's calculation (Calcular) takes the week to a month (x 30.4 / 7), applies the monthly
+    ' tariff TAR1 (fixed amount of the bracket plus the rate on what exceeds its lower limit) and
+    ' brings the tax back to the week: (50 + (15,200 - 1,000.01) x 10%) x 7 / 30.4 = 338.49.
+    <Test>
+    Public Sub M23_IsrCuotaFijaMasExcedenteDeLaTarifaMensual()
+        Empresa("M23c")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"))
+        Escribir("TAR126.TXT", 48, "        0.01     1000.00        0.00        5.00" & "     1000.01   999999.99       50.00       10.00")
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        File.WriteAllText(prog & "DANOM.TXT", """""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro15
+        f.Show()
+        f.Command5.PerformClick()
+        f.Close()
+        Dim m = Leer("MOVNOM01.TXT", 600)(0)
+        Assert.AreEqual(338.49, Val(m.Substring(130, 12)), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(3500.0, Val(m.Substring(118, 12)))
     End Sub
 End Class
