@@ -9,6 +9,7 @@ Partial Public Class duro05
         Dim I, Carac, Salto, Opcion, Iigua3, Iigua4, Iigua6, Ultimo, Primero, i1, i2, i3, Archi5 As Double
         Dim J, J1, J2, J4, J5, J7, Uno, cuantos, Cantidad1, Resultad, Resultad1, Codnom, CodMayo, Mayor, Menor As Double
         Dim Cantidad, K, k1, N As Double
+        Dim Ta As String
         Dim si As Double
 
         ' The company code read here is appended to every file name below, so each company has
