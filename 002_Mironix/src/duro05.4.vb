@@ -193,10 +193,9 @@ A:
         FileOpen(3, La400.Text + "MSTDEP" + EMPRESA + ".TXT", OpenMode.Random, , , 150)
         FECHAPAGO = fecha
         FECHAVAC = fecha
-        ' Right("00" + x, 2) forces two characters, and an empty selection gives "00". DEPTO2
-        ' takes the last two characters of the selection and DEPTO1 the first two.
-        DEPTO2 = Microsoft.VisualBasic.Right("00" + ListBox2.Text, 2)
-        DEPTO1 = Microsoft.VisualBasic.Right("00" + Microsoft.VisualBasic.Left(ListBox2.Text, 2), 2)
+        ' "00" in both department fields: duro61 keeps each employee's own department (ListBox2 here is the year list).
+        DEPTO2 = "00"
+        DEPTO1 = "00"
         TIPO = Microsoft.VisualBasic.Left(MENSAJE + "  ", 2)
         ' Right-aligns the UMA in 8 characters, so "105.50" becomes "  105.50". Longer text keeps
         ' only its last 8 characters.
