@@ -300,7 +300,7 @@ saltob:
 1:
         If Not Dir(La400.Text & "duro05" & Mes & ".txt") = "" Then GoTo 1
         ' The marker for this month is removed near the end once setup finishes.
-        FileOpen(1, La400.Text & "duro05" & Mes & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro05" & Mes & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 460:

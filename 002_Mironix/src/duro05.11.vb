@@ -51,7 +51,7 @@ Partial Public Class duro05
             GoTo 1
         End If
         ' Creates the marker that other runs wait on. It is deleted at the end of the routine.
-        FileOpen(1, La400.Text + "duro051" + Ta + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro051" + Ta + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         '******************************************** TERMINO DE TEMPORALES ************************************************* 

@@ -151,7 +151,7 @@ errorr:
         End If
         ' Marker file that shows a cleanup is running; it is deleted only after the last file has
         ' been rewritten.
-        FileOpen(1, La400.Text & "duro053" & dato & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro053" & dato & ".txt", OpenMode.Output)
 
         PrintLine(1, 1)
 

@@ -147,7 +147,7 @@ falso:
 
         ' Output mode truncates both files. Cancelling the month prompt leaves RFC with only the
         ' heading line and aseg empty.
-        FileOpen(7, La400.Text & "RFC" & empre & ".txt", OpenMode.Output)
+        FileOpen(7, La400.Text & "RFC" & empre & ".TXT", OpenMode.Output)
         FileOpen(8, La400.Text & "aseg" & empre & ".txt", OpenMode.Output)
 
         PrintLine(7, nom_pan)
