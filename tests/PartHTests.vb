@@ -209,6 +209,25 @@ Public Class PartHTests
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"), lista)
     End Sub
 
+    ' duro18 stamps the payroll in process (MOVNOM) the same way: XML and PDF kept, the next folio in NUCFD, the
+    ' stamped records marked so that a rerun skips them.
+    <Test>
+    Public Sub M35_Duro18TimbraLaNominaEnProceso()
+        Dim prog = Empresa("M35b", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
+        Dim f = Mironix.My.MyProject.Forms.duro18
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command17.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Assert.AreEqual(2, Directory.GetFiles(prog & "RECCFD01", "*.xml").Length, lista)
+        Assert.AreEqual(2, Directory.GetFiles(prog & "RECCFD01", "*.pdf").Length, lista)
+        StringAssert.StartsWith("3", File.ReadAllText(prog & "NUCFD01.TXT"))
+        Dim mov = File.ReadAllText(prog & "MOVNOM01.TXT", Latin)
+        Assert.AreEqual("TT", mov.Substring(498, 1) & mov.Substring(600 + 498, 1))
+    End Sub
+
     ' A key that is not the certificate's: the PAC refuses the seal, nothing is kept, the folio does not move and
     ' the refusal is logged in ERROR.TXT (shown through duro63).
     <Test>
