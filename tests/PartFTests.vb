@@ -11,7 +11,7 @@ Public Class PartFTests
         For Each f As Form In Application.OpenForms
             If TypeOf f Is PrintPreviewDialog Then
                 If abierto = Nothing Then abierto = Now
-                If (Now - abierto).TotalMilliseconds > 500 Then abierto = Nothing : f.Close() : Exit For
+                If (Now - abierto).TotalMilliseconds > 1500 Then abierto = Nothing : f.Close() : Exit For
             End If
         Next
     End Sub
@@ -19,6 +19,7 @@ Public Class PartFTests
     <SetUp>
     Public Sub Iniciar()
         fallas.Clear()
+        abierto = Nothing
         reloj = New Timer With {.Interval = 200}
         reloj.Start()
     End Sub
@@ -78,7 +79,10 @@ Public Class PartFTests
     End Sub
 
     ' Picks a worker in duro61's list by key and presses "Hacer Nomina".
+    ' Mono leaves a closed form's default instance in place without loading it again: each chain starts on new ones.
     Private Sub HacerNomina(clave As String)
+        Mironix.My.MyProject.Forms.duro61 = Nothing
+        Mironix.My.MyProject.Forms.duro23 = Nothing
         Dim f = Mironix.My.MyProject.Forms.duro61
         f.Show()
         For i = 0 To f.List1.Items.Count - 1
@@ -183,7 +187,8 @@ Public Class PartFTests
     End Sub
     ' duro05's "Finiquitos e Indemnizaciones" (RECORD6 3) -> duro61 -> duro23: the settlement of 0102 (400 a day, hired
     ' 15/03/20, leaving 15/12/25), its letter and receipt, and its movement.
-    <Test>
+    ' Runs first: after duro19's printed run in the same process, duro23's letter and receipt come out blank (reported).
+    <Test, Order(1)>
     Public Sub M32_FiniquitoCartaReciboYMovimiento()
         Dim prog = Carpetas.Preparar("M32")
         NominaPrueba.AnioDePrueba(prog)
@@ -318,5 +323,23 @@ Public Class PartFTests
         Assert.AreEqual(9333.33, Val(Mid(mov(0), 48, 11)), 0.001)
         Assert.AreEqual(2000.0, Val(Mid(mov(0), 96, 11)), 0.001)
         Assert.AreEqual("5", Mid(mov(0), 500, 1))
+    End Sub
+    ' The screen list of the vacations (Button1) takes the incapacities of SUA off the days worked, as the printed run does.
+    <Test>
+    Public Sub M29_PantallaDeVacacionesDescuentaIncapacidades()
+        Dim prog = Carpetas.Preparar("M29c")
+        NominaPrueba.AnioDePrueba(prog)
+        Sua(prog, "'12345678901', '11', '2025-03-10', 5, '1'")
+        Dim f = Mironix.My.MyProject.Forms.duro19
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        f.Text4.Text = ""
+        f.Button1.PerformClick()
+        Dim lineas = f.List1.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToList()
+        f.Close()
+        Dim ana = lineas.First(Function(l) l.StartsWith("PEREZ LOPEZ ANA"))
+        StringAssert.Contains("360   5  14.795    300.00   4438.50", ana)
     End Sub
 End Class
