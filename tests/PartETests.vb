@@ -224,7 +224,7 @@ Public Class PartETests
     ' The text of a PDF the cups-pdf printer wrote since the given time that holds the given text
     ' (other runs print at the same time).
     Private Function PdfCon(desde As Date, clave As String) As String
-        For intento = 1 To 60
+        For intento = 1 To 360
             For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
                 If Directory.Exists(carpeta) Then
                     For Each pdf In New DirectoryInfo(carpeta).GetFiles("*.pdf")
