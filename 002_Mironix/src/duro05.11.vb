@@ -9,6 +9,7 @@ Partial Public Class duro05
         Dim I, Carac, Salto, Opcion, Iigua3, Iigua4, Iigua6, Ultimo, Primero, i1, i2, i3, Archi5 As Double
         Dim J, J1, J2, J4, J5, J7, Uno, cuantos, Cantidad1, Resultad, Resultad1, Codnom, CodMayo, Mayor, Menor As Double
         Dim Cantidad, K, k1, N As Double
+        Dim Ta As String
         Dim si As Double
 
         ' The company code read here is appended to every file name below, so each company has
@@ -50,7 +51,7 @@ Partial Public Class duro05
             GoTo 1
         End If
         ' Creates the marker that other runs wait on. It is deleted at the end of the routine.
-        FileOpen(1, La400.Text + "duro051" + Ta + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro051" + Ta + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         '******************************************** TERMINO DE TEMPORALES ************************************************* 
