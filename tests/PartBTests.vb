@@ -8,7 +8,7 @@ Public Class PartBTests
     Private pendientes As New List(Of KeyValuePair(Of Type, Action(Of Form)))
 
     ' A fresh program folder with the settings files duro01 makes behind the licence (its own RAMON).
-    Private Function Programa(nombre As String) As String
+    Friend Shared Function Programa(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)
         Using f As New duro01()
             f.La400.Text = prog.TrimEnd("/"c) & "\"

@@ -1,6 +1,15 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartITests
 
+    ' A program folder with the settings duro01 makes (PartBTests.Programa) and a company with a year of payrolls
+    ' (NominaPrueba), its SUA folder set: what the main screen (duro05) needs to load.
+    Private Function Principal(nombre As String) As String
+        Dim prog = PartBTests.Programa(nombre)
+        NominaPrueba.AnioDePrueba(prog)
+        File.WriteAllText(prog & "SUADOS1.TXT", "C:" & vbCrLf)
+        Return prog
+    End Function
+
     <Test>
     Public Sub M59_RespaldoCopiaTodoOLaEmpresa()
         Dim prog = Carpetas.Preparar("M59")
@@ -51,8 +60,7 @@ Public Class PartITests
 
     <Test>
     Public Sub M58_ImportarDatosDelSua()
-        Dim prog = Carpetas.Preparar("M58")
-        NominaPrueba.AnioDePrueba(prog)
+        Dim prog = Principal("M58")
         ' The employer registration SUA files the workers under goes at column 86 of CIA (duro04's Text5).
         Dim cia = File.ReadAllText(prog & "CIA1.TXT")
         File.WriteAllText(prog & "CIA1.TXT", cia.Substring(0, 85) & "Y5410001101         " & cia.Substring(105))
@@ -93,8 +101,7 @@ Public Class PartITests
 
     <Test>
     Public Sub M60_InstaladorSeDescargaYArranca()
-        Dim prog = Carpetas.Preparar("M60b")
-        NominaPrueba.AnioDePrueba(prog)
+        Dim prog = Principal("M60b")
         File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
         Directory.CreateDirectory(prog & "descargas")
         Environment.SetEnvironmentVariable("USERPROFILE", prog.TrimEnd("/"c))
@@ -118,8 +125,7 @@ Public Class PartITests
 
     <Test>
     Public Sub M57_PaginaWebYCalculadora()
-        Dim prog = Carpetas.Preparar("M57")
-        NominaPrueba.AnioDePrueba(prog)
+        Dim prog = Principal("M57")
         File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test/nomina3" & vbCrLf)
         ' The desktop's browser, for xdg-open: it notes the address it was given.
         File.WriteAllText(prog & "navegador", "#!/bin/sh" & vbLf & "echo ""$1"" > " & prog & "pagina.txt" & vbLf)
@@ -129,44 +135,31 @@ Public Class PartITests
         f.Show()
         f.ToolStripMenuItem9.PerformClick()
         f.Close()
+        For espera = 1 To 100
+            If File.Exists(prog & "pagina.txt") Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
         Assert.AreEqual("http://www.ejemplo.test/nomina" & vbLf, File.ReadAllText(prog & "pagina.txt"))
-        ' The calculator button waits until the calculator is closed (here, a second after it shows).
-        Dim inicio = Date.Now
-        Dim vista As Boolean
-        Dim cerrar As New Threading.Thread(Sub()
-                                               For i = 1 To 100
-                                                   Dim calc = Process.GetProcessesByName("xcalc").Where(Function(p) p.StartTime >= inicio.AddSeconds(-1)).ToArray()
-                                                   If calc.Length > 0 Then
-                                                       vista = True
-                                                       Threading.Thread.Sleep(1000)
-                                                       calc(0).Kill()
-                                                       Exit For
-                                                   End If
-                                                   Threading.Thread.Sleep(100)
-                                               Next
-                                           End Sub)
-        cerrar.Start()
+        ' The calculator button waits until the calculator is closed: here, three seconds after it shows.
         Dim g = Mironix.My.MyProject.Forms.duro06
         g.Show()
+        Process.Start("/bin/sh", "-c ""sleep 3; pkill -x -P " & Process.GetCurrentProcess().Id & " xcalc""")
         Dim reloj = Stopwatch.StartNew()
         g.Command40.PerformClick()
         reloj.Stop()
-        cerrar.Join()
         g.Close()
-        Assert.IsTrue(vista)
-        Assert.GreaterOrEqual(reloj.ElapsedMilliseconds, 1000)
+        Assert.GreaterOrEqual(reloj.ElapsedMilliseconds, 2900)
     End Sub
 
     <Test>
     Public Sub M61_SalirEnviaElCorreoDeSalida()
-        Dim prog = Carpetas.Preparar("M61")
-        NominaPrueba.AnioDePrueba(prog)
-        ' The company's sender and its password (CFCIA columns 729 and 709: duro77's boxes).
-        File.WriteAllText(prog & "CFCIA1.TXT", Space(708) & "secreto".PadRight(20) & "nominas@gmail.com".PadRight(30) & Space(20))
+        Dim prog = Principal("M61")
+        ' The company's name, sender and its password (CFCIA columns 14, 729 and 709: duro77's boxes).
+        File.WriteAllText(prog & "CFCIA1.TXT", (Space(13) & "EMPRESA DE PRUEBA SA DE CV").PadRight(708) & "secreto".PadRight(20) & "nominas@gmail.com".PadRight(30) & Space(20))
         Dim inicio = Date.Now.AddSeconds(-1)
         Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()
-        f.Command9.PerformClick()
+        f.ToolStripMenuItem1.PerformClick()
         Assert.IsTrue(f.IsDisposed)
         Dim correos = Directory.GetFiles("/tmp/correo-prueba", "*.eml").Where(Function(c) File.GetLastWriteTime(c) >= inicio).
             Select(Function(c) File.ReadAllText(c)).Where(Function(t) t.Contains("Subject: Salida del sistema")).ToArray()

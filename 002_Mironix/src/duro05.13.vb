@@ -259,6 +259,8 @@ FIN:
         ' The form is disabled so it takes no further clicks while correo runs.
         Me.Enabled = False
         Call correo()
+        ' Mono closes no disabled form.
+        Me.Enabled = True
         Me.Close()
 
     End Sub

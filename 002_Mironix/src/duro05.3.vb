@@ -1329,6 +1329,8 @@ Partial Public Class duro05
         ' Disabled first so no other button can be used while correo() runs.
         Me.Enabled = False
         correo()
+        ' Mono closes no disabled form.
+        Me.Enabled = True
         Me.Close()
     End Sub
 
