@@ -3,12 +3,6 @@
 Public Class PartHTests
     Private Shared ReadOnly Datos As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "DatosH")
 
-    ' The native stand-in (QRCodeLib.dll) is looked for beside Mironix.exe, here the tests' folder.
-    <OneTimeSetUp>
-    Public Sub CopiarNativo()
-        File.Copy(Path.Combine(Carpetas.Binarios, "libmxnativo.so"), Path.Combine(TestContext.CurrentContext.TestDirectory, "libmxnativo.so"), True)
-    End Sub
-
     ' Screen settings every form reads on load: SIZE (factors), COLOR (8 OLE colours), MCIA (company).
     Private Shared Function Programa(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)
@@ -194,5 +188,105 @@ Public Class PartHTests
         StringAssert.Contains("1889.65", lista)
         StringAssert.Contains("2189.3", lista)
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.pdf"), lista)
+    End Sub
+    ' An employee of the payroll that is missing from MSTNOM, last in NOMAS: the report, the resend and the
+    ' cancellation each end (they used to go round at the end of the file for ever) and still do the others.
+    <Test>
+    Public Sub M37_EmpleadoQueFaltaEnMstnomNoDetieneReporteReenvioNiCancelacion()
+        Dim prog = Timbrados("M37falta")
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        File.AppendAllText(prog & "NOMAS01.TXT", Movimiento("0009", "071226", "131226", 1000, 0, 0, "01"), Latin)
+        f.List1.SelectedIndex = -1
+        Dialogos.Responder("OK")
+        f.Command25.PerformClick()
+        StringAssert.Contains("1889.65", String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        Dialogos.Responder("OK")
+        f.Command23.PerformClick()
+        Dialogos.Responder("No")
+        f.Command24.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"), lista)
+    End Sub
+
+    ' duro18 stamps the payroll in process (MOVNOM) the same way: XML and PDF kept, the next folio in NUCFD, the
+    ' stamped records marked so that a rerun skips them.
+    <Test>
+    Public Sub M35_Duro18TimbraLaNominaEnProceso()
+        Dim prog = Empresa("M35b", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
+        Dim f = Mironix.My.MyProject.Forms.duro18
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command17.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Assert.AreEqual(2, Directory.GetFiles(prog & "RECCFD01", "*.xml").Length, lista)
+        Assert.AreEqual(2, Directory.GetFiles(prog & "RECCFD01", "*.pdf").Length, lista)
+        StringAssert.StartsWith("3", File.ReadAllText(prog & "NUCFD01.TXT"))
+        Dim mov = File.ReadAllText(prog & "MOVNOM01.TXT", Latin)
+        Assert.AreEqual("TT", mov.Substring(498, 1) & mov.Substring(600 + 498, 1))
+    End Sub
+
+    ' A key that is not the certificate's: the PAC refuses the seal, nothing is kept, the folio does not move and
+    ' the refusal is logged in ERROR.TXT (shown through duro63).
+    <Test>
+    Public Sub M35_SelloQueNoEsDelCertificadoLoRechazaElPac()
+        Dim prog = Empresa("M35mal", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        File.Copy(Path.Combine(Datos, "otra.key"), prog & "prueba.key", True)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Cuando("duro63", Sub(v) v.Close(), False)
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        f.Close()
+        Assert.IsEmpty(Directory.GetFiles(prog & "RECCFD01"))
+        StringAssert.StartsWith("302", File.ReadAllText(prog & "ERROR.TXT"))
+        Assert.That(Not File.Exists(prog & "NUCFD01.TXT") OrElse File.ReadAllText(prog & "NUCFD01.TXT").Trim() = "")
+    End Sub
+
+    ' Does something with a form of the program once it is shown, its Load done (forms opened modally; Mono
+    ' makes a form visible while its Load still runs), or, for a form whose Load waits on nothing, once visible.
+    Private Shared Sub Cuando(nombre As String, accion As Action(Of Form), Optional alMostrarse As Boolean = True)
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Name = nombre AndAlso (alMostrarse OrElse f.Visible) Then
+                                       t.Stop()
+                                       Dim forma = f
+                                       If alMostrarse Then AddHandler forma.Shown, Sub() accion(forma) Else accion(forma)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Test>
+    Public Sub M38_TimbradorMensualDeDuro71TimbraElMesEnDuro51()
+        Dim prog = Empresa("M38", Movimiento("0001", "301126", "061226", 2100, 150.25, 60.1, "01"), Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"),
+                           Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        File.Delete(prog & "NOMAS01.TXT")
+        File.WriteAllText(prog & "GRUPO.TXT", "0" & vbCrLf)
+        File.WriteAllText(prog & "HEXENT.TXT", "0" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro71
+        f.Show()
+        f.Combo1.Text = "011226"
+        f.Combo2.Text = "311226"
+        Dim lista As String = ""
+        Cuando("duro51", Sub(r)
+                             Dim d = CType(r, Mironix.duro51)
+                             Dialogos.Responder("OK")
+                             d.Command19.PerformClick()
+                             lista = String.Join(" | ", d.List2.Items.Cast(Of Object)())
+                             d.Close()
+                         End Sub)
+        f.Command8.PerformClick()
+        f.Close()
+        StringAssert.Contains("261201261231", File.ReadAllText(prog & "RECORD12.TXT"))
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.xml"), lista & " / " & String.Join(" | ", Dialogos.Mensajes))
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(prog & "RECCFD01/0001_2026-12_1.xml")
+        Assert.AreEqual(2, doc.GetElementsByTagName("nomina12:Nomina").Count, "one Nomina a payroll of the month")
     End Sub
 End Class

@@ -1,0 +1,275 @@
+' Part F: vacations, Christmas bonus, PTU, severance and annual calculation (jobs M29-M33), on NominaPrueba's company and year.
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class PartFTests
+    Private WithEvents reloj As Timer
+    ' What went wrong inside a form opened modally (Cuando), for the test to report.
+    Private fallas As New List(Of String)
+    Private abierto As DateTime
+
+    ' Closes the print preview once it has drawn its pages (the PrintPage handler runs while it draws).
+    Private Sub CerrarPrevio(sender As Object, e As EventArgs) Handles reloj.Tick
+        For Each f As Form In Application.OpenForms
+            If TypeOf f Is PrintPreviewDialog Then
+                If abierto = Nothing Then abierto = Now
+                If (Now - abierto).TotalMilliseconds > 500 Then abierto = Nothing : f.Close() : Exit For
+            End If
+        Next
+    End Sub
+
+    <SetUp>
+    Public Sub Iniciar()
+        fallas.Clear()
+        reloj = New Timer With {.Interval = 200}
+        reloj.Start()
+    End Sub
+
+    <TearDown>
+    Public Sub Terminar()
+        reloj.Stop()
+    End Sub
+
+    ' The 600-byte records of a data file.
+    Private Function Leer(archivo As String) As List(Of String)
+        Dim l As New List(Of String)
+        If Not File.Exists(archivo) Then Return l
+        Dim t = File.ReadAllText(archivo, Text.Encoding.GetEncoding(1252))
+        For i = 0 To t.Length - 600 Step 600
+            l.Add(t.Substring(i, 600))
+        Next
+        Return l
+    End Function
+
+    ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
+    Private Function Impreso(desde As DateTime, hasta As String) As String
+        Dim texto = ""
+        For i = 1 To 60
+            Threading.Thread.Sleep(500)
+            texto = NominaPrueba.PdfsDesde(desde, hasta)
+            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, hasta)
+        Next
+        Return texto
+    End Function
+
+    ' Does something with a form of the program as soon as it is open (for forms opened modally).
+    Private Sub Cuando(nombre As String, accion As Action(Of Form), Optional listo As Func(Of Form, Boolean) = Nothing)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Name = nombre AndAlso f.Visible AndAlso (listo Is Nothing OrElse listo(f)) Then
+                                       t.Stop()
+                                       Try
+                                           accion(f)
+                                       Catch ex As Exception
+                                           fallas.Add(ex.ToString())
+                                           f.Close()
+                                       End Try
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' The flag files duro05's button writes before it opens duro61 (RECORD6: 1 vacations, 3 settlement, 5 balance).
+    Private Sub Banderas(ParamArray valores() As String)
+        For i = 0 To valores.Length - 1 Step 2
+            File.WriteAllText(CurDir() & "/" & valores(i) & ".TXT", valores(i + 1) & vbCrLf)
+        Next
+    End Sub
+
+    ' Picks a worker in duro61's list by key and presses "Hacer Nomina".
+    Private Sub HacerNomina(clave As String)
+        Dim f = Mironix.My.MyProject.Forms.duro61
+        f.Show()
+        For i = 0 To f.List1.Items.Count - 1
+            If Mid(CStr(f.List1.Items(i)), 40, 4) = clave Then f.List1.SelectedIndex = i
+        Next
+        f.Command1.PerformClick()
+        If f.Visible Then f.Close()
+    End Sub
+
+    <Test>
+    Public Sub M30_AguinaldoPorFechaDeIngreso()
+        Dim prog = Carpetas.Preparar("M30a")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro22
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        Dim desde = Now
+        f.Command1.PerformClick()
+        Dim pdf = Impreso(desde, "AguinaldoS EJERCICIO")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        ' Hired before the year: the whole 15 days of each one's daily salary (300, 400, 500), as bonus records ("8").
+        CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
+        CollectionAssert.AreEqual({"8", "8", "8"}, mov.Select(Function(r) Mid(r, 500, 1)))
+        StringAssert.Contains("AguinaldoS EJERCICIO 2025", pdf)
+        StringAssert.Contains("0102 GARCIA RUIZ LUIS", pdf)
+    End Sub
+    ' The company's SUA folder (SUADOS) with sua.mdb holding these movements of the year.
+    Private Sub Sua(prog As String, ParamArray movtos() As String)
+        Dim cia = File.ReadAllText(prog & "CIA1.TXT")
+        Dim regPatr = cia.Substring(85, 11)
+        SuaPrueba.Crear(prog & "sua/", movtos.Select(Function(m) "INSERT INTO MOVTOS (REG_PATR, NUM_AFIL, TIP_MOVS, FEC_INIC, NUM_DIAS, TIP_RIE) VALUES ('" & regPatr & "', " & m & ")").ToArray())
+        File.WriteAllText(prog & "SUADOS1.TXT", """" & prog & "sua/""" & vbCrLf)
+    End Sub
+
+    <Test>
+    Public Sub M30_AguinaldoPorDiasTrabajados()
+        Dim prog = Carpetas.Preparar("M30b")
+        ' 0201 left at the end of June: its payrolls stop there.
+        Dim nom = NominaPrueba.AnioDePrueba(prog).Where(Function(r) Not (r.StartsWith("0201") AndAlso Val(Mid(r, 8, 2)) > 6)).ToList()
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Sua(prog, "'12345678901', '11', '2025-03-10', 5, '1'")
+        Dim f = Mironix.My.MyProject.Forms.duro72
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        Dim desde = Now
+        f.Command1.PerformClick()
+        Dim pdf = Impreso(desde, "AguinaldoS EJERCICIO")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        ' Days paid in the year, and for 0201 projected from its last payroll to the year's end: all reach the year.
+        CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 60, 11))))
+        StringAssert.Contains("0201 SOTO DIAZ EVA", pdf)
+    End Sub
+    ' The bonus by hire date is proportional for a worker hired during the year, and loses the days of an incapacity
+    ' (SUA type 11) unless "sin faltas del SUA" (Text4 "S") is asked.
+    <TestCase("N", 4438.5, 3024.8)>
+    <TestCase("S", 4500.0, 3024.8)>
+    Public Sub M30_AguinaldoProporcionalYMenosIncapacidades(sinSua As String, ana As Double, luis As Double)
+        Dim prog = Carpetas.Preparar("M30c" & sinSua)
+        NominaPrueba.AnioDePrueba(prog)
+        Dim emp = File.ReadAllText(prog & "MSTNOM1.TXT").Remove(600 + 72, 6).Insert(600 + 72, "010725")
+        File.WriteAllText(prog & "MSTNOM1.TXT", emp)
+        Sua(prog, "'12345678901', '11', '2025-03-10', 5, '1'")
+        Dim f = Mironix.My.MyProject.Forms.duro22
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        f.Text4.Text = sinSua
+        f.Command1.PerformClick()
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
+        Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
+    End Sub
+    <Test>
+    Public Sub M31_PtuMitadPorDiasMitadPorIngresos()
+        Dim prog = Carpetas.Preparar("M31")
+        ' The PTU paid in 2025 shares the profits of 2024: the same year of payrolls, as NOM24.
+        Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17))
+        NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro33
+        f.Show()
+        f.Text1.Text = "43200"
+        f.Text2.Text = "151225"
+        Dim desde = Now
+        f.Command2.PerformClick()
+        Dim pdf = Impreso(desde, "REPARTO DE UTILIDADES")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        ' 43,200 to share: half by days (equal for the three), half by the year's income (108,000 / 144,000 / 180,000).
+        CollectionAssert.AreEqual({12600.0, 14400.0, 16200.0}, mov.Select(Function(r) Val(Mid(r, 258, 11))))
+        CollectionAssert.AreEqual({"7", "7", "7"}, mov.Select(Function(r) Mid(r, 500, 1)))
+        StringAssert.Contains("REPARTO DE UTILIDADES DEL 01/01/24 AL 31/12/24", pdf)
+    End Sub
+    ' duro05's "Finiquitos e Indemnizaciones" (RECORD6 3) -> duro61 -> duro23: the settlement of 0102 (400 a day, hired
+    ' 15/03/20, leaving 15/12/25), its letter and receipt, and its movement.
+    <Test>
+    Public Sub M32_FiniquitoCartaReciboYMovimiento()
+        Dim prog = Carpetas.Preparar("M32")
+        NominaPrueba.AnioDePrueba(prog)
+        Banderas("RECORD6", "3", "RECORD7", "0")
+        Dialogos.Responder("=151225")
+        Dim total = ""
+        Cuando("duro23", Sub(f)
+                             Dim d = CType(f, Mironix.duro23)
+                             d.Text1.Text = "151225"
+                             d.Command7.PerformClick()
+                             total = d.Label22.Text
+                             d.Command3.PerformClick()
+                             d.Command4.PerformClick()
+                             Cuando("duro63", Sub(v) v.Close())
+                             d.Command1.PerformClick()
+                         End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
+        Dim desde = Now
+        HacerNomina("0102")
+        Mironix.My.MyProject.Forms.duro23.Close()
+        Dim pdf = Impreso(desde, "TRECE MIL CUATROCIENTOS VEINTIOCHO PESOS")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        ' Aguinaldo 15 x 349/365 days; vacations 22 days (6th year) x 276/365 plus the seventh day (7/6); premium 25 %;
+        ' net of the ISR on the settlement (2025 tariffs).
+        Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual("01020151225151225", Left(mov(0), 17))
+        Assert.AreEqual(5736.99, Val(Mid(mov(0), 60, 11)), 0.001)
+        Assert.AreEqual(7763.29, Val(Mid(mov(0), 48, 11)), 0.001)
+        Assert.AreEqual(1663.56, Val(Mid(mov(0), 96, 11)), 0.001)
+        Assert.AreEqual("6", Mid(mov(0), 500, 1))
+        Assert.AreEqual(13428.52, Val(total), 0.001)
+        StringAssert.Contains("F   I   N   I   Q    U   I     T   O", pdf)
+        StringAssert.Contains("RECIBI de", pdf)
+        StringAssert.Contains("TRECE MIL CUATROCIENTOS VEINTIOCHO PESOS", pdf)
+    End Sub
+
+    ' A liquidation pays three months of integrated salary and the seniority premium: 12 days a year on the integrated
+    ' salary, capped at twice the minimum wage (MIN4, in hundredths).
+    <TestCase(27880, 29028.34)>
+    <TestCase(20000, 27629.59)>
+    Public Sub M32_LiquidacionIndemnizacionYPrimaDeAntiguedadConTope(min4 As Integer, prima As Double)
+        Dim prog = Carpetas.Preparar("M32b" & min4)
+        NominaPrueba.AnioDePrueba(prog)
+        File.WriteAllText(prog & "MIN425.TXT", min4 & vbCrLf)
+        Banderas("RECORD6", "3", "RECORD7", "0")
+        Dialogos.Responder("=151225")
+        Cuando("duro23", Sub(f)
+                             Dim d = CType(f, Mironix.duro23)
+                             d.Text1.Text = "151225"
+                             d.Command8.PerformClick()
+                             Cuando("duro63", Sub(v) v.Close())
+                             d.Command1.PerformClick()
+                         End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
+        HacerNomina("0102")
+        Mironix.My.MyProject.Forms.duro23.Close()
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.AreEqual(37822.5, Val(Mid(mov(0), 374, 11)), 0.001)
+        Assert.AreEqual(prima, Val(Mid(mov(0), 398, 11)), 0.001)
+        Assert.AreEqual("D", Mid(mov(0), 500, 1))
+    End Sub
+    ' duro29: the annual report of the year's income, then "saldo a favor": DANOM with the payment date, duro61 (RECORD6 5)
+    ' for 0102, and its balance movement (type "9") in MOVNOM for duro15 to work out.
+    <Test>
+    Public Sub M33_CalculoAnualYSaldoAFavor()
+        Dim prog = Carpetas.Preparar("M33")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro29
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        Dim desde = Now
+        f.Command2.PerformClick()
+        Dim pdf = Impreso(desde, "REPORTE DE PERCEPCIONES")
+        Dialogos.Responder("=151225")
+        Cuando("duro61", Sub(l)
+                             Dim d = CType(l, Mironix.duro61)
+                             For i = 0 To d.List1.Items.Count - 1
+                                 If Mid(CStr(d.List1.Items(i)), 40, 4) = "0102" Then d.List1.SelectedIndex = i
+                             Next
+                             d.Command1.PerformClick()
+                         End Sub)
+        f.Command8.PerformClick()
+        f.Close()
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual("01020151225151225", Left(mov(0), 17))
+        Assert.AreEqual("9", Mid(mov(0), 500, 1))
+        Assert.AreEqual(400.0, Val(Mid(mov(0), 299, 8)))
+        StringAssert.StartsWith("1512251512250000", File.ReadAllText(prog & "DANOM.TXT"))
+        StringAssert.Contains("REPORTE DE PERCEPCIONES DEL 01/01/25 AL 31/12/25", pdf)
+        StringAssert.Contains("01-01-25 A 31-12-25  180000.00", pdf)
+    End Sub
+End Class
