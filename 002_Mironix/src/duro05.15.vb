@@ -291,8 +291,8 @@ errorr:
             End If
 3510:       FileGet(3, tira2, i2, True)
 
-            ' Department records are 150 bytes, and their key is also the first 4 characters.
-            renglon3 = Mid(tira2, 1, 4)
+            ' Department records are 150 bytes; their key is the first 5 characters, "000" and the department.
+            renglon3 = Mid(tira2, 1, 5)
             If ee = 0 Then
                 ee = 1
             Else
