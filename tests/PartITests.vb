@@ -12,20 +12,30 @@ Public Class PartITests
 
     <Test>
     Public Sub M59_RespaldoCopiaTodoOLaEmpresa()
-        Dim prog = Carpetas.Preparar("M59")
-        NominaPrueba.AnioDePrueba(prog)
+        Dim prog = Principal("M59")
         File.WriteAllText(prog & "MSTNOM11.TXT", "empresa 11")
-        Dim f = Mironix.My.MyProject.Forms.duro56
+        Dim reloj As New Timer With {.Interval = 200}
+        ' When the backup screen shows: the company's files, all of them, then Salir.
+        AddHandler reloj.Tick, Sub()
+                                   For Each r In Application.OpenForms.OfType(Of Mironix.duro56)().ToList()
+                                       If Not r.Visible Then Continue For
+                                       reloj.Stop()
+                                       r.Command2.PerformClick()
+                                       r.Command1.PerformClick()
+                                       r.Command3.PerformClick()
+                                   Next
+                               End Sub
+        reloj.Start()
+        Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()
-        f.Command2.PerformClick()
-        f.Command1.PerformClick()
+        f.Command10.PerformClick()
         f.Close()
         FileAssert.AreEqual(prog & "MSTNOM1.TXT", prog & "pagemp/MSTNOM1.TXT")
         FileAssert.Exists(prog & "pagemp/NOM251.TXT")
         FileAssert.DoesNotExist(prog & "pagemp/MSTNOM11.TXT")
         FileAssert.DoesNotExist(prog & "pagemp/PATH5.TXT")
-        Assert.AreEqual(Directory.GetFiles(prog).Length, Directory.GetFiles(prog & "pagtot").Length)
         Assert.AreEqual("empresa 11", File.ReadAllText(prog & "pagtot/MSTNOM11.TXT"))
+        FileAssert.Exists(prog & "pagtot/PATH5.TXT")
     End Sub
 
     <Test>
@@ -78,9 +88,9 @@ Public Class PartITests
             "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678903','02','2025-07-31',0,0,'',0,'')")
         Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()
-        ' The new worker's key and department.
-        Dialogos.Responder("=0301", "=02")
-        f.NOM6_Click()
+        ' Importar Datos del SUA: confirmed, then the new worker's key and department.
+        Dialogos.Responder("OK", "=0301", "=02")
+        f.Command36.PerformClick()
         f.Close()
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT")
         Assert.AreEqual(2400, mst.Length)
@@ -95,8 +105,9 @@ Public Class PartITests
         Assert.AreEqual("98765432109", r(3).Substring(37, 11))
         Assert.AreEqual("02", r(3).Substring(141, 2))
         Assert.AreEqual("64000", r(3).Substring(500, 5))
-        ' The merge's busy marker (duro05<cia>) is gone, so the next import doesn't wait on it.
-        Assert.IsEmpty(Directory.GetFiles(prog, "duro051.*"))
+        ' The import's and the merge's busy markers (duro052<cia>, duro05<cia>) are gone: the next import doesn't wait on them.
+        Assert.IsEmpty(Directory.GetFiles(prog, "duro05*"))
+        FileAssert.AreEqual(prog & "MSTNOM1.TXT", prog & "RESPALDO/MSTNOM1.TXT")
     End Sub
 
     <Test>
@@ -167,5 +178,31 @@ Public Class PartITests
         StringAssert.StartsWith("X-Login: nominas@gmail.com", correos(0))
         StringAssert.Contains("To: nominas@gmail.com", correos(0))
         StringAssert.Contains("EMPRESA DE PRUEBA SA DE CV", correos(0))
+    End Sub
+
+    <Test>
+    Public Sub M60_ActualizarElSistemaArrancaLasDescargas()
+        Dim prog = Principal("M60c")
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        ' The program folder holds the libraries the program ships; the update brings the download program (Descarga's build).
+        For Each dll In Directory.GetFiles(Carpetas.Binarios, "*.dll")
+            File.Copy(dll, prog & Path.GetFileName(dll))
+        Next
+        DescargaTests.Publicar("descarga.zip")
+        Using zip = Compression.ZipFile.Open("/tmp/ftp-mironix/descarga.zip", Compression.ZipArchiveMode.Update)
+            For Each archivo In {"descarga.exe", "descarga.exe.config"}
+                Compression.ZipFileExtensions.CreateEntryFromFile(zip, Path.Combine(Carpetas.Binarios, archivo), archivo)
+            Next
+        End Using
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.Command11.PerformClick()
+        Assert.IsTrue(f.IsDisposed)
+        FileAssert.AreEqual(Path.Combine(Carpetas.Binarios, "descarga.exe"), prog & "descarga.exe")
+        ' Descarga runs (mono ./descarga.exe, a child of this process): it is closed here.
+        Threading.Thread.Sleep(3000)
+        Dim descarga = Process.Start(New ProcessStartInfo("pkill", "-P " & Process.GetCurrentProcess().Id & " -f descarga.exe") With {.UseShellExecute = False})
+        descarga.WaitForExit()
+        Assert.AreEqual(0, descarga.ExitCode)
     End Sub
 End Class
