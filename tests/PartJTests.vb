@@ -129,4 +129,43 @@ Public Class PartJTests
         Assert.AreEqual(2 * 150, New FileInfo(prog & "MSTDEP1.TXT").Length)
         Assert.IsEmpty(Directory.GetFiles(prog, "duro05*"))
     End Sub
+
+    ' Each menu item and button of the main screen that opens a form opens the form it names.
+    <Test>
+    Public Sub M11_MenuYBotonesAbrenSusPantallas()
+        Dim prog = Programa("M11j")
+        Dim esperado = {"EM duro02", "Command8 duro02", "dep duro08", "con20 duro08", "emp2 duro37", "emp4 duro46",
+            "con15 duro10", "con11 duro67", "con10 duro66", "con9 duro65", "con5 duro26", "con7 duro48", "con8 duro49",
+            "con13 duro69", "con14 duro70", "con6 duro27", "con12 duro68", "con3 duro44", "DatosDeLaEmpresaToolStripMenuItem duro04",
+            "uti8 duro04", "nom7 duro14", "PruebaToolStripMenuItem duro24", "rep1 duro28", "rep6 duro54", "ToolStripMenuItem6 duro36",
+            "rep10 duro71", "ToolStripMenuItem4 duro39", "ToolStripMenuItem2 duro76", "rep3 duro30", "rep4 duro31", "rep5 duro32",
+            "rep8 duro34", "ToolStripMenuItem11 duro43", "rep9 duro64", "uti2 duro35", "uti16 duro73", "uti14 duro06", "uti15 duro07",
+            "ToolStripMenuItem10 duro47", "uti4 duro38", "uti6 duro59", "CambiarLeyendaEnRecibos2ToolStripMenuItem duro74",
+            "MiComputadoraToolStripMenuItem duro25", "ToolStripMenuItem7 duro40", "Command10 duro56", "Command28 duro12",
+            "Command30 duro41", "Command39 duro71", "Command41 duro77", "Button5 duro35", "Button6 duro34"}
+        Dim visto As String = Nothing
+        Dim reloj As New Timer With {.Interval = 200}
+        AddHandler reloj.Tick, Sub()
+                                   For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                                       If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "Mironix" Then
+                                           If visto Is Nothing Then visto = f.GetType().Name
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        Dim abiertos As New List(Of String)
+        For Each e In esperado
+            Dim nombre = e.Split(" "c)(0)
+            visto = Nothing
+            Dim c = GetType(Mironix.duro05).GetProperty(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(m)
+            If TypeOf c Is ToolStripItem Then CType(c, ToolStripItem).PerformClick() Else CType(c, Button).PerformClick()
+            abiertos.Add(nombre & " " & visto)
+        Next
+        reloj.Stop()
+        m.Close()
+        Assert.AreEqual(esperado, abiertos.ToArray())
+    End Sub
 End Class
