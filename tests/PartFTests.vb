@@ -42,7 +42,7 @@ Public Class PartFTests
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
     Private Function Impreso(desde As DateTime, hasta As String) As String
         Dim texto = ""
-        For i = 1 To 60
+        For i = 1 To 120
             Threading.Thread.Sleep(500)
             texto = NominaPrueba.PdfsDesde(desde, hasta)
             If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, hasta)
@@ -156,9 +156,12 @@ Public Class PartFTests
         Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
         Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
     End Sub
-    <Test>
-    Public Sub M31_PtuMitadPorDiasMitadPorIngresos()
-        Dim prog = Carpetas.Preparar("M31")
+    ' duro05's "Nomina de PTU" -> duro33: 43,200 to share, half by days (equal for the three), half by the year's income
+    ' (108,000 / 144,000 / 180,000); with a cap on each one's income (Text10), 0201 counts 150,000 (factor to 6 decimals).
+    <TestCase("", 12600.0, 14400.0, 16200.0)>
+    <TestCase("150000", 13002.95, 14937.26, 15259.65)>
+    Public Sub M31_PtuMitadPorDiasMitadPorIngresos(tope As String, ana As Double, luis As Double, eva As Double)
+        Dim prog = Carpetas.Preparar("M31" & tope)
         ' The PTU paid in 2025 shares the profits of 2024: the same year of payrolls, as NOM24.
         Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17))
         NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
@@ -166,12 +169,15 @@ Public Class PartFTests
         f.Show()
         f.Text1.Text = "43200"
         f.Text2.Text = "151225"
+        f.Text10.Text = tope
         Dim desde = Now
         f.Command2.PerformClick()
         Dim pdf = Impreso(desde, "REPARTO DE UTILIDADES")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
-        ' 43,200 to share: half by days (equal for the three), half by the year's income (108,000 / 144,000 / 180,000).
-        CollectionAssert.AreEqual({12600.0, 14400.0, 16200.0}, mov.Select(Function(r) Val(Mid(r, 258, 11))))
+        Assert.AreEqual(3, mov.Count)
+        Assert.AreEqual(ana, Val(Mid(mov(0), 258, 11)), 0.001)
+        Assert.AreEqual(luis, Val(Mid(mov(1), 258, 11)), 0.001)
+        Assert.AreEqual(eva, Val(Mid(mov(2), 258, 11)), 0.001)
         CollectionAssert.AreEqual({"7", "7", "7"}, mov.Select(Function(r) Mid(r, 500, 1)))
         StringAssert.Contains("REPARTO DE UTILIDADES DEL 01/01/24 AL 31/12/24", pdf)
     End Sub
@@ -197,7 +203,7 @@ Public Class PartFTests
         Dim desde = Now
         HacerNomina("0102")
         Mironix.My.MyProject.Forms.duro23.Close()
-        Dim pdf = Impreso(desde, "TRECE MIL CUATROCIENTOS VEINTIOCHO PESOS")
+        Dim pdf = Impreso(desde, "F   I   N   I   Q    U   I     T   O") & Impreso(desde, "RECIBI de")
         Dim mov = Leer(prog & "MOVNOM1.TXT")
         Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
         ' Aguinaldo 15 x 349/365 days; vacations 22 days (6th year) x 276/365 plus the seventh day (7/6); premium 25 %;
@@ -271,5 +277,46 @@ Public Class PartFTests
         StringAssert.StartsWith("1512251512250000", File.ReadAllText(prog & "DANOM.TXT"))
         StringAssert.Contains("REPORTE DE PERCEPCIONES DEL 01/01/25 AL 31/12/25", pdf)
         StringAssert.Contains("01-01-25 A 31-12-25  180000.00", pdf)
+    End Sub
+    ' duro19 (menu "Nomina de Vacaciones global"): 15 days of each one's salary and the 25 % premium, as vacation records ("5").
+    <Test>
+    Public Sub M29_VacacionesGlobal()
+        Dim prog = Carpetas.Preparar("M29")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro19
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        f.Text4.Text = ""
+        Dim desde = Now
+        f.Command1.PerformClick()
+        f.Close()
+        Dim pdf = Impreso(desde, "Vacaciones")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        CollectionAssert.AreEqual({4500.0, 6000.0, 7500.0}, mov.Select(Function(r) Val(Mid(r, 48, 11))))
+        CollectionAssert.AreEqual({1125.0, 1500.0, 1875.0}, mov.Select(Function(r) Val(Mid(r, 96, 11))))
+        CollectionAssert.AreEqual({"5", "5", "5"}, mov.Select(Function(r) Mid(r, 500, 1)))
+        StringAssert.Contains("Vacaciones EJERCICIO 2025", pdf)
+        StringAssert.Contains("GARCIA RUIZ LUIS", pdf)
+    End Sub
+
+    ' duro05's "Pago de Vacaciones trabajador por trabajador" (DANOM with the payment date, RECORD6 1) -> duro61: 0102 in its
+    ' 6th year of service gets the 5th year's 20 days (VACA.TXT 2: the 2023 table) with the seventh day, and the premium on 20.
+    <Test>
+    Public Sub M29_VacacionesDeUnTrabajador()
+        Dim prog = Carpetas.Preparar("M29b")
+        NominaPrueba.AnioDePrueba(prog)
+        Banderas("RECORD6", "1")
+        File.WriteAllText(prog & "DANOM.TXT", "151225151225" & "0000" & "  " & Space(8) & vbCrLf)
+        HacerNomina("0102")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual("01020151225151225", Left(mov(0), 17))
+        Assert.AreEqual(9333.33, Val(Mid(mov(0), 48, 11)), 0.001)
+        Assert.AreEqual(2000.0, Val(Mid(mov(0), 96, 11)), 0.001)
+        Assert.AreEqual("5", Mid(mov(0), 500, 1))
     End Sub
 End Class
