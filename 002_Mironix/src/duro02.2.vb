@@ -175,10 +175,10 @@ Partial Public Class duro02
 
         ListBox1.Items.Clear()
         ' La400 ends in a backslash. For "C:\NOM\EMP1\", z is "C:\NOM\EMP1", X becomes "EMP1" (the
-        ' text after the last backslash), fil2 is "C:\NOM" and y is "C:\NOM\".
+        ' text after the last backslash, or slash on Linux), fil2 is "C:\NOM" and y is "C:\NOM\".
         z = Strings.Left(La400.Text, Len(La400.Text) - 1)
         For i = 1 To Len(z)
-            If Mid(z, i, 1) = "\" Then X = Strings.Right(z, Len(z) - i)
+            If Mid(z, i, 1) = "\" Or Mid(z, i, 1) = "/" Then X = Strings.Right(z, Len(z) - i)
         Next
         fil2 = Strings.Left(z, Len(z) - Len(X) - 1)
         y = Strings.Left(z, Len(z) - Len(X))

@@ -132,13 +132,13 @@ Partial Public Class duro51
         ' L0.
         On Error GoTo L0
 
-        logo = Image.FromFile(La400.Text & "logo" & numCia & ".bmp")
+        logo = Image.FromFile(Replace(La400.Text, "\", "/") & "logo" & numCia & ".bmp")
 
         GoTo L1
 
 L0:
 27471:
-        logo = Image.FromFile(La400.Text & "logo.bmp")
+        logo = Image.FromFile(Replace(La400.Text, "\", "/") & "logo.bmp")
 
 L1:
 27472:
