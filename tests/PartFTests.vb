@@ -187,8 +187,7 @@ Public Class PartFTests
     End Sub
     ' duro05's "Finiquitos e Indemnizaciones" (RECORD6 3) -> duro61 -> duro23: the settlement of 0102 (400 a day, hired
     ' 15/03/20, leaving 15/12/25), its letter and receipt, and its movement.
-    ' Runs first: after duro19's printed run in the same process, duro23's letter and receipt come out blank (reported).
-    <Test, Order(1)>
+    <Test>
     Public Sub M32_FiniquitoCartaReciboYMovimiento()
         Dim prog = Carpetas.Preparar("M32")
         NominaPrueba.AnioDePrueba(prog)

@@ -156,6 +156,8 @@ Partial Public Class duro23
         If prtSettings Is Nothing Then
             prtSettings = New Drawing.Printing.PrinterSettings()
         End If
+        ' Mono's preview leaves its own print controller on the document: put the standard one back to reach the printer.
+        prtDoc.PrintController = New StandardPrintController()
         prtDoc.Print()
 
     End Sub
@@ -215,6 +217,8 @@ Partial Public Class duro23
         If prtSettings Is Nothing Then
             prtSettings = New Drawing.Printing.PrinterSettings()
         End If
+        ' Mono's preview leaves its own print controller on the document: put the standard one back to reach the printer.
+        prtDoc.PrintController = New StandardPrintController()
         prtDoc.Print()
 
     End Sub
