@@ -113,7 +113,20 @@ Public Class PartHTests
         StringAssert.DoesNotContain(Strings.Left(f.Label17.Text, 24) & " AL " & Strings.Left(f.Label17.Text, 24), f.Label17.Text)
         Dialogos.Responder("OK")
         f.Command19.PerformClick()
+        ' The printed receipts (Graficos) draw the logo of the data folder, named with a backslash.
+        File.WriteAllText(prog & "VACA.TXT", "2,2" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55 44 50 80 55 13 16 0 13 0 0 9.9" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS4.TXT", "5 9.9 11 3" & vbCrLf)
+        Dim desde = Now
+        f.Button1.PerformClick()
         f.Close()
+        Dim impreso = ""
+        For i = 1 To 120
+            Threading.Thread.Sleep(500)
+            impreso = NominaPrueba.PdfsDesde(desde, "COMPROBANTE DE PERCEPCIONES")
+            If impreso <> "" Then Exit For
+        Next
+        StringAssert.Contains("GARCIA LOPEZ MARIA", impreso)
         Dim xml = prog & "RECCFD01/0001_2026-12_1.xml"
         Assert.That(File.Exists(xml), String.Join(" | ", f.List2.Items.Cast(Of Object)()))
         Dim doc As New Xml.XmlDocument()
