@@ -8,11 +8,12 @@ Public Module Dialogos
     ' or "=text" to type text into an input box and press OK. With none left, the first button is pressed.
     Public Respuestas As New Queue(Of String)
     Private WithEvents reloj As Timer
+    Private vistos As New HashSet(Of Form)
 
     Public Sub Iniciar()
         Mensajes.Clear()
         Respuestas.Clear()
-        If reloj Is Nothing Then reloj = New Timer With {.Interval = 150}
+        If reloj Is Nothing Then reloj = New Timer With {.Interval = 400}
         reloj.Start()
     End Sub
 
@@ -46,7 +47,11 @@ Public Module Dialogos
                     If TypeOf c Is TextBox AndAlso respuesta IsNot Nothing AndAlso respuesta.StartsWith("=") Then c.Text = respuesta.Substring(1)
                 Next
                 Pulsar(f, If(respuesta Is Nothing OrElse respuesta.StartsWith("="), "OK", respuesta))
+            ElseIf TypeOf f Is PrintPreviewDialog AndAlso Not vistos.Contains(f) Then
+                ' A preview is closed only after it has had its time to draw its pages, as a user sees them.
+                vistos.Add(f)
             ElseIf tipo.FullName.StartsWith("System.Windows.Forms.") AndAlso f.Modal Then
+                vistos.Remove(f)
                 Mensajes.Add(f.Text)
                 Pulsar(f, If(Respuestas.Count > 0, Respuestas.Dequeue(), "OK"))
             End If

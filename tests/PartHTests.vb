@@ -267,7 +267,7 @@ Public Class PartHTests
                                    If f.Name = nombre AndAlso (alMostrarse OrElse f.Visible) Then
                                        t.Stop()
                                        Dim forma = f
-                                       If alMostrarse Then AddHandler forma.Shown, Sub() accion(forma) Else accion(forma)
+                                       If alMostrarse AndAlso Not forma.Visible Then AddHandler forma.Shown, Sub() accion(forma) Else accion(forma)
                                        Exit For
                                    End If
                                Next
