@@ -267,7 +267,7 @@ Public Class PartHTests
                                    If f.Name = nombre AndAlso (alMostrarse OrElse f.Visible) Then
                                        t.Stop()
                                        Dim forma = f
-                                       If alMostrarse AndAlso Not forma.Visible Then AddHandler forma.Shown, Sub() accion(forma) Else accion(forma)
+                                       If alMostrarse Then AddHandler forma.Shown, Sub() accion(forma) Else accion(forma)
                                        Exit For
                                    End If
                                Next
@@ -287,13 +287,14 @@ Public Class PartHTests
         f.Combo1.Text = "011226"
         f.Combo2.Text = "311226"
         Dim lista As String = ""
-        Cuando("duro51", Sub(r)
-                             Dim d = CType(r, Mironix.duro51)
-                             Dialogos.Responder("OK")
-                             d.Command19.PerformClick()
-                             lista = String.Join(" | ", d.List2.Items.Cast(Of Object)())
-                             d.Close()
-                         End Sub)
+        ' duro71 opens duro51's default instance: the test waits for it to show.
+        Dim d = Mironix.My.MyProject.Forms.duro51
+        AddHandler d.Shown, Sub()
+                                Dialogos.Responder("OK")
+                                d.Command19.PerformClick()
+                                lista = String.Join(" | ", d.List2.Items.Cast(Of Object)())
+                                d.Close()
+                            End Sub
         f.Command8.PerformClick()
         f.Close()
         StringAssert.Contains("261201261231", File.ReadAllText(prog & "RECORD12.TXT"))
