@@ -161,9 +161,10 @@ Public Class PartFTests
         Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
     End Sub
     ' duro05's "Nomina de PTU" -> duro33: 43,200 to share, half by days (equal for the three), half by the year's income
-    ' (108,000 / 144,000 / 180,000); with a cap on each one's income (Text10), 0201 counts 150,000 (factor to 6 decimals).
+    ' (108,000 / 144,000 / 180,000); with a cap on each one's income (Text10), 0201 counts 150,000 (factor to 6 decimals),
+    ' and the cents left over are shared out, so the three add up to the 43,200.
     <TestCase("", 12600.0, 14400.0, 16200.0)>
-    <TestCase("150000", 13002.95, 14937.26, 15259.65)>
+    <TestCase("150000", 13003.0, 14937.31, 15259.69)>
     Public Sub M31_PtuMitadPorDiasMitadPorIngresos(tope As String, ana As Double, luis As Double, eva As Double)
         Dim prog = Carpetas.Preparar("M31" & tope)
         ' The PTU paid in 2025 shares the profits of 2024: the same year of payrolls, as NOM24.
