@@ -241,7 +241,7 @@ bloque15:
         ti = VB.Right(tg, 6)
         ' Cut or padded to two characters to match the two-character field at position 489.
         pm = VB.Left(pm & "  ", 2)
-        jx = CurDir() & "\certificado.TXT"
+        jx = CurDir() & "\certificado.txt"
         qg = 1
         GoTo bloque9000
 bloque201:

@@ -144,9 +144,9 @@ Partial Public Class duro18
 		FileClose(1)
 		' Cut or padded to two characters to match columns 489-490.
 		tarifa2 = Strings.Left(tarifa2 & "  ", 2)
-		' certificado.TXT is read at 9000 and returns at LeeSerie with its lines joined. This
+		' certificado.txt is read at 9000 and returns at LeeSerie with its lines joined. This
 		' value is written as Certificado.
-		archivoLeer = CurDir() & "\certificado.TXT"
+		archivoLeer = CurDir() & "\certificado.txt"
 		proceso = 1
 		GoTo 9000
 LeeSerie:
