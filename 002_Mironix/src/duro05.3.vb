@@ -1394,39 +1394,40 @@ Partial Public Class duro05
         ProgressBar1.Visible = False
     End Sub
 
-    Private Sub RESPA2()
+    ' Restores a company file (600-byte records by default) from its RESPALDO copy.
+    Private Sub RESPA2(Optional ByVal ARCHIVO As String = "MSTNOM", Optional ByVal LARGO As Integer = 600)
         Dim B, C, D As Object
         Dim E As String
         Dim AN As String
-        Dim Linea60 As String = Space(600)
+        Dim Linea60 As String = Space(LARGO)
         Dim BY, BY1 As Object
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, AN)
         FileClose(1)
-        B = Dir(La400.Text & "MSTNOM" & AN & ".TXT", FileAttribute.Normal)
+        B = Dir(La400.Text & ARCHIVO & AN & ".TXT", FileAttribute.Normal)
         BY1 = B
-        B = Dir(La400.Text & "RESPALDO\MSTNOM" & AN & ".TXT", FileAttribute.Normal)
+        B = Dir(La400.Text & "RESPALDO\" & ARCHIVO & AN & ".TXT", FileAttribute.Normal)
         BY = B
         If BY1 <> "" And BY <> "" Then
-            Kill(La400.Text & "MSTNOM" & AN & ".TXT")
+            Kill(La400.Text & ARCHIVO & AN & ".TXT")
         End If
-        E = "RESPALDO\" & "MSTNOM" & AN & ".TXT"
+        E = "RESPALDO\" & ARCHIVO & AN & ".TXT"
 200:
-        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, LARGO)
         D = 1
         C = 1
 202:
         ' An empty backup is deleted and nothing is copied.
-        If LOF(3) / 600 = 0 Then
+        If LOF(3) / LARGO = 0 Then
             FileClose()
             Kill(La400.Text & E)
         Else
             ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = LOF(3) / 600
+            ProgressBar1.Maximum = LOF(3) / LARGO
             ProgressBar1.Visible = True
-            FileOpen(1, La400.Text & "MSTNOM" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+            FileOpen(1, La400.Text & ARCHIVO & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, LARGO)
 260:
-            If D > LOF(3) / 600 Then
+            If D > LOF(3) / LARGO Then
                 C = 1
                 FileClose()
             Else
@@ -1443,99 +1444,11 @@ Partial Public Class duro05
     End Sub
 
     Private Sub RESPA3()
-        Dim B, C, D As Object
-        Dim E As String
-        Dim AN As String
-        Dim Linea60 As String = Space(600)
-        Dim BY, BY1 As Object
-        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, AN)
-        FileClose(1)
-        B = Dir(La400.Text & "MOVNOM" & AN & ".TXT", FileAttribute.Normal)
-        BY1 = B
-        B = Dir(La400.Text & "RESPALDO\MOVNOM" & AN & ".TXT", FileAttribute.Normal)
-        BY = B
-        If BY1 <> "" And BY <> "" Then
-            Kill(La400.Text & "MOVNOM" & AN & ".TXT")
-        End If
-        E = "RESPALDO\" & "MOVNOM" & AN & ".TXT"
-200:
-        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
-        D = 1
-        C = 1
-202:
-        ' An empty backup is deleted and nothing is copied.
-        If LOF(3) / 600 = 0 Then
-            FileClose()
-            Kill(La400.Text & E)
-        Else
-            ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = LOF(3) / 600
-            ProgressBar1.Visible = True
-            FileOpen(1, La400.Text & "MOVNOM" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
-260:
-            If D > LOF(3) / 600 Then
-                C = 1
-                FileClose()
-            Else
-                FileGet(3, Linea60, D, 1)
-                FilePut(1, Linea60, C, 1)
-                C = C + 1
-                ProgressBar1.Value = D
-                D = D + 1
-                GoTo 260
-            End If
-300:
-        End If
-        ProgressBar1.Visible = False
+        RESPA2("MOVNOM")
     End Sub
 
     Private Sub RESPA4()
-        Dim B, C, D As Object
-        Dim E As String
-        Dim AN As String
-        Dim Linea60 As String = Space(150)
-        Dim BY, BY1 As Object
-        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, AN)
-        FileClose(1)
-        B = Dir(La400.Text & "MSTDEP" & AN & ".TXT", FileAttribute.Normal)
-        BY1 = B
-        B = Dir(La400.Text & "RESPALDO\MSTDEP" & AN & ".TXT", FileAttribute.Normal)
-        BY = B
-        If BY1 <> "" And BY <> "" Then
-            Kill(La400.Text & "MSTDEP" & AN & ".TXT")
-        End If
-        E = "RESPALDO\" & "MSTDEP" & AN & ".TXT"
-200:
-        FileOpen(3, La400.Text & E, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 150)
-        D = 1
-        C = 1
-202:
-        ' An empty backup is deleted and nothing is copied.
-        If LOF(3) / 150 = 0 Then
-            FileClose()
-            Kill(La400.Text & E)
-        Else
-            ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = LOF(3) / 150
-            ProgressBar1.Visible = True
-            FileOpen(1, La400.Text & "MSTDEP" & AN & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 150)
-260:
-            If D > LOF(3) / 150 Then
-                C = 1
-                FileClose()
-            Else
-                FileGet(3, Linea60, D, 1)
-                FilePut(1, Linea60, C, 1)
-                C = C + 1
-                ProgressBar1.Value = D
-                D = D + 1
-                GoTo 260
-            End If
-300:
-        End If
-        ProgressBar1.Visible = False
+        RESPA2("MSTDEP", 150)
     End Sub
 
     ''' <summary>
