@@ -137,13 +137,31 @@ Public Module NominaPrueba
             If Not Directory.Exists(carpeta) Then Continue For
             For Each pdf In Directory.GetFiles(carpeta, "*.pdf")
                 If File.GetLastWriteTime(pdf) < desde Then Continue For
-                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim t = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
+                Dim t = TextoPdf(pdf)
                 If t.Contains(contiene) Then texto.Append(t)
             Next
         Next
         Return texto.ToString()
+    End Function
+
+    ' The text of one PDF (pdftotext -layout).
+    Public Function TextoPdf(pdf As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim texto = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return texto
+    End Function
+
+    ' Waits (the given tries, half a second apart) for cups-pdf to write the PDFs of the prints sent since a moment,
+    ' and gives their text. Other programs may print to the same printer: only PDFs with the given text count.
+    Public Function Impreso(desde As DateTime, contiene As String, intentos As Integer) As String
+        Dim texto = ""
+        For i = 1 To intentos
+            Threading.Thread.Sleep(500)
+            texto = PdfsDesde(desde, contiene)
+            If texto <> "" Then Threading.Thread.Sleep(1000) : Return PdfsDesde(desde, contiene)
+        Next
+        Return texto
     End Function
 
     Private carpeta As String

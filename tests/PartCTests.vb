@@ -34,21 +34,7 @@ Public Class PartCTests
 
     ' The text of the PDF the cups-pdf printer made since antes for this company (other runs may print at the same time).
     Private Function PdfNuevo(antes As DateTime, empresa As String) As String
-        Dim carpetas = {"/var/spool/cups-pdf/ANONYMOUS", Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/PDF"}
-        For intento = 1 To 240
-            Threading.Thread.Sleep(500)
-            For Each c In carpetas.Where(Function(d) Directory.Exists(d))
-                For Each pdf In New DirectoryInfo(c).GetFiles("*.pdf").Where(Function(x) x.LastWriteTimeUtc >= antes AndAlso x.Length > 0)
-                    Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
-                    Using p = Process.Start(psi)
-                        Dim texto = p.StandardOutput.ReadToEnd()
-                        p.WaitForExit()
-                        If texto.Contains(empresa) Then Return texto
-                    End Using
-                Next
-            Next
-        Next
-        Return ""
+        Return NominaPrueba.Impreso(antes, empresa, 240)
     End Function
 
     ' Fixed-length records as the program writes them (Random files, no separators).
@@ -89,7 +75,7 @@ Public Class PartCTests
         f.Show()
         Assert.AreEqual(2, f.List1.Items.Count)
         f.Command2.PerformClick()
-        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        Dim antes = DateTime.Now.AddSeconds(-1)
         f.Command5.PerformClick()
         f.Close()
         Dim deptos = Leer(prog & "MSTDEP1.TXT", 150)
@@ -134,7 +120,7 @@ Public Class PartCTests
         Dim renglones = Leer(prog & "TAR125.TXT", 48)
         Assert.AreEqual(15.5, Val(renglones(1).Substring(24, 12)))
         Assert.AreEqual(7777.77, Val(renglones(1).Substring(12, 12)))
-        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        Dim antes = DateTime.Now.AddSeconds(-1)
         f.Command3.PerformClick()
         f.Close()
         StringAssert.Contains("15.50", PdfNuevo(antes, "7777.77"))
@@ -287,7 +273,7 @@ Public Class PartCTests
         Dim trabajador = importe(lineas.Skip(liquido).First(Function(l) l.Trim().StartsWith("TOTALES")), 2)
         Assert.That(isr, [Is].GreaterThan(0))
         Assert.AreEqual(4700, bruto - trabajador, 0.05)
-        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        Dim antes = DateTime.Now.AddSeconds(-1)
         f.Command2.PerformClick()
         f.Close()
         StringAssert.Contains("LIQUIDO", PdfNuevo(antes, lineas(liquido + 1).Trim().Split(" "c).Last()))
@@ -326,7 +312,7 @@ Public Class PartCTests
         f.Button1.PerformClick()
         Dim claves = f.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).Where(Function(l) l Like "####*|*").Select(Function(l) l.Substring(0, 4)).ToArray()
         Assert.AreEqual({"0001"}, claves)
-        Dim antes = DateTime.UtcNow.AddSeconds(-1)
+        Dim antes = DateTime.Now.AddSeconds(-1)
         f.Command2.PerformClick()
         f.Close()
         Dim lista = PdfNuevo(antes, "EMPRESA M15 PARTE C")

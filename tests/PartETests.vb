@@ -224,22 +224,7 @@ Public Class PartETests
     ' The text of a PDF the cups-pdf printer wrote since the given time that holds the given text
     ' (other runs print at the same time).
     Private Function PdfCon(desde As Date, clave As String) As String
-        For intento = 1 To 360
-            For Each carpeta In {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
-                If Directory.Exists(carpeta) Then
-                    For Each pdf In New DirectoryInfo(carpeta).GetFiles("*.pdf")
-                        If pdf.LastWriteTime >= desde AndAlso pdf.Length > 0 Then
-                            Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                            Dim t = p.StandardOutput.ReadToEnd()
-                            p.WaitForExit()
-                            If t.Contains(clave) Then Return t
-                        End If
-                    Next
-                End If
-            Next
-            Threading.Thread.Sleep(500)
-        Next
-        Return ""
+        Return NominaPrueba.Impreso(desde, clave, 360)
     End Function
 
     <Test>

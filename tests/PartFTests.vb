@@ -42,13 +42,7 @@ Public Class PartFTests
 
     ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
     Private Function Impreso(desde As DateTime, hasta As String) As String
-        Dim texto = ""
-        For i = 1 To 120
-            Threading.Thread.Sleep(500)
-            texto = NominaPrueba.PdfsDesde(desde, hasta)
-            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, hasta)
-        Next
-        Return texto
+        Return NominaPrueba.Impreso(desde, hasta, 120)
     End Function
 
     ' Does something with a form of the program as soon as it is open (for forms opened modally).

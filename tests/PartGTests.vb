@@ -47,16 +47,8 @@ Public Class PartGTests
         reloj.Stop()
     End Sub
 
-    ' Waits for cups-pdf to write the PDFs of the prints sent since a moment, and gives their text.
-    ' Other programs may print to the same printer: only PDFs with the report's title count.
     Private Function Impreso(desde As DateTime, titulo As String) As String
-        Dim texto = ""
-        For i = 1 To 60
-            Threading.Thread.Sleep(500)
-            texto = NominaPrueba.PdfsDesde(desde, titulo)
-            If texto <> "" Then Threading.Thread.Sleep(1000) : Return NominaPrueba.PdfsDesde(desde, titulo)
-        Next
-        Return texto
+        Return NominaPrueba.Impreso(desde, titulo, 60)
     End Function
 
     <Test>

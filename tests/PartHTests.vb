@@ -71,13 +71,6 @@ Public Class PartHTests
         s.CopyTo(0, r, col - 1, s.Length)
     End Sub
 
-    Private Shared Function TextoPdf(pdf As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim texto = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return texto
-    End Function
-
     <Test>
     Public Sub M39_RepresentacionImpresaGeneraPdfConQr()
         Dim prog = Programa("M39")
@@ -90,7 +83,7 @@ Public Class PartHTests
         Assert.That(File.Exists(prog & "qrcode.jpg"), "CREAJPG no hizo qrcode.jpg del QRCODE.BMP")
         Dim pdf = prog & "0001_recibo.pdf"
         Assert.That(File.Exists(pdf), "no hay PDF")
-        Dim texto = TextoPdf(pdf)
+        Dim texto = NominaPrueba.TextoPdf(pdf)
         StringAssert.Contains("6F0C1C1E-2B55-4C5A-9D8E-0E1F2A3B4C5D", texto)
         StringAssert.Contains("3120.50", texto)
         StringAssert.Contains("/DCTDecode", File.ReadAllText(pdf, Text.Encoding.GetEncoding(1252)))
@@ -138,7 +131,7 @@ Public Class PartHTests
         Assert.AreEqual(c.GetAttribute("Sello"), tfd.GetAttribute("SelloCFD"))
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2.xml"))
         Dim pdf = prog & "RECCFD01/0001_2026-12_1.pdf"
-        StringAssert.Contains(tfd.GetAttribute("UUID"), TextoPdf(pdf))
+        StringAssert.Contains(tfd.GetAttribute("UUID"), NominaPrueba.TextoPdf(pdf))
         StringAssert.Contains("/DCTDecode", File.ReadAllText(pdf, Latin))
         ' The next folio is kept, and the stamped records carry the mark that keeps a rerun from stamping them again.
         StringAssert.StartsWith("3", File.ReadAllText(prog & "NUCFD01.TXT"))
