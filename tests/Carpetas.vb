@@ -2,9 +2,10 @@
 Public Module Carpetas
     Public ReadOnly Binarios As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "bin"))
 
-    ' A fresh program folder named after the test (one set per checkout), with the shipped data files; PATH5.TXT names it as the data folder too.
+    ' A fresh program folder named after the test (one set per checkout, named by a hash so that the paths the program
+    ' keeps in fixed-width fields are as long wherever the checkout is), with the shipped data files; PATH5.TXT names it as the data folder too.
     Public Function Preparar(nombre As String) As String
-        Dim prog = Path.Combine(Path.GetTempPath(), "pruebas-mironix", Binarios.Replace("/", "_"), nombre)
+        Dim prog = Path.Combine(Path.GetTempPath(), "pruebas-mironix", (Binarios.GetHashCode() And &HFFFFFF).ToString("x6"), nombre)
         If Directory.Exists(prog) Then Directory.Delete(prog, True)
         Directory.CreateDirectory(prog)
         For Each archivo In Directory.GetFiles(Binarios)

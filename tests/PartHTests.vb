@@ -20,7 +20,7 @@ Public Class PartHTests
     Private Shared Function Empresa(nombre As String, ParamArray movimientos() As String) As String
         Dim prog = Programa(nombre)
         For Each a In {"prueba.cer", "prueba.key"}
-            File.Copy(Path.Combine(Datos, a), prog & a)
+            File.Copy(Path.Combine(Datos, a), Sellos(nombre) & a, True)
         Next
         File.Copy(prog & "PRCIA.TXT", prog & "CIA01.TXT")
         File.Copy(prog & "PRMSTDEP.TXT", prog & "MSTDEP01.TXT")
@@ -31,7 +31,7 @@ Public Class PartHTests
         Poner(mst, 437, "maria@gmail.com")
         File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
         Dim cf = File.ReadAllText(prog & "PRCFCIA.TXT", Latin).ToCharArray()
-        Poner(cf, 504, (prog & "prueba.key").PadRight(55)) : Poner(cf, 559, (prog & "prueba.cer").PadRight(55))
+        Poner(cf, 504, (Sellos(nombre) & "prueba.key").PadRight(55)) : Poner(cf, 559, (Sellos(nombre) & "prueba.cer").PadRight(55))
         Poner(cf, 614, "12345678a".PadRight(35)) : Poner(cf, 649, "usuario@pac".PadRight(35)) : Poner(cf, 684, "clavepac".PadRight(25))
         Poner(cf, 709, "secreto".PadRight(20)) : Poner(cf, 729, "recibos@gmail.com".PadRight(30))
         File.WriteAllText(prog & "CFCIA01.TXT", New String(cf), Latin)
@@ -53,6 +53,12 @@ Public Class PartHTests
         File.WriteAllText(prog & "NOMAS01.TXT", String.Join("", movimientos), Latin)
         Directory.CreateDirectory(prog & "RECCFD01")
         Return prog
+    End Function
+
+    ' The key and certificate go in a short folder: CFCIA holds their paths in 55 characters, and a longer path
+    ' is refused ("RUTA MUY LARGA") whatever the checkout's folder is.
+    Private Shared Function Sellos(nombre As String) As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "csd", nombre)).FullName & "/"
     End Function
 
     Private Shared ReadOnly Latin As Text.Encoding = Text.Encoding.GetEncoding(1252)
@@ -239,7 +245,7 @@ Public Class PartHTests
     <Test>
     Public Sub M35_SelloQueNoEsDelCertificadoLoRechazaElPac()
         Dim prog = Empresa("M35mal", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
-        File.Copy(Path.Combine(Datos, "otra.key"), prog & "prueba.key", True)
+        File.Copy(Path.Combine(Datos, "otra.key"), Sellos("M35mal") & "prueba.key", True)
         Dim f = Mironix.My.MyProject.Forms.duro51
         f.Show()
         Cuando("duro63", Sub(v) v.Close(), False)
