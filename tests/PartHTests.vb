@@ -19,8 +19,9 @@ Public Class PartHTests
     ' through NOMAS01.TXT; RECORD2/3/12 are what duro71 hands on (department, index, period).
     Private Shared Function Empresa(nombre As String, ParamArray movimientos() As String) As String
         Dim prog = Programa(nombre)
+        Dim csd = Sellos(nombre)
         For Each a In {"prueba.cer", "prueba.key"}
-            File.Copy(Path.Combine(Datos, a), Sellos(nombre) & a, True)
+            File.Copy(Path.Combine(Datos, a), csd & a, True)
         Next
         File.Copy(prog & "PRCIA.TXT", prog & "CIA01.TXT")
         File.Copy(prog & "PRMSTDEP.TXT", prog & "MSTDEP01.TXT")
@@ -31,7 +32,7 @@ Public Class PartHTests
         Poner(mst, 437, "maria@gmail.com")
         File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
         Dim cf = File.ReadAllText(prog & "PRCFCIA.TXT", Latin).ToCharArray()
-        Poner(cf, 504, (Sellos(nombre) & "prueba.key").PadRight(55)) : Poner(cf, 559, (Sellos(nombre) & "prueba.cer").PadRight(55))
+        Poner(cf, 504, (csd & "prueba.key").PadRight(55)) : Poner(cf, 559, (csd & "prueba.cer").PadRight(55))
         Poner(cf, 614, "12345678a".PadRight(35)) : Poner(cf, 649, "usuario@pac".PadRight(35)) : Poner(cf, 684, "clavepac".PadRight(25))
         Poner(cf, 709, "secreto".PadRight(20)) : Poner(cf, 729, "recibos@gmail.com".PadRight(30))
         File.WriteAllText(prog & "CFCIA01.TXT", New String(cf), Latin)
