@@ -326,4 +326,21 @@ Public Class PartBTests
         StringAssert.Contains("ENTRAR EMPRESA", a.List1.Items(0).ToString())
         Assert.AreEqual(11, a.List1.Items.Count)
     End Sub
+
+    ' The manual printed keeps, on each page, its heading with the page number and its last lines.
+    <Test>
+    Public Sub M12_ManualImpresoCompleto()
+        Dim prog = Programa("M12i")
+        Dim lineas = File.ReadAllLines(prog & "LEEME.TXT").Take(120).ToArray()
+        File.WriteAllText(prog & "MANUAL.TXT", String.Concat(lineas.Select(Function(l) l.PadRight(80))))
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim a = Mironix.My.MyProject.Forms.duro03
+        a.Show()
+        a.Command1.PerformClick()
+        Dim texto = NominaPrueba.Impreso(desde, "MANUAL DE OPERACION", 120)
+        For hoja = 1 To 3
+            StringAssert.Contains("HOJA NO. " & hoja, texto)
+        Next
+        StringAssert.Contains(lineas.Last(Function(l) l.Trim() <> "").Trim(), texto)
+    End Sub
 End Class

@@ -401,6 +401,10 @@ Public Class PartETests
             StringAssert.Contains("GARCIA RUIZ ANA", t, t.Substring(0, 8))
             StringAssert.Contains("3500.00", t, t.Substring(0, 8))
             StringAssert.Contains("2453.50", t, t.Substring(0, 8))
+            ' The deductions and the net pay, at the right of the receipt, are on the printed page.
+            StringAssert.Contains("NETO A PAGAR", t, t.Substring(0, 8))
+            StringAssert.Contains("3485.00", t, t.Substring(0, 8))
+            StringAssert.Contains("2438.50", t, t.Substring(0, 8))
         Next
     End Sub
 

@@ -297,7 +297,7 @@ Partial Public Class duro19
 			prtSettings = New System.Drawing.Printing.PrinterSettings
 		End If
 		
-		prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
 cancel_Click: 
 		Me.Close()

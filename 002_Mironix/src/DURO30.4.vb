@@ -67,7 +67,7 @@ Partial Friend Class duro30
     If prtSettings Is Nothing Then
       prtSettings = New System.Drawing.Printing.PrinterSettings
     End If
-    prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+    prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
     prtDoc.Print()
   End Sub
 	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click

@@ -495,7 +495,7 @@ FIN:
         prtDoc.PrinterSettings = prtSettings
         printForm.Document = prtDoc
         If ReferenceEquals(prtSettings, Nothing) Then prtSettings = New System.Drawing.Printing.PrinterSettings
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
 ExitProc:
         ' This runs after printing and after a cancelled dialog alike, so the topic index always

@@ -1051,7 +1051,7 @@ fin:
             prtSettings = _
             New System.Drawing.Printing.PrinterSettings
         End If
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
     End Sub
     ''' <summary>

@@ -750,7 +750,7 @@ Public Class duro10
             prtSettings = New System.Drawing.Printing.PrinterSettings
         End If
 
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
 
     End Sub

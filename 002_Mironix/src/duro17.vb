@@ -92,7 +92,7 @@ Friend Class duro17
         If prtDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         RC = 0
         HOJA = 0
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
     End Sub
 

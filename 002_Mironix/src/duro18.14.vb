@@ -132,7 +132,7 @@ Partial Public Class duro18
             If prtSettings Is Nothing Then
                 prtSettings = New System.Drawing.Printing.PrinterSettings()
             End If
-            prtDoc7.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+            prtDoc7.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
             prtDoc7.Print()
         End If
 sigue:

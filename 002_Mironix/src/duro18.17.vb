@@ -136,7 +136,7 @@ Partial Public Class duro18
         prtDoc9.PrinterSettings = prtSettings
         PP4.Document = prtDoc9
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
-        prtDoc9.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc9.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc9.Print()
 2:
 1:

@@ -120,7 +120,7 @@ Partial Public Class duro18
                     prtDoc10.PrinterSettings = prtSettings
                     PrintPre.Document = prtDoc10
                     If prtSettings Is Nothing Then prtSettings = New System.Drawing.Printing.PrinterSettings()
-                    prtDoc10.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+                    prtDoc10.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
                     prtDoc10.Print()
                 End If
             End With

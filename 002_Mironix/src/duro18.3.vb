@@ -98,7 +98,7 @@ Partial Public Class duro18
 			prtSettings = New Printing.PrinterSettings
 		End If
 		
-		prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
 desecho1: 
 		FileClose(7)

@@ -84,7 +84,7 @@ Partial Public Class duro18
         printDialog.Document = prtDoc2
 
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
-        prtDoc2.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc2.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc2.Print()
 Cierre:
         FileClose(7)

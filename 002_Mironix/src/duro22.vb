@@ -285,7 +285,7 @@ Partial Public Class duro22
         prVisor.Document = prtDoc
         If prtSettings Is Nothing Then _
             prtSettings = New PrinterSettings
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
 SALIR:
         Me.Close()

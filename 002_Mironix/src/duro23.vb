@@ -157,7 +157,7 @@ Partial Public Class duro23
             prtSettings = New Drawing.Printing.PrinterSettings()
         End If
         ' Mono's preview leaves its own print controller on the document: put the standard one back to reach the printer.
-        prtDoc.PrintController = New StandardPrintController()
+        prtDoc.PrintController = New ControladorImpresion()
         prtDoc.Print()
 
     End Sub
@@ -218,7 +218,7 @@ Partial Public Class duro23
             prtSettings = New Drawing.Printing.PrinterSettings()
         End If
         ' Mono's preview leaves its own print controller on the document: put the standard one back to reach the printer.
-        prtDoc.PrintController = New StandardPrintController()
+        prtDoc.PrintController = New ControladorImpresion()
         prtDoc.Print()
 
     End Sub

@@ -201,7 +201,7 @@ Partial Public Class duro28
         prtDoc.PrinterSettings = prtSettings
         prtPrev.Document = prtDoc
         If prtSettings Is Nothing Then prtSettings = New Printing.PrinterSettings
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
     End Sub
 

@@ -184,7 +184,7 @@ Partial Public Class duro28
         prtDoc1.PrinterSettings = prtSettings
         ppv.Document = prtDoc1
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
-        prtDoc1.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc1.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc1.Print()
     End Sub
 

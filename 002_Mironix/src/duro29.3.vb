@@ -114,7 +114,7 @@ Partial Public Class duro29
 		prtDoc.PrinterSettings = prtSettings
 		ppv.Document = prtDoc
 		If prtSettings Is Nothing Then prtSettings = New PrinterSettings
-		prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
 	End Sub
 End Class

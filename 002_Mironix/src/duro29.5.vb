@@ -134,7 +134,7 @@ Partial Public Class duro29
         If prtSettings Is Nothing Then
             prtSettings = New PrinterSettings
         End If
-        prtDoc1.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc1.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc1.Print()
     End Sub
 End Class

@@ -285,7 +285,7 @@ Partial Public Class duro31
             prtSettings = New PrinterSettings()
         End If
         ' Printing runs imprimir again from the first record with fresh counters.
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
     End Sub
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click

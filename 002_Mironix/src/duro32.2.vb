@@ -224,7 +224,7 @@ Partial Public Class duro32
                         End If
 
                         'Hago la impresión directa
-                        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+                        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
                         prtDoc.Print()
                     End If
 

@@ -423,7 +423,7 @@ LABEL8:
 
         If prtSettings Is Nothing Then _
             prtSettings = New PrinterSettings
-        prtDoc1.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc1.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc1.Print()
 LABEL8:
 

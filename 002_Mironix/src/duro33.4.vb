@@ -116,7 +116,7 @@ Partial Public Class duro33
 		If prtSettings Is Nothing Then
 			prtSettings = New Printing.PrinterSettings()
 		End If
-		prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
 salir1:
 		Me.Close()

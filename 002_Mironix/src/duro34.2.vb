@@ -107,7 +107,7 @@ Partial Friend Class duro34
         If prtSettings Is Nothing Then
             prtSettings = New PrinterSettings
         End If
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
 
 ' Cancelling the dialog also jumps here, so the report file is deleted whether or not it printed.

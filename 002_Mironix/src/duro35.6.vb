@@ -68,7 +68,7 @@ Partial Public Class duro35
     If prtDg.ShowDialog() <> DialogResult.OK Then Exit Sub
     prtSettings = prtDg.PrinterSettings
     prtDoc.PrinterSettings = prtSettings
-    prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+    prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
     prtDoc.Print()
   End Sub
 

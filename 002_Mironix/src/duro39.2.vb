@@ -236,7 +236,7 @@ Partial Friend Class duro39
         prtDoc3.PrinterSettings = prtSettings
         nuevo4.Document = prtDoc3
         If prtSettings Is Nothing Then prtSettings = New Printing.PrinterSettings
-        prtDoc3.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc3.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc3.Print()
 Continuar:
         FileOpen(1, CurDir() & "\" & "MCIA.TXT", OpenMode.Input)

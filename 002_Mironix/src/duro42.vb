@@ -164,7 +164,7 @@ Partial Public Class duro42
         If prtSettings Is Nothing Then
             prtSettings = New PrinterSettings()
         End If
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
 
     End Sub
@@ -222,7 +222,7 @@ Partial Public Class duro42
         If prtSettings Is Nothing Then
             prtSettings = New PrinterSettings()
         End If
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
     End Sub
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click

@@ -153,7 +153,7 @@ Partial Public Class duro51
             If prtSettings Is Nothing Then
                 prtSettings = New PrinterSettings
             End If
-            prtDoc7.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+            prtDoc7.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
             prtDoc7.Print()
         End If
 salir:

@@ -180,7 +180,7 @@ Partial Public Class duro51
 						prtSettings = New Printing.PrinterSettings
 					End If
 
-					prtDoc9.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+					prtDoc9.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 					prtDoc9.Print()
 				End If
 

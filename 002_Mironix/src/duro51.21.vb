@@ -132,7 +132,7 @@ FIN:
 
         If prtSettings Is Nothing Then prtSettings = New System.Drawing.Printing.PrinterSettings
 
-        prtDoc10.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc10.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc10.Print()
 
 NOIMP:

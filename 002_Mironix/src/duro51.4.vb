@@ -97,7 +97,7 @@ Partial Public Class duro51
 
                     '*****************************
                     If prtSettings Is Nothing Then prtSettings = New PrinterSettings
-                    prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+                    prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
                     prtDoc.Print()
                 End If
             End With

@@ -75,7 +75,7 @@ Partial Public Class duro51
 			prtDoc2.PrinterSettings = prtSettings
 			PRESS1.Document = prtDoc2
 			If prtSettings Is Nothing Then prtSettings = New System.Drawing.Printing.PrinterSettings
-			prtDoc2.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+			prtDoc2.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 			prtDoc2.Print()
 		End With
 Mida:

@@ -110,7 +110,7 @@ Partial Public Class duro55
             'declaraciones y control de error ppr si no lo hay
             If prtSettings Is Nothing Then prtSettings = New PrinterSettings()
             'impresión por el puerto establecido
-            prtDoc3.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+            prtDoc3.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
             prtDoc3.Print()
         End If
 out3:

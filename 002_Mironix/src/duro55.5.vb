@@ -363,7 +363,7 @@ Partial Public Class duro55
 
         prevDialog2.Document = prtDoc
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
 sigue:
 PUM:

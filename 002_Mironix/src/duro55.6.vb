@@ -91,7 +91,7 @@ Partial Public Class duro55
             If prtSettings Is Nothing Then
                 prtSettings = New PrinterSettings()
             End If
-            prtDoc2.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+            prtDoc2.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
             prtDoc2.Print()
         End If
         ' Left returns the whole text when Text36 holds fewer than seven characters.

@@ -455,7 +455,7 @@ Partial Public Class duro55
         If prtSettings Is Nothing Then
             prtSettings = New Printing.PrinterSettings
         End If
-        prtDoc1.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc1.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc1.Print()
 
 7070:

@@ -273,7 +273,7 @@ Partial Public Class duro62
         If prtSettings Is Nothing Then
             prtSettings = New PrinterSettings
         End If
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()  'Calls the print document
     End Sub
 

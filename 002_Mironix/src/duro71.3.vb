@@ -328,7 +328,7 @@ Partial Friend Class duro71
         If prtSettings Is Nothing Then
             prtSettings = New System.Drawing.Printing.PrinterSettings
         End If
-        prtDoc3.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc3.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc3.Print()
         'PARA EL CIERRE
         Dim IM As String

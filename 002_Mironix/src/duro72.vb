@@ -221,7 +221,7 @@ Partial Friend Class duro72
 
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
 
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
         Me.Close()
     End Sub

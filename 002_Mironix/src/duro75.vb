@@ -694,7 +694,7 @@ errores:
             Me.prtSettings = New Printing.PrinterSettings
         End If
 
-        Me.prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        Me.prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         Me.prtDoc.Print()
 10000:
         ' Reached after printing and also when the print dialog is cancelled; closes SALINT, which
