@@ -31,13 +31,13 @@ Partial Public Class duro29
 	End Sub
 	''' <summary>
 	''' Command8 writes 0 to this same file before the closing step; this path writes 3 before
-	''' printing.
+	''' imprimir2.
 	''' </summary>
 	Private Sub Command7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command7.Click
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 3)
         FileClose(1)
-        imprimir3()
+        imprimir2()
     End Sub
     Private Sub Command8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command8.Click
         Dim i As String

@@ -115,6 +115,6 @@ Partial Public Class duro29
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 5)
         FileClose(1)
-        Call imprimir3()
+        Call imprimir2()
     End Sub
 End Class

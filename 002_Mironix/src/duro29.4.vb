@@ -834,13 +834,13 @@ Partial Public Class duro29
         numlin3 = numlin3 + NUMERO31
         e1.Graphics.DrawString(letrascin + nomcia, fuente23, Brushes.Black, posx, numlin3)
         numlin3 = numlin3 + NUMERO31
-        e1.Graphics.DrawString(letrascin + "REPORTE DE PERCEPCIONES DEL " + Microsoft.VisualBasic.Right(CT22, 2) + "/" + Mid(CT22, 3, 2) + "/" + Microsoft.VisualBasic.Left(CT22, 2) + " AL " + Microsoft.VisualBasic.Right(CT23, 2) + "/" + Mid(CT23, 3, 2) + "/" + Microsoft.VisualBasic.Left(CT23, 2) + Space(70) + "HOJA NO." + Str(HO), fuente23, Brushes.Black, posx, numlin3)
+        e1.Graphics.DrawString(letrascin + If(CALCANUAL, "CALCULO ANUAL", "REPORTE DE PERCEPCIONES") + " DEL " + Microsoft.VisualBasic.Right(CT22, 2) + "/" + Mid(CT22, 3, 2) + "/" + Microsoft.VisualBasic.Left(CT22, 2) + " AL " + Microsoft.VisualBasic.Right(CT23, 2) + "/" + Mid(CT23, 3, 2) + "/" + Microsoft.VisualBasic.Left(CT23, 2) + Space(70) + "HOJA NO." + Str(HO), fuente23, Brushes.Black, posx, numlin3)
         numlin3 = numlin3 + NUMERO31
         e1.Graphics.DrawString(letrascin + New String("-"c, 137), fuente23, Brushes.Black, posx, numlin3)
         numlin3 = numlin3 + NUMERO31
         e1.Graphics.DrawString(letrascin + "CLAVE    N O M B R E                         ", fuente23, Brushes.Black, posx, numlin3)
         numlin3 = numlin3 + NUMERO31
-        e1.Graphics.DrawString(letrascin + "           PERIODO          GRAVADAS   Aguinaldo    PTU      P.VACAC.   H.EXTRAS   P.DOMIN.   INDEMNIZ.   OTROS    T O T A L", fuente23, Brushes.Black, posx, numlin3)
+        e1.Graphics.DrawString(letrascin + If(CALCANUAL, "           PERIODO       " + CABANUAL, "           PERIODO          GRAVADAS   Aguinaldo    PTU      P.VACAC.   H.EXTRAS   P.DOMIN.   INDEMNIZ.   OTROS    T O T A L"), fuente23, Brushes.Black, posx, numlin3)
         numlin3 = numlin3 + NUMERO31
         e1.Graphics.DrawString(letrascin + New String("-"c, 137), fuente23, Brushes.Black, posx, numlin3)
 2476:
@@ -1004,6 +1004,7 @@ Partial Public Class duro29
 2720:
         If Not (XY1 >= CT22 And XY1 <= CT23) Then GoTo 2930
 2725:
+        XE8 = XE8 + Val(campo131)
 2730:
         If Val(campo84) = 0 Then GoTo 2731
         ' Periods of 1 to 6 days are projected on 7 days; any other length uses its own day count.
@@ -1338,7 +1339,7 @@ Partial Public Class duro29
         GoTo 3100
 3095:
         numlin3 = numlin3 + NUMERO31
-        e1.Graphics.DrawString(letrascin + "     " + Microsoft.VisualBasic.Left(fecalta, 2) + "-" + Mid(fecalta, 3, 2) + "-" + Microsoft.VisualBasic.Right(fecalta, 2) + " A " + Microsoft.VisualBasic.Left(fecbaja, 2) + "-" + Mid(fecbaja, 3, 2) + "-" + Microsoft.VisualBasic.Right(fecbaja, 2) + Space(1) + impgrav + impxe1 + impxe2 + impxe3 + impxe4 + impxe5 + impxe6 + impxe7 + imptot, fuente23, Brushes.Black, posx, numlin3)
+        e1.Graphics.DrawString(letrascin + "     " + Microsoft.VisualBasic.Left(fecalta, 2) + "-" + Mid(fecalta, 3, 2) + "-" + Microsoft.VisualBasic.Right(fecalta, 2) + " A " + Microsoft.VisualBasic.Left(fecbaja, 2) + "-" + Mid(fecbaja, 3, 2) + "-" + Microsoft.VisualBasic.Right(fecbaja, 2) + Space(1) + If(CALCANUAL, ISRANUAL(IAG, anio), impgrav + impxe1 + impxe2 + impxe3 + impxe4 + impxe5 + impxe6 + impxe7 + imptot), fuente23, Brushes.Black, posx, numlin3)
 3100:
         TIAG = TIAG + IAG
         TXE1 = TXE1 + XE1
@@ -1386,6 +1387,7 @@ Partial Public Class duro29
         XE5 = 0
         XE6 = 0
         XE7 = 0
+        XE8 = 0
         acu14 = 0
         acu13 = 0
         acu12 = 0
@@ -1483,9 +1485,9 @@ Partial Public Class duro29
         GoTo 3200
 3195:
         numlin3 = numlin3 + NUMERO31
-        e1.Graphics.DrawString(letrascin + Space(17) + "TOTAL = " + totgrav + totxe1 + totxe2 + totxe3 + totxe4 + totxe5 + totxe6 + totxe7 + totgen, fuente23, Brushes.Black, posx, numlin3)
+        e1.Graphics.DrawString(letrascin + Space(17) + "TOTAL = " + If(CALCANUAL, COLUMNAS(TIAG, TM1, TXE8, TM2, TM3), totgrav + totxe1 + totxe2 + totxe3 + totxe4 + totxe5 + totxe6 + totxe7 + totgen), fuente23, Brushes.Black, posx, numlin3)
         numlin3 = numlin3 + NUMERO31
-        e1.Graphics.DrawString(letrascin + Space(17) + "EXENTO= " + Space(88) + totexe, fuente23, Brushes.Black, posx, numlin3)
+        If Not CALCANUAL Then e1.Graphics.DrawString(letrascin + Space(17) + "EXENTO= " + Space(88) + totexe, fuente23, Brushes.Black, posx, numlin3)
         re = re + 2
         ret3 = 2
         GoTo 3440

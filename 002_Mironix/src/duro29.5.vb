@@ -33,7 +33,7 @@ Partial Public Class duro29
         ' imprimir1 twice.
         If prtDoc1 Is Nothing Then
             prtDoc1 = New PrintDocument
-            AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir
+            AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir1
         End If
         ' Print preview runs the PrintPage handler imprimir1 too, so these counters are zeroed
         ' before the preview and again before the real print; otherwise the printout would start
@@ -99,7 +99,7 @@ Partial Public Class duro29
 
         If prtDoc1 Is Nothing Then
             prtDoc1 = New PrintDocument
-            AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir
+            AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir1
         End If
 
         'Variables para poder usar en el procedimiento imprimir1

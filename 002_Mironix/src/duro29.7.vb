@@ -42,7 +42,7 @@ Partial Public Class duro29
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 6)
         FileClose(1)
-        imprimir3()
+        imprimir2()
     End Sub
     Private Sub COMBO1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
@@ -487,7 +487,7 @@ unorg:
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
-        imprimir3()
+        imprimir2()
 
 
     End Sub

@@ -365,6 +365,7 @@ Partial Public Class duro29
 2450:   label7.Text = "REPORTE DE PERCEPCIONES DEL " + Strings.Right(CLA1, 2) + "/" + Mid(CLA1, 3, 2) + "/" + Strings.Left(CLA1, 2) + " AL " + Strings.Right(CLA2, 2) + "/" + Mid(CLA2, 3, 2) + "/" + Strings.Left(CLA2, 2)
         Label8.Text = "CLAVE    N O M B R E                         PERIODO     "
         Label9.Text = "       GRAVADAS Aguinaldo  PTU    P.VACAC. H.EXTRAS P.DOMIN. INDEMNIZ.   OTROS   TOTAL"
+        If CALCANUAL Then label7.Text = Replace(label7.Text, "REPORTE DE PERCEPCIONES", "CALCULO ANUAL") : Label9.Text = Space(6) + CABANUAL
 2470:   GoTo 2476
 2475:
 2476:   If PRIMER = 1 Then GoTo 2560
@@ -454,7 +455,7 @@ Partial Public Class duro29
         ENT1 = Val(SDTNOR) + LVAC : ENT2 = 8 : NUMEROS1(RESU, ENT1, ENT2) : SDTNOR = RESU
 2710:   If VT1 = 0 Or PRD = 1 Then GoTo 3210
 2720:   If CORTE7 >= CLA1 And CORTE7 <= CLA2 Then GoTo 2725 Else GoTo 2930
-2725:
+2725:   XE8 = XE8 + Val(PCRE)
 2730:   If Val(PT4) = 0 Then GoTo 2731
         ' REFA 1 to 6 all annualize over 7 days, while other values use REFA directly.
         If REFA >= 1 And REFA <= 6 Then
@@ -680,13 +681,13 @@ Partial Public Class duro29
         ' Row total: taxable plus the seven exempt columns.
         ENT1 = IAG + (XE1 + XE2 + XE3 + XE4 + XE5 + XE6 + XE7) : ENT2 = 11 : NUMEROS(RESU, ENT1, ENT2) : PK9 = RESU
         If RECORD4 = 2 Then GoTo 3095
-3090:   List1.Items.Add(Space(6) + Strings.Right(PK1, 9) + Strings.Right(PK2, 9) + Strings.Right(PK3, 9) + Strings.Right(PK4, 9) + Strings.Right(PK5, 9) + Strings.Right(PK6, 9) + Strings.Right(PK7, 9) + Strings.Right(PK8, 9) + Strings.Right(PK9, 9))
+3090:   List1.Items.Add(Space(6) + If(CALCANUAL, ISRANUAL(IAG, YY), Strings.Right(PK1, 9) + Strings.Right(PK2, 9) + Strings.Right(PK3, 9) + Strings.Right(PK4, 9) + Strings.Right(PK5, 9) + Strings.Right(PK6, 9) + Strings.Right(PK7, 9) + Strings.Right(PK8, 9) + Strings.Right(PK9, 9)))
         GoTo 3100
 3095:
 3100:   TIAG = TIAG + IAG : TXE1 = TXE1 + XE1 : TXE2 = TXE2 + XE2 : TXE3 = TXE3 + XE3 : TXE4 = TXE4 + XE4 : TXE5 = TXE5 + XE5 : TXE6 = TXE6 + XE6 : TXE7 = TXE7 + XE7 : TIAE = TIAE + IAE
 3140:   RE21 = 0 : RE2 = 0 : MSOP = 0 : IAE = 0 : IAG = 0 : TOTAL1 = 0 : TOTAL3 = 0 : TOTAL4 = 0 : TOTAL5 = 0
 3150:   RE21 = 0 : RE2 = 0 : MSOP = 0 : ISR = 0 : APTU = 0 : TOTAL2 = 0 : PISI = 0 : IF1 = 0 : IF2 = 0 : IF3 = 0 : IF4 = 0 : IF5 = 0 : IF6 = 0 : IF7 = 0 : IF8 = 0 : FAC1AA = 0 : CORTE4AA = 0 : IF9 = 0 : IF10 = 0
-        XE1 = 0 : XE2 = 0 : XE3 = 0 : XE4 = 0 : XE5 = 0 : XE6 = 0 : XE7 = 0 : IF11 = 0 : IF12 = 0 : IF13 = 0 : IF14 = 0 : IF15 = 0 : IF16 = 0 : IF17 = 0
+        XE1 = 0 : XE2 = 0 : XE3 = 0 : XE4 = 0 : XE5 = 0 : XE6 = 0 : XE7 = 0 : XE8 = 0 : IF11 = 0 : IF12 = 0 : IF13 = 0 : IF14 = 0 : IF15 = 0 : IF16 = 0 : IF17 = 0
         IF18 = 0 : IF19 = 0 : IF20 = 0 : IF21 = 0 : IF22 = 0 : IF23 = 0 : IF24 = 0
 3160:   TDEP = TDEP + RSDI
         TDIS = TDIS + RIS
@@ -717,6 +718,7 @@ Partial Public Class duro29
         ENT1 = Val(YY) + 1 : REF2 = Str(ENT1)
         If Strings.Right(REF2, 2) <= "25" Then SIGLO4 = "20" Else SIGLO4 = "19"
         If RECORD4 = 2 Then GoTo 3195
+        If CALCANUAL Then List1.Items.Add("TOT=  " + COLUMNAS(TIAG, TM1, TXE8, TM2, TM3)) : List1.Items.Add(Space(80)) : GoTo 3200
         List1.Items.Add("TOT=" + TPK1 + Space(7) + TPK3 + Space(7) + TPK5 + Space(7) + TPK7 + Space(7) + TPK9)
         List1.Items.Add("      " + Space(7) + TPK2 + Space(7) + TPK4 + Space(7) + TPK6 + Space(7) + TPK8)
         List1.Items.Add("EXE=" + Space(72) + IAE11)
