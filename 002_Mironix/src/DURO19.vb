@@ -115,6 +115,10 @@ Partial Public Class duro19
 		duro12.Close()
 	End Sub
 	
+	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+		Me.Close()
+	End Sub
+	
 	Private Sub duro19_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Dim PATH As String
 		FileOpen(1, CurDir & "\PATH5.TXT", OpenMode.Input)

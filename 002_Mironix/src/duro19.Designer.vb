@@ -37,6 +37,7 @@ Partial Class duro19
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Command7 = New System.Windows.Forms.Button()
         Me.Command40 = New System.Windows.Forms.Button()
+        Me.Command2 = New System.Windows.Forms.Button()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.List1 = New System.Windows.Forms.ListBox()
@@ -151,6 +152,14 @@ Partial Class duro19
         Me.Command40.TabIndex = 13
         Me.Command40.Text = "&Calculadora"
         '
+        'Command2
+        '
+        Me.Command2.Location = New System.Drawing.Point(784, 148)
+        Me.Command2.Name = "Command2"
+        Me.Command2.Size = New System.Drawing.Size(110, 26)
+        Me.Command2.TabIndex = 19
+        Me.Command2.Text = "&Salir"
+        '
         'Label5
         '
         Me.Label5.Location = New System.Drawing.Point(472, 148)
@@ -205,6 +214,7 @@ Partial Class duro19
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Command7)
         Me.Controls.Add(Me.Command40)
+        Me.Controls.Add(Me.Command2)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.List1)
