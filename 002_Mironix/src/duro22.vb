@@ -312,6 +312,21 @@ SALIR:
         End If
     End Sub
 
+    ' Up (38) stays on Text1 and Down (40) moves to Text2, each with its text selected, as in duro19.
+    Private Sub Text1_KeyUp(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles Text1.KeyUp
+        Dim KeyCode As Short = eventArgs.KeyCode
+        If KeyCode = 38 Then
+            Text1.Focus()
+            Text1.SelectionStart = 0
+            Text1.SelectionLength = Len(Text1.Text)
+        End If
+        If KeyCode = 40 Then
+            Text2.Focus()
+            Text2.SelectionStart = 0
+            Text2.SelectionLength = Len(Text2.Text)
+        End If
+    End Sub
+
     Private Sub Text2_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs) Handles Text2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' Enter moves on to the next field. Other keys pass through unchanged.
