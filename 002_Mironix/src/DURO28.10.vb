@@ -30,6 +30,15 @@ Partial Public Class duro28
 
     End Sub
 
+    ' 3: each employee's daily average of the period goes into MSTNOM columns 344-351 (the salary the payroll
+    ' forms take with "Salario Promedio" S) and is listed in List1, as duro07's S.Diario Promedio does.
+    Private Sub Command1_Click(eventSender As Object, eventArgs As EventArgs) Handles Command1.Click
+        FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
+        PrintLine(1, 3)
+        FileClose(1)
+        EXCEL_Click()
+    End Sub
+
     Private Sub duro28_Load(eventSender As Object, eventArgs As EventArgs) Handles MyBase.Load
         Dim pat As String
 

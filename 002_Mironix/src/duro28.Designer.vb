@@ -33,6 +33,7 @@ Partial Class duro28
         Me.Command9 = New System.Windows.Forms.Button()
         Me.Command40 = New System.Windows.Forms.Button()
         Me.Command3 = New System.Windows.Forms.Button()
+        Me.Command1 = New System.Windows.Forms.Button()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.La400 = New System.Windows.Forms.Label()
         Me.SuspendLayout()
@@ -276,6 +277,16 @@ Partial Class duro28
         Me.Command3.Text = "&Salir"
         Me.Command3.UseVisualStyleBackColor = True
         '
+        'Command1
+        '
+        Me.Command1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Command1.Location = New System.Drawing.Point(254, 463)
+        Me.Command1.Name = "Command1"
+        Me.Command1.Size = New System.Drawing.Size(121, 26)
+        Me.Command1.TabIndex = 17
+        Me.Command1.Text = "S.Diario Pro&medio"
+        Me.Command1.UseVisualStyleBackColor = True
+        '
         'ProgressBar1
         '
         Me.ProgressBar1.Location = New System.Drawing.Point(2, 493)
@@ -326,6 +337,7 @@ Partial Class duro28
         Me.Controls.Add(Me.Command9)
         Me.Controls.Add(Me.Command40)
         Me.Controls.Add(Me.Command3)
+        Me.Controls.Add(Me.Command1)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.La400)
         Me.Name = "duro28"
