@@ -131,6 +131,27 @@ salir1:
 		REL2 = CStr(ShellandWait(ParmReloj2, 0))
 	End Sub
 
+	' The list is the imprimir1 pass of Command2 (RECORD1 1). Its print follows a first pass, so a second pass here
+	' shares out the cents the first left over (Label17 to Label19), and the list shows the amounts printed.
+	Private Sub Button1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
+		Dim pasada As Integer
+		Label17.Text = ""
+		Label18.Text = ""
+		Label19.Text = ""
+		FileOpen(1, CurDir & "\RECORD1.TXT", OpenMode.Output)
+		PrintLine(1, 1)
+		FileClose(1)
+		For pasada = 1 To 2
+			RC5 = 1
+			HO1 = 0
+			BUR = 1
+			TDOT1 = 0
+			TIMM1 = 0
+			TUTIL1 = 0
+			imprimir1()
+		Next
+	End Sub
+
 	Private Sub COMMAND5_Click()
 
 	End Sub

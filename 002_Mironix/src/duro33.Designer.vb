@@ -33,6 +33,7 @@ Partial Class duro33
         Me.Command1 = New System.Windows.Forms.Button()
         Me.Command3 = New System.Windows.Forms.Button()
         Me.Command40 = New System.Windows.Forms.Button()
+        Me.Button1 = New System.Windows.Forms.Button()
         Me.label7 = New System.Windows.Forms.Label()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.List1 = New System.Windows.Forms.ListBox()
@@ -257,6 +258,14 @@ Partial Class duro33
         Me.Command40.TabIndex = 28
         Me.Command40.Text = "&Calculadora"
         '
+        'Button1
+        '
+        Me.Button1.Location = New System.Drawing.Point(472, 120)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(110, 26)
+        Me.Button1.TabIndex = 34
+        Me.Button1.Text = "&Pantalla"
+        '
         'label7
         '
         Me.label7.Location = New System.Drawing.Point(8, 152)
@@ -326,6 +335,7 @@ Partial Class duro33
         Me.Controls.Add(Me.Command1)
         Me.Controls.Add(Me.Command3)
         Me.Controls.Add(Me.Command40)
+        Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.label7)
         Me.Controls.Add(Me.Label9)
         Me.Controls.Add(Me.List1)
