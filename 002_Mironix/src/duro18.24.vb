@@ -91,7 +91,7 @@ Partial Public Class duro18
 		End If
 		caract = New String(" "c, 1)
 		dirActual = CurDir()
-		Response = CStr(MsgBox("DEMOSTRACION TIMBRADO DE RECIBOS DE NOMINA. EL XML Y EL PDF NO TIENEN VALIDEZ", MsgBoxStyle.OkCancel, "DESEA CONTINUAR."))
+		Response = CStr(MsgBox(If(timbrarCfdi, "TIMBRADO DE RECIBOS DE NOMINA", If(pruebaTimbrado, "TIMBRADO PRUEBA DE RECIBOS DE NOMINA", "DEMOSTRACION TIMBRADO DE RECIBOS DE NOMINA. EL XML Y EL PDF NO TIENEN VALIDEZ")), MsgBoxStyle.OkCancel, "DESEA CONTINUAR."))
 		If Response = CStr(MsgBoxResult.Ok) Then
 		Else
 			FileClose()
@@ -2765,6 +2765,7 @@ LeeSello:
 		Else
 			GoTo 24893
 		End If
+		If pruebaTimbrado Then GoTo 2490
 		' Providers 2 and 3 return the full stamped XML, which is saved as is. Providers 1 and 4
 		' return only the TimbreFiscalDigital, which is copied attribute by attribute into
 		' cfdi:Complemento; reto still points to that node. None of the timbre's attributes are in

@@ -7,4 +7,22 @@ Partial Public Class duro18
         duro44.ShowDialog()
         duro44.Close()
     End Sub
+
+    ' Timbrar CFDI and Prueba Timbrado, as in duro51, run the stamping of Demo Timbrar (command17): Timbrar CFDI
+    ' without its demonstration notice; Prueba Timbrado has the PAC stamp each receipt and keeps nothing of it (no
+    ' XML, PDF, folio, stamped mark or mail).
+    Private timbrarCfdi As Boolean
+    Private pruebaTimbrado As Boolean
+
+    Private Sub Command19_Click(sender As Object, e As EventArgs) Handles Command19.Click
+        timbrarCfdi = True
+        Command17_Click(sender, e)
+        timbrarCfdi = False
+    End Sub
+
+    Private Sub Command21_Click(sender As Object, e As EventArgs) Handles Command21.Click
+        pruebaTimbrado = True
+        Command17_Click(sender, e)
+        pruebaTimbrado = False
+    End Sub
 End Class

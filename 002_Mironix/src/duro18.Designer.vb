@@ -4,6 +4,8 @@ Partial Class duro18
 		Me.components = New System.ComponentModel.Container()
 		Me.List2 = New System.Windows.Forms.ListBox
 		Me.List1 = New System.Windows.Forms.ListBox
+		Me.Command21 = New System.Windows.Forms.Button
+		Me.Command19 = New System.Windows.Forms.Button
 		Me.lblEstado = New System.Windows.Forms.Label
 		Me.Text13 = New System.Windows.Forms.TextBox
 		Me.Text12 = New System.Windows.Forms.TextBox
@@ -83,6 +85,39 @@ Partial Class duro18
 		Me.List1.Name = "List1"
 		Me.List1.Size = New System.Drawing.Size(322, 158)
 		Me.List1.TabIndex = 156
+		'
+		'Command21
+		'
+		Me.Command21.BackColor = System.Drawing.SystemColors.ButtonFace
+		Me.Command21.Cursor = System.Windows.Forms.Cursors.Default
+		Me.Command21.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Command21.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Command21.Location = New System.Drawing.Point(146, 433)
+		Me.Command21.Margin = New System.Windows.Forms.Padding(2)
+		Me.Command21.Name = "Command21"
+		Me.Command21.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.Command21.Size = New System.Drawing.Size(154, 26)
+		Me.Command21.TabIndex = 152
+		Me.Command21.Text = "&Prueba Timbrado"
+		Me.ToolTip1.SetToolTip(Me.Command21, "Hace la prueba de Timbrado.no genera los XML y PDF.")
+		Me.Command21.UseVisualStyleBackColor = False
+		'
+		'Command19
+		'
+		Me.Command19.BackColor = System.Drawing.SystemColors.ButtonFace
+		Me.Command19.Cursor = System.Windows.Forms.Cursors.Default
+		Me.Command19.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Command19.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Command19.Location = New System.Drawing.Point(303, 433)
+		Me.Command19.Margin = New System.Windows.Forms.Padding(2)
+		Me.Command19.Name = "Command19"
+		Me.Command19.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.Command19.Size = New System.Drawing.Size(126, 26)
+		Me.Command19.TabIndex = 151
+		Me.Command19.Text = "&Timbrar CFDI"
+		Me.ToolTip1.SetToolTip(Me.Command19, "Genera los archivos XML y PDF ya Timbrados en carpeta RECFFD mas el numero de emp" & _
+				"resa.")
+		Me.Command19.UseVisualStyleBackColor = False
 		'
 		'lblEstado
 		'
@@ -833,6 +868,8 @@ Partial Class duro18
 		Me.Controls.Add(Me.List3)
 		Me.Controls.Add(Me.List2)
 		Me.Controls.Add(Me.List1)
+		Me.Controls.Add(Me.Command21)
+		Me.Controls.Add(Me.Command19)
 		Me.Controls.Add(Me.lblEstado)
 		Me.Controls.Add(Me.Text13)
 		Me.Controls.Add(Me.Text12)
