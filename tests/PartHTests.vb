@@ -17,7 +17,7 @@ Public Class PartHTests
     ' PAC 1 (Comercio Digital), a gmail sender (the SMTP stand-in answers for smtp.gmail.com), employee 0001's
     ' address, and the settings the receipt forms read. duro51 reads the year's payroll NOMyy
     ' through NOMAS01.TXT; RECORD2/3/12 are what duro71 hands on (department, index, period).
-    Private Shared Function Empresa(nombre As String, ParamArray movimientos() As String) As String
+    Friend Shared Function Empresa(nombre As String, ParamArray movimientos() As String) As String
         Dim prog = Programa(nombre)
         Dim csd = Sellos(nombre)
         For Each a In {"prueba.cer", "prueba.key"}
@@ -66,7 +66,7 @@ Public Class PartHTests
 
     ' A payroll record of the year (NOMyy, the layout of the payroll in process): key, period, days, salary,
     ' ISR (131), IMSS (144), department, start of employment (425), index.
-    Private Shared Function Movimiento(cve As String, ini As String, fin As String, sueldo As Double, isr As Double, imss As Double, dep As String) As String
+    Friend Shared Function Movimiento(cve As String, ini As String, fin As String, sueldo As Double, isr As Double, imss As Double, dep As String) As String
         Dim r = New String(" "c, 600).ToCharArray()
         Poner(r, 1, cve & "0" & ini & fin) : Poner(r, 18, "    7.00")
         Poner(r, 36, sueldo.ToString("0.00").PadLeft(11))
