@@ -5,6 +5,15 @@ Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartKTests
+    ' From the main screen (duro05), the menu item that opens a form of type T, acted on once it shows (then closed).
+    Private Sub DesdeElMenu(Of T As Form)(menu As Func(Of duro05, ToolStripItem), accion As Action(Of T))
+        Dim reloj = PartJTests.AlMostrarse(accion)
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        menu(m).PerformClick()
+        reloj.Stop()
+    End Sub
+
     <TearDown>
     Public Sub Cerrar()
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
@@ -46,14 +55,11 @@ Public Class PartKTests
     Public Sub M29_SalirDeVacacionesGlobal()
         Dim prog = PartITests.Principal("M29k")
         Dim cerrado = False
-        Dim reloj = PartJTests.AlMostrarse(Of duro19)(Sub(f)
-                                                           f.Command2.PerformClick()
-                                                           cerrado = Not f.Visible
-                                                       End Sub)
-        Dim m = Mironix.My.MyProject.Forms.duro05
-        m.Show()
-        m.nom3.PerformClick()
-        reloj.Stop()
+        DesdeElMenu(Of duro19)(Function(m) m.nom3,
+                               Sub(f)
+                                   f.Command2.PerformClick()
+                                   cerrado = Not f.Visible
+                               End Sub)
         Assert.IsTrue(cerrado)
         Assert.AreEqual(0, New FileInfo(prog & "MOVNOM1.TXT").Length)
     End Sub
@@ -64,17 +70,14 @@ Public Class PartKTests
     Public Sub M30_FlechasEnLaFechaDeAguinaldos()
         PartITests.Principal("M30k")
         Dim foco As New List(Of String)
-        Dim reloj = PartJTests.AlMostrarse(Of duro22)(Sub(f)
-                                                           For Each tecla In {Keys.Up, Keys.Down}
-                                                               f.Text1.Focus()
-                                                               GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.Text1, {New KeyEventArgs(tecla)})
-                                                               foco.Add(f.ActiveControl.Name)
-                                                           Next
-                                                       End Sub)
-        Dim m = Mironix.My.MyProject.Forms.duro05
-        m.Show()
-        m.nom9.PerformClick()
-        reloj.Stop()
+        DesdeElMenu(Of duro22)(Function(m) m.nom9,
+                               Sub(f)
+                                   For Each tecla In {Keys.Up, Keys.Down}
+                                       f.Text1.Focus()
+                                       GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.Text1, {New KeyEventArgs(tecla)})
+                                       foco.Add(f.ActiveControl.Name)
+                                   Next
+                               End Sub)
         CollectionAssert.AreEqual({"Text1", "Text2"}, foco)
     End Sub
 
@@ -85,17 +88,14 @@ Public Class PartKTests
     Public Sub M40_SalarioDiarioPromedioAlMaestro()
         Dim prog = PartITests.Principal("M40k")
         Dim lista = ""
-        Dim reloj = PartJTests.AlMostrarse(Of duro28)(Sub(f)
-                                                           f.Combo1.Text = "010125"
-                                                           f.Combo2.Text = "311225"
-                                                           f.Combo4.Text = "N"
-                                                           f.Command1.PerformClick()
-                                                           lista = String.Join(vbLf, f.List1.Items.Cast(Of Object)())
-                                                       End Sub)
-        Dim m = Mironix.My.MyProject.Forms.duro05
-        m.Show()
-        m.rep1.PerformClick()
-        reloj.Stop()
+        DesdeElMenu(Of duro28)(Function(m) m.rep1,
+                               Sub(f)
+                                   f.Combo1.Text = "010125"
+                                   f.Combo2.Text = "311225"
+                                   f.Combo4.Text = "N"
+                                   f.Command1.PerformClick()
+                                   lista = String.Join(vbLf, f.List1.Items.Cast(Of Object)())
+                               End Sub)
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", System.Text.Encoding.GetEncoding(1252))
         CollectionAssert.AreEqual({"300.00", "400.00", "500.00"}, {0, 1, 2}.Select(Function(i) mst.Substring(i * 600 + 343, 8).Trim()), lista)
         StringAssert.Contains("0102 GARCIA RUIZ LUIS", lista)
@@ -109,17 +109,14 @@ Public Class PartKTests
         Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17))
         NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
         Dim lista = ""
-        Dim reloj = PartJTests.AlMostrarse(Of duro33)(Sub(f)
-                                                           f.Text1.Text = "43200"
-                                                           f.Text2.Text = "151225"
-                                                           f.Text10.Text = "150000"
-                                                           f.Button1.PerformClick()
-                                                           lista = String.Join(vbLf, f.List1.Items.Cast(Of Object)())
-                                                       End Sub)
-        Dim m = Mironix.My.MyProject.Forms.duro05
-        m.Show()
-        m.nom10.PerformClick()
-        reloj.Stop()
+        DesdeElMenu(Of duro33)(Function(m) m.nom10,
+                               Sub(f)
+                                   f.Text1.Text = "43200"
+                                   f.Text2.Text = "151225"
+                                   f.Text10.Text = "150000"
+                                   f.Button1.PerformClick()
+                                   lista = String.Join(vbLf, f.List1.Items.Cast(Of Object)())
+                               End Sub)
         Dim ptu = lista.Split(CChar(vbLf)).Where(Function(l) l.StartsWith("0")).Select(Function(l) Val(Right(l, 11))).ToArray()
         CollectionAssert.AreEqual({13003.0, 14937.31, 15259.69}, ptu, lista)
         StringAssert.Contains("43200.00", lista)
