@@ -10,8 +10,9 @@ Namespace Scripting
             Return File.Exists(FileSpec)
         End Function
 
-        ' Like the COM method, an existing destination is overwritten unless told otherwise.
+        ' Like the COM method, an existing destination is overwritten unless told otherwise; a file copied onto itself stays as it is.
         Public Sub CopyFile(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True)
+            If Path.GetFullPath(Source) = Path.GetFullPath(Destination) Then Return
             File.Copy(Source, Destination, OverWriteFiles)
         End Sub
 
