@@ -27,7 +27,7 @@ Partial Public Class duro05
                 ' Record 1 of the FEDIA file holds the working period, which the cleanup command
                 ' reads back later.
                 FileOpen(1, La400.Text & "FEDIA" & entidad & ".TXT", OpenMode.Random)
-                FilePut(1, traba, 1) 'EL PRIMER REGISTRO
+                FilePut(1, traba, 1, True) 'EL PRIMER REGISTRO
                 FileClose(1)
                 ' Closes every file number still open before the copies start.
                 FileClose()
