@@ -53,7 +53,7 @@ SALIR:
         GoTo SALTO
 CERRAR:
         Me.Close()
-        duro05.ShowDialog()
+        duro05.Show()
 SALTO:
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
