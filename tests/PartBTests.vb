@@ -32,7 +32,7 @@ Public Class PartBTests
     End Function
 
     ' Company n as duro04 keeps it: CIA<n> (325-byte record, name in 1-45), its SUA folder, the company count.
-    Private Sub Empresa(prog As String, n As Integer, nombre As String)
+    Friend Shared Sub Empresa(prog As String, n As Integer, nombre As String)
         File.WriteAllText(prog & "CIA" & n & ".TXT", nombre.PadRight(325))
         File.WriteAllText(prog & "SUADOS" & n & ".TXT", "C:" & vbCrLf)
         File.WriteAllText(prog & "RECORD.TXT", n & vbCrLf)
@@ -191,7 +191,7 @@ Public Class PartBTests
         Dialogos.Responder("=BORRAR LOS DATOS DE LA EMPRESA", "OK", "OK")
         d.Command3.PerformClick()
         Assert.IsTrue(Dialogos.Dijo("EMPRESA Y ARCHIVOS ELIMINADOS"))
-        StringAssert.StartsWith(".....", File.ReadAllText(prog & "CIA1.TXT"))
+        Assert.IsFalse(File.Exists(prog & "CIA1.TXT"))
         Assert.IsFalse(File.Exists(prog & "MSTNOM1.TXT"))
         Assert.AreEqual(0, d.List1.Items.Cast(Of Object).Count(Function(i) i.ToString().Contains("EMPRESA UNO")))
     End Sub

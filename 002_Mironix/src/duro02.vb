@@ -178,102 +178,102 @@ Partial Public Class duro02
                 FileOpen(1, La400.Text + "RECORD.TXT", OpenMode.Output)
                 PrintLine(1, Val(Record) - 1)
                 FileClose(1)
-                If Dir(La400.Text + "CIA" + claveenlazar + ".txt") <> "" Then
-                    Kill(La400.Text + "CIA" + claveenlazar + ".txt")
+                If Dir(La400.Text + "CIA" + claveenlazar + ".TXT") <> "" Then
+                    Kill(La400.Text + "CIA" + claveenlazar + ".TXT")
                     ProgressBar1.Value = 14
                 End If
             End If
-            If Dir(La400.Text + "SUADOS" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "SUADOS" + claveenlazar + ".txt")
+            If Dir(La400.Text + "SUADOS" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "SUADOS" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 15
             End If
-            If Dir(La400.Text + "CUBAN" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "CUBAN" + claveenlazar + ".txt")
+            If Dir(La400.Text + "CUBAN" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "CUBAN" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 16
             End If
-            If Dir(La400.Text + "NOCOM" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "NOCOM" + claveenlazar + ".txt")
+            If Dir(La400.Text + "NOCOM" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "NOCOM" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 17
             End If
-            If Dir(La400.Text + "ALNUM" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "ALNUM" + claveenlazar + ".txt")
+            If Dir(La400.Text + "ALNUM" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "ALNUM" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 18
             End If
-            If Dir(La400.Text + "RETIMS" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "RETIMS" + claveenlazar + ".txt")
+            If Dir(La400.Text + "RETIMS" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "RETIMS" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 19
             End If
-            If Dir(La400.Text + "DIAREN" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "DIAREN" + claveenlazar + ".txt")
+            If Dir(La400.Text + "DIAREN" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "DIAREN" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 20
             End If
-            If Dir(La400.Text + "GRAEXE" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "GRAEXE" + claveenlazar + ".txt")
+            If Dir(La400.Text + "GRAEXE" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "GRAEXE" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 21
             End If
-            If Dir(La400.Text + "PERCEA" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "PERCEA" + claveenlazar + ".txt")
+            If Dir(La400.Text + "PERCEA" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "PERCEA" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 22
             End If
-            If Dir(La400.Text + "PERCEB" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "PERCEB" + claveenlazar + ".txt")
+            If Dir(La400.Text + "PERCEB" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "PERCEB" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 23
             End If
-            If Dir(La400.Text + "DEDUCA" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "DEDUCA" + claveenlazar + ".txt")
+            If Dir(La400.Text + "DEDUCA" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "DEDUCA" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 24
             End If
-            If Dir(La400.Text + "DEDUCB" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "DEDUCB" + claveenlazar + ".txt")
+            If Dir(La400.Text + "DEDUCB" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "DEDUCB" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 25
             End If
-            If Dir(La400.Text + "CFCIA" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "CFCIA" + claveenlazar + ".txt")
+            If Dir(La400.Text + "CFCIA" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "CFCIA" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 26
             End If
-            If Dir(La400.Text + "CFCIB" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "CFCIB" + claveenlazar + ".txt")
+            If Dir(La400.Text + "CFCIB" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "CFCIB" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 27
             End If
-            If Dir(La400.Text + "SUPRO" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "SUPRO" + claveenlazar + ".txt")
+            If Dir(La400.Text + "SUPRO" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "SUPRO" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 28
             End If
-            If Dir(La400.Text + "FEDIA" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "FEDIA" + claveenlazar + ".txt")
+            If Dir(La400.Text + "FEDIA" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "FEDIA" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 29
             End If
-            If Dir(La400.Text + "PERIOD" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "PERIOD" + claveenlazar + ".txt")
+            If Dir(La400.Text + "PERIOD" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "PERIOD" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 30
             End If
-            If Dir(La400.Text + "SEMANA" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "SEMANA" + claveenlazar + ".txt")
+            If Dir(La400.Text + "SEMANA" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "SEMANA" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 31
             End If
-            If Dir(La400.Text + "PREFI" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "PREFI" + claveenlazar + ".txt")
+            If Dir(La400.Text + "PREFI" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "PREFI" + claveenlazar + ".TXT")
                 ProgressBar1.Value = 32
             End If
 
-            If Dir(La400.Text + "GENPRE" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "GENPRE" + claveenlazar + ".txt")
+            If Dir(La400.Text + "GENPRE" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "GENPRE" + claveenlazar + ".TXT")
             End If
 
-            If Dir(La400.Text + "CLAVE" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "CLAVE" + claveenlazar + ".txt")
+            If Dir(La400.Text + "CLAVE" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "CLAVE" + claveenlazar + ".TXT")
             End If
 
-            If Dir(La400.Text + "FINIQ" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "FINIQ" + claveenlazar + ".txt")
+            If Dir(La400.Text + "FINIQ" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "FINIQ" + claveenlazar + ".TXT")
             End If
 
             If Dir(La400.Text + "RESUMEN" + claveenlazar + ".txt") <> "" Then
                 Kill(La400.Text + "RESUMEN" + claveenlazar + ".txt")
             End If
 
-            If Dir(La400.Text + "TIMILI" + claveenlazar + ".txt") <> "" Then
-                Kill(La400.Text + "TIMILI" + claveenlazar + ".txt")
+            If Dir(La400.Text + "TIMILI" + claveenlazar + ".TXT") <> "" Then
+                Kill(La400.Text + "TIMILI" + claveenlazar + ".TXT")
             End If
 
             FileClose()
