@@ -257,7 +257,7 @@ Partial Public Class duro13
             ' Waits, with no delay, until no duro13 flag file exists for the company, then creates
             ' one. It is removed at 754 and 798.
             If Dir(La400.Text & "duro13" & empresa & ".txt") <> "" Then GoTo 1
-            FileOpen(1, La400.Text & "duro13" & empresa & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro13" & empresa & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
         End If

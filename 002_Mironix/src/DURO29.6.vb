@@ -92,7 +92,7 @@ Partial Public Class duro29
         If Dir(La400.Text & "duro295" & k & ".txt") <> "" Then
             GoTo 1
         End If
-        FileOpen(1, La400.Text & "duro295" & k & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro295" & k & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 175:

@@ -170,7 +170,7 @@ Errores:
         GoTo 11112
 CONTINUAR0:
 1:      If Dir(La400.Text & "duro467" & I14 & ".txt") <> "" Then GoTo 1
-        FileOpen(9, La400.Text & "duro467" & I14 & ".TXT", OpenMode.Output)
+        FileOpen(9, La400.Text & "duro467" & I14 & ".txt", OpenMode.Output)
         PrintLine(9, 1)
         FileClose(9)
 750:

@@ -52,7 +52,7 @@ linea1:
         ' Waits until no duro711 marker exists for this company, then creates one. It is deleted
         ' after the page is drawn.
         If Dir(La400.Text & "duro711" & m1 & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro711" & m1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro711" & m1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
 		FileClose(1)
 42:

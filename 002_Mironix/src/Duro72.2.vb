@@ -119,7 +119,7 @@ Partial Friend Class duro72
         ' Waits, with no pause or limit, until no duro722 marker exists for this company. The
         ' marker created next is removed only when the routine reaches label 20.
         If Dir([La400].Text + "duro722" + MCIA + ".txt") <> "" Then GoTo 1
-        FileOpen(1, [La400].Text + "duro722" + MCIA + ".TXT", OpenMode.Output)
+        FileOpen(1, [La400].Text + "duro722" + MCIA + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         Me.List1.Items.Clear()

@@ -702,7 +702,7 @@ siguiente0:
             GoTo 1
         End If
 
-        FileOpen(1, (La400.Text & "duro08" & llave2 & ".TXT"), OpenMode.Output)
+        FileOpen(1, (La400.Text & "duro08" & llave2 & ".txt"), OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -791,7 +791,7 @@ bus1111:
 		' Spins with no delay while a duro09 marker exists, then creates its own; it is deleted
 		' after the merge.
 		If Dir(La400.Text & "duro09" & respont & ".txt") <> "" Then GoTo 1
-		FileOpen(1, La400.Text & "duro09" & respont & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro09" & respont & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 11:

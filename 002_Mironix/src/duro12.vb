@@ -126,7 +126,7 @@ Public Class duro12
         If Dir(La400.Text & "duro12" & BERTHA & ".txt", FileAttribute.Normal) <> "" Then
             GoTo 1
         End If
-        FileOpen(1, La400.Text & "duro12" & BERTHA & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro12" & BERTHA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 
@@ -960,7 +960,7 @@ Public Class duro12
             If Dir(La400.Text & "duro121" & FORMA & ".txt", FileAttribute.Normal) <> "" Then
                 GoTo 1
             End If
-            FileOpen(1, La400.Text & "duro121" & FORMA & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro121" & FORMA & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
 750:

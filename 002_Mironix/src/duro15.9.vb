@@ -32,7 +32,7 @@ Partial Class duro15
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 111:    If Dir(La400.Text & "duro15" & remoto & ".txt") <> "" Then GoTo 111
-        FileOpen(1, La400.Text & "duro15" & remoto & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro15" & remoto & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         ' With no employee key, validation and Command1 are skipped and only the rebuild runs.

@@ -187,7 +187,7 @@ Partial Public Class duro18
         If Dir(La400.Text & "duro183" & companyCode & ".txt") <> "" Then
             GoTo 1
         End If
-        FileOpen(1, La400.Text & "duro183" & companyCode & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro183" & companyCode & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -370,7 +370,7 @@ LeeNumSerie:
 		If Dir(La400.Text & "duro181" & pa62 & ".txt", FileAttribute.Normal) <> "" Then
 			GoTo 1
 		End If
-		FileOpen(1, La400.Text & "duro181" & pa62 & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro181" & pa62 & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 

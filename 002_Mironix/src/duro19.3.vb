@@ -43,7 +43,7 @@ Partial Public Class duro19
 1:      If Dir(La400.Text & "duro19" & f1 & ".txt") <> "" Then GoTo 1
         ' The check above spins without pause until this company's lock file is gone. Only the
         ' normal end of the procedure deletes it.
-        FileOpen(1, La400.Text & "duro19" & f1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro19" & f1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

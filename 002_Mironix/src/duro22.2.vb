@@ -42,7 +42,7 @@ Partial Public Class duro22
         ' Waits, with no delay, until no duro22 marker exists for this company. The marker
         ' created below is deleted only at label 7000.
         If Dir(La400.Text & "duro22" & Arc1 & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro22" & Arc1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro22" & Arc1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

@@ -40,7 +40,7 @@ Partial Class duro23
         End While
         ' This creates the marker that makes other sessions wait in the loop above; it is
         ' deleted at 7000.
-        FileOpen(1, La400.Text & "duro23" & l_mcia & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro23" & l_mcia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

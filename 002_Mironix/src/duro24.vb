@@ -251,7 +251,7 @@ L1:
             End If
             FileClose()
         End While
-        FileOpen(1, Me.La400.Text + "duro241" + f1name + ".TXT", OpenMode.Output)
+        FileOpen(1, Me.La400.Text + "duro241" + f1name + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         Button1.Enabled = False
@@ -531,7 +531,7 @@ L1:
         If Dir(Me.La400.Text + "duro24" + USERNAME + ".txt", vbNormal) <> "" Then
             GoTo L1
         End If
-        FileOpen(1, Me.La400.Text + "duro24" + USERNAME + ".TXT", OpenMode.Output)
+        FileOpen(1, Me.La400.Text + "duro24" + USERNAME + ".txt", OpenMode.Output)
         PrintLine(1, 1)
 
         FileClose(1)

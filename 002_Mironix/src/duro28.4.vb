@@ -87,7 +87,7 @@ Partial Public Class duro28
 
         ' Creates the lock file. 16000 deletes it at the end of every call, page breaks
         ' included, so it is taken again for each page.
-        FileOpen(1, La400.Text & "duro282" & cvta5 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro282" & cvta5 & ".txt", OpenMode.Output)
 
         PrintLine(1, 1)
         FileClose(1)

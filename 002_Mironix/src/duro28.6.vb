@@ -163,7 +163,7 @@ Partial Public Class duro28
         If Dir(La400.Text & "duro283" & NUM & ".txt") <> "" Then GoTo 1
         ' Only the existence of this marker is tested; its content does not matter. It is deleted
         ' at 16000.
-        FileOpen(1, La400.Text & "duro283" & NUM & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro283" & NUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         FechaTexto = Combo1.Text

@@ -62,7 +62,7 @@ Partial Public Class duro28
         ' Waits here while a duro284 marker exists for this company, then creates one. 16000
         ' deletes it whenever this page handler exits, so two runs do not print at the same time.
         If Dir(La400.Text & "duro284" & gj & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro284" & gj & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro284" & gj & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

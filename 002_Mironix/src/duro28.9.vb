@@ -100,7 +100,7 @@ checa1:
         End If
         GoTo checa1
 sale1:
-        FileOpen(1, La400.Text + "duro285" + renh + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro285" + renh + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         List1.Items.Clear()

@@ -350,7 +350,7 @@ Partial Public Class duro29
         If Dir(La400.Text + "duro292" + NUMERO1 + ".txt") <> "" Then
             GoTo 2
         End If
-        FileOpen(1, La400.Text + "duro292" + NUMERO1 + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro292" + NUMERO1 + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

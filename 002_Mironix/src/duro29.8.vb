@@ -82,7 +82,7 @@ Partial Public Class duro29
         GoTo 11112
 2:      If Dir(La400.Text + "duro291" + jem + ".txt", FileAttribute.Normal) <> "" Then GoTo 2
         ' Marker for this run. It is removed at 832 so that a waiting run at 79 can proceed.
-        FileOpen(1, La400.Text + "duro291" + jem + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro291" + jem + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         FECHA1 = Combo1.Text

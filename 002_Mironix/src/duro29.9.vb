@@ -57,7 +57,7 @@ SIGUEACA:
         ' This polls with no pause or limit until another run's duro29 marker is gone. It then
         ' creates the marker for this run, which is deleted at the end.
         If Dir(La400.Text & "duro29" & archivo & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro29" & archivo & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro29" & archivo & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

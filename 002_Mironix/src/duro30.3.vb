@@ -117,7 +117,7 @@ Partial Friend Class duro30
         ' Loops for as long as the duro302 marker exists. The marker is created just below and
         ' removed at 16000.
         If Dir(La400.Text & "duro302" & MCIA & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro302" & MCIA & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro302" & MCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -77,7 +77,7 @@ Partial Class duro30
             GoTo 1
         End If
 
-        FileOpen(1, La400.Text & "duro301" & STR1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro301" & STR1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -320,7 +320,7 @@ Partial Public Class duro31
 1:      If Dir(La400.Text & "duro312" & SUM & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         ' Reached only when no duro312 marker exists; the line above keeps polling until it is
         ' gone. The marker is deleted at the end of the method, including the empty-file path.
-        FileOpen(1, La400.Text & "duro312" & SUM & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro312" & SUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input)
@@ -592,7 +592,7 @@ Partial Public Class duro31
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro313" & SUM & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro313" & SUM & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro313" & SUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input)
@@ -785,7 +785,7 @@ Partial Public Class duro31
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro311" & SUM & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro311" & SUM & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro311" & SUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         Dim acu21, acu22 As String

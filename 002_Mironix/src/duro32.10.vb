@@ -107,7 +107,7 @@ Partial Public Class duro32
         ' wait spins without pausing. The marker is removed in the cleanup at the end so a waiting
         ' run can continue.
         If Dir(La400.Text & "duro323" & Z_ & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro323" & Z_ & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro323" & Z_ & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         fecha = Combo1.Text

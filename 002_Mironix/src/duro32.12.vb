@@ -89,7 +89,7 @@ Partial Public Class duro32
         ' Waits until no other run holds the duro321 marker for this company. The marker is
         ' created next and deleted at 16000.
         If Dir(La400.Text & "duro321" & uy & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro321" & uy & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro321" & uy & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

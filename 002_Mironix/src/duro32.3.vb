@@ -75,7 +75,7 @@ Partial Public Class duro32
         ' Spins until no duro322 file exists for this company, then creates one. The file is
         ' removed again at 1187.
         If Dir(La400.Text & "duro322" & MCIA & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro322" & MCIA & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro322" & MCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         FECHA = Combo1.Text

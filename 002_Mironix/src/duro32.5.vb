@@ -47,7 +47,7 @@ Partial Public Class duro32
         ' Spins until no duro32 marker exists for this partition, so only one sort runs at a time.
         ' Nothing here sleeps or gives up, so a leftover marker keeps this loop running.
         If Dir(Me.La400.Text + "duro32" + ISPARTICION + ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text + "duro32" + ISPARTICION + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro32" + ISPARTICION + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

@@ -71,7 +71,7 @@ Bucleotro:
         If Dir(La400.Text & "duro324" & MCIA & ".txt") <> "" Then
             GoTo 1
         End If
-        FileOpen(1, La400.Text & "duro324" & MCIA & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro324" & MCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         fec = Combo1.Text

@@ -318,7 +318,7 @@ Partial Public Class duro32
         While Dir(La400.Text & "duro325" & cbicia & ".txt") <> ""
             GoTo 1
         End While
-        FileOpen(1, La400.Text & "duro325" & cbicia & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro325" & cbicia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         fech = Combo1.Text

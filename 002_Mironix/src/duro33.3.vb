@@ -83,7 +83,7 @@ Partial Public Class duro33
         ' Waits, spinning, until no duro332 flag file exists for this company, then creates
         ' one. 16000 deletes it.
         If Dir(La400.Text & "duro332" & junio & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro332" & junio & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro332" & junio & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         FECHAS((Combo1.Text), resp)

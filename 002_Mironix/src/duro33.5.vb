@@ -100,7 +100,7 @@ Partial Public Class duro33
 1:      Do While (Dir(La400.Text & "duro331" & ICOLORE & ".txt", FileAttribute.Normal) <> "")
             GoTo 1
         Loop
-        FileOpen(1, La400.Text & "duro331" & ICOLORE & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro331" & ICOLORE & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         Dim ve As String, fec_val As Double
@@ -115,7 +115,7 @@ Partial Public Class duro33
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
-            Kill(La400.Text & "duro331" & ICOLORE & ".TXT")
+            Kill(La400.Text & "duro331" & ICOLORE & ".txt")
             Exit Sub
         End If
 12:     ve = Combo2.Text
@@ -127,7 +127,7 @@ Partial Public Class duro33
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
-            Kill(La400.Text & "duro331" & ICOLORE & ".TXT")
+            Kill(La400.Text & "duro331" & ICOLORE & ".txt")
             Exit Sub
         End If
 20:     ve = Text2.Text
@@ -139,7 +139,7 @@ Partial Public Class duro33
             Text2.Focus()
             Text2.SelectionStart = 0
             Text2.SelectionLength = Len(Text2.Text)
-            Kill(La400.Text & "duro331" & ICOLORE & ".TXT")
+            Kill(La400.Text & "duro331" & ICOLORE & ".txt")
             Exit Sub
         End If
 21:     FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)

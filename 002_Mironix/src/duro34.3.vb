@@ -115,7 +115,7 @@ Partial Friend Class duro34
 
         ' The label above waits, with no timeout, while a duro342 marker exists. Creating the
         ' marker here marks this company as in use until label 16000 deletes it.
-        FileOpen(1, La400.Text & "duro342" & cia & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro342" & cia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         textofecha = Combo1.Text

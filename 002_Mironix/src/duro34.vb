@@ -101,7 +101,7 @@ Partial Class duro34
         ' Waits with no limit while another run's duro341 marker exists. This run creates its
         ' own marker next and deletes it at 16000.
         If Dir(La400.Text & "duro341" & Cia & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro341" & Cia & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro341" & Cia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         sfech = Combo1.Text

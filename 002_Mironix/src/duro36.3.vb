@@ -99,7 +99,7 @@ Partial Public Class duro36
         Do While Dir(La400.Text + "duro362" + TRI + ".txt") <> ""
         Loop
 
-        FileOpen(1, La400.Text + "duro362" + TRI + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro362" + TRI + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

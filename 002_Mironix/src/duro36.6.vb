@@ -85,7 +85,7 @@ Partial Public Class duro36
         If Dir(La400.Text + "duro361" + cr + ".txt") <> "" Then GoTo 1
 
         ' Marks this company as busy; the file is deleted at label 16000.
-        FileOpen(1, La400.Text + "duro361" + cr + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro361" + cr + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -819,7 +819,7 @@ prob6:
             GoTo 1
         End If
 
-        FileOpen(1, La400.Text & "duro372" & AUT & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro372" & AUT & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         List1.Items.Clear()
@@ -1340,7 +1340,7 @@ prob6:
             GoTo 1
         End If
 
-        FileOpen(1, La400.Text & "duro371" & AUT & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro371" & AUT & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         List1.Items.Clear()

@@ -45,7 +45,7 @@ Partial Friend Class duro39
 		' Waits while another print's duro391 marker exists, then creates its own. The marker is
 		' deleted at label 100.
 		If Dir(La400.Text & "duro391" & Mesess & ".txt") <> "" Then GoTo 1
-		FileOpen(1, La400.Text & "duro391" & Mesess & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro391" & Mesess & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 42: 

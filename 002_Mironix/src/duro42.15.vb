@@ -39,7 +39,7 @@ Partial Public Class duro42
         ' Spins until the duro42 marker for this company is gone, then creates it. The marker is
         ' deleted again at 7000.
         If Dir(La400.Text & "duro42" & s1 & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro42" & s1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro42" & s1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

@@ -66,7 +66,7 @@ Partial Public Class duro42
         If Dir(La400.Text + "duro421" + mca + ".txt") <> "" Then GoTo 1
         ' The duro421 marker shows the company is in use by this screen. It is removed at the end
         ' of this Sub, and also on the conflict path and the stamped-receipt path.
-        FileOpen(1, La400.Text + "duro421" + mca + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro421" + mca + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         'ASEGURA COLORES

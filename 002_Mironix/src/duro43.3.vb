@@ -80,7 +80,7 @@ Partial Public Class duro43
 
         ' Marker file for a run in progress. The loop above waits until no other run holds it,
         ' and it is deleted at label 624, which every exit path reaches.
-        FileOpen(1, La400.Text & "duro434" & pass1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro434" & pass1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

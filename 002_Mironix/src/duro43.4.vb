@@ -54,7 +54,7 @@ Error22:
         ' do not overlap. Only the end of the routine removes it, and every way out passes
         ' there. A marker left by a run that stopped early keeps this loop waiting.
         If Dir(La400.Text + "duro433" & Li & ".txt") <> "" Then GoTo Error22
-        FileOpen(1, La400.Text + "duro433" & Li & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro433" & Li & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         List1.Items.Clear()

@@ -34,7 +34,7 @@ Partial Public Class duro43
         Loop
 
         ' This marker is removed at XX, where the normal exits finish.
-        FileOpen(1, La400.Text + "duro432" + ky1 + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro432" + ky1 + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -73,7 +73,7 @@ Partial Public Class duro43
         ' behind, and later runs loop here until it is removed.
         Do While Dir$(La400.Text + "duro431" + MCIA$ + ".txt") <> ""
         Loop
-        FileOpen(1, La400.Text + "duro431" + MCIA$ + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro431" + MCIA$ + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         List1.Items.Clear()

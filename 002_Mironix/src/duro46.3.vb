@@ -50,7 +50,7 @@ Partial Public Class duro46
         If Dir(Me.La400.Text + "duro46" & cia & ".txt") <> "" Then
             GoTo 1
         End If
-        FileOpen(1, Me.La400.Text + "duro46" & cia & ".TXT", OpenMode.Output)
+        FileOpen(1, Me.La400.Text + "duro46" & cia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -69,7 +69,7 @@ Partial Public Class duro46
             GoTo 1
         End If
         ' Creating duro461 marks this company as in use until the end of this run.
-        FileOpen(1, La400.Text & "duro461" & NEmpresa & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro461" & NEmpresa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

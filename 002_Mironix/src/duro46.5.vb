@@ -48,7 +48,7 @@ Partial Public Class duro46
         ' Loops until no duro462 marker exists for this company, then creates one. The marker is
         ' deleted at 7000 when the routine finishes normally.
         If Dir(La400.Text & "duro462" & empresa & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro462" & empresa & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro462" & empresa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:

@@ -38,7 +38,7 @@ Partial Public Class duro46
         ' Control de bloqueo de archivos
         While "" <> Dir(La400.Text + "duro463" + Archivo + ".txt")
         End While
-        FileOpen(1, La400.Text + "duro463" + Archivo + ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text + "duro463" + Archivo + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -88,7 +88,7 @@ Partial Public Class duro46
                 MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
                 GoTo 11112
 1:              If Dir(La400.Text + "duro468" + e3 + ".txt") <> "" Then GoTo 1
-                FileOpen(9, La400.Text + "duro468" + e3 + ".TXT", OpenMode.Output)
+                FileOpen(9, La400.Text + "duro468" + e3 + ".txt", OpenMode.Output)
                 PrintLine(9, 1)
                 FileClose(9)
 2010:
@@ -275,7 +275,7 @@ Partial Public Class duro46
 11111:
                 GoTo 11112
 1:              If Dir(La400.Text + "duro469" + e3 + ".txt") <> "" Then GoTo 1
-                FileOpen(9, La400.Text + "duro469" + e3 + ".TXT", OpenMode.Output)
+                FileOpen(9, La400.Text + "duro469" + e3 + ".txt", OpenMode.Output)
                 PrintLine(9, 1)
                 FileClose(9)
                 FileOpen(1, La400.Text + "MSTNOM" + e3 + ".TXT", OpenMode.Random, , , longituddderegistro)

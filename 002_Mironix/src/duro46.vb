@@ -96,7 +96,7 @@ FileClose()
 					 End If
 						 
 	
-2011:     FileOpen(9, (La400.Text & "duro464" & tex45 & ".TXT"), OpenMode.Output)
+2011:     FileOpen(9, (La400.Text & "duro464" & tex45 & ".txt"), OpenMode.Output)
 				  PrintLine(9, 1)
 				  FileClose(9)
 		

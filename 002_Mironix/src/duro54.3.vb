@@ -119,7 +119,7 @@ Partial Friend Class duro54
 		If Dir(La400.Text + "duro542" + Punto37 + ".txt") <> "" Then GoTo 1
 
 		' Created only after the wait above, and removed at 16000 when the run or the page ends.
-		FileOpen(1, La400.Text + "duro542" + Punto37 + ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text + "duro542" + Punto37 + ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 

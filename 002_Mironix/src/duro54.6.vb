@@ -129,7 +129,7 @@ Partial Class duro54
         If Dir(La400.Text & "duro541" & companyCode & ".txt") <> "" Then
             GoTo 1
         End If
-        FileOpen(1, La400.Text & "duro541" & companyCode & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro541" & companyCode & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         ' When only Text4 is filled, Text3 becomes "00". The combined filter then starts with

@@ -69,7 +69,7 @@ Partial Public Class duro55
 		' created next and deleted at 6000.
 		If Dir(La400.Text & "duro554" & Dim_access & ".txt") <> "" Then GoTo 1
 
-		FileOpen(1, La400.Text & "duro554" & Dim_access & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro554" & Dim_access & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 		FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input)

@@ -81,7 +81,7 @@ Partial Public Class duro55
         ' Waits with no timeout while another run's duro553 file exists, then creates its own.
         ' The code at 6000 deletes it.
         If Dir(La400.Text & "duro553" & NOCIA & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro553" & NOCIA & ".TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+        FileOpen(1, La400.Text & "duro553" & NOCIA & ".txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -136,7 +136,7 @@ Public Class duro60
         If Dir(La400.Text & "duro604" & numelec & ".txt", FileAttribute.Normal) <> "" Then
             GoTo 1
         Else
-            FileOpen(1, La400.Text & "duro604" & numelec & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro604" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
             FileOpen(1, La400.Text & "DIURL.TXT", OpenMode.Random, , , 5)
@@ -204,7 +204,7 @@ Public Class duro60
         If Dir(La400.Text & "duro601" & numelec & ".txt", FileAttribute.Normal) <> "" Then
             GoTo 1
         Else
-            FileOpen(1, La400.Text & "duro601" & numelec & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro601" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
             Me.Text = "Descargando..."
@@ -279,7 +279,7 @@ Public Class duro60
         If Dir(La400.Text & "duro603" & numelec & ".txt", FileAttribute.Normal) <> "" Then
             GoTo 1
         Else
-            FileOpen(1, La400.Text & "duro603" & numelec & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro603" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
             Dim resp As String
@@ -378,7 +378,7 @@ Public Class duro60
         If Dir(La400.Text & "duro602" & numelec & ".txt", FileAttribute.Normal) <> "" Then
             GoTo 1
         Else
-            FileOpen(1, La400.Text & "duro602" & numelec & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro602" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
             Me.Text = "Descargando..."

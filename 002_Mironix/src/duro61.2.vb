@@ -70,7 +70,7 @@ Partial Friend Class duro61
         ' Waits until no other screen holds the duro612 marker. It loops with no limit.
         If Dir(CStr(La400.Text) & "duro612" & CStr(comp) & ".txt") <> "" Then GoTo 1
         ' This marker is removed at the end of a normal load.
-        FileOpen(1, CStr(La400.Text) & "duro612" & CStr(comp) & ".TXT", OpenMode.Output)
+        FileOpen(1, CStr(La400.Text) & "duro612" & CStr(comp) & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

@@ -51,7 +51,7 @@ Partial Friend Class duro61
 		' marker created next is removed at 6480 and 7000.
 		If Dir(La400.Text & "duro61" & EMP & ".txt") <> "" Then GoTo 1
 		
-		FileOpen(1, La400.Text & "duro61" & EMP & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro61" & EMP & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 		

@@ -280,7 +280,7 @@ Partial Friend Class duro61
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro611" & A & ".txt") = "" Then
-            FileOpen(1, La400.Text & "duro611" & A & ".TXT", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro611" & A & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
         Else

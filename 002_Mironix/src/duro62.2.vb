@@ -91,7 +91,7 @@ Partial Public Class duro62
         ' below and deleted only at label 6000.
         If Dir(La400.Text & "duro621" & Compa & ".txt") <> "" Then GoTo 1
         ' Marker for this company. While it exists, other runs wait at label 1.
-        FileOpen(1, La400.Text & "duro621" & Compa & ".TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
+        FileOpen(1, La400.Text & "duro621" & Compa & ".txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
         PrintLine(1, 1)
         FileClose(1)
         FileOpen(1, La400.Text & "LETRAS.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default)

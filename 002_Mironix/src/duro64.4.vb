@@ -72,7 +72,7 @@ Partial Friend Class duro64
         ' Waits here until no duro641 file exists for this company, then creates one. 16000
         ' deletes it, which lets the next waiting session past this line.
         If Dir(La400.Text & "duro641" & mnemonico & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro641" & mnemonico & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro641" & mnemonico & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 

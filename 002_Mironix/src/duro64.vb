@@ -90,7 +90,7 @@ Partial Class duro64
         ' duro642 acts as a marker. This loops without pause until no other run holds it and then
         ' creates it. Every exit below must delete it, or later runs wait here.
         If Dir(La400.Text & "duro642" & estring1 & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro642" & estring1 & ".TXT", 2)
+        FileOpen(1, La400.Text & "duro642" & estring1 & ".txt", 2)
         PrintLine(1, 1)
         FileClose(1)
         Dim temp11 As String

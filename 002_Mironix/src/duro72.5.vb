@@ -118,7 +118,7 @@ Partial Class duro72
 1:      If Dir(La400.Text & "duro721" & empresa & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         ' Marker file. Any other run waits at the check above, with no delay or timeout, until it
         ' is deleted at label 20.
-        FileOpen(1, La400.Text & "duro721" & empresa & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro721" & empresa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         List1.Items.Clear()

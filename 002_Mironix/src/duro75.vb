@@ -219,7 +219,7 @@ errores:
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro752" & QUI & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro752" & QUI & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro752" & QUI & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)                     'FILEBAN
 7940:   Dim AD As String = New String(" ", 150)
@@ -806,7 +806,7 @@ errores:
         GoTo 11112
 
 1:      If Dir(La400.Text & "duro751" & QUI & ".txt") <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro751" & QUI & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro751" & QUI & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)                     'FILEBAN
         FileOpen(1, La400.Text & "LINEAS.TXT", OpenMode.Input)
