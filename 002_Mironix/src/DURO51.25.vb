@@ -1067,7 +1067,7 @@ bloque1720:
         GoTo bloque1680
 bloque1900:
 bloque1912:
-        FileOpen(9, CurDir() & "\cadena.TXT", OpenMode.Output)
+        FileOpen(9, CurDir() & "\cadena.txt", OpenMode.Output)
         FileClose(9)
         If ik = "5" Then
         Else

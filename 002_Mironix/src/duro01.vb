@@ -1086,7 +1086,7 @@ Partial Public Class duro01
         FileClose()
         My.Computer.Network.DownloadFile("FTP://payroll-vendor.example/descarga.zip", "descarga.zip", "<FTP_USER>", "<FTP_PASSWORD>", False, 10000, True, FileIO.UICancelOption.DoNothing)
         Dim zipfs As New CGZipLibrary.CGUnzipFiles()
-        zipfs.ZipFileName = CurDir() & "\descarga.Zip"
+        zipfs.ZipFileName = CurDir() & "\descarga.zip"
         zipfs.ExtractDir = CurDir() & "\"
         zipfs.HonorDirectories = True
         If zipfs.Unzip() <> 0 Then

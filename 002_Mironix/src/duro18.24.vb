@@ -805,7 +805,7 @@ LeeNumSerie:
 		contDep = contDep + 1
 		GoTo 1680
 1900:
-		FileOpen(9, CurDir() & "\cadena.TXT", OpenMode.Output)
+		FileOpen(9, CurDir() & "\cadena.txt", OpenMode.Output)
 		FileClose(9)
 		If tipoper = "5" Then
 		Else

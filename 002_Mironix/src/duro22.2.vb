@@ -66,7 +66,7 @@ Partial Public Class duro22
         Dim BUF As String
         BUF = New String(CChar(" "), 600)
 4020:
-        FileOpen(1, CurDir() & "\MCIA.txt", OpenMode.Input)
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, Arc1)
         FileClose(1)
 4070:
@@ -660,7 +660,7 @@ Partial Public Class duro22
 6050:
         ' The second phase copies the sorted MOVTOS into MOVNOM through GRABA, then deletes
         ' MOVTOS.
-        FileOpen(1, CurDir() & "\MCIA.txt", OpenMode.Input)
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, Arc1)
         FileClose(1)
 6060:

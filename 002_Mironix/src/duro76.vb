@@ -809,7 +809,7 @@ Public Class duro76
 		' All files are closed before cfdi1.txt is read back, so everything written so far is on
 		' disk.
 		FileClose()
-		FileOpen(1, CurDir() & "\CFDI1.TXT", OpenMode.Input)
+		FileOpen(1, CurDir() & "\cfdi1.txt", OpenMode.Input)
 		' LOF gives the file length, so the whole receipt loads in one read.
 		RichTextBox1.Text = InputString(1, LOF(1))
 		FileClose()
