@@ -182,6 +182,7 @@ Public Class PartBTests
     <Test>
     Public Sub M7_BorrarEmpresaYSusArchivos()
         Dim prog = Programa("M7")
+        NominaPrueba.Empresa(prog)
         Empresa(prog, 1, "EMPRESA UNO")
         File.WriteAllText(prog & "MSTNOM1.TXT", New String("x"c, 600))
         Directory.CreateDirectory(prog & "RESPALDO")
@@ -191,8 +192,9 @@ Public Class PartBTests
         Dialogos.Responder("=BORRAR LOS DATOS DE LA EMPRESA", "OK", "OK")
         d.Command3.PerformClick()
         Assert.IsTrue(Dialogos.Dijo("EMPRESA Y ARCHIVOS ELIMINADOS"))
-        Assert.IsFalse(File.Exists(prog & "CIA1.TXT"))
-        Assert.IsFalse(File.Exists(prog & "MSTNOM1.TXT"))
+        ' None of the company's files stays (the company's settings as the program writes them, its employees).
+        Dim quedan = {"CIA", "SUADOS", "DIAREN", "GRAEXE", "PERCEA", "PERCEB", "DEDUCA", "DEDUCB", "CFCIA", "SUPRO", "FEDIA", "SEMANA", "GENPRE", "FINIQ", "MSTNOM"}
+        CollectionAssert.IsEmpty(quedan.Where(Function(n) File.Exists(prog & n & "1.TXT")))
         Assert.AreEqual(0, d.List1.Items.Cast(Of Object).Count(Function(i) i.ToString().Contains("EMPRESA UNO")))
     End Sub
 

@@ -35,9 +35,8 @@ Public Class PartOTests
     Public Sub O2_EjercicioYLuegoPeriodo()
         Dim prog = PartBTests.Programa("O2")
         PartBTests.Empresa(prog, 1, "EMPRESA UNO")
-        File.WriteAllText(prog & "FEDIA1.TXT", "01012024" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
         File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
-        Dialogos.Responder("=248.93", "OK", "=278.80")
         Dim m = Mironix.My.MyProject.Forms.duro05
         m.Show()
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m.Label19, {EventArgs.Empty})
@@ -69,22 +68,6 @@ Public Class PartOTests
         reloj.Stop()
         Assert.AreEqual("2", File.ReadAllText(prog & "MCIA.TXT").Trim())
         StringAssert.Contains("EMPRESA DOS", m.Text1.Text, String.Join("|", Dialogos.Mensajes))
-    End Sub
-
-    ' Borrar deletes the company's files under the names the program writes them.
-    <Test>
-    Public Sub O4_BorrarNoDejaArchivosDeLaEmpresa()
-        Dim prog = PartBTests.Programa("O4")
-        NominaPrueba.Empresa(prog)
-        PartBTests.Empresa(prog, 1, "EMPRESA UNO")
-        Directory.CreateDirectory(prog & "RESPALDO")
-        Dim d = Mironix.My.MyProject.Forms.duro02
-        d.Show()
-        d.List1.SelectedIndex = 0
-        Dialogos.Responder("=BORRAR LOS DATOS DE LA EMPRESA", "OK", "OK")
-        d.Command3.PerformClick()
-        Dim quedan = {"CIA", "SUADOS", "DIAREN", "GRAEXE", "PERCEA", "PERCEB", "DEDUCA", "DEDUCB", "CFCIA", "SUPRO", "FEDIA", "SEMANA", "GENPRE", "FINIQ"}
-        CollectionAssert.IsEmpty(quedan.Where(Function(n) File.Exists(prog & n & "1.TXT")))
     End Sub
 
     ' The employee screen's busy marker is found and removed when Altas ends.
