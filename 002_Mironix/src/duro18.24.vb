@@ -370,7 +370,7 @@ LeeNumSerie:
 		If Dir(La400.Text & "duro181" & pa62 & ".txt", FileAttribute.Normal) <> "" Then
 			GoTo 1
 		End If
-		FileOpen(1, La400.Text & "duro181" & pa62 & ".TXT", OpenMode.Output)
+		FileOpen(1, La400.Text & "duro181" & pa62 & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
 
@@ -805,7 +805,7 @@ LeeNumSerie:
 		contDep = contDep + 1
 		GoTo 1680
 1900:
-		FileOpen(9, CurDir() & "\cadena.TXT", OpenMode.Output)
+		FileOpen(9, CurDir() & "\cadena.txt", OpenMode.Output)
 		FileClose(9)
 		If tipoper = "5" Then
 		Else

@@ -42,7 +42,7 @@ Partial Public Class duro22
         ' Waits, with no delay, until no duro22 marker exists for this company. The marker
         ' created below is deleted only at label 7000.
         If Dir(La400.Text & "duro22" & Arc1 & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
-        FileOpen(1, La400.Text & "duro22" & Arc1 & ".TXT", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro22" & Arc1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 4000:
@@ -66,7 +66,7 @@ Partial Public Class duro22
         Dim BUF As String
         BUF = New String(CChar(" "), 600)
 4020:
-        FileOpen(1, CurDir() & "\MCIA.txt", OpenMode.Input)
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, Arc1)
         FileClose(1)
 4070:
@@ -660,7 +660,7 @@ Partial Public Class duro22
 6050:
         ' The second phase copies the sorted MOVTOS into MOVNOM through GRABA, then deletes
         ' MOVTOS.
-        FileOpen(1, CurDir() & "\MCIA.txt", OpenMode.Input)
+        FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, Arc1)
         FileClose(1)
 6060:
