@@ -519,7 +519,52 @@ Partial Class duro64
         End If
         If RUT < 0 Then Mid(IM, 1, 1) = "-"
     End Function
-    Private Sub Command2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+    Dim prtSettings As System.Drawing.Printing.PrinterSettings
+    Dim prtDoc As System.Drawing.Printing.PrintDocument
+    ''' <summary>
+    ''' Prints the breakdown: imprimir draws it with RECORD1.TXT at 2, first in a preview, then on
+    ''' the printer chosen in the print dialog.
+    ''' </summary>
+    Private Sub Command2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
+        FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
+        PrintLine(1, 2)
+        FileClose(1)
+        Dim dlgPrintDialog1 As New PrintDialog()
+        If prtSettings Is Nothing Then
+            prtSettings = New System.Drawing.Printing.PrinterSettings()
+        End If
+        If prtDoc Is Nothing Then
+            prtDoc = New System.Drawing.Printing.PrintDocument()
+            AddHandler prtDoc.PrintPage, AddressOf imprimir
+        End If
+        prtDoc.PrinterSettings = prtSettings
+        Dim prtPrev As New PrintPreviewDialog()
+        prtPrev.Document = prtDoc
+        prtPrev.StartPosition = FormStartPosition.CenterScreen
+        prtPrev.WindowState = FormWindowState.Maximized
+        prtPrev.PrintPreviewControl.Zoom = 1.0
+        prtPrev.Text = "Previo de Impresion"
+        prtPrev.ShowDialog()
+        With dlgPrintDialog1
+            .AllowPrintToFile = False
+            .AllowSelection = False
+            .AllowSomePages = True
+            prtSettings.MinimumPage = 1
+            prtSettings.MaximumPage = 999
+            prtSettings.FromPage = 1
+            prtSettings.ToPage = 999
+            .PrintToFile = False
+            .ShowHelp = False
+            .ShowNetwork = True
+            .PrinterSettings = prtSettings
+            If (.ShowDialog() = DialogResult.OK) Then
+                prtSettings = .PrinterSettings
+            Else
+                Exit Sub
+            End If
+        End With
+        prtDoc.PrinterSettings = prtSettings
+        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.Print()
     End Sub
 End Class
