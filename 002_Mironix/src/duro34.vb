@@ -947,22 +947,14 @@ Partial Class duro34
         largo = 11
         Call NUMEROS(cifra, valnum, largo)
         salint = cifra
-        If robusto = 5 Then
-            ' In this mode the new wage goes into the master record last read (maest), 12
-            ' characters at position 61, and no idse or movt line is written.
-            mastal = Movmast1
-            Mid(mastal, 61, 12) = sueld9
-            Movmast1 = mastal
-            FilePut(2, Movmast1, CInt(maest), True)
-            GoTo 9750
-        End If
+        If robusto = 5 Then GoTo 9685
         If robusto = 2 Then GoTo 40437
         List1.Items.Add(Strings.Left(fecing, 2) & "-" & Mid(fecing, 3, 2) & "-" & Strings.Right(fecing, 2) & " " & Strings.Right(numintto, 6) & Strings.Right(sdr, 9) & Strings.Right(ssdr, 9) & Strings.Right(vacasad, 9) & Strings.Right(dvacath, 9) & Strings.Right(sumad1, 9) & Strings.Right(cextras, 9) & Strings.Right(dapva, 9))
         List1.Items.Add(Space(15) & Strings.Right(cpreasis, 9) & Strings.Right(dai4, 9) & Strings.Right(cotras, 9) & Strings.Right(difonca1n, 9) & Strings.Right(cprepun, 9) & Strings.Right(daipa, 9) & Strings.Right(nulo, 9) & Strings.Right(sueld9, 9))
         ' Str leaves a leading space for positive numbers, which is dropped below. The cents
         ' are padded to 6 and 9 digits: 345.67 gives "034567" and "000034567". Six digits hold
         ' at most 9999.99.
-        vacasth = Str(Val(sueld9) * 100)
+9685:       vacasth = Str(Val(sueld9) * 100)
         vacasth1 = Str(Val(sueld9) * 100)
         vacasth = Strings.Right("000000" & Strings.Right(vacasth, Len(vacasth) - 1), 6)
         vacasth1 = Strings.Right("000000000" & Strings.Right(vacasth1, Len(vacasth1) - 1), 9)
@@ -993,7 +985,16 @@ Partial Class duro34
         lineamovt = Mid(RFCCiaX, 1, 11) & Mid(Movmast1, 38, 11) & "07" & Mid(DateString, 4, 2) & Mid(DateString, 1, 2) & Strings.Right(DateString, 4) & "        " & Strings.Right(vacasth1, 9)
         PrintLine(7, lineaidse)
         PrintLine(8, lineamovt)
-9691:       List1.Items.Add(Space(80))
+9691:       If robusto = 5 Then
+            ' In this mode the new wage goes into the master record last read (maest), 12
+            ' characters at position 61, once the old one is compared above, and nothing is listed.
+            mastal = Movmast1
+            Mid(mastal, 61, 12) = sueld9
+            Movmast1 = mastal
+            FilePut(2, Movmast1, CInt(maest), True)
+            GoTo 9750
+        End If
+        List1.Items.Add(Space(80))
         vueltas = vueltas + 1
         GoTo 9750
 40437:
