@@ -377,7 +377,9 @@ empleado:
         fcap = New String(" "c, 566)
         registro = 1
         fren = 2
-        ' modo 2 writes rows from slot 4 of DATOS.DBF, leaving slots 1-3 for the existing header.
+        ' modo 2 writes rows from slot 4 of DATOS.DBF, leaving slots 1-3 for the dBase header of the
+        ' file the program ships: 52 fields in the order of the row built below, 1697 bytes, and
+        ' the first row's deletion flag.
         ' modo 3 opens no output file.
         If modo = 3 Then
         ElseIf modo = 2 Then
@@ -660,9 +662,11 @@ nocua:
                 Else
                     a20 = "20"
                 End If
-                ' FilePut raises an error if the row is longer than the 566-byte record.
-                tabris = dave + Strings.Left(numero1, 36) + nomempl + semanaii + a10 + Strings.Right(fechjrab, 2) + Mid(fechjrab, 3, 2) + Strings.Left(fechjrab, 2) + a20 + Strings.Right(fechjbaj, 2) + Mid(fechjbaj, 3, 2) + Strings.Left(fechjbaj, 2) + vacpt1 + vacd41 + prima + septimo + sepvac + disfrute + primavac + sueldo + extras + pension + fondo + localv + prestamo + ahorro + otro + vacacion + aguinaldo + disfr + ccap + cdo + clo + participacion + isd + asnq + sube + uee + prev + pless + caja + caec + trave + ispto1 + ispto + ssee + ipren + subem + asean + sal2 + sal3 + pesesp + pren + noc + necia + noc2 + prendas + Space(8)
-                fcap = tabris
+                ' The row is filled out with spaces to its 566-byte record, whose last byte is the
+                ' next row's deletion flag (the header of DATOS.DBF ends one byte before slot 4). A
+                ' row longer than the record raises an error.
+                tabris = dave + Strings.Left(numero1, 36) + nomempl + semanaii + a10 + Mid(lincia, 10, 2) + Mid(lincia, 8, 2) + Mid(lincia, 6, 2) + a20 + Mid(lincia, 16, 2) + Mid(lincia, 14, 2) + Mid(lincia, 12, 2) + vacpt1 + vacd41 + prima + septimo + sepvac + disfrute + primavac + sueldo + extras + pension + fondo + localv + prestamo + ahorro + otro + vacacion + aguinaldo + disfr + ccap + cdo + clo + participacion + isd + asnq + sube + uee + prev + pless + caja + caec + trave + ispto1 + ispto + ssee + ipren + subem + asean + sal2 + sal3 + pesesp + pren + noc + necia + noc2 + prendas + Space(8)
+                fcap = tabris + Space(566 - Len(tabris))
                 FilePut(5, fcap, fo7, True)
                 fo7 = fo7 + 1
                 GoTo siguiente
