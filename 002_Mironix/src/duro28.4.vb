@@ -576,12 +576,15 @@ Partial Public Class duro28
 
 9450:
         ' Past the last NOMAS record, regreso = 1 prints the last employee's subtotal. 9780
-        ' then continues to the grand total at 9970 and to the cleanup at 15000.
+        ' then continues to the grand total at 9970 and to the cleanup at 15000. When that
+        ' subtotal already ended the previous page (ANT cleared at 10371), the page goes
+        ' straight to the grand total.
         If RC > LOF(1) / 600 Then
         Else
             GoTo 9460
         End If
 9451:
+        If ANT = "" Then GoTo 9452
         regreso = 1
         GoTo 9700
 9452:
@@ -599,6 +602,9 @@ Partial Public Class duro28
         End If
 
 9465:
+        ' After a page that ended on a subtotal (ANT cleared at 10371), 9750 first clears that
+        ' employee's sums and regreso = 2 comes back to 9525.
+        If ANT = "" Then regreso = 2 : GoTo 9750
         If s = 0 Then GoTo 9525
 9500:
         ' One employee's records must be consecutive. A change in the first four characters
@@ -1334,9 +1340,11 @@ Partial Public Class duro28
         If renglon_provicional > tope And (renglonRecibo = 5 Or renglonRecibo = 6) Then
             ' The record that overflowed the page is read again on the next call: RC is
             ' stepped back by one here, and 9020 adds one back. s = 0 makes that record start
-            ' a new employee, so the subtotal already drawn is not drawn again.
+            ' a new employee, and ANT = "" tells 9451 and 9465 that the subtotal is drawn (s
+            ' alone cannot: 313 clears it on every page when a department is chosen).
             RC = RC - 1
             s = 0
+            ANT = ""
             e1.HasMorePages = True
             GoTo 16000
         End If

@@ -483,9 +483,11 @@ Partial Public Class duro28
 
 9450:
         ' Once RC is past the last scratch record, CONT 1 prints the last employee's totals and
-        ' then the grand totals.
+        ' then the grand totals. When those totals already ended the previous page (s = 0 at
+        ' 10371), the page goes straight to the grand totals.
         If Not RC > LOF(1) / 600 Then GoTo 9460
 9451:
+        If s = 0 Then GoTo 9452
         CONT = 1
         GoTo 9700
 9452:
@@ -829,9 +831,11 @@ Partial Public Class duro28
 9720:
         'NUMEROS EMPLEADOS
 9702:
+        ' The employee's bases reach the grand bases and its totals are cleared (9750) before
+        ' the page is checked after the blank line (RenSa 5).
         EI = EI + 3
         RenSa = 4
-        GoTo 9699
+        GoTo 9750
 
 9750:
         ' The per-employee bases are added to the grand bases before they are cleared, because 931
@@ -1130,10 +1134,10 @@ Partial Public Class duro28
 
 10371:
 
-        ' In paged mode the page ends once EI exceeds V4 lines. After an employee total (RenSa 4
-        ' or 5), RC steps back and s is cleared so the next page re-reads the same record. After a
-        ' name line (RenSa 6), LAVE is also set.
-        If EI > V4 And (RenSa = 4 Or RenSa = 5) Then
+        ' In paged mode the page ends once EI exceeds V4 lines. After an employee total and its
+        ' blank line (RenSa 5), RC steps back and s is cleared so the next page re-reads the same
+        ' record. After a name line (RenSa 6), LAVE is also set.
+        If EI > V4 And RenSa = 5 Then
 
             RC = RC - 1
             s = 0
