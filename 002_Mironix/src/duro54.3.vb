@@ -595,13 +595,13 @@ Partial Friend Class duro54
 		MESFIN = Combo3.Text
 		MESFIN1 = MESFIN
 		' AHORA SE CERTIFICA LA FECHA
-		If Strings.Right(MESINI1, 2) > "23" Then
+		If Strings.Right(MESINI1, 2) > "25" Then
 			SIGLO = "19"
 		Else
 			SIGLO = "20"
 		End If
 		MESINI1 = Strings.Left(MESINI1, 4) + SIGLO + Strings.Right(MESINI1, 2)
-		If Strings.Right(MESFIN1, 2) > "23" Then
+		If Strings.Right(MESFIN1, 2) > "25" Then
 			SIGLO = "19"
 		Else
 			SIGLO = "20"
@@ -960,14 +960,14 @@ Partial Friend Class duro54
 		FING = Mid(REGNOM, 425, 6)
 		FFINREC = Mid(REGNOM, 12, 6)
 		MESINI1 = Mid(REGNOM, 431, 6)
-		' Same 23 cutoff as the entered dates. DIFDIAS is the difference of the DIANAC2 results
+		' Same 25 cutoff as the entered dates. DIFDIAS is the difference of the DIANAC2 results
 		' for the record's start and end dates.
-		If Strings.Right(FINIREC, 2) >= "00" And Strings.Right(FINIREC, 2) <= "23" Then
+		If Strings.Right(FINIREC, 2) >= "00" And Strings.Right(FINIREC, 2) <= "25" Then
 			SIGLO = "20"
 		Else
 			SIGLO = "19"
 		End If
-		If Strings.Right(FFINREC, 2) >= "00" And Strings.Right(FFINREC, 2) <= "23" Then
+		If Strings.Right(FFINREC, 2) >= "00" And Strings.Right(FFINREC, 2) <= "25" Then
 			SIGLO2 = "20"
 		Else
 			SIGLO2 = "19"
