@@ -3,7 +3,7 @@ Public Class PartITests
 
     ' A program folder with the settings duro01 makes (PartBTests.Programa) and a company with a year of payrolls
     ' (NominaPrueba), its SUA folder set: what the main screen (duro05) needs to load.
-    Private Function Principal(nombre As String) As String
+    Friend Shared Function Principal(nombre As String) As String
         Dim prog = PartBTests.Programa(nombre)
         NominaPrueba.AnioDePrueba(prog)
         File.WriteAllText(prog & "SUADOS1.TXT", "C:" & vbCrLf)
