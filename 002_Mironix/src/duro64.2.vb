@@ -564,7 +564,7 @@ Partial Class duro64
             End If
         End With
         prtDoc.PrinterSettings = prtSettings
-        prtDoc.PrintController = New Drawing.Printing.StandardPrintController() ' Mono's preview keeps its own controller on the document
+        prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
     End Sub
 End Class
