@@ -99,6 +99,7 @@ Public Class PartKTests
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", System.Text.Encoding.GetEncoding(1252))
         CollectionAssert.AreEqual({"300.00", "400.00", "500.00"}, {0, 1, 2}.Select(Function(i) mst.Substring(i * 600 + 343, 8).Trim()), lista)
         StringAssert.Contains("0102 GARCIA RUIZ LUIS", lista)
+        StringAssert.Contains(" 108000.00 ", lista)
     End Sub
 
     ' duro05's "Nomina de PTU" -> duro33's Pantalla: the shares the print gives (M31: 43,200, each one's income capped

@@ -739,7 +739,7 @@ subtotal:
                 promedio = sumapre / sueldosub
             End If
             numero0 = promedio : ancho = 8 : NUMEROS(numero, numero0, ancho) : promediop = numero
-            numero0 = sumapre : ancho = 8 : NUMEROS(numero, numero0, ancho) : sumaprep = numero
+            numero0 = sumapre : ancho = 12 : NUMEROS(numero, numero0, ancho) : sumaprep = numero
             If modo = 3 Then List1.Items.Add(Strings.Left(lin, 4) + " " + numero1 + " " + sumaprep + " " + sueldosp + " " + promediop)
             ' In modo 3 nothing is printed; the average goes into columns 344-351 of MSTNOM record
             ' repa. This only works because the subtotal runs before restabla looks up the new
