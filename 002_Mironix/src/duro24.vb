@@ -433,6 +433,8 @@ L8:
         ProgressBar1.Minimum = 0
         ProgressBar1.Maximum = LOF(1) / 150
         ProgressBar1.Visible = True
+        ' Each worker and movement is renumbered once, from its original department.
+        Dim Hecho2(LOF(2) / 600), Hecho4(LOF(4) / 600) As Boolean
         AX3 = 1
         ZX = Val(Text6.Text)
         XM = 1
@@ -453,27 +455,29 @@ L8:
             ZX = ZX + 1
             X = 1
             ' Every department pass rescans all of ALTAS and MOVNOM. A worker record matches when
-            ' its characters 142-143 equal the old code.
+            ' its characters 142-143 equal the old code and no earlier pass renumbered it.
             While X <= LOF(2) / 600
                 FileGet(2, Record4, X, True)
-                If Mid(Record4, 142, 2) = Mid(Record5, 4, 2) Then
+                If Mid(Record4, 142, 2) = Mid(Record5, 4, 2) And Not Hecho2(X) Then
                     K5c = Record4
                     Mid(K5c, 142, 2) = BB99
                     Record7 = LSet(K5c, Len(Record7))
                     FilePut(2, Record7, X, True)
+                    Hecho2(X) = True
                 End If
                 X = X + 1
             End While
             MOA = 1
             While MOA <= LOF(4) / 600
                 FileGet(4, Record7, MOA, True)
-                If Mid(Record7, 191, 2) = Mid(Record5, 4, 2) Then
+                If Mid(Record7, 191, 2) = Mid(Record5, 4, 2) And Not Hecho4(MOA) Then
                     AW8c = Record7
                     ' The Mid statement replaces no more characters than BB99 holds, so only
                     ' characters 191-192 change even though the length given is 4.
                     Mid(AW8c, 191, 4) = BB99
                     Record7 = LSet(AW8c, Len(Record7))
                     FilePut(4, Record7, MOA, True)
+                    Hecho4(MOA) = True
                 End If
                 MOA = MOA + 1
             End While
