@@ -167,6 +167,7 @@ Partial Public Class duro05
                 End If
                 ' Padded or cut to 11 because the master comparison at position 38 is exact.
                 numafil = Strings.Left(numafil & Space(11), 11)
+                punto = Space(5)
                 Sql3.Open("select * from Afiliacion where REG_PATR = '" & Replace(HC7, "'", "''") & "' and NUM_AFIL = '" & Replace(numafil, "'", "''") & "'", DB1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 While Not (Sql3.EOF Or Sql3.BOF)
                     If IsDBNull(Sql3.Fields("CPP_TRAB").Value) Then
