@@ -23,7 +23,7 @@ Partial Public Class duro05
             .de = USU
             .para = USU
             .Asunto = "Salida del sistema"
-            .Mensaje = "Salida del sistema de " & Trim(Mid(CFIN, 14, 55)) & " (empresa " & AN & ") el " & Format(Now, "dd/MM/yyyy HH:mm")
+            .Mensaje = "Salida del sistema de " & Trim(Mid(CFIN, 69, 100)) & " (empresa " & AN & ") el " & Format(Now, "dd/MM/yyyy HH:mm")
             .Enviar_Backup()
         End With
         oMail = Nothing
