@@ -164,7 +164,7 @@ Partial Public Class duro22
 
             FileOpen(4, La400.Text + "MSTDEP" & VARCHIE & ".TXT", OpenMode.Random, , , 150)
 
-            If Text2.Text = "" Then GoTo TOOK1
+            If Text2.Text = "" Or Text2.Text = "00" Then GoTo TOOK1
             VBUSCA = Text2.Text
             GoTo TOOK9001
 

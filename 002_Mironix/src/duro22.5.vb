@@ -151,7 +151,7 @@ Partial Public Class duro22
         Input(1, GRUPO)
         FileClose(1)
         FileOpen(4, La400.Text + "MSTDEP" + NUMCIA + ".TXT", OpenMode.Random, , , 150)
-        If Text2.Text = "" Then GoTo 101
+        If Text2.Text = "" Or Text2.Text = "00" Then GoTo 101
         cv = Text2.Text
         GoTo 119
 100:
