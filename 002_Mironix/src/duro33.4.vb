@@ -27,7 +27,7 @@ Partial Public Class duro33
 			TDOT1 = 0
 			TIMM1 = 0
 			TUTIL1 = 0
-			imprimir1()
+			If Not imprimir1() Then Exit Sub
 		End If
 		FileOpen(1, CurDir & "\RECORD1.TXT", OpenMode.Output)
 		PrintLine(1, 2)
@@ -98,7 +98,7 @@ Partial Public Class duro33
 		TDOT1 = 0
 		TIMM1 = 0
 		TUTIL1 = 0
-		imprimir1()
+		If Not imprimir1() Then Exit Sub
 		FileOpen(1, CurDir & "\RECORD1.TXT", OpenMode.Output)
 		PrintLine(1, 2)
 		FileClose(1)

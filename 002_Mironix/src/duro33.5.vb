@@ -5,9 +5,10 @@ Partial Public Class duro33
     ''' Works out each employee's profit-sharing share in two passes over the NOMAS work file. The
     ''' first pass (GSALIDA = 1) only totals days (ITRANSP) and earnings (ICOMISIONES). Label 9021
     ''' then turns Text1's amount into a per-day rate and a per-earnings rate. The second pass
-    ''' (GSALIDA = 0) prices each employee, lists the result and builds RECORD5.
+    ''' (GSALIDA = 0) prices each employee, lists the result and builds RECORD5. It gives False
+    ''' when a date is refused.
     ''' </summary>
-    Private Sub imprimir1()
+    Private Function imprimir1() As Boolean
         Dim ICOLORE As String, ICOLORE1 As String, IANIO As String
         Dim i15 As Double, j1 As Double, k As Double, cont_empleados As Double
         Dim K2 As Double, CONT_PROM As Double, ACUM_REC_PERCEP As Double, CONT_PROM1 As Double
@@ -116,7 +117,7 @@ Partial Public Class duro33
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
             Kill(La400.Text & "duro331" & ICOLORE & ".TXT")
-            Exit Sub
+            Exit Function
         End If
 12:     ve = Combo2.Text
         Call FECHAS(ve, fec_val)
@@ -128,7 +129,7 @@ Partial Public Class duro33
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
             Kill(La400.Text & "duro331" & ICOLORE & ".TXT")
-            Exit Sub
+            Exit Function
         End If
 20:     ve = Text2.Text
         Call FECHAS(ve, fec_val)
@@ -140,7 +141,7 @@ Partial Public Class duro33
             Text2.SelectionStart = 0
             Text2.SelectionLength = Len(Text2.Text)
             Kill(La400.Text & "duro331" & ICOLORE & ".TXT")
-            Exit Sub
+            Exit Function
         End If
 21:     FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, ICOLORE1)
@@ -1413,8 +1414,8 @@ Partial Public Class duro33
         If Dir(La400.Text & "duro331" & ICOLORE & ".txt", FileAttribute.Normal) <> "" Then
             Kill(La400.Text & "duro331" & ICOLORE & ".txt")
         End If
-11112:  Return
+11112:  Return True
 
-    End Sub
+    End Function
 
 End Class
