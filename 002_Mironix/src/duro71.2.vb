@@ -5,7 +5,7 @@ Imports ADODB
 Partial Friend Class duro71
     Inherits System.Windows.Forms.Form
 
-    Private Sub recibos()
+    Private Function recibos() As Boolean
         Dim Cia As String
 
         Dim Matr As Double
@@ -72,7 +72,7 @@ Partial Friend Class duro71
         Combo1.Focus()
         Combo1.SelectionStart = 0
         Combo1.SelectionLength = Len(Combo1.Text)
-        Exit Sub
+        Exit Function
 Sig1:
         Rango = Combo2.Text : Call FECHAS(Rango, Lim)
         If Lim = 0 Then GoTo Sig2
@@ -80,7 +80,7 @@ Sig1:
         Combo2.Focus()
         Combo2.SelectionStart = 0
         Combo2.SelectionLength = Len(Combo2.Text)
-        Exit Sub
+        Exit Function
 Sig2:
         '*** Variables que definen la estructura de los
         '*** archivos que se van abrir
@@ -399,8 +399,8 @@ Etiqueta:
 
 FINPOS:
         ProgressBar1.Visible = False
-
-    End Sub
+        Return True
+    End Function
 
     Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)

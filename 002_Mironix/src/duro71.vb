@@ -194,7 +194,7 @@ Partial Friend Class duro71
 
         
 
-        recibos()
+        If Not recibos() Then Kill(La400.Text + "duro712" + peri + ".txt") : Exit Sub
 
 
         'PARA REALIZAR EL TIMBRADOR MENSUAL Y CATORCENAL
