@@ -1314,7 +1314,7 @@ Public Class duro76
 		Dim doc6 As New MSXML2.DOMDocument
 
 		xml.resolveExternals = False
-		xml.Load(Trim(Me.Text1.Text))
+		If Not xml.Load(Trim(Me.Text1.Text)) Then MsgBox("ARCHIVO NO ENCONTRADO") : GoTo 7000
 
 		VERSIONSAT = xml.selectSingleNode("cfdi:Comprobante/cfdi:Complemento/tfd:TimbreFiscalDigital/@UUID").text
 		NoCertificadoSAT = xml.selectSingleNode("cfdi:Comprobante/cfdi:Complemento/tfd:TimbreFiscalDigital/@NoCertificadoSAT").text
