@@ -68,16 +68,21 @@ Public Class PartITests
         Assert.AreEqual({"Descarga finalizada.", "Descarga finalizada."}, Dialogos.Mensajes.ToArray())
     End Sub
 
-    <Test>
-    Public Sub M58_ImportarDatosDelSua()
-        Dim prog = Principal("M58")
+    ' The company's SUA (its folder in SUADOS, SUA version 2) holding these rows, for Importar Datos del SUA.
+    Friend Shared Sub SuaDeLaEmpresa(prog As String, ParamArray filas() As String)
         ' The employer registration SUA files the workers under goes at column 86 of CIA (duro04's Text5).
         Dim cia = File.ReadAllText(prog & "CIA1.TXT")
         File.WriteAllText(prog & "CIA1.TXT", cia.Substring(0, 85) & "Y5410001101         " & cia.Substring(105))
         File.WriteAllText(prog & "VERSUA.TXT", " 2 " & vbCrLf)
         File.WriteAllText(prog & "INFO.TXT", "S" & vbCrLf)
         File.WriteAllText(prog & "SUADOS1.TXT", prog.Replace("/", "\") & "sua\" & vbCrLf)
-        SuaPrueba.Crear(prog & "sua/",
+        SuaPrueba.Crear(prog & "sua/", filas)
+    End Sub
+
+    <Test>
+    Public Sub M58_ImportarDatosDelSua()
+        Dim prog = Principal("M58")
+        SuaDeLaEmpresa(prog,
             "INSERT INTO PATRON VALUES ('Y5410001101','EMPRESA DE PRUEBA','CALLE UNO 1','MONTERREY','EPR850101AAA','II')",
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678901','PELA800101XX1','1','PELA800101MNLRPN01','PEREZ LOPEZ ANA MARIA',330.25,'2020-01-01','C1')",
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678902','GARL810202XX2','1','GARL810202HNLRZS02','GARCIA RUIZ LUIS',420.25,'2020-03-15','C1')",
@@ -165,8 +170,8 @@ Public Class PartITests
     <Test>
     Public Sub M61_SalirEnviaElCorreoDeSalida()
         Dim prog = Principal("M61")
-        ' The company's name, sender and its password (CFCIA columns 14, 729 and 709: duro77's boxes).
-        File.WriteAllText(prog & "CFCIA1.TXT", (Space(13) & "EMPRESA DE PRUEBA SA DE CV").PadRight(708) & "secreto".PadRight(20) & "nominas@gmail.com".PadRight(30) & Space(20))
+        ' The company's name, sender and its password (CFCIA columns 69, 729 and 709: duro77's boxes).
+        File.WriteAllText(prog & "CFCIA1.TXT", (Space(68) & "EMPRESA DE PRUEBA SA DE CV").PadRight(708) & "secreto".PadRight(20) & "nominas@gmail.com".PadRight(30) & Space(20))
         Dim inicio = Date.Now.AddSeconds(-1)
         Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()

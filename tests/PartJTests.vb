@@ -3,7 +3,7 @@
 Public Class PartJTests
 
     ' Closes the first form of type T that shows (the program opens it with ShowDialog), after handing it to the action.
-    Private Function AlMostrarse(Of T As Form)(accion As Action(Of T)) As Timer
+    Friend Shared Function AlMostrarse(Of T As Form)(accion As Action(Of T)) As Timer
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
                                    For Each f In Application.OpenForms.OfType(Of T)().ToList()
@@ -19,7 +19,7 @@ Public Class PartJTests
 
     ' The settings duro01 writes on the first start (its RAMON), the test company and year, with its SUA folder
     ' (duro05 sends a company without one back to duro02).
-    Private Function Programa(nombre As String) As String
+    Friend Shared Function Programa(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)
         Using f As New Mironix.duro01()
             f.La400.Text = prog.TrimEnd("/"c) & "\"
@@ -32,7 +32,7 @@ Public Class PartJTests
     End Function
 
     <TearDown>
-    Public Sub Cerrar()
+    Public Shared Sub Cerrar()
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Assembly Is GetType(Mironix.duro05).Assembly Then f.Close()
         Next
