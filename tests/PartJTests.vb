@@ -19,7 +19,7 @@ Public Class PartJTests
 
     ' The settings duro01 writes on the first start (its RAMON), the test company and year, with its SUA folder
     ' (duro05 sends a company without one back to duro02).
-    Private Function Programa(nombre As String) As String
+    Friend Shared Function Programa(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)
         Using f As New Mironix.duro01()
             f.La400.Text = prog.TrimEnd("/"c) & "\"
@@ -32,7 +32,7 @@ Public Class PartJTests
     End Function
 
     <TearDown>
-    Public Sub Cerrar()
+    Public Shared Sub Cerrar()
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Assembly Is GetType(Mironix.duro05).Assembly Then f.Close()
         Next
