@@ -126,7 +126,8 @@ Public Class PartQTests
         Assert.IsEmpty(Directory.GetFiles(prog, "duro33*"))
     End Sub
 
-    ' Timbrador mensual (duro71) with an end date that does not exist: refused, and duro51 does not open.
+    ' Timbrador mensual (duro71) with an end date that does not exist: refused, and duro51 does not open; nor after
+    ' two months cancelled. Neither leaves its busy marker.
     <Test>
     Public Sub M38_FechaIncorrectaNoAbreElTimbrado()
         Dim prog = PartJTests.Programa("M38q")
@@ -136,15 +137,21 @@ Public Class PartQTests
                                                       d.Combo1.Text = "010925"
                                                       d.Combo2.Text = "310925"
                                                       d.Command8.PerformClick()
+                                                      ' Two months, and the user cancels.
+                                                      Dialogos.Responder("Cancel")
+                                                      d.Combo2.Text = "051025"
+                                                      d.Command8.PerformClick()
                                                   End Sub)
         Desde(Sub(f) f.rep10.PerformClick())
         d51.Stop()
         Assert.IsFalse(timbrado)
-        Assert.AreEqual({"La fecha esta incorrecta"}, Dialogos.Mensajes.ToArray())
+        Assert.AreEqual(2, Dialogos.Mensajes.Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual("La fecha esta incorrecta", Dialogos.Mensajes(0))
         Assert.IsEmpty(Directory.GetFiles(prog, "duro71*"))
     End Sub
 
-    ' Representacion impresa (duro76): a path to a missing XML is reported and leaves no busy marker, and the next
+    ' Representacion impresa (duro76): a path to a missing XML is reported, by Generar PDF and by the screen view
+    ' (Command1), and leaves no busy marker, and the next
     ' Generar PDF, on a stamped receipt, makes its PDF.
     <Test>
     Public Sub M39_XmlQueNoExisteSeAvisaYElSiguientePdfSale()
@@ -154,13 +161,15 @@ Public Class PartQTests
         PartJTests.AlMostrarse(Of Mironix.duro76)(Sub(d)
                                                       d.Text1.Text = prog & "no_existe.xml"
                                                       d.Command5.PerformClick()
-                                                      If File.Exists(prog & "duro7621.txt") Then marcador = "duro7621.txt quedo" : Exit Sub
+                                                      d.Command1.PerformClick()
+                                                      marcador = String.Join(",", Directory.GetFiles(prog, "duro76*"))
+                                                      If marcador <> "" Then Exit Sub
                                                       d.Text1.Text = prog & "0001_recibo.xml"
                                                       d.Command5.PerformClick()
                                                   End Sub)
         Desde(Sub(f) f.ToolStripMenuItem2.PerformClick())
         Assert.AreEqual("", marcador)
-        Assert.AreEqual("ARCHIVO NO ENCONTRADO", Dialogos.Mensajes(0))
+        Assert.AreEqual({"ARCHIVO NO ENCONTRADO", "ARCHIVO NO ENCONTRADO"}, Dialogos.Mensajes.Take(2))
         StringAssert.Contains("6F0C1C1E-2B55-4C5A-9D8E-0E1F2A3B4C5D", NominaPrueba.TextoPdf(prog & "0001_recibo.pdf"))
     End Sub
 End Class

@@ -183,11 +183,11 @@ Partial Friend Class duro71
         Else
             Dim decisionmes As String
             decisionmes = (MsgBox("¡¡ESTA MEZCLANDO VARIOS MESES. PARA TIMBRAR MENSUALMENTE LA FECHA INICIAL Y LA FINAL DEBEN TENER EL MISMO MES Y AÑO¡¡", MsgBoxStyle.OKCancel))
-            ' MsgBox returns 1 for OK, so OK continues with the mixed months and Cancel skips to
-            ' the end.
+            ' MsgBox returns 1 for OK, so OK continues with the mixed months and Cancel removes the
+            ' marker and skips to the end.
             If decisionmes = 1 Then GoTo 10
 
-            GoTo 20
+            Kill(La400.Text + "duro712" + peri + ".txt") : GoTo 20
 
         End If
 10:

@@ -252,8 +252,7 @@ Public Class duro76
 		GoTo 11112
 1:
 		' Spins for as long as this company's duro761 marker exists. The marker is created just
-		' below and deleted at 7000. Windows file names ignore case, so the ".txt" check and the
-		' ".TXT" creation refer to the same file.
+		' below and deleted at 7000.
 		If Dir(La400.Text & "duro761" & prop & ".txt") <> "" Then GoTo 1
 		FileOpen(1, La400.Text & "duro761" & prop & ".txt", OpenMode.Output)
 		' The marker holds a single line; only its existence matters.
@@ -282,7 +281,7 @@ Public Class duro76
 
 		' External DTDs and entities are not fetched while the file loads.
 		xml.resolveExternals = False
-		xml.Load(Trim(Me.Text1.Text))
+		If Not xml.Load(Trim(Me.Text1.Text)) Then MsgBox("ARCHIVO NO ENCONTRADO") : GoTo 7000
 
 		' Attributes read with a bare .text are required; if the node is missing, .text on Nothing
 		' raises an error. Optional ones go through T and default to "". VERSIONSAT holds the
