@@ -134,7 +134,8 @@ Public Class PartETests
         Assert.AreEqual("02", movs(1).Substring(190, 2))
         Assert.AreEqual(" 1", movs(1).Substring(488, 2))
         Assert.AreEqual("1", movs(1).Substring(499, 1))
-        Assert.IsFalse(File.Exists(prog & "MOVTOS01.TXT"))
+        ' duro16's own MOVTOS is gone; duro15's Calcular leaves it empty, as its changes do.
+        Assert.AreEqual(0, Leer("MOVTOS01.TXT", 600).Count)
     End Sub
 
     ' The period fields start from the PERIOD weekday and step a week back and forward.

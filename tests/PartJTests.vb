@@ -3,7 +3,7 @@
 Public Class PartJTests
 
     ' Closes the first form of type T that shows (the program opens it with ShowDialog), after handing it to the action.
-    Private Function AlMostrarse(Of T As Form)(accion As Action(Of T)) As Timer
+    Friend Shared Function AlMostrarse(Of T As Form)(accion As Action(Of T)) As Timer
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
                                    For Each f In Application.OpenForms.OfType(Of T)().ToList()

@@ -1,0 +1,93 @@
+' Part N: the payroll in process made automatically (duro16 with duro15's calculation, the import of duro52), the 2025
+' subsidy table (issue 17).
+Imports Mironix
+
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class PartNTests
+    ' NominaPrueba's company 1 (weekly from Monday, the shipped 2025 tariffs and IMSS rates), departments 01 (a week of 6
+    ' days) and 02 (of 5 days, duro09's "Semana de 5 Dias"), employees 0101 (450.00 a day), 0102 (820.50) in 01 and 0103
+    ' (285.00) in 02, working 8 hours a day (MSTNOM 157-160).
+    Private Function Compania(nombre As String) As String
+        Dim prog = PartBTests.Programa(nombre)
+        NominaPrueba.Empresa(prog)
+        For i = 1 To 4
+            File.Copy(Carpetas.Binarios & "/SEG" & i & "25.TXT", prog & "SEG" & i & "25.TXT", True)
+        Next
+        File.WriteAllText(prog & "PERIOD1.TXT", "1" & vbCrLf)
+        File.WriteAllText(prog & "SUADOS1.TXT", "C:" & vbCrLf)
+        Dim cinco = NominaPrueba.Departamento("02", "PRODUCCION")
+        NominaPrueba.Escribir(prog & "MSTDEP1.TXT", 150, {NominaPrueba.Departamento("01", "ADMINISTRACION"), cinco.Substring(0, 130) & "705" & cinco.Substring(133)})
+        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, {
+            NominaPrueba.Empleado("0101", "MORA$VEGA$IRMA", "MOVI800101", "12345678901", 450, 472.19, "010125", "01"),
+            NominaPrueba.Empleado("0102", "NAVA$LARA$OTON", "NALO810202", "12345678902", 820.5, 860.95, "010125", "01"),
+            NominaPrueba.Empleado("0103", "OCHOA$RIOS$UMA", "OCRU820303", "12345678903", 285, 299.05, "010125", "02")}.
+            Select(Function(r) r.Substring(0, 156) & "0800" & r.Substring(160)))
+        Return prog
+    End Function
+
+    ' The 600-byte records of MOVNOM1.
+    Private Function Movimientos(prog As String) As List(Of String)
+        Dim t = File.ReadAllText(prog & "MOVNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        Return Enumerable.Range(0, t.Length \ 600).Select(Function(i) t.Substring(i * 600, 600)).ToList()
+    End Function
+
+    ' duro05's Hacer Nominas Automaticas for the week 08-14/09/25 (duro16's Hacer Nomina or Importar), leaving duro15's
+    ' changes and duro17 as they open.
+    Private Sub NominaAutomatica(boton As String)
+        Dim relojes = {PartJTests.AlMostrarse(Of duro16)(Sub(d)
+                                                              d.Text1.Text = "080925" : d.Text2.Text = "140925"
+                                                              CType(d.Controls(boton), Button).PerformClick()
+                                                          End Sub),
+                       PartJTests.AlMostrarse(Of duro15)(Sub(d) Return), PartJTests.AlMostrarse(Of duro17)(Sub(d) Return)}
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.Command32.PerformClick()
+        For Each r In relojes
+            r.Stop()
+        Next
+        f.Close()
+    End Sub
+
+    ' Hacer Nominas Automaticas: each movement has the days of its employee's department (01: 6, 02: 5 days a week) and is
+    ' computed as duro15's Calcular does (computing them again in duro15 changes nothing): 450.00 a day, 6 days plus the
+    ' seventh day, 3,150.00; ISR with the 2025 tables 303.22 (13,687.50 a month: 1,182.88 + 17.92% of 751.67 = 1,317.58,
+    ' x 12 / 365 x 7), no subsidy above 10,171.00.
+    <Test>
+    Public Sub N1_NominaAutomaticaConDiasDelDepartamentoYCalculada()
+        Dim prog = Compania("N1")
+        NominaAutomatica("Command1")
+        Dim movs = Movimientos(prog)
+        Assert.AreEqual(3, movs.Count, String.Join("|", Dialogos.Mensajes))
+        CollectionAssert.AreEqual({6, 6, 5}, movs.Select(Function(m) Val(Mid(m, 18, 8))))
+        Assert.AreEqual(3150.0, Val(Mid(movs(0), 119, 12)))
+        Assert.AreEqual(303.22, Val(Mid(movs(0), 131, 12)))
+        Assert.AreEqual(450.0, Val(Mid(movs(0), 457, 8)))
+        Assert.IsTrue(movs.TrueForAll(Function(m) Val(Mid(m, 143, 12)) > 0))
+        File.WriteAllText(prog & "RECORD1.TXT", "CAMBIOS" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro15
+        f.Show()
+        For Each m In movs
+            f.Command5.PerformClick()
+            f.Command3.PerformClick()
+        Next
+        f.Close()
+        CollectionAssert.AreEqual(movs, Movimientos(prog))
+    End Sub
+
+    ' Importar (duro52) from Hacer Nominas Automaticas: the employees of the imported file (keys at 37-40) get their
+    ' movements in the payroll in process, computed as the others.
+    <Test>
+    Public Sub N2_ImportarAgregaSusMovimientos()
+        Dim prog = Compania("N2")
+        File.WriteAllText(prog & "reloj.txt", "X" & Space(36) & "0101" & vbCrLf & Space(36) & "0103" & vbCrLf)
+        Dim reloj = PartJTests.AlMostrarse(Of duro52)(Sub(d)
+                                                          d.Text1.Text = prog & "reloj.txt"
+                                                          d.Command1.PerformClick()
+                                                      End Sub)
+        NominaAutomatica("Command2")
+        reloj.Stop()
+        Dim movs = Movimientos(prog)
+        CollectionAssert.AreEqual({"0101", "0103"}, movs.Select(Function(m) Left(m, 4)), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(303.22, Val(Mid(movs(0), 131, 12)))
+    End Sub
+End Class
