@@ -1,5 +1,5 @@
 ' Part N: the payroll in process made automatically (duro16 with duro15's calculation, the import of duro52), the 2025
-' subsidy table (issue 17).
+' subsidy table, duro17 opened from the vacation payroll (issue 17).
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
@@ -89,5 +89,30 @@ Public Class PartNTests
         Dim movs = Movimientos(prog)
         CollectionAssert.AreEqual({"0101", "0103"}, movs.Select(Function(m) Left(m, 4)), String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual(303.22, Val(Mid(movs(0), 131, 12)))
+    End Sub
+
+    ' Nomina de Vacaciones global (duro05 -> duro19 -> duro15 -> duro17) writes no RECORD6: duro17 opens to print.
+    <Test>
+    Public Sub N3_NominaDeVacacionesLlegaADuro17()
+        Dim prog = Compania("N3")
+        File.Delete(prog & "RECORD6.TXT")
+        Dim fallas As New List(Of String)
+        Dim manejador As Threading.ThreadExceptionEventHandler = Sub(s, e) fallas.Add(e.Exception.ToString())
+        AddHandler Application.ThreadException, manejador
+        Dim visto = False
+        PartJTests.AlMostrarse(Of duro19)(Sub(d)
+                                              d.Text1.Text = "151225" : d.Text2.Text = "" : d.Text3.Text = "15" : d.Text4.Text = ""
+                                              d.Command1.PerformClick()
+                                          End Sub)
+        PartJTests.AlMostrarse(Of duro15)(Sub(d) Return)
+        PartJTests.AlMostrarse(Of duro17)(Sub(d) visto = d.Command1.Visible)
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.nom3.PerformClick()
+        f.Close()
+        RemoveHandler Application.ThreadException, manejador
+        Assert.IsEmpty(fallas, String.Join(vbLf, fallas))
+        Assert.AreEqual(3, Movimientos(prog).Count, String.Join("|", Dialogos.Mensajes))
+        Assert.IsTrue(visto)
     End Sub
 End Class

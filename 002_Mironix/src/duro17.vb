@@ -5,7 +5,8 @@ Friend Class duro17
     ' The payroll in process MOVNOM<cia>, opened by duro05 with RECORD6 = 0 (print: the payroll
     ' register, then receipts, bank file, monthly ISR) or RECORD6 = 1 (accumulate: sorted merge
     ' of MOVNOM into NOM<yy><cia> on key, start and end date, after the RESPALDO copies that
-    ' duro05's recovery reads; MOVNOM is left empty).
+    ' duro05's recovery reads; MOVNOM is left empty). Without RECORD6 (the vacation, bonus and
+    ' severance payrolls write none) it prints.
     Private prtDoc As System.Drawing.Printing.PrintDocument
     Private REGS As New List(Of String)
     Private NOMBRES As New Dictionary(Of String, String)
@@ -21,9 +22,11 @@ Friend Class duro17
         Input(1, AC)
         FileClose(1)
         La400.Text = AC
-        FileOpen(1, CurDir() & "\RECORD6.TXT", OpenMode.Input)
-        Input(1, MODO)
-        FileClose(1)
+        If Dir(CurDir() & "\RECORD6.TXT") <> "" Then
+            FileOpen(1, CurDir() & "\RECORD6.TXT", OpenMode.Input)
+            Input(1, MODO)
+            FileClose(1)
+        End If
         Command3.Visible = MODO = 1
         Command1.Visible = MODO <> 1
         Command2.Visible = MODO <> 1
