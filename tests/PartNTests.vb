@@ -1,5 +1,5 @@
 ' Part N: the payroll in process made automatically (duro16 with duro15's calculation, the import of duro52), the 2025
-' subsidy table, duro17 opened from the vacation payroll (issue 17).
+' subsidy table, duro17 opened from the vacation payroll and its settlement letter (issue 17).
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
@@ -114,5 +114,36 @@ Public Class PartNTests
         Assert.IsEmpty(fallas, String.Join(vbLf, fallas))
         Assert.AreEqual(3, Movimientos(prog).Count, String.Join("|", Dialogos.Mensajes))
         Assert.IsTrue(visto)
+    End Sub
+
+    ' Carta de Finiquito of duro17 (from Imprimir Nomina en Proceso): duro42 prints the letter of the employee's settlement
+    ' movement (type 6) while the payroll in process holds it (its exempt total in duro42's TextBox1), and the payroll in
+    ' process stays as it was.
+    <Test>
+    Public Sub N4_CartaDeFiniquitoImprimeElMovimiento()
+        Dim prog = Compania("N4")
+        Dim fin = NominaPrueba.Nomina("0102", "151225", "151225", "01", 0, 0, 59, 12, 5736.99, 47, 12, 7763.29, 95, 12, 1663.56)
+        Dim movs = {NominaPrueba.Nomina("0101", "080925", "140925", "01", 6, 3150), fin.Substring(0, 499) & "6" & fin.Substring(500)}
+        NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, movs)
+        ' RECORD7 as Finiquitos e Indemnizaciones leaves it (duro42 reads it on load).
+        File.WriteAllText(prog & "RECORD7.TXT", "0" & vbCrLf)
+        Dim desde = Now
+        PartJTests.AlMostrarse(Of duro17)(Sub(d)
+                                              Dialogos.Responder("=0102")
+                                              d.Command8.PerformClick()
+                                          End Sub)
+        PartJTests.AlMostrarse(Of duro42)(Sub(d)
+                                              d.Text1.Text = "151225"
+                                              d.Command3.PerformClick()
+                                          End Sub)
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.Command27.PerformClick()
+        f.Close()
+        Dim pdf = NominaPrueba.Impreso(desde, "NAVA LARA OTON", 120)
+        StringAssert.Contains("F   I   N   I   Q    U   I     T   O", pdf, String.Join("|", Dialogos.Mensajes))
+        ' Aguinaldo, vacations and premium of the movement: 15,163.84.
+        StringAssert.Contains("QUINCE MIL CIENTO SESENTA Y TRES PESOS 84", pdf)
+        CollectionAssert.AreEqual(movs, Movimientos(prog))
     End Sub
 End Class

@@ -162,12 +162,15 @@ Friend Class duro17
         duro55.Close()
     End Sub
     ' Finiquito letter and receipt (duro42) of an employee's type 6 or D movement: duro42 reads
-    ' the key from RECORD1 and starts at the MOVNOM record in RECORD13.
+    ' the key from RECORD1 and starts at the MOVNOM record in RECORD13. Its print refuses while
+    ' MOVNOM holds data, so MOVNOM is left empty once duro42 has read the movement, and written
+    ' back afterwards, with the movement duro42 saved in its place (Grabar) if it did.
     Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
         Dim CLA As String = InputBox("Teclear con cuatro digitos la Clave del Empleado.", "BUSQUEDA DE CLAVE")
+        Dim REG As String = Space(600)
         If CLA = "" Then Exit Sub
         CLA = Strings.Left(CLA & Space(4), 4)
-        LEER(False)
+        Dim CIA As String = LEER(False)
         For N As Integer = 0 To REGS.Count - 1
             If Mid(REGS(N), 1, 4) = CLA And (Mid(REGS(N), 500, 1) = "6" Or Mid(REGS(N), 500, 1) = "D") Then
                 FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
@@ -176,8 +179,18 @@ Friend Class duro17
                 FileOpen(1, CurDir() & "\RECORD13.TXT", OpenMode.Output)
                 PrintLine(1, N + 1)
                 FileClose(1)
+                AddHandler duro42.Load, Sub()
+                                            FileOpen(1, La400.Text & "MOVNOM" & CIA & ".TXT", OpenMode.Output)
+                                            FileClose(1)
+                                        End Sub
                 duro42.ShowDialog()
                 duro42.Close()
+                FileOpen(1, La400.Text & "MOVNOM" & CIA & ".TXT", OpenMode.Random, , , 600)
+                If LOF(1) / 600 > N Then FileGet(1, REG, N + 1, True) : REGS(N) = REG
+                For M As Integer = 0 To REGS.Count - 1
+                    FilePut(1, REGS(M), M + 1, True)
+                Next M
+                FileClose(1)
                 Exit Sub
             End If
         Next N

@@ -63,6 +63,7 @@ Partial Class duro42
         Me.Text19 = New System.Windows.Forms.TextBox
         Me.Text20 = New System.Windows.Forms.TextBox
         Me.Text21 = New System.Windows.Forms.TextBox
+        Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
@@ -243,6 +244,13 @@ Partial Class duro42
         Me.Text21.Name = "Text21"
         Me.Text21.Size = New System.Drawing.Size(120, 22)
         Me.Controls.Add(Me.Text21)
+        '
+        'TextBox1
+        '
+        Me.TextBox1.Location = New System.Drawing.Point(460, 286)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(120, 22)
+        Me.Controls.Add(Me.TextBox1)
         '
         'Label1
         '
