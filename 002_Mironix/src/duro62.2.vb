@@ -296,6 +296,8 @@ Partial Public Class duro62
 
 285:
 370:    oxo3 = 0 : GANA = 0
+        ' A later page goes on from the movement its worksheet starts at.
+        If lineaActual > 0 Then acum = lineaActual : GoTo 471
         If Strings.Left(X20, 7) = "CAMBIOS" Then
         Else
             Clave10A = X20
@@ -433,6 +435,9 @@ Partial Public Class duro62
             ' A master key above the movement key ends the whole run, not just this record. An
             ' equal key sets IMPR, so the reset block returns to label 680 after printing. A lower
             ' master key is skipped through label 1660 and the next master is read.
+            ' Each worksheet starts its own page: with one already drawn on this page, the
+            ' next page starts at this movement.
+            If ya > TopMargin Then lineaActual = acum : e1.HasMorePages = True : GoTo 6000
             IMPR = 1
         Else
             GoTo 1660
@@ -2109,6 +2114,7 @@ Partial Public Class duro62
         ProgressBar1.Visible = False
         If Dir(La400.Text & "duro621" & Compa & ".txt") <> "" Then Kill(La400.Text & "duro621" & Compa & ".txt")
 11112:
+        If Not e1.HasMorePages Then lineaActual = 0
     End Sub
 
 End Class
