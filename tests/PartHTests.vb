@@ -26,9 +26,6 @@ Public Class PartHTests
         File.Copy(prog & "PRCIA.TXT", prog & "CIA01.TXT")
         File.Copy(prog & "PRMSTDEP.TXT", prog & "MSTDEP01.TXT")
         Dim mst = File.ReadAllText(prog & "PRMSTNOM.TXT", Latin).ToCharArray()
-        For i = 0 To mst.Length - 600 Step 600
-            Poner(mst, i + 157, "0800")
-        Next
         Poner(mst, 437, "maria@gmail.com")
         File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
         Dim cf = File.ReadAllText(prog & "PRCFCIA.TXT", Latin).ToCharArray()
