@@ -5,13 +5,14 @@ Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PartKTests
-    ' From the main screen (duro05), the menu item that opens a form of type T, acted on once it shows (then closed).
-    Private Sub DesdeElMenu(Of T As Form)(menu As Func(Of duro05, ToolStripItem), accion As Action(Of T))
+    ' From the main screen (duro05), the menu item that opens a form of type T, acted on once it shows (then both closed).
+    Friend Shared Sub DesdeElMenu(Of T As Form)(menu As Func(Of duro05, ToolStripItem), accion As Action(Of T))
         Dim reloj = PartJTests.AlMostrarse(accion)
         Dim m = Mironix.My.MyProject.Forms.duro05
         m.Show()
         menu(m).PerformClick()
         reloj.Stop()
+        m.Close()
     End Sub
 
     <TearDown>

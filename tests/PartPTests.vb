@@ -10,22 +10,12 @@ Public Class PartPTests
         End With
     End Sub
 
-    ' Opens the main screen, picks a menu item and, once the report form it opens shows, hands the form to the action.
-    Private Sub Menu(Of T As Form)(opcion As Func(Of Mironix.duro05, ToolStripMenuItem), accion As Action(Of T))
-        Dim reloj = PartJTests.AlMostrarse(accion)
-        Dim m = Mironix.My.MyProject.Forms.duro05
-        m.Show()
-        opcion(m).PerformClick()
-        reloj.Stop()
-        m.Close()
-    End Sub
-
     ' Imprimir of the breakdown of remunerations previews and prints it.
     <Test>
     Public Sub M49_DesgloceImpreso()
         PartITests.Principal("P49")
         Dim desde = Now
-        Menu(Of Mironix.duro64)(Function(m) m.rep9, Sub(f)
+        PartKTests.DesdeElMenu(Of Mironix.duro64)(Function(m) m.rep9, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "311225"
                                                         f.Command2.PerformClick()
@@ -45,7 +35,7 @@ Public Class PartPTests
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
         File.WriteAllText(prog & "MSTNOM1.TXT", mst.Substring(0, 600) & NominaPrueba.Empleado("0102", "GARCIA$RUIZ$LUIS", "GARL810202",
                           "12345678902", 400, 416.44, "150320", "01") & mst.Substring(1200), Text.Encoding.GetEncoding(1252))
-        Menu(Of Mironix.duro34)(Function(m) m.rep8, Sub(f)
+        PartKTests.DesdeElMenu(Of Mironix.duro34)(Function(m) m.rep8, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "311225"
                                                         f.Command6.PerformClick()
@@ -65,7 +55,7 @@ Public Class PartPTests
     <Test>
     Public Sub M40_ArchivoDbf()
         Dim prog = PartITests.Principal("P40")
-        Menu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
+        PartKTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "311225"
                                                         f.Combo3.Text = "A"
@@ -96,7 +86,7 @@ Public Class PartPTests
         Dim prog = PartITests.Principal("P40-" & lineas)
         File.WriteAllText(prog & "LINEAS.TXT", "55,44,50," & lineas & ",55,13,16,0,13,9.9,0,9.9" & vbCrLf)
         Dim desde = Now
-        Menu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
+        PartKTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "310325"
                                                         f.Combo3.Text = "A"
@@ -117,7 +107,7 @@ Public Class PartPTests
     Public Sub M41_EncabezadoConElAnio()
         PartITests.Principal("P41")
         Dim desde = Now
-        Menu(Of Mironix.duro54)(Function(m) m.rep6, Sub(f)
+        PartKTests.DesdeElMenu(Of Mironix.duro54)(Function(m) m.rep6, Sub(f)
                                                         f.Combo1.SelectedIndex = 15   ' 16 Sueldo
                                                         f.Combo2.Text = "010125"
                                                         f.Combo3.Text = "311225"
@@ -132,7 +122,7 @@ Public Class PartPTests
     Public Sub M53_PercepcionesDeSeisCifras()
         PartITests.Principal("P53")
         Dim lista As String = Nothing
-        Menu(Of Mironix.duro07)(Function(m) m.uti15, Sub(f)
+        PartKTests.DesdeElMenu(Of Mironix.duro07)(Function(m) m.uti15, Sub(f)
                                                          f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
                                                          f.Command10.PerformClick()
                                                          lista = String.Join(vbLf, f.List1.Items.Cast(Of Object))
