@@ -90,6 +90,7 @@ Partial Public Class duro05
         ' from label 1.
         If Dir(La400.Text & "SUADOS" & nompar & ".TXT") <> "" Then GoTo 11
         duro02.ShowDialog()
+        Kill(La400.Text & "duro055" & nompa & ".txt")
         GoTo 1
 11:
         ProgressBar1.Dock = DockStyle.Bottom
