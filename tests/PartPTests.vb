@@ -79,8 +79,10 @@ Public Class PartPTests
     End Sub
 
     ' Both prints count the employees printed when a subtotal ends a page: at the end of the data (31 lines a page,
-    ' the third's subtotal) and before another employee (20 lines, the second's), whose subtotal is its own.
+    ' the third's subtotal; 34, the third's subtotal and the grand total's blank line, the next page going straight
+    ' to TOTAL) and before another employee (20 lines, the second's), whose subtotal is its own.
     <TestCase(31)>
+    <TestCase(34)>
     <TestCase(20)>
     Public Sub M40_ImpresosCuentanLosEmpleados(lineas As Integer)
         Dim prog = PartITests.Principal("P40-" & lineas)

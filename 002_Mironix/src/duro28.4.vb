@@ -577,8 +577,8 @@ Partial Public Class duro28
 9450:
         ' Past the last NOMAS record, regreso = 1 prints the last employee's subtotal. 9780
         ' then continues to the grand total at 9970 and to the cleanup at 15000. When that
-        ' subtotal already ended the previous page (ANT cleared at 10371), the page goes
-        ' straight to the grand total.
+        ' subtotal already ended the previous page (ANT cleared at 10371 or 9452), the page
+        ' goes straight to the grand total.
         If RC > LOF(1) / 600 Then
         Else
             GoTo 9460
@@ -588,6 +588,7 @@ Partial Public Class duro28
         regreso = 1
         GoTo 9700
 9452:
+        ANT = ""
         GoTo 9970
 9453:
         GoTo 15000

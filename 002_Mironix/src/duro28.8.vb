@@ -484,13 +484,14 @@ Partial Public Class duro28
 9450:
         ' Once RC is past the last scratch record, CONT 1 prints the last employee's totals and
         ' then the grand totals. When those totals already ended the previous page (s = 0 at
-        ' 10371), the page goes straight to the grand totals.
+        ' 10371 or 9452), the page goes straight to the grand totals.
         If Not RC > LOF(1) / 600 Then GoTo 9460
 9451:
         If s = 0 Then GoTo 9452
         CONT = 1
         GoTo 9700
 9452:
+        s = 0
         GoTo 9970
 9453:
         GoTo 15000
