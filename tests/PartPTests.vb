@@ -80,10 +80,12 @@ Public Class PartPTests
 
     ' Both prints count the employees printed when a subtotal ends a page: at the end of the data (31 lines a page,
     ' the third's subtotal; 34, the third's subtotal and the grand total's blank line, the next page going straight
-    ' to TOTAL) and before another employee (20 lines, the second's), whose subtotal is its own.
+    ' to TOTAL) and before another employee (20 lines, the second's), whose subtotal is its own. At 12 lines the
+    ' second's name line ends a page, whose record is read again, and TOTAL ends the last but one.
     <TestCase(31)>
     <TestCase(34)>
     <TestCase(20)>
+    <TestCase(12)>
     Public Sub M40_ImpresosCuentanLosEmpleados(lineas As Integer)
         Dim prog = PartITests.Principal("P40-" & lineas)
         File.WriteAllText(prog & "LINEAS.TXT", "55,44,50," & lineas & ",55,13,16,0,13,9.9,0,9.9" & vbCrLf)
@@ -102,6 +104,9 @@ Public Class PartPTests
         ' 0201's three months, once: sueldo 45,000.00; IMSS 1,125.00 and ISR 4,500.00.
         Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(percepciones, "105\.000 +45000\.00 ").Count, percepciones)
         Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(deducciones, "105\.000 +0\.00 +1125\.00 +4500\.00 ").Count, deducciones)
+        ' Each employee's 105 days (its records' days summed once) and the grand total, once.
+        Dim veces = Function(texto As String, patron As String) Text.RegularExpressions.Regex.Matches(texto, patron).Count
+        Assert.AreEqual({3, 1, 3, 1}, {veces(percepciones, "105\.000 "), veces(percepciones, "TOTAL ="), veces(deducciones, "105\.000 "), veces(deducciones, "TOTALES =")})
     End Sub
 
     ' The printed accumulated of a concept is headed with the exercise's dates.

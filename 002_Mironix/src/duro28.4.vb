@@ -578,7 +578,7 @@ Partial Public Class duro28
         ' Past the last NOMAS record, regreso = 1 prints the last employee's subtotal. 9780
         ' then continues to the grand total at 9970 and to the cleanup at 15000. When that
         ' subtotal already ended the previous page (ANT cleared at 10371 or 9452), the page
-        ' goes straight to the grand total.
+        ' goes straight to the grand total, and when TOTAL did (LAVE = 1 at 9972), to 9973.
         If RC > LOF(1) / 600 Then
         Else
             GoTo 9460
@@ -589,6 +589,7 @@ Partial Public Class duro28
         GoTo 9700
 9452:
         ANT = ""
+        If LAVE = 1 Then GoTo 9973
         GoTo 9970
 9453:
         GoTo 15000
@@ -773,8 +774,9 @@ Partial Public Class duro28
             letras6 = 0
         End If
 9590:
-        ' D0T sums the shown days of the current employee for its subtotal.
-        D0T = D0T + Val(nu) + letras6
+        ' D0T sums the shown days of the current employee for its subtotal. A record read
+        ' again after its name line ended the page (LAVE = 1) was summed on that page.
+        If LAVE = 0 Then D0T = D0T + Val(nu) + letras6
         num_renglones = Val(nu) + letras6
         orden = 8
         NUMEROS1(nu2, num_renglones, orden)
@@ -1249,6 +1251,7 @@ Partial Public Class duro28
 
         renglon_provicional = renglon_provicional + 2
         renglonRecibo = 11
+        LAVE = 1
         GoTo 10370
 9973:
         renglon = renglon + ypos
@@ -1353,7 +1356,8 @@ Partial Public Class duro28
             RC = RC - 1
             s = 0
             ' LAVE = 1 tells 9910 that this employee's name line is already on the previous
-            ' page, so the re-read record goes straight to its detail lines.
+            ' page, so the re-read record goes straight to its detail lines, and 9590 that its
+            ' days are already summed.
             LAVE = 1
             e1.HasMorePages = True
             GoTo 16000

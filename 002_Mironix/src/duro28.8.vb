@@ -484,7 +484,8 @@ Partial Public Class duro28
 9450:
         ' Once RC is past the last scratch record, CONT 1 prints the last employee's totals and
         ' then the grand totals. When those totals already ended the previous page (s = 0 at
-        ' 10371 or 9452), the page goes straight to the grand totals.
+        ' 10371 or 9452), the page goes straight to the grand totals, and when the grand totals
+        ' did (LAVE = 1 at 9980), to 9981.
         If Not RC > LOF(1) / 600 Then GoTo 9460
 9451:
         If s = 0 Then GoTo 9452
@@ -492,6 +493,7 @@ Partial Public Class duro28
         GoTo 9700
 9452:
         s = 0
+        If LAVE = 1 Then GoTo 9981
         GoTo 9970
 9453:
         GoTo 15000
@@ -630,8 +632,9 @@ Partial Public Class duro28
             ACFALT = 0
         End If
 9590:
-        ' D0T sums each employee's scaled salary and prints as the first total column.
-        D0T = D0T + Val(SUELDO$) + ACFALT
+        ' D0T sums each employee's scaled salary and prints as the first total column. A record
+        ' read again after its name line ended the page (LAVE = 1) was summed on that page.
+        If LAVE = 0 Then D0T = D0T + Val(SUELDO$) + ACFALT
         MONTO = Val(SUELDO$) + ACFALT
         [LONG] = 8
         NUMEROS1(PENSION$, MONTO, [LONG])
@@ -1050,6 +1053,7 @@ Partial Public Class duro28
         e1.Graphics.DrawString(SEIS2$ & Space(16) + PF16G$ + PF9G$ + PF11G$ + PF1G$ + PF17G$ + PF13G$ + TOTPATG$ + PSARG$ + PSREG$, nTitleFont, System.Drawing.Brushes.Black, ih, IK)
         EI = EI + 2
         RenSa = 9
+        LAVE = 1
         GoTo 9699
 9981:
         IK = IK + POS1
@@ -1137,7 +1141,7 @@ Partial Public Class duro28
 
         ' In paged mode the page ends once EI exceeds V4 lines. After an employee total and its
         ' blank line (RenSa 5), RC steps back and s is cleared so the next page re-reads the same
-        ' record. After a name line (RenSa 6), LAVE is also set.
+        ' record. After a name line (RenSa 6), LAVE is also set, which 9590 and 9910 read.
         If EI > V4 And RenSa = 5 Then
 
             RC = RC - 1
