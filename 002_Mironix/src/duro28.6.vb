@@ -173,6 +173,7 @@ Partial Public Class duro28
         Combo1.Focus()
         Combo1.SelectionStart = 0
         Combo1.SelectionLength = Len(Combo1.Text)
+        Kill(La400.Text & "duro283" & NUM & ".txt")
         Exit Sub
 12:
         FechaTexto = Combo2.Text
@@ -182,6 +183,7 @@ Partial Public Class duro28
         Combo2.Focus()
         Combo2.SelectionStart = 0
         Combo2.SelectionLength = Len(Combo2.Text)
+        Kill(La400.Text & "duro283" & NUM & ".txt")
         Exit Sub
 13:
         List1.Items.Clear()

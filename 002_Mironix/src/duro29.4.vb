@@ -358,12 +358,12 @@ Partial Public Class duro29
         FECHAS(fechat, w35)
         ' A nonzero w35 from FECHAS rejects the date; focus returns to the combo with its text
         ' selected.
-        If w35 = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Exit Sub
+        If w35 = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Kill(La400.Text + "duro292" + NUMERO1 + ".txt") : Exit Sub
 
 12:
         fechat = Combo2.Text
         FECHAS(fechat, w35)
-        If w35 = 0 Then GoTo 20 Else MsgBox("La fecha esta incorrecta") : Combo2.Focus() : Combo2.SelectionStart = 0 : Combo2.SelectionLength = Len(Combo2.Text) : Exit Sub
+        If w35 = 0 Then GoTo 20 Else MsgBox("La fecha esta incorrecta") : Combo2.Focus() : Combo2.SelectionStart = 0 : Combo2.SelectionLength = Len(Combo2.Text) : Kill(La400.Text + "duro292" + NUMERO1 + ".txt") : Exit Sub
 
 20:
         List1.Items.Clear()

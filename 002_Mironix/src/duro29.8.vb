@@ -87,9 +87,9 @@ Partial Public Class duro29
         FileClose(1)
         FECHA1 = Combo1.Text
         FECHAS(FECHA1, FECVAL)
-        If FECVAL = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Exit Sub
+        If FECVAL = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Kill(La400.Text + "duro291" + jem + ".txt") : Exit Sub
 12:     FECHA1 = Combo2.Text
-        FECHAS(FECHA1, FECVAL) : If FECVAL = 0 Then GoTo 20 Else MsgBox("La fecha esta incorrecta") : Combo2.Focus() : Combo2.SelectionStart = 0 : Combo2.SelectionLength = Len(Combo2.Text) : Exit Sub
+        FECHAS(FECHA1, FECVAL) : If FECVAL = 0 Then GoTo 20 Else MsgBox("La fecha esta incorrecta") : Combo2.Focus() : Combo2.SelectionStart = 0 : Combo2.SelectionLength = Len(Combo2.Text) : Kill(La400.Text + "duro291" + jem + ".txt") : Exit Sub
 20:     List1.Items.Clear()
         label7.Text = ""
         Label8.Text = ""

@@ -128,6 +128,7 @@ Partial Friend Class duro30
         Combo1.Focus()
         Combo1.SelectionStart = 0
         Combo1.SelectionLength = Len(Combo1.Text)
+        Kill(La400.Text & "duro302" & MCIA & ".txt")
         Exit Sub
 12:
         x1 = Combo2.Text
@@ -137,6 +138,7 @@ Partial Friend Class duro30
         Combo2.Focus()
         Combo2.SelectionStart = 0
         Combo2.SelectionLength = Len(Combo2.Text)
+        Kill(La400.Text & "duro302" & MCIA & ".txt")
         Exit Sub
 20:
         List1.Items.Clear()

@@ -92,6 +92,7 @@ Partial Class duro30
         Combo1.Focus()
         Combo1.SelectionStart = 0
         Combo1.SelectionLength = Len(Combo1.Text)
+        Kill(La400.Text & "duro301" & STR1 & ".txt")
         Exit Sub
 12:
         fecha_final = Combo2.Text
@@ -103,6 +104,7 @@ Partial Class duro30
         Combo2.Focus()
         Combo2.SelectionStart = 0
         Combo2.SelectionLength = Len(Combo2.Text)
+        Kill(La400.Text & "duro301" & STR1 & ".txt")
         Exit Sub
 20:
         List1.Items.Clear()

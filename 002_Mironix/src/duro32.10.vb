@@ -120,6 +120,7 @@ Partial Public Class duro32
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro323" & Z_ & ".txt")
             Exit Sub
         End If
 12:     fecha = Combo2.Text
@@ -130,6 +131,7 @@ Partial Public Class duro32
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro323" & Z_ & ".txt")
             Exit Sub
         End If
 20:     List1.Items.Clear()

@@ -86,6 +86,7 @@ Partial Public Class duro32
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro322" & MCIA & ".txt")
             Exit Sub
         End If
 
@@ -98,6 +99,7 @@ Partial Public Class duro32
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro322" & MCIA & ".txt")
             Exit Sub
         End If
 

@@ -82,6 +82,7 @@ Bucleotro:
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro324" & MCIA & ".txt")
             Exit Sub
         End If
 12:
@@ -93,6 +94,7 @@ Bucleotro:
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro324" & MCIA & ".txt")
             Exit Sub
         End If
 20:

@@ -332,6 +332,7 @@ Partial Public Class duro32
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro325" & cbicia & ".txt")
             Exit Sub
 
         End If
@@ -346,6 +347,7 @@ Partial Public Class duro32
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro325" & cbicia & ".txt")
             Exit Sub
         End If
 20:

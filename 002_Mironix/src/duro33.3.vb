@@ -93,6 +93,7 @@ Partial Public Class duro33
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro332" & junio & ".txt")
             Exit Sub
         End If
 12:
@@ -103,6 +104,7 @@ Partial Public Class duro33
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro332" & junio & ".txt")
             Exit Sub
         End If
 20:
@@ -113,6 +115,7 @@ Partial Public Class duro33
             Text2.Focus()
             Text2.SelectionStart = 0
             Text2.SelectionLength = Len(Text2.Text)
+            Kill(La400.Text & "duro332" & junio & ".txt")
             Exit Sub
         End If
 21:

@@ -127,6 +127,7 @@ Partial Friend Class duro34
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro342" & cia & ".txt")
             Exit Sub
         End If
 112:    textofecha = Combo2.Text
@@ -137,6 +138,7 @@ Partial Friend Class duro34
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro342" & cia & ".txt")
             Exit Sub
         End If
 
@@ -148,6 +150,7 @@ Partial Friend Class duro34
             Text7.Focus()
             Text7.SelectionStart = 0
             Text7.SelectionLength = Len(Text7.Text)
+            Kill(La400.Text & "duro342" & cia & ".txt")
             Exit Sub
         End If
 

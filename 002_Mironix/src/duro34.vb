@@ -113,6 +113,7 @@ Partial Class duro34
             Combo1.Focus()
             Combo1.SelectionStart = 0
             Combo1.SelectionLength = Len(Combo1.Text)
+            Kill(La400.Text & "duro341" & Cia & ".txt")
             Exit Sub
         End If
 112:
@@ -124,6 +125,7 @@ Partial Class duro34
             Combo2.Focus()
             Combo2.SelectionStart = 0
             Combo2.SelectionLength = Len(Combo2.Text)
+            Kill(La400.Text & "duro341" & Cia & ".txt")
             Exit Sub
         End If
 20:         sfech = Text7.Text
@@ -134,6 +136,7 @@ Partial Class duro34
             Text7.Focus()
             Text7.SelectionStart = 0
             Text7.SelectionLength = Len(Text7.Text)
+            Kill(La400.Text & "duro341" & Cia & ".txt")
             Exit Sub
         End If
 21:         List1.Items.Clear()

@@ -144,6 +144,7 @@ Partial Class duro54
         Combo2.Focus()
         Combo2.SelectionStart = 0
         Combo2.SelectionLength = Len(Combo2.Text)
+        Kill(La400.Text & "duro541" & companyCode & ".txt")
         Exit Sub
 12:
         dateText = Combo3.Text
@@ -153,6 +154,7 @@ Partial Class duro54
         Combo3.Focus()
         Combo3.SelectionStart = 0
         Combo3.SelectionLength = Len(Combo3.Text)
+        Kill(La400.Text & "duro541" & companyCode & ".txt")
         Exit Sub
 20:
         List1.Items.Clear()

@@ -80,11 +80,11 @@ Partial Friend Class duro64
         FECHAS(fechatexto, fecha)
         ' fecha = 0 is the only result that continues. Any other value shows the message,
         ' selects the combo text and leaves.
-        If fecha = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Exit Sub
+        If fecha = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Kill(La400.Text & "duro641" & mnemonico & ".txt") : Exit Sub
 12:
         fechatexto = Combo2.Text
         FECHAS(fechatexto, fecha)
-        If fecha = 0 Then GoTo 20 Else MsgBox("La fecha esta incorrecta") : Combo2.Focus() : Combo2.SelectionStart = 0 : Combo2.SelectionLength = Len(Combo2.Text) : Exit Sub
+        If fecha = 0 Then GoTo 20 Else MsgBox("La fecha esta incorrecta") : Combo2.Focus() : Combo2.SelectionStart = 0 : Combo2.SelectionLength = Len(Combo2.Text) : Kill(La400.Text & "duro641" & mnemonico & ".txt") : Exit Sub
 20:
         List1.Items.Clear()
         label7.Text = "" : Label8.Text = "" : Label9.Text = ""

@@ -1,0 +1,60 @@
+' Part R: a refused date leaves no busy marker behind (issue 23), on NominaPrueba's year.
+Imports Mironix
+
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class PartRTests
+
+    <TearDown>
+    Public Sub Cerrar()
+        With Mironix.My.MyProject.Forms
+            .duro05 = Nothing : .duro28 = Nothing : .duro29 = Nothing : .duro30 = Nothing : .duro32 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
+        End With
+    End Sub
+
+    Private prog As String
+
+    ' From duro05's menu: the button with a refused start date (320125), then with the year (010125-311225); what the
+    ' good run gave (salida) must match patron, and the marker (duroNNN of company 1) is gone after each run.
+    Private Sub Pantalla(Of T As Form)(menu As Func(Of duro05, ToolStripItem), marca As String, desde As String, hasta As String,
+                                       boton As String, salida As Func(Of T, String), patron As String)
+        Dim dejada = True, texto = ""
+        PartKTests.DesdeElMenu(Of T)(menu, Sub(f)
+                                               Dim c = Function(n As String) f.Controls.Find(n, True)(0)
+                                               c(desde).Text = "320125" : c(hasta).Text = "311225"
+                                               CType(c(boton), Button).PerformClick()
+                                               dejada = File.Exists(prog & marca & "1.txt")
+                                               If dejada Then Return
+                                               c(desde).Text = "010125"
+                                               CType(c(boton), Button).PerformClick()
+                                               texto = salida(f)
+                                           End Sub)
+        Assert.IsFalse(dejada, marca & " left by the refused date")
+        StringAssert.IsMatch(patron, texto, marca)
+        FileAssert.DoesNotExist(prog & marca & "1.txt")
+    End Sub
+
+    Private Shared Function Lista(f As Form) As String
+        Return String.Join(vbLf, CType(f.Controls.Find("List1", True)(0), ListBox).Items.Cast(Of Object))
+    End Function
+
+    ' Each screen's run after a refused date works as a first run does. (The Imprimir buttons are not taken: under Mono
+    ' the refusal's message box in the page handler redraws the preview, whose second run waits on the first's marker.)
+    <Test>
+    Public Sub FechaRechazadaNoDejaLaMarca()
+        prog = PartITests.Principal("R23")
+        Pantalla(Of duro64)(Function(m) m.rep9, "duro641", "Combo1", "Combo2", "Button1", AddressOf Lista, "TOTALES +0\.00 +435000\.00 ")
+        Pantalla(Of duro29)(Function(m) m.rep2, "duro291", "Combo1", "Combo2", "Button2", AddressOf Lista, "TOT= +435000\.00 ")
+        Pantalla(Of duro34)(Function(m) m.rep8, "duro341", "Combo1", "Combo2", "Command6", Function(f) File.ReadAllText(prog & "idse1.TXT"), "12345678903SOTO +DIAZ +EVA +052055 ")
+        Pantalla(Of duro28)(Function(m) m.rep1, "duro283", "Combo1", "Combo2", "Command4", AddressOf Lista, "0101 PEREZ LOPEZ ANA")
+        Pantalla(Of duro30)(Function(m) m.rep3, "duro301", "Combo1", "Combo2", "Button1", AddressOf Lista, "PERIODO +: 01/01/25 AL 31/12/25")
+        ' Catalogo a Archivo shows the file it wrote in duro63.
+        Dim visto = ""
+        Dim visor = PartJTests.AlMostrarse(Of duro63)(Sub(d) visto = d.RichTextBox1.Text)
+        Pantalla(Of duro32)(Function(m) m.rep5, "duro325", "Combo1", "Combo2", "Command4", Function(f) visto, "02 +PRODUCCION +15000\.00 ")
+        visor.Stop()
+        Pantalla(Of duro32)(Function(m) m.rep5, "duro323", "Combo1", "Combo2", "Button1", AddressOf Lista, "0101 PEREZ LOPEZ ANA")
+        Pantalla(Of duro32)(Function(m) m.rep5, "duro321", "Combo1", "Combo2", "Button2", AddressOf Lista, "01 +ADMINISTRACION +18025\.00")
+        Pantalla(Of duro54)(Function(m) m.rep6, "duro541", "Combo2", "Combo3", "Button1", AddressOf Lista, "SUB-TOTAL +3600\.00")
+        Assert.AreEqual(9, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
+    End Sub
+End Class
