@@ -101,11 +101,11 @@ Public Class PartPTests
         Dim deducciones = NominaPrueba.Impreso(desde, "ACUMULADO DE DEDUCCIONES", 60)
         StringAssert.IsMatch("NUMERO DE EMPLEADOS += +3\n", percepciones)
         StringAssert.IsMatch("NUMERO DE EMPLEADOS += +3\n", deducciones)
-        ' 0201's three months, once: sueldo 45,000.00; IMSS 1,125.00 and ISR 4,500.00.
-        Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(percepciones, "105\.000 +45000\.00 ").Count, percepciones)
-        Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(deducciones, "105\.000 +0\.00 +1125\.00 +4500\.00 ").Count, deducciones)
-        ' Each employee's 105 days (its records' days summed once) and the grand total, once.
         Dim veces = Function(texto As String, patron As String) Text.RegularExpressions.Regex.Matches(texto, patron).Count
+        ' 0201's three months, once: sueldo 45,000.00; IMSS 1,125.00 and ISR 4,500.00.
+        Assert.AreEqual(1, veces(percepciones, "105\.000 +45000\.00 "), percepciones)
+        Assert.AreEqual(1, veces(deducciones, "105\.000 +0\.00 +1125\.00 +4500\.00 "), deducciones)
+        ' Each employee's 105 days (its records' days summed once) and the grand total, once.
         Assert.AreEqual({3, 1, 3, 1}, {veces(percepciones, "105\.000 "), veces(percepciones, "TOTAL ="), veces(deducciones, "105\.000 "), veces(deducciones, "TOTALES =")})
     End Sub
 
