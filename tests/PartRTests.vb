@@ -37,8 +37,7 @@ Public Class PartRTests
         Return String.Join(vbLf, CType(f.Controls.Find("List1", True)(0), ListBox).Items.Cast(Of Object))
     End Function
 
-    ' Each screen's run after a refused date works as a first run does. (The Imprimir buttons are not taken: under Mono
-    ' the refusal's message box in the page handler redraws the preview, whose second run waits on the first's marker.)
+    ' Each screen's run after a refused date works as a first run does.
     <Test>
     Public Sub FechaRechazadaNoDejaLaMarca()
         prog = PartITests.Principal("R23")
@@ -56,5 +55,23 @@ Public Class PartRTests
         Pantalla(Of duro32)(Function(m) m.rep5, "duro321", "Combo1", "Combo2", "Button2", AddressOf Lista, "01 +ADMINISTRACION +18025\.00")
         Pantalla(Of duro54)(Function(m) m.rep6, "duro541", "Combo2", "Combo3", "Button1", AddressOf Lista, "SUB-TOTAL +3600\.00")
         Assert.AreEqual(9, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' A refused date on Imprimir shows its message from inside the print preview (issue 27): under Mono the preview
+    ' started the same Print again there, which waited for ever on duro642. Then the year prints the breakdown.
+    <Test, Timeout(120000)>
+    Public Sub ImprimirConFechaRechazadaVuelve()
+        prog = PartITests.Principal("R27")
+        Dim desde = DateTime.Now, dejada = True
+        PartKTests.DesdeElMenu(Of duro64)(Function(m) m.rep9, Sub(f)
+                                                                  f.Combo1.Text = "320125" : f.Combo2.Text = "311225"
+                                                                  f.Command2.PerformClick()
+                                                                  dejada = File.Exists(prog & "duro6421.txt")
+                                                                  f.Combo1.Text = "010125"
+                                                                  f.Command2.PerformClick()
+                                                              End Sub)
+        Assert.IsFalse(dejada, "duro6421.txt left by the refused date")
+        Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
+        StringAssert.Contains("435000.00", NominaPrueba.Impreso(desde, "DESGLOCE", 120))
     End Sub
 End Class

@@ -231,7 +231,7 @@ Partial Public Class duro19
 		
 		' Aqui crea el objeto printdoc. (no depende de ADO)
 		If prtDoc Is Nothing Then
-			prtDoc = New System.Drawing.Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			' The handler is attached only when the document is first created, so it is never
 			' added twice.
 			AddHandler prtDoc.PrintPage, AddressOf RUTINA
@@ -285,7 +285,7 @@ Partial Public Class duro19
 		
 		' Aqui crea el objeto printdoc. (no depende de ADO)
 		If prtDoc Is Nothing Then
-			prtDoc = New System.Drawing.Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			AddHandler prtDoc.PrintPage, AddressOf RUTINA
 		End If
 		' -- Aqui inicializamos el objeto prtDoc.

@@ -12,7 +12,7 @@ Partial Friend Class duro30
 			prtSettings = New System.Drawing.Printing.PrinterSettings
 		End If
 		If prtDoc Is Nothing Then
-			prtDoc = New System.Drawing.Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			' The handler is attached only when the document is first created, so repeated clicks
 			' never add a second PrintPage handler.
 			AddHandler prtDoc.PrintPage, AddressOf Me.imprimir
@@ -58,7 +58,7 @@ Partial Friend Class duro30
 			End If
 		End With
     If prtDoc Is Nothing Then
-      prtDoc = New System.Drawing.Printing.PrintDocument
+      prtDoc = New DocumentoImpresion
       AddHandler prtDoc.PrintPage, AddressOf Me.imprimir
     End If
     RC = 0

@@ -451,7 +451,7 @@ FIN:
         Dim dlgPrint As New System.Windows.Forms.PrintDialog
         If ReferenceEquals(prtSettings, Nothing) Then prtSettings = New System.Drawing.Printing.PrinterSettings
         If ReferenceEquals(prtDoc, Nothing) Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             ' The handler is added only when the document is created, so repeated clicks never
             ' attach it twice and never draw each page twice.
             AddHandler prtDoc.PrintPage, AddressOf imprimir
@@ -486,7 +486,7 @@ FIN:
             End If
         End With
         If ReferenceEquals(prtDoc, Nothing) Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
         ' The preview has already run imprimir through every page and left PR at the end. Without

@@ -997,7 +997,7 @@ fin:
             prtSettings = New System.Drawing.Printing.PrinterSettings
         End If
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
 
@@ -1042,7 +1042,7 @@ fin:
         ' The preview left PR at the end of the file, so it is reset again before the real print.
         PR = 0 'иначе печатаются не все листы а только начиная с текущей страницы.
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
         prtDoc.PrinterSettings = prtSettings

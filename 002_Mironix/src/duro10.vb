@@ -682,7 +682,7 @@ Public Class duro10
         End If
 
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             ' The handler is attached only when the document is first created. Attaching it on
             ' every click would run imprimir more than once per page.
             AddHandler prtDoc.PrintPage, AddressOf imprimir
@@ -739,7 +739,7 @@ Public Class duro10
         '-- Print the File
 
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
 

@@ -76,7 +76,7 @@ Partial Public Class duro18
         End If
 
         If prtDoc7 Is Nothing Then
-            prtDoc7 = New System.Drawing.Printing.PrintDocument()
+            prtDoc7 = New DocumentoImpresion()
             ' The handler is attached only when the document is created, so repeated clicks don't
             ' run it twice per page.
             AddHandler prtDoc7.PrintPage, AddressOf imprimir7
@@ -122,7 +122,7 @@ Partial Public Class duro18
             End With
 
             If prtDoc7 Is Nothing Then
-                prtDoc7 = New System.Drawing.Printing.PrintDocument()
+                prtDoc7 = New DocumentoImpresion()
                 AddHandler prtDoc7.PrintPage, AddressOf imprimir7
             End If
             FileClose(7)

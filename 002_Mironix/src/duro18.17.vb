@@ -96,7 +96,7 @@ Partial Public Class duro18
         If RES1 < 0 Then REG1 = ""
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
         If prtDoc9 Is Nothing Then
-            prtDoc9 = New PrintDocument()
+            prtDoc9 = New DocumentoImpresion()
             ' The handler is added only when the document is created, so each page is drawn once
             ' per run.
             AddHandler prtDoc9.PrintPage, AddressOf imprimir9
@@ -127,7 +127,7 @@ Partial Public Class duro18
             End If
         End With
         If prtDoc9 Is Nothing Then
-            prtDoc9 = New PrintDocument()
+            prtDoc9 = New DocumentoImpresion()
             AddHandler prtDoc9.PrintPage, AddressOf imprimir9
         End If
         FileClose(7)

@@ -73,7 +73,7 @@ Partial Public Class duro18
 
         If prtSettings Is Nothing Then prtSettings = New System.Drawing.Printing.PrinterSettings()
         If prtDoc10 Is Nothing Then
-            prtDoc10 = New System.Drawing.Printing.PrintDocument()
+            prtDoc10 = New DocumentoImpresion()
             ' The handler is attached only when the document is created, so repeated clicks never
             ' attach it twice.
             AddHandler prtDoc10.PrintPage, AddressOf imprimir10
@@ -109,7 +109,7 @@ Partial Public Class duro18
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     prtSettings = .PrinterSettings
                     If prtDoc10 Is Nothing Then
-                        prtDoc10 = New System.Drawing.Printing.PrintDocument()
+                        prtDoc10 = New DocumentoImpresion()
                         AddHandler prtDoc10.PrintPage, AddressOf imprimir10
                     End If
                     FileClose(7)

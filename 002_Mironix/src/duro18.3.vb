@@ -25,7 +25,7 @@ Partial Public Class duro18
 		
 		
 		If prtDoc Is Nothing Then
-			prtDoc = New Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			' The handler is attached only when the document is created, so repeated clicks reuse
 			' one handler.
 			AddHandler prtDoc.PrintPage, AddressOf imprimir1
@@ -79,7 +79,7 @@ Partial Public Class duro18
 		End With
 		
 		If prtDoc Is Nothing Then
-			prtDoc = New Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			AddHandler prtDoc.PrintPage, AddressOf imprimir1
 			
 		End If

@@ -34,7 +34,7 @@ Partial Public Class duro18
         ' Created only once and kept in the field, so later clicks reuse it without attaching a
         ' second PrintPage handler.
         If prtDoc2 Is Nothing Then
-            prtDoc2 = New PrintDocument
+            prtDoc2 = New DocumentoImpresion
             AddHandler prtDoc2.PrintPage, AddressOf Me.imprimir2
         End If
 
@@ -73,7 +73,7 @@ Partial Public Class duro18
         End With
 
         If prtDoc2 Is Nothing Then
-            prtDoc2 = New PrintDocument
+            prtDoc2 = New DocumentoImpresion
             AddHandler prtDoc2.PrintPage, AddressOf Me.imprimir2
         End If
 

@@ -219,7 +219,7 @@ Partial Public Class duro22
         If prtSettings Is Nothing Then _
          prtSettings = New PrinterSettings
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             ' The PrintPage handler is attached only when the document is created, so repeated
             ' clicks do not attach it twice.
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
@@ -272,7 +272,7 @@ Partial Public Class duro22
         'CON LA CONFIGURACION DEL USUARIO EN prtSettings EMPEZAMOS EL PROCESO 
         'NUEVAMENTE AHORA SI PARA IMPRIMIR.
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         ' The preview has already run the PrintPage handler on this same document, so the counters

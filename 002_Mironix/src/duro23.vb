@@ -106,7 +106,7 @@ Partial Public Class duro23
         FileClose(1)
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, New PrintPageEventHandler(AddressOf RUTINA)
         End If
         ' Reset before both runs, since the preview already raises PrintPage for every page.
@@ -147,7 +147,7 @@ Partial Public Class duro23
         End With
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, New PrintPageEventHandler(AddressOf RUTINA)
         End If
         PR = 0
@@ -169,7 +169,7 @@ Partial Public Class duro23
         FileClose(1)
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, New PrintPageEventHandler(AddressOf RUTINA)
         End If
         PR = 0
@@ -208,7 +208,7 @@ Partial Public Class duro23
         End With
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, New PrintPageEventHandler(AddressOf RUTINA)
         End If
         PR = 0

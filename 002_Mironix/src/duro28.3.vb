@@ -10,7 +10,7 @@ Partial Public Class duro28
         ' prtDoc is kept between clicks, so the handler is attached only on first creation;
         ' attaching it again would run imprimir twice for each page.
         If prtDoc Is Nothing Then
-            prtDoc = New Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
 
@@ -121,7 +121,7 @@ Partial Public Class duro28
         End With
 
         If prtDoc Is Nothing Then
-            prtDoc = New Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
 

@@ -16,7 +16,7 @@ Partial Public Class duro28
         ' The document and its PrintPage handler are created only once and reused. Attaching
         ' imprimir1 on every click would run it several times per page.
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf imprimir1
         End If
         ' Assigning Nothing to a Single or Double sets it to zero. The preview renders its pages
@@ -115,7 +115,7 @@ Partial Public Class duro28
             prtSettings = .PrinterSettings
         End With
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf imprimir1
         End If
         ' Second reset, so the printed pass does not start from the values left by the preview

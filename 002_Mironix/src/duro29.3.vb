@@ -15,7 +15,7 @@ Partial Public Class duro29
 		' The handler is attached only when the document is first created; attaching it again
 		' would run imprimir twice per page.
 		If prtDoc Is Nothing Then
-			prtDoc = New PrintDocument
+			prtDoc = New DocumentoImpresion
 			AddHandler prtDoc.PrintPage, AddressOf imprimir
 		End If
 
@@ -77,7 +77,7 @@ Partial Public Class duro29
 			End If
 		End With
 		If prtDoc Is Nothing Then
-			prtDoc = New PrintDocument
+			prtDoc = New DocumentoImpresion
 			AddHandler prtDoc.PrintPage, AddressOf imprimir
 		End If
 

@@ -32,7 +32,7 @@ Partial Public Class duro29
         ' The handler is attached only when the document is created, so repeated clicks never hook
         ' imprimir1 twice.
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir1
         End If
         ' Print preview runs the PrintPage handler imprimir1 too, so these counters are zeroed
@@ -98,7 +98,7 @@ Partial Public Class duro29
         Dialogo = Nothing
 
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir1
         End If
 

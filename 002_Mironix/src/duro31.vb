@@ -196,7 +196,7 @@ Partial Public Class duro31
 
         ' Establece el objeto PrintDocument para ejecutar la vista preliminar
         If prtDoc Is Nothing Then
-            prtDoc = New Drawing.Printing.PrintDocument()
+            prtDoc = New DocumentoImpresion()
 
             ' Enlaza el Módulo de Código que creó con el evento PrintPage
             ' del objeto PrintDocument
@@ -264,7 +264,7 @@ Partial Public Class duro31
 
         ' *** IMPRIME ***
         If prtDoc Is Nothing Then
-            prtDoc = New Drawing.Printing.PrintDocument()
+            prtDoc = New DocumentoImpresion()
 
             ' Enlaza el Módulo de Código que creó con el evento PrintPage
             ' del objeto PrintDocument

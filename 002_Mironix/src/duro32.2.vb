@@ -160,7 +160,7 @@ Partial Public Class duro32
 
                 'Inicializa TODO lo relativo al documento pertinente
                 If prtDoc Is Nothing Then
-                    prtDoc = New System.Drawing.Printing.PrintDocument
+                    prtDoc = New DocumentoImpresion
                     ' The handler is attached only when prtDoc is first created, so repeated
                     ' clicks never add a second one.
                     AddHandler prtDoc.PrintPage, AddressOf imprimir
@@ -209,7 +209,7 @@ Partial Public Class duro32
 
                         'Inicializa TODO lo relativo al documento pertinente
                         If prtDoc Is Nothing Then
-                            prtDoc = New System.Drawing.Printing.PrintDocument
+                            prtDoc = New DocumentoImpresion
                             AddHandler prtDoc.PrintPage, AddressOf imprimir
                         End If
                         REC = 0

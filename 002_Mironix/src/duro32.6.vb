@@ -180,7 +180,7 @@ LABEL8:
         ' The PrintPage handler is attached only when the document is first created. Repeated
         ' clicks therefore never run imprimir1 more than once per page.
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir1
         End If
 
@@ -319,7 +319,7 @@ LABEL8:
             End If
         End With
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf Me.imprimir1
         End If
         ' The totals are zeroed again so the real print does not start from the values left by the

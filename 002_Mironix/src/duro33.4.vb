@@ -40,7 +40,7 @@ Partial Public Class duro33
 		' prtDoc and its PrintPage handler are created only once per form. Adding imprimir again
 		' on a later click would run it twice for each page.
 		If prtDoc Is Nothing Then
-			prtDoc = New Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			AddHandler prtDoc.PrintPage, AddressOf imprimir
 		End If
 		RC5 = 1
@@ -86,7 +86,7 @@ Partial Public Class duro33
 			End If
 		End With
 		If prtDoc Is Nothing Then
-			prtDoc = New Printing.PrintDocument
+			prtDoc = New DocumentoImpresion
 			AddHandler prtDoc.PrintPage, AddressOf imprimir
 		End If
 		FileOpen(1, CurDir & "\RECORD1.TXT", OpenMode.Output)

@@ -29,7 +29,7 @@ Partial Friend Class duro34
             prtSettings = New PrinterSettings
         End If
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             ' The document is kept across clicks, so the handler is attached only once; attaching
             ' it again would run imprimir twice for each page.
             AddHandler prtDoc.PrintPage, AddressOf imprimir
@@ -90,7 +90,7 @@ Partial Friend Class duro34
 
         ' inicializar el documento con la configuración de la impresora
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
 

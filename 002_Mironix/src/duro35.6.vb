@@ -55,7 +55,7 @@ Partial Public Class duro35
     FileClose(1)
     If prtSettings Is Nothing Then prtSettings = New PrinterSettings
     If prtDoc Is Nothing Then
-      prtDoc = New PrintDocument
+      prtDoc = New DocumentoImpresion
       AddHandler prtDoc.PrintPage, AddressOf imprimir
     End If
     prtDoc.PrinterSettings = prtSettings

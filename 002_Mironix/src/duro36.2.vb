@@ -190,7 +190,7 @@ Partial Public Class duro36
 
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings()
         If prtDoc Is Nothing Then
-            prtDoc = New Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
             ' The handler is attached only when the document is first created, so repeated clicks
             ' do not add duplicate PrintPage handlers.
             AddHandler prtDoc.PrintPage, AddressOf imprimir
@@ -363,7 +363,7 @@ Partial Public Class duro36
         End With
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
 

@@ -654,7 +654,7 @@ prob6:
         End If
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             ' The handler is attached only when the document is created, so repeated clicks do not
             ' attach it again.
             AddHandler Me.prtDoc.PrintPage, AddressOf imprimir
@@ -715,7 +715,7 @@ prob6:
 
         'Setup printer and define printdocument if they do not exist yet
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler Me.prtDoc.PrintPage, AddressOf imprimir
         End If
 

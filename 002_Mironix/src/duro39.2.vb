@@ -196,7 +196,7 @@ Partial Friend Class duro39
         ' The document and its PrintPage handler are created only once, so repeated clicks never
         ' attach the handler twice.
         If prtDoc3 Is Nothing Then
-            prtDoc3 = New Printing.PrintDocument
+            prtDoc3 = New DocumentoImpresion
             AddHandler prtDoc3.PrintPage, AddressOf imprimir10
         End If
         ' The preview pass and the print pass each start with RR at zero.
@@ -229,7 +229,7 @@ Partial Friend Class duro39
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then prtSettings = .PrinterSettings Else GoTo Continuar
         End With
         If prtDoc3 Is Nothing Then
-            prtDoc3 = New Printing.PrintDocument
+            prtDoc3 = New DocumentoImpresion
             AddHandler prtDoc3.PrintPage, AddressOf imprimir10
         End If
         RR = 0

@@ -113,7 +113,7 @@ Partial Public Class duro42
         ' The handler is attached only when the document is created, so repeated clicks do not add
         ' it twice.
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         ' PR goes back to 0 before each pass, since the preview and the print each run the page
@@ -155,7 +155,7 @@ Partial Public Class duro42
             End If
         End With
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         PR = 0
@@ -174,7 +174,7 @@ Partial Public Class duro42
         FileClose(1)
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         PR = 0
@@ -213,7 +213,7 @@ Partial Public Class duro42
             End If
         End With
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         PR = 0

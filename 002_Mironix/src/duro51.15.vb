@@ -100,7 +100,7 @@ Partial Public Class duro51
         ' The handler is attached only when the document is created, so repeated clicks don't add
         ' more handlers.
         If prtDoc7 Is Nothing Then
-            prtDoc7 = New PrintDocument
+            prtDoc7 = New DocumentoImpresion
             AddHandler prtDoc7.PrintPage, AddressOf imprimir7
         End If
         ' The preview and the real print each run the page handler, so these fields are reset
@@ -142,7 +142,7 @@ Partial Public Class duro51
                 End If
             End With
             If prtDoc7 Is Nothing Then
-                prtDoc7 = New PrintDocument
+                prtDoc7 = New DocumentoImpresion
                 AddHandler prtDoc7.PrintPage, AddressOf imprimir7
             End If
             FileClose(7)

@@ -127,7 +127,7 @@ Partial Public Class duro51
 		' The handler is attached only when the document is created, so a second click does not
 		' print each page twice.
 		If prtDoc9 Is Nothing Then
-			prtDoc9 = New Printing.PrintDocument
+			prtDoc9 = New DocumentoImpresion
 			AddHandler prtDoc9.PrintPage, AddressOf imprimir9
 		End If
 		RC1 = 0
@@ -165,7 +165,7 @@ Partial Public Class duro51
 					prtSettings = .PrinterSettings
 
 					If prtDoc9 Is Nothing Then
-						prtDoc9 = New Printing.PrintDocument
+						prtDoc9 = New DocumentoImpresion
 						AddHandler prtDoc9.PrintPage, AddressOf imprimir9
 					End If
 					FileClose(7)

@@ -77,7 +77,7 @@ FIN:
 
         If prtSettings Is Nothing Then prtSettings = New System.Drawing.Printing.PrinterSettings
         If prtDoc10 Is Nothing Then
-            prtDoc10 = New Drawing.Printing.PrintDocument
+            prtDoc10 = New DocumentoImpresion
             ' The handler is attached only when the document is created, so repeated clicks never
             ' attach it twice.
             AddHandler prtDoc10.PrintPage, AddressOf imprimir10
@@ -119,7 +119,7 @@ FIN:
         End With
 
         If prtDoc10 Is Nothing Then
-            prtDoc10 = New Drawing.Printing.PrintDocument
+            prtDoc10 = New DocumentoImpresion
             AddHandler prtDoc10.PrintPage, AddressOf imprimir10
         End If
 

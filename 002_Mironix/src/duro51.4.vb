@@ -37,7 +37,7 @@ Partial Public Class duro51
         ' The PrintPage handler is attached only when the document is first created, so repeated
         ' clicks do not add it again and make imprimir1 run more than once per page.
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir1
         End If
         '*****************************
@@ -83,7 +83,7 @@ Partial Public Class duro51
 
                     '*****************************
                     If prtDoc Is Nothing Then
-                        prtDoc = New PrintDocument
+                        prtDoc = New DocumentoImpresion
                         AddHandler prtDoc.PrintPage, AddressOf imprimir1
                     End If
                     '*****************************

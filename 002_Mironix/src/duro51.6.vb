@@ -34,7 +34,7 @@ Partial Public Class duro51
 		' The PrintPage handler is attached only when the document is created, so repeated clicks
 		' never add a second handler.
 		If prtDoc2 Is Nothing Then
-			prtDoc2 = New System.Drawing.Printing.PrintDocument
+			prtDoc2 = New DocumentoImpresion
 			AddHandler prtDoc2.PrintPage, New System.Drawing.Printing.PrintPageEventHandler(AddressOf imprimir2)
 		End If
 		' Reset before the preview and again before printing, because each pass raises PrintPage
@@ -66,7 +66,7 @@ Partial Public Class duro51
 			' Cancelling skips printing but still writes RECORD1 and opens the next screen.
 			If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then prtSettings = .PrinterSettings Else GoTo FIN
 			If prtDoc2 Is Nothing Then
-				prtDoc2 = New System.Drawing.Printing.PrintDocument
+				prtDoc2 = New DocumentoImpresion
 				AddHandler prtDoc2.PrintPage, New System.Drawing.Printing.PrintPageEventHandler(AddressOf imprimir2)
 			End If
 			FileClose(7)

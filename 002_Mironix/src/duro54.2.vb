@@ -188,7 +188,7 @@ Partial Friend Class duro54
         ' The PrintPage handler is attached only when the document is first created, so repeated
         ' clicks do not attach imprimir more than once.
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
 
             AddHandler prtDoc.PrintPage, AddressOf Me.imprimir
         End If
@@ -378,7 +378,7 @@ Partial Friend Class duro54
 
 
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument
+            prtDoc = New DocumentoImpresion
 
             AddHandler prtDoc.PrintPage, AddressOf Me.imprimir
         End If

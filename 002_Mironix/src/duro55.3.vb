@@ -44,7 +44,7 @@ Partial Public Class duro55
         ' imprimir3 is attached only when the document is first created, so repeated clicks don't
         ' add a second PrintPage handler.
         If prtDoc3 Is Nothing Then
-            prtDoc3 = New PrintDocument()
+            prtDoc3 = New DocumentoImpresion()
             AddHandler prtDoc3.PrintPage, AddressOf imprimir3
 
         End If
@@ -95,7 +95,7 @@ Partial Public Class duro55
             'sE DECLARA UN NUEVO DOCUMENTO PARA CADA INICIO DE LA IMPRESION CON PRINTPAGE
             'declaraciones y control de error ppr si no lo hay
             If prtDoc3 Is Nothing Then
-                prtDoc3 = New PrintDocument()
+                prtDoc3 = New DocumentoImpresion()
                 AddHandler prtDoc3.PrintPage, AddressOf imprimir3
 
             End If

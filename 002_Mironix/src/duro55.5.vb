@@ -310,7 +310,7 @@ Partial Public Class duro55
         ' The handler is attached only when the document is created, so repeated clicks never run
         ' imprimir twice per page.
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
         RC = 1
@@ -351,7 +351,7 @@ Partial Public Class duro55
 
         End With
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
 
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If

@@ -27,7 +27,7 @@ Partial Public Class duro55
         ' The PrintPage handler is attached only when the document is created, so repeated clicks
         ' don't add duplicate handlers.
         If prtDoc2 Is Nothing Then
-            prtDoc2 = New PrintDocument()
+            prtDoc2 = New DocumentoImpresion()
             AddHandler prtDoc2.PrintPage, AddressOf imprimir2
         End If
 
@@ -77,7 +77,7 @@ Partial Public Class duro55
             End With
 
             If prtDoc2 Is Nothing Then
-                prtDoc2 = New PrintDocument()
+                prtDoc2 = New DocumentoImpresion()
                 AddHandler prtDoc2.PrintPage, AddressOf imprimir2
             End If
 

@@ -395,7 +395,7 @@ Partial Public Class duro55
         End If
 
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New Printing.PrintDocument
+            prtDoc1 = New DocumentoImpresion
             ' prtDoc1 is kept between clicks, so the handler is attached only once. Attaching it
             ' on every click would run imprimir1 several times per page.
             AddHandler prtDoc1.PrintPage, AddressOf imprimir1
@@ -442,7 +442,7 @@ Partial Public Class duro55
             End If
         End With
         If prtDoc1 Is Nothing Then
-            prtDoc1 = New Printing.PrintDocument
+            prtDoc1 = New DocumentoImpresion
             AddHandler prtDoc1.PrintPage, AddressOf imprimir1
         End If
         RC = 0

@@ -228,7 +228,7 @@ Partial Public Class duro62
         ' The PrintPage handler is attached only when the document is first created, so each page
         ' is drawn once per print job.
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, New PrintPageEventHandler(AddressOf imprimir)
         End If
         prtDoc.PrinterSettings = prtSettings
@@ -265,7 +265,7 @@ Partial Public Class duro62
             End If
         End With
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, New PrintPageEventHandler(AddressOf imprimir)
         End If
         prtDoc.PrinterSettings = prtSettings

@@ -534,7 +534,7 @@ Partial Class duro64
             prtSettings = New System.Drawing.Printing.PrinterSettings()
         End If
         If prtDoc Is Nothing Then
-            prtDoc = New System.Drawing.Printing.PrintDocument()
+            prtDoc = New DocumentoImpresion()
             AddHandler prtDoc.PrintPage, AddressOf imprimir
         End If
         prtDoc.PrinterSettings = prtSettings

@@ -275,7 +275,7 @@ Partial Friend Class duro71
         ' The document and its PrintPage handler are created only once, so repeated clicks never
         ' attach imprimir10 twice.
         If prtDoc3 Is Nothing Then
-            prtDoc3 = New System.Drawing.Printing.PrintDocument
+            prtDoc3 = New DocumentoImpresion
             AddHandler prtDoc3.PrintPage, New _
                                System.Drawing.Printing.PrintPageEventHandler _
                                (AddressOf imprimir10)
@@ -317,7 +317,7 @@ Partial Friend Class duro71
             End If
         End With
         If prtDoc3 Is Nothing Then
-            prtDoc3 = New System.Drawing.Printing.PrintDocument
+            prtDoc3 = New DocumentoImpresion
             AddHandler prtDoc3.PrintPage, New _
                               System.Drawing.Printing.PrintPageEventHandler _
                               (AddressOf imprimir10)

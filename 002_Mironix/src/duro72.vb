@@ -171,7 +171,7 @@ Partial Friend Class duro72
         ' The handler is added only when the document is created, so repeated clicks never draw
         ' each page more than once.
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         ' Cleared before each run so the print starts from the same values the preview did.
@@ -212,7 +212,7 @@ Partial Friend Class duro72
         End With
 
         If prtDoc Is Nothing Then
-            prtDoc = New PrintDocument
+            prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf RUTINA
         End If
         R = 0 : HO = 0 : REC = 0 : TOT = 0

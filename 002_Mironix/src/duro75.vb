@@ -604,7 +604,7 @@ errores:
 
         If Me.prtDoc Is Nothing Then '1ra vez
 
-            Me.prtDoc = New Printing.PrintDocument
+            Me.prtDoc = New DocumentoImpresion
             ' The handler is attached only when prtDoc is created, so repeated clicks never add a
             ' second handler that would render every page twice.
             AddHandler prtDoc.PrintPage, AddressOf Me.imprimir
@@ -670,7 +670,7 @@ errores:
         'creazos el documento que deseamso enviar a la impresora 
 
         If Me.prtDoc Is Nothing Then
-            Me.prtDoc = New Printing.PrintDocument
+            Me.prtDoc = New DocumentoImpresion
             'asingarle un controdar al evento del PrintPage
             AddHandler prtDoc.PrintPage, AddressOf Me.imprimir
         End If
