@@ -62,16 +62,8 @@ Public Class PartRTests
     <Test, Timeout(120000)>
     Public Sub ImprimirConFechaRechazadaVuelve()
         prog = PartITests.Principal("R27")
-        Dim desde = DateTime.Now, dejada = True
-        PartKTests.DesdeElMenu(Of duro64)(Function(m) m.rep9, Sub(f)
-                                                                  f.Combo1.Text = "320125" : f.Combo2.Text = "311225"
-                                                                  f.Command2.PerformClick()
-                                                                  dejada = File.Exists(prog & "duro6421.txt")
-                                                                  f.Combo1.Text = "010125"
-                                                                  f.Command2.PerformClick()
-                                                              End Sub)
-        Assert.IsFalse(dejada, "duro6421.txt left by the refused date")
+        Dim desde = DateTime.Now
+        Pantalla(Of duro64)(Function(m) m.rep9, "duro642", "Combo1", "Combo2", "Command2", Function(f) NominaPrueba.Impreso(desde, "DESGLOCE", 120), "TOTALES +0\.00 +435000\.00 ")
         Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
-        StringAssert.Contains("435000.00", NominaPrueba.Impreso(desde, "DESGLOCE", 120))
     End Sub
 End Class
