@@ -70,7 +70,7 @@ Partial Friend Class duropag2
         If TypeOf ctl Is ComboBox = False Then
           ctl.Height = Y_ratio * .Height
         End If
-        ctl.Font = New System.Drawing.Font(ctl.Name, Y_ratio * .FontSize)
+        ctl.Font = New System.Drawing.Font(ctl.Font.FontFamily, Y_ratio * .FontSize)
         On Error GoTo 0
       End With
       i = i + 1
@@ -137,9 +137,11 @@ Partial Friend Class duropag2
     Me.Enabled = False
 
     Dim direccion As String
-    FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-    Input(1, direccion)
-    FileClose(1)
+    If Dir(la400.Text & "DIURL.TXT") <> "" Then
+      FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+      Input(1, direccion)
+      FileClose(1)
+    End If
     If VB.Right(direccion, 1) = "0" Then
       direccion = VB.Left(direccion, VB.Len(direccion) - 1)
     End If
@@ -156,7 +158,14 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2025.zip")
     FileClose()
-    My.Computer.Network.DownloadFile("FTP://files.example/tari2025.zip", la400.Text & "tari2025.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+    Try
+      My.Computer.Network.DownloadFile("FTP://files.example/tari2025.zip", la400.Text & "tari2025.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+    Catch ex As Exception
+      Me.Enabled = True
+      Me.Text = "Descarga no completada"
+      MsgBox(ex.Message)
+      Exit Sub
+    End Try
     Me.Enabled = True
     Me.Text = "Finalizado"
 
