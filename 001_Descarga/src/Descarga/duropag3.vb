@@ -77,7 +77,7 @@ Friend Class duropag3
 				ctl.Width = X_Scale * .Width_Renamed
 				' A ComboBox's height follows its font, so only its width is scaled here.
 				If Not TypeOf ctl Is System.Windows.Forms.ComboBox Then ctl.Height = Y_Scale * .Height_Renamed
-				ctl.Font = New System.Drawing.Font(ctl.Name, Y_Scale * .FontSize)
+				ctl.Font = New System.Drawing.Font(ctl.Font.FontFamily, Y_Scale * .FontSize)
 				On Error GoTo 0
 			End With
 			
@@ -125,8 +125,8 @@ Friend Class duropag3
         Input(1, tamaño2)
         FileClose(1)
 		' The first value scales the height and the second scales the width.
-		alto = Me.Height * tamaño1
-		ancho = Me.Width * tamaño2
+		alto = Me.ClientSize.Height * tamaño1
+		ancho = Me.ClientSize.Width * tamaño2
 		Me.ClientSize = New System.Drawing.Size(CInt(ancho), CInt(alto))
         Me.ClientSize = New System.Drawing.Size(CInt(ancho), CInt(alto))
 		' This centres the window on the primary screen. For example, a screen 1080 high and a
