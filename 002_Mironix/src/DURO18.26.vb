@@ -374,11 +374,12 @@ Partial Public Class duro18
 			Else
 				GoTo salir2
 			End If
-' X1 is never reset, so the lookup only moves forward. MSTNOM must list workers in the same order
-' as MOVNOM.
+' X1 is reset before each lookup, so MSTNOM may list workers in any order.
 salir3: 
 
 			'ciclo para ENCONTRAR TRABAJADOR EN MSTNOM
+			X1 = 1
+			nombre_destino = ""
 			Do Until X1 > LOF(2) / 600
 				FileGet(2, REGISTRO11, X1, True)
 				If Microsoft.VisualBasic.Left(REGISTRO11, 4) = Microsoft.VisualBasic.Left(REGISTRO1, 4) Then
@@ -434,7 +435,7 @@ salir2:
 			ListBox2.Items.Clear()
 			' Directory.GetFiles throws if the RECCFD folder is missing. ListBox2 keeps names
 			' relative to that folder.
-			xResp = Directory.GetFiles(La400.Text & "RECCFD" & cia, RTrim(Microsoft.VisualBasic.Left(REGISTRO11, 4)) & "_" & Text3.Text & Text4.Text & "_*.xml", SearchOption.TopDirectoryOnly)
+			xResp = Directory.GetFiles(La400.Text & "RECCFD" & cia, RTrim(Microsoft.VisualBasic.Left(REGISTRO1, 4)) & "_" & Text3.Text & Text4.Text & "_*.xml", SearchOption.TopDirectoryOnly)
 			For Each archivo As String In xResp
 				ListBox2.Items.Add(Microsoft.VisualBasic.Right(archivo, Len(archivo) - Len(La400.Text & "RECCFD" & cia) - 1))
 			Next
