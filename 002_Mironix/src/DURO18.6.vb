@@ -785,15 +785,15 @@ Partial Public Class duro18
             NC = NC + 1
         End If
         If Val(ISRFAVOR) > 0 Then
-            LAS(NC) = "ISR A FAVOR ANUAL   " & ISRFAVOR
+            LAS(NC) = "ISR A FAVOR ANUAL  " & ISRFAVOR
             NC = NC + 1
         End If
         If Val(ISRAJUS) > 0 Then
-            LAS(NC) = "ISR AJUSTADO SUBSID " & ISRAJUS
+            LAS(NC) = "ISR AJUSTADO SUBSID" & ISRAJUS
             NC = NC + 1
         End If
         If Val(SUBERROR) > 0 Then
-            LAS(NC) = "SUBSIDI PAG. ERROR  " & SUBERROR
+            LAS(NC) = "SUBSIDI PAG. ERROR " & SUBERROR
             NC = NC + 1
         End If
         If Val(PTU) > 0 Then
@@ -874,15 +874,15 @@ Partial Public Class duro18
             X8 = X8 + 1
         End If
         If Val(ISRPAGAR) > 0 Then
-            CONT4(X8) = "ISR A PAGAR ANUAL   " & ISRPAGAR
+            CONT4(X8) = "ISR A PAGAR ANUAL  " & ISRPAGAR
             X8 = X8 + 1
         End If
         If Val(AJUSUB) > 0 Then
-            CONT4(X8) = "AJUSTE AL SUBSIDIO  " & AJUSUB
+            CONT4(X8) = "AJUSTE AL SUBSIDIO " & AJUSUB
             X8 = X8 + 1
         End If
         If Val(AJUSUBPAG) > 0 Then
-            CONT4(X8) = "AJUSTE EN SUB.PAGAD " & AJUSUBPAG
+            CONT4(X8) = "AJUSTE EN SUB.PAGAD" & AJUSUBPAG
             X8 = X8 + 1
         End If
         If Val(INFONAVIT) > 0 Then
@@ -1383,6 +1383,10 @@ Partial Public Class duro18
         FileClose(4)
         FileClose(5)
         FileClose(6)
+        FileClose(7)
+        arialfont.Dispose()
+        arialfont2.Dispose()
+        arialfont8.Dispose()
         ProgressBar1.Visible = False
     End Sub
 
