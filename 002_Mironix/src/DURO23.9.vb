@@ -60,6 +60,7 @@ Partial Public Class duro23
 		ElseIf KeyCode = 112 Then
 			' File number 1 is reused for every settings file, so each one must be closed before
 			' the next is opened.
+			Try
 			FileOpen(1, La400.Text & "VACA.TXT", OpenMode.Input)
 			Input(1, VD)
 			
@@ -86,6 +87,9 @@ Partial Public Class duro23
 			Input(1, indem)
 			
 			FileClose(1)
+			Finally
+				FileClose(1)
+			End Try
 			' indem 2, 3 and 5 take the salary from Label15. Every other value uses the average
 			' chosen by Combo1.
 			If indem = 2 Or indem = 3 Or indem = 5 Then
@@ -293,6 +297,7 @@ final:
 			Text19.SelectionStart = 0
 			Text19.SelectionLength = Len(Text19.Text)
 		ElseIf KeyCode = 112 Then
+			Try
 			FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 			Input(1, sMes)
 			
@@ -317,6 +322,9 @@ final:
 			Input(1, indem)
 			
 			FileClose(1)
+			Finally
+				FileClose(1)
+			End Try
 			
 			
 			
