@@ -419,11 +419,11 @@ MALO:
         Input(1, Grupos)
         FileClose(1)
 
-        If Grupos <> 1 Then
+        If Grupos = 0 Then
             GoTo ONEMORE
         End If
-        ' 38 and 40 are the Up and Down arrow key codes. Only a GRUPO.TXT value of exactly 1 sends
-        ' Down to Text2; any other value jumps to Text3.
+        ' 38 and 40 are the Up and Down arrow key codes. Any GRUPO.TXT value other than 0 sends
+        ' Down to Text2; a value of 0 jumps to Text3.
         If KeyCode = 38 Then
             Combo3.Focus()
             Combo3.SelectionStart = 0
