@@ -201,6 +201,9 @@ Er:
 				End If
 			End If
 		End If
+		If RUT < 0 Then
+			Mid(IM, 1, 1) = "-"
+		End If
 			
 	End Function
 	''' <summary>
