@@ -413,8 +413,8 @@ NOOK:
 		
 		FileOpen(3, La400.Text & "MAYANA" & cursor & ".TXT", OpenMode.Random, , , 125 + cuenta)
 		
-		' Real division plus one lets the loop also read a final block shorter than 150 bytes.
-		Do While A <= LOF(2) / 150 + 1
+		' Rounding the division up lets the loop also read a final block shorter than 150 bytes.
+		Do While A <= (LOF(2) + 149) \ 150
 			FileGet(2, vector_nomina, A, True)
 			
 			For I = 1 To Len(vector_nomina)
