@@ -46,7 +46,7 @@ Partial Public Class duro46
             If RESPUES = CStr(1) Then
             Else
                 FileClose()
-                GoTo CERRA2
+                GoTo INGLES0
             End If
 
             ' Opening in Random mode creates the file if it is absent, so Kill cannot fail on a
@@ -63,7 +63,7 @@ Partial Public Class duro46
             FileOpen(1, La400.Text & "MSTNOM" & I12 & ".TXT", OpenMode.Random, , , 600)
             ic = 1
             If LOF(1) / 600 = 0 Then
-                GoTo CERRA2
+                GoTo INGLES0
             End If
 
             Resp = "9999"
@@ -168,11 +168,16 @@ INGLES0:
 Errores:
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+ErroresRecupera:
+        MsgBox(Err.Description)
+        FileClose()
+        Resume INGLES5
 CONTINUAR0:
 1:      If Dir(La400.Text & "duro467" & I14 & ".txt") <> "" Then GoTo 1
         FileOpen(9, La400.Text & "duro467" & I14 & ".txt", OpenMode.Output)
         PrintLine(9, 1)
         FileClose(9)
+        On Error GoTo ErroresRecupera
 750:
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 
@@ -197,6 +202,7 @@ CONTINUAR0:
 
         Q2 = 1
         If LOF(1) / 600 = 0 Then
+            FileClose(1)
             GoTo INGLES5
         End If
 
