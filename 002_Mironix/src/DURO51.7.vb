@@ -1418,8 +1418,16 @@ DIAS:
         If WKK20 = 2 Then GoTo VACA3
 
 PAGINAS:
-        ' More pages follow while unread records remain. The next call resumes at RC1 + 1.
-        If RC1 < LOF(1) / 600 Then e.HasMorePages = True Else e.HasMorePages = False
+        ' More pages follow while unread records that pass the establishment filter remain. The
+        ' next call resumes at RC1 + 1.
+        e.HasMorePages = False
+        For wpos = RC1 + 1 To LOF(1) / 600
+            FileGet(1, JI, wpos, True)
+            If wnumeroest = "" Or wnumeroest = "00" Or (Mid(JI, 191, 2) = wnumeroest And Mid(JI, 489, 2) = WNUMEMP) Then
+                e.HasMorePages = True
+                Exit For
+            End If
+        Next wpos
 
 CIERRA:
         FileClose(1)
@@ -1430,6 +1438,10 @@ CIERRA:
         FileClose(6)
 
         ProgressBar1.Visible = False
+
+        LaamI.Dispose()
+        LaamP.Dispose()
+        Laamd.Dispose()
 
     End Sub
 End Class
