@@ -48,6 +48,7 @@ Partial Friend Class duro71
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo salir5
 linea1:
+        On Error GoTo 0
 1:
         ' Waits until no duro711 marker exists for this company, then creates one. It is deleted
         ' after the page is drawn.
@@ -55,6 +56,7 @@ linea1:
         FileOpen(1, La400.Text & "duro711" & m1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
 		FileClose(1)
+        On Error GoTo 100
 42:
 
 		FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
@@ -130,6 +132,7 @@ linea1:
             RR = RR + 1
         Loop
 100:
+        FileClose()
         If Dir(La400.Text & "duro711" & m1 & ".txt") <> "" Then Kill(La400.Text & "duro711" & m1 & ".txt")
 11112:
 salir5:
@@ -227,7 +230,7 @@ salir5:
         FileOpen(2, La400.Text & "NOMINA" & nomi & ".TXT", OpenMode.Random, , , 150)
         FileOpen(3, La400.Text & "MAYANA" & nomi & ".TXT", OpenMode.Random, , , 125 + PB)
         Do
-            If c > (LOF(2) / 150) + 1 Then
+            If c > Math.Ceiling(LOF(2) / 150) Then
                 FileClose()
                 Exit Sub
             End If
