@@ -85,6 +85,7 @@ Partial Friend Class duro15
 
             ' Worked minutes over shift minutes: 6 h 30 min on an 8 h 00 min shift gives 390 / 480
             ' = 0.8125, kept as 813 thousandths.
+            If LINE3 = 0 Then GoTo 1
             VMIN1 = VMCP3 / LINE3
             VMIN1 = Int(VMIN1 * 1000 + 0.5)
 3:          Text2.Text = Str(VMIN1 / 1000)
@@ -489,6 +490,7 @@ VERIFICA:
         GoTo 18
 18:     Text36.Text = Str(VPREPAD)
         Text5.Text = Str(VPREAS)
+        If VPREPAT = 0 Then GoTo 23
         If ItemS = 1 Then GoTo 19
         ' Unless the PREFI flag is 1, a positive fixed amount replaces the percentage result,
         ' prorated by day: 700 / 7 * 0.5 = 50.00. This conversion to text adds no leading space,
