@@ -90,11 +90,17 @@ Partial Friend Class duro15
             ' La400.Text is a path prefix and must end in a separator. If either file is missing,
             ' Input fails. File number 1 is reused, so each file is closed before the next open.
             FileOpen(1, La400.Text & "SUA.TXT", OpenMode.Input)
-            Input(1, SUA)
-            FileClose(1)
+            Try
+                Input(1, SUA)
+            Finally
+                FileClose(1)
+            End Try
             FileOpen(1, La400.Text & "PREPU.TXT", OpenMode.Input)
-            Input(1, PORREA)
-            FileClose(1)
+            Try
+                Input(1, PORREA)
+            Finally
+                FileClose(1)
+            End Try
             ' SUA of zero picks Label40, and any other value picks Label41.
             If SUA = 0 Then PREMIO = Val(Label40.Text) Else PREMIO = Val(Label41.Text)
             REMPUTADO = 0
