@@ -370,6 +370,7 @@ GOTO1000:
             If REC00 = 1 Then
                 REC00 = 0
                 MsgBox("Esta Fecha de la Nomina ya se Capturo")
+                If existe.FileExists(VCVBI & "sua.mdb") Then adoconexion.Close()
                 FileClose()
                 GoTo FINALLL
             End If
@@ -742,6 +743,7 @@ PAGINA:
             If X1 = 0 Then
             ElseIf RENG > VLIN3A And R < LOF(2) / 600 Then
                 e1.HasMorePages = True
+                If existe.FileExists(VCVBI & "sua.mdb") Then adoconexion.Close()
                 GoTo FINALLL
             End If
 
@@ -816,14 +818,14 @@ TOOK9001:
                 If X < 1 Then X = 1
                 If X > LOF(4) / 150 Then
                     VREEAIP = 1
-                    GoTo TOOK2
+                    GoTo TOOK
                 End If
 
                 FileGet(4, VQR, X, True)
 
                 If XIV < 0.01 Then
                     VREEAIP = 1
-                    GoTo TOOK2
+                    GoTo TOOK
                 End If
 
                 XIV = XIV / 2
@@ -984,9 +986,9 @@ GEN91:
 
             VFEC1 = Mid(VFEC1, 1, 2) + Mid(VFEC1, 4, 2) + Strings.Right(VFEC1, 2)
 
-            ' Only leave rows starting between QT1 and VFECTOPE are used, and of those only type
+            ' Only leave rows starting on or before VFECTOPE are used, and of those only type
             ' "11", or type "12" with TIP_RIE "2".
-            If FECREG1 >= QT1 And FECREG1 <= VFECTOPE Then
+            If FECREG1 <= VFECTOPE Then
             Else
                 GoTo CONTAR26
             End If
@@ -1029,7 +1031,7 @@ CONTAR2:
             Else
                 GoTo CONTAR12
             End If
-            FINICIOS = Strings.Left(VFECHACAL, 4) + CLAVECONT + Strings.Right(VFECHACAL, 2)
+            FINICIOS = Strings.Right(QT1, 2) + Mid(QT1, 3, 2) + CLAVECONT + Strings.Left(QT1, 2)
             VDIAS1 = 2
             GoTo FECHA1
 
@@ -1040,9 +1042,8 @@ CONTAR3:
             GoTo FECHA1
 
 CONTAR9:
-            ' DIFDIAS is the payroll date serial minus the start serial, so only days from the
-            ' payroll date to the end count. For 10 days from the 10th with payroll date the 14th,
-            ' 10 - 4 = 6 days.
+            ' DIFDIAS is the QT1 serial minus the start serial, so only days from QT1 to the end
+            ' count. For 10 days from 27 December with QT1 1 January, 10 - 5 = 5 days.
             DIFDIAS = VDIFIMSS - DIASDEV
             VDIASCAP += DIASPAG - DIFDIAS
             FFAC1 += DIASPAG - DIFDIAS
@@ -1068,7 +1069,7 @@ CONTAR13:
 
 CONTAR20:
             VDIFIMSS = DIASDEV
-            FINICIOS = Strings.Left(VFECBAJA0, 4) + CLAVECONT1 + Strings.Right(VFECBAJA0, 2)
+            FINICIOS = VFECHAAL
             VDIAS1 = 5
             GoTo FECHA1
 
@@ -1234,6 +1235,7 @@ FECHA12:
 
 FINALLL:
         FileClose()
+        If FUENTE IsNot Nothing Then FUENTE.Dispose()
         ProgressBar1.Visible = False
 
     End Sub
