@@ -155,6 +155,10 @@ Partial Public Class duro23
         fraccion = valor_minimo - entero + 1
         numero_reg = valor_maximo
         mitad_reg = valor_minimo
+        If LOF(1) / 600 = 0 Then
+            claveant = ""
+            GoTo 2500
+        End If
         Do While True
             If valor_maximo < 1 Then valor_maximo = 1
             If valor_maximo > LOF(1) / 600 Then valor_maximo = LOF(1) / 600
