@@ -98,7 +98,9 @@ Partial Public Class duro35
                     End If
                     ' Fonts follow the height ratio only, so a 400-to-600 height change turns 8.25
                     ' points into 12.375.
+                    Dim oldFont As Font = ctl.Font
                     ctl.Font = New Font(ctl.Font.Name, heightRatio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                    If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                     On Error GoTo 0
                 End With
                 i = i + 1
