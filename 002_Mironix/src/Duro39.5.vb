@@ -164,7 +164,7 @@ Partial Friend Class duro39
             End If
 		End If
 
-        NOMINA = Text3.Text & Text4.Text
+        NOMINA = Strings.Right("00" & Text3.Text, 2) & Text4.Text
 
 LOOPEO:
         If NOMINA = "" Then
