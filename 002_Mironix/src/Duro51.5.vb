@@ -196,8 +196,8 @@ Partial Public Class duro51
         altoLinea2 = fuenteNormal.GetHeight(e.Graphics)
         Dim posX As Single = e.MarginBounds.Left - 75
         Dim registroEmpresa As String = New String(" "c, 325)
-        Dim registroNomina As String = New String(" "c, 500)
-        Dim registroEmpleado As String = New String(" "c, 500)
+        Dim registroNomina As String = New String(" "c, 600)
+        Dim registroEmpleado As String = New String(" "c, 600)
         Dim registroHistorico As String = New String(" "c, 500)
         Dim registroDepto As String = New String(" "c, 150)
         Dim registroPercep As String = New String(" "c, 140)
@@ -898,15 +898,15 @@ Percepciones:
             numPercep += 1
         End If
         If Val(isrFavorAnual) > 0 Then
-            percepciones(CInt(numPercep)) = "ISR A FAVOR ANUAL   " & isrFavorAnual
+            percepciones(CInt(numPercep)) = "ISR A FAVOR ANUAL  " & isrFavorAnual
             numPercep += 1
         End If
         If Val(isrAjustadoSubsid) > 0 Then
-            percepciones(CInt(numPercep)) = "ISR AJUSTADO SUBSID " & isrAjustadoSubsid
+            percepciones(CInt(numPercep)) = "ISR AJUSTADO SUBSID" & isrAjustadoSubsid
             numPercep += 1
         End If
         If Val(subsidioPagError) > 0 Then
-            percepciones(CInt(numPercep)) = "SUBSIDI PAG. ERROR  " & subsidioPagError
+            percepciones(CInt(numPercep)) = "SUBSIDI PAG. ERROR " & subsidioPagError
             numPercep += 1
         End If
         If Val(ptu) > 0 Then
@@ -985,15 +985,15 @@ Percepciones:
             numDeduc += 1
         End If
         If Val(isrPagarAnual) > 0 Then
-            deducciones(CInt(numDeduc)) = "ISR A PAGAR ANUAL   " & isrPagarAnual
+            deducciones(CInt(numDeduc)) = "ISR A PAGAR ANUAL  " & isrPagarAnual
             numDeduc += 1
         End If
         If Val(ajusteSubsidio) > 0 Then
-            deducciones(CInt(numDeduc)) = "AJUSTE AL SUBSIDIO  " & ajusteSubsidio
+            deducciones(CInt(numDeduc)) = "AJUSTE AL SUBSIDIO " & ajusteSubsidio
             numDeduc += 1
         End If
         If Val(ajusteSubPagado) > 0 Then
-            deducciones(CInt(numDeduc)) = "AJUSTE EN SUB.PAGAD " & ajusteSubPagado
+            deducciones(CInt(numDeduc)) = "AJUSTE EN SUB.PAGAD" & ajusteSubPagado
             numDeduc += 1
         End If
         If Val(infonavit) > 0 Then
@@ -1569,5 +1569,8 @@ Cierra:
         FileClose(5)
         FileClose(6)
         ProgressBar1.Visible = False
+        fuenteNormal.Dispose()
+        fuenteEncabezado.Dispose()
+        fuenteLeyenda.Dispose()
     End Sub
 End Class
