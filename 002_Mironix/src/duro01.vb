@@ -127,15 +127,22 @@ Partial Public Class duro01
         FileClose()
         GoTo 3
 11111:
+        FileClose()
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 3:
         If Dir(La400.Text & "duro011" & cual & ".txt") <> "" Then GoTo 3
+        On Error GoTo 11113
         FileOpen(1, La400.Text & "duro011" & cual & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         password()
         If Dir(La400.Text & "duro011" & cual & ".txt") <> "" Then Kill(La400.Text & "duro011" & cual & ".txt")
+        GoTo 11112
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro011" & cual & ".txt") <> "" Then Kill(La400.Text & "duro011" & cual & ".txt")
+        GoTo 11111
 11112:
 
     End Sub
