@@ -43,14 +43,14 @@ Partial Public Class duro02
             numdir = List1.SelectedIndex
             ' The company key is the first two characters of the selected list entry.
             cia = Strings.Left(List1.Items(numdir), 2)
-            respuesta = MsgBox("!!Una vez borrados no podra restaurarlos!!. " + "Desea continuar? ", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.MsgBoxRight, "Este Programa Borra todos los datos de la Empresa")
+            respuesta = MsgBox("!!Una vez borrados no podra restaurarlos!!. " + "Desea continuar? ", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.MsgBoxRight, "Este Programa Borra todos los datos de la Empresa")
             ' MsgBox returns 1 for OK. Since respuesta is a String, it is compared with "1".
             If respuesta = CStr(1) Then
             Else : GoTo salicmd3
             End If
 
             'CONFIRMACION PARA LA ELIMINACION DE LA EMPRESA 
-            respuesta = MsgBox("!!ULTIMA OPORTUDIDAD PARA CANCELAR!!. " + "Desea continuar? ", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.MsgBoxRight, "PRETENDE BORRAR TODOS LOS DATOS DE LA EMPRESA")
+            respuesta = MsgBox("!!ULTIMA OPORTUDIDAD PARA CANCELAR!!. " + "Desea continuar? ", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.MsgBoxRight, "PRETENDE BORRAR TODOS LOS DATOS DE LA EMPRESA")
             If respuesta = CStr(1) Then
             Else : GoTo salicmd3
             End If
@@ -282,6 +282,7 @@ Partial Public Class duro02
         Else
             'MOSTRAMOS EL MENSAJE AL QUE USÓ EL PROGRAMA.
             MsgBox("No hay empresa seleccionada.")
+            GoTo salicmd3
         End If
 
         MsgBox("EMPRESA Y ARCHIVOS ELIMINADOS")
