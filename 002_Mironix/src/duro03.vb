@@ -10,6 +10,7 @@ Partial Public Class duro03
     '''''''''''''''''''''''''''''''''
     Private lineaActual As Integer
     Private PR, HO As Single
+    Private mostrandoIndice As Boolean
     '''''''''''''''''''''''''''''''''
 
     ''Esta estructura se utiliza para registrar en un SAVE LEVEL los tamanos
@@ -213,6 +214,7 @@ Partial Public Class duro03
         List1.Items.Add("DESBLOQUEAR EL SISTEMA CUANDO (NO RESPONDE)")
         List1.Items.Add("PARA CAMBIAR DE PROVEEDOR (PAC)")
         List1.Items.Add("COMO CAMBIAR EL METODO DE PAGO DE LOS CFDI PARA TIMBRAR")
+        mostrandoIndice = True
         List1.Focus()
         FileClose()
         ProgressBar1.Visible = False
@@ -227,6 +229,7 @@ Partial Public Class duro03
         Input(1, ARREGLO22)
         FileClose()
         List1.Items.Clear()
+        mostrandoIndice = False
         ProgressBar1.Dock = DockStyle.Bottom
         ProgressBar1.Visible = False
         FileOpen(1, La400.Text & "COLOR.TXT", OpenMode.Input)
@@ -278,7 +281,7 @@ Partial Public Class duro03
         Dim ARREGLO2 As Double
         With List1
             ARREGLO2 = .SelectedIndex
-            If ARREGLO2 > -1 Then
+            If ARREGLO2 > -1 AndAlso mostrandoIndice Then
                 LEER()
             End If
         End With
@@ -405,6 +408,9 @@ Partial Public Class duro03
             ' record cursor into MANUAL.TXT and HO is the sheet number. PR starts at 0, so this
             ' step moves to record 1. On later pages it also moves past the last record drawn,
             ' because the loop exits before advancing PR.
+            If prtDoc.PrinterSettings.PrintRange = PrintRange.SomePages AndAlso HO + 1 < prtDoc.PrinterSettings.FromPage Then
+                HO = prtDoc.PrinterSettings.FromPage - 1 : PR = HO * LINEAS
+            End If
             PR += 1 : HO += 1
             e.Graphics.DrawString(stringberry & "MANUAL DE OPERACION DEL SISTEMA DE NOMINAS NOMI-PAGOS " & Space(12) & "HOJA NO. " & HO, printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
             YI += FontHeight
@@ -440,11 +446,17 @@ Partial Public Class duro03
             ' When the last record is drawn, the loop exits with PR equal to the record count, so
             ' no further page is requested.
             If PR < LOF(2) / 80 Then e.HasMorePages = True Else e.HasMorePages = False
+            If prtDoc.PrinterSettings.PrintRange = PrintRange.SomePages AndAlso HO >= prtDoc.PrinterSettings.ToPage Then e.HasMorePages = False
 
         End If
 FIN:
+        printFont.Dispose()
         FileClose()
         ProgressBar1.Visible = False
+    End Sub
+
+    Private Sub reiniciarImpresion(ByVal sender As Object, ByVal e As PrintEventArgs)
+        PR = 0 : HO = 0
     End Sub
 
     Private Sub COMMAND1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
@@ -455,6 +467,7 @@ FIN:
             ' The handler is added only when the document is created, so repeated clicks never
             ' attach it twice and never draw each page twice.
             AddHandler prtDoc.PrintPage, AddressOf imprimir
+            AddHandler prtDoc.BeginPrint, AddressOf reiniciarImpresion
         End If
         PR = 0 : HO = 0
         prtDoc.PrinterSettings = prtSettings
@@ -488,6 +501,7 @@ FIN:
         If ReferenceEquals(prtDoc, Nothing) Then
             prtDoc = New DocumentoImpresion
             AddHandler prtDoc.PrintPage, AddressOf imprimir
+            AddHandler prtDoc.BeginPrint, AddressOf reiniciarImpresion
         End If
         ' The preview has already run imprimir through every page and left PR at the end. Without
         ' this reset the real print would start past the last record.
@@ -501,5 +515,7 @@ ExitProc:
         ' This runs after printing and after a cancelled dialog alike, so the topic index always
         ' comes back.
         Call DURO03_LOAD1(Me, New System.EventArgs())
+        printForm.Dispose()
+        dlgPrint.Dispose()
     End Sub
 End Class
