@@ -1136,12 +1136,12 @@ SalirProcess:
         FileOpen(1, La400.Text & "RECORD.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
         Input(1, valor)
         FileClose(1)
+        valor = valor + 1
         If valor > 99 Then
             MsgBox("SE AGOTO LA CAPACIDAD PARA EMPRESAS")
             FileClose()
             Exit Sub
         End If
-        valor = valor + 1
         If altu = 0 Then
             caden2 = Str(valor)
             letra1 = Microsoft.VisualBasic.Right(caden2, Len(caden2) - 1)
