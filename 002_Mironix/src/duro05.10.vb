@@ -12,8 +12,8 @@ Partial Public Class duro05
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, u3)
         FileClose(1)
-        ' Every runtime error from here on, including later merge or file errors, lands at 11111,
-        ' which shows the busy message and returns without deleting the lock file.
+        ' Runtime errors before the lock file is taken land at 11111, which shows the busy message
+        ' and returns; later errors land at 11113, which shows the error and deletes the lock file.
         On Error GoTo 11111
         Dim M1 As New String(" "c, 5)
         M1 = "Error"
@@ -39,15 +39,17 @@ Partial Public Class duro05
         FileClose()
         GoTo 1
 11111:
+        FileClose()
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Spins with no pause until no other run's duro05 lock file exists for this company, then
-        ' creates it; it is removed only at label 20.
+        ' creates it; it is removed at label 20 or 11113.
         If Dir(La400.Text & "duro05" & u3 & ".txt") <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro05" & u3 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 4000:
         Dim M As String
         Dim ee, BA As Double
@@ -693,6 +695,12 @@ Partial Public Class duro05
             End If
         End If
 20:
+        If Dir(La400.Text & "duro05" & u3 & ".txt") <> "" Then Kill(La400.Text & "duro05" & u3 & ".txt")
+        GoTo 11112
+11113:
+        FileClose()
+        ProgressBar1.Visible = False
+        MsgBox(Err.Description)
         If Dir(La400.Text & "duro05" & u3 & ".txt") <> "" Then Kill(La400.Text & "duro05" & u3 & ".txt")
 11112:
     End Sub
