@@ -184,7 +184,7 @@ ext2:
 
 grabatiL:
         If Mid(fecha_tra, 5, 2) = Strings.Right(dato, 2) Then GoTo gentb
-        GoTo seguir
+        GoTo tildemas
 gentb:
 
         nom_pan = Strings.Left(nom_pan & Space(18), 18)
@@ -323,7 +323,7 @@ purapleba:
             cal(2) = Strings.Left(cal(2), Len(cal(2)) - 1)
             cal(2) = cal(2) + "$"
         End If
-        For x = 3 To ntnom
+        For x = 3 To ntnom - 1
 
             val3 = val3 & cal(x)
         Next
