@@ -302,6 +302,7 @@ brinco:             renglon = renglon + 1
 
                 Dataantes = ""
                 Datacuanto = ""
+                payout = 0
                 Sql2.Open("select * from MOVTOS where REG_PATR = '" & Replace(HC7, "'", "''") & "' and NUM_AFIL = '" & Replace(numafil, "'", "''") & "' and (TIP_MOVS = '02' OR TIP_MOVS = '08' OR TIP_MOVS = '07')", DB1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 While Not (Sql2.EOF Or Sql2.BOF)
                     If Sql2.Fields("TIP_MOVS").Value = "02" Then Dataantes = Sql2.Fields("FEC_INIC").Value
@@ -310,6 +311,7 @@ brinco:             renglon = renglon + 1
                     Sql2.MoveNext()
                 End While
                 Sql2.Close()
+                numafil = Strings.Left(numafil & Space(11), 11)
 
                 ' A worker with an 02 movement and no 08 is skipped. With both, the dates are
                 ' compared as yyyymmdd, e.g. "15/03/2021" becomes "20210315", and the worker is
@@ -373,13 +375,15 @@ NOSEPA:
                     ' Cancelling the key prompt closes every file and leaves without sorting, so
                     ' records already rewritten in the master stay updated.
                     If nombro1 = "" Then
+                        Sql1.Close()
+                        DB1.Close()
                         FileClose()
                         GoTo salir
                     Else
                         nombro1 = Strings.Left(nombro1 & "    ", 4)
                     End If
                     If nombro1 = "    " Then
-                        Print("")
+                        System.Diagnostics.Debug.Print("")
                     Else
                         ' Binary search on the key in positions 1-4, which relies on the master
                         ' file being sorted by key, as ORDENAR leaves it. When the halving step
@@ -437,7 +441,7 @@ malauno:
                             End If
                         Next accumaux
 sijalo:
-                        Datolup = nombro
+                        Datolup = Strings.Left(nombro, 37)
                         FieldNumber = 0
                         Line2 = 1
 
@@ -473,6 +477,8 @@ sijalo:
 pidedep:
                 nombro2 = InputBox("Teclear con 2 digitos el Numero de Departamento", nombro)
                 If nombro2 = "" Then
+                    Sql1.Close()
+                    DB1.Close()
                     FileClose()
                     GoTo salir
                 End If
