@@ -271,11 +271,12 @@ Partial Public Class duro09
 		FileOpen(1, CurDir & "\MCIA.TXT", OpenMode.Input)
 		Input(1, une)
 		FileClose(1)
-		' Random mode creates the file if it is absent, so Kill always finds it. Pending entries
-		' left by a session that never merged are discarded here.
+		' Random mode creates the file if it is absent; an empty one is deleted again, while
+		' pending entries left by another session are kept for its merge.
 		FileOpen(1, La400.Text & "DEPTO" & une & ".TXT", OpenMode.Random, , , 150)
+		Dim pendientes As Double = LOF(1) / 150
 		FileClose()
-		Kill(La400.Text & "DEPTO" & une & ".TXT")
+		If pendientes = 0 Then Kill(La400.Text & "DEPTO" & une & ".TXT")
 
 		FileOpen(1, La400.Text & "MSTDEP" & une & ".TXT", OpenMode.Random, , , 150)
 		c1 = dato1
@@ -710,9 +711,10 @@ reaser:
 		Dim respon As String
 		Dim bloqueo As String
 		Dim intento As Double
-		' An empty department number skips the save and the lock steps and goes straight to the
+		Dim marcado As Boolean
+		' An empty department number skips the save and goes straight to the lock steps and the
 		' merge.
-		If Len(Text1.Text) = 0 Then GoTo 11
+		If Len(Text1.Text) = 0 Then GoTo 12
 		If Option1.Checked = True Then
 			respons = "0"
 			respon = "06"
@@ -752,6 +754,7 @@ reaser:
 		' Saves the entry still on screen before merging. A successful add clears the fields, so
 		' an entry already saved reaches 1270 empty.
 		Command1_Click(Command1, New System.EventArgs())
+12:
 		FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 		Input(1, respont)
 		FileClose(1)
@@ -785,6 +788,10 @@ bus1111:
 		FileClose()
 		GoTo 1
 11111:
+		FileClose()
+		If marcado AndAlso Dir(La400.Text & "duro09" & respont & ".txt") <> "" Then
+			Kill(La400.Text & "duro09" & respont & ".txt")
+		End If
 		MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
 		GoTo 11112
 1:
@@ -794,6 +801,7 @@ bus1111:
 		FileOpen(1, La400.Text & "duro09" & respont & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
+		marcado = True
 11:
 1750:
 1770:
