@@ -204,7 +204,7 @@ Partial Public Class duro11
         Dim I9 As String = MsgBox("Desea continuar ", MsgBoxStyle.OkCancel, "Se borrara la Tarifa")
         ' In add mode the whole table file is deleted once OK (result 1) is chosen, so the new
         ' entries rebuild it from record 1. Cancel closes the form without opening the table.
-        If I9 = "1" Then Kill(La400.Text & BC8) Else FileClose() : Me.Close() : GoTo 1080
+        If I9 = "1" Then System.IO.File.Delete(La400.Text & BC8) Else FileClose() : Me.Close() : GoTo 1080
 101:
         CA9 = StrDup(48, " ")
         Text1.Focus()
@@ -429,7 +429,7 @@ Partial Public Class duro11
     ''' gets "-" in column 1.
     ''' </summary>
     Function NUMEROS(ByRef IM As Double, ByRef LI1 As String)
-        LI1 = Str(IM)
+        LI1 = Str(Math.Round(IM, 2, MidpointRounding.AwayFromZero))
         LI1 = Strings.Right(LI1, Len(LI1) - 1)
         LI1 = Strings.Right(Space(12) & LI1, 12)
         If Mid(LI1, 10, 1) = "." Then GoTo 1
