@@ -174,10 +174,10 @@ lavoz:
                 MsgBox("El Departamento no existe.")
                 Text48.Focus()
             Else
-                ' Matches the first two characters of each item against Text48 exactly as typed,
-                ' without the zero padding used for the file search.
+                ' Matches the first two characters of each item against the same zero-padded code
+                ' used for the file search.
                 For I = 0 To Combo6.Items.Count - 1
-                    If Mid(Combo6.Items(I), 1, 2) = Text48.Text Then Exit For
+                    If Mid(Combo6.Items(I), 1, 2) = A_Buscar Then Exit For
                 Next I
                 Combo6.Text = Combo6.Items(I)
                 Text47.Focus()
