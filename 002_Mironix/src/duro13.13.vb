@@ -97,6 +97,7 @@ Partial Public Class duro13
 				' This file stays open through the record search and is closed by the FileClose()
 				' after the F1 block.
 				FileOpen(4, La400.Text & "MSTDEP" & cade & ".TXT", OpenMode.Random, , , 150)
+				Try
 
 				' This must run before the record search, which overwrites wseti.
 				FileOpen(1, La400.Text & "MIN1" & VB.Right(WSETI, 2) & ".TXT", OpenMode.Input)
@@ -320,6 +321,9 @@ VUELTA2:
 				' Drops the leading space Str puts before a non-negative number.
 				Text11.Text = VB.Right(cade2, Len(cade2) - 1)
 				Text14.Focus()
+				Finally
+					FileClose(4)
+				End Try
 
 			End If
 			' With no argument, this closes every open file number, including #4.
