@@ -62,7 +62,9 @@ Partial Public Class duro13
 				
 				' Font size follows the vertical factor only. For example, a saved size of 8.25
 				' with sy = 1.2 becomes 9.9.
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, sy * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+				Dim oldFont As System.Drawing.Font = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, sy * .FontSize, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso ctl.Parent IsNot Nothing AndAlso oldFont IsNot ctl.Parent.Font AndAlso oldFont IsNot System.Windows.Forms.Control.DefaultFont Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
@@ -80,7 +82,9 @@ Partial Public Class duro13
 					ctl.Height = sy * .Height_Renamed1
 				End If
 				
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, sy * .FontSize1, ctl.Font.Style, ctl.Font.Unit)
+				Dim oldFont As System.Drawing.Font = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, sy * .FontSize1, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso ctl.Parent IsNot Nothing AndAlso oldFont IsNot ctl.Parent.Font AndAlso oldFont IsNot System.Windows.Forms.Control.DefaultFont Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
@@ -95,7 +99,9 @@ Partial Public Class duro13
 				ctl.Top = sy * .Top_Renamed2
 				ctl.Width = sx * .Width_Renamed2
 				ctl.Height = sy * .Height_Renamed2
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, sy * .FontSize2, ctl.Font.Style, ctl.Font.Unit)
+				Dim oldFont As System.Drawing.Font = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, sy * .FontSize2, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso ctl.Parent IsNot Nothing AndAlso oldFont IsNot ctl.Parent.Font AndAlso oldFont IsNot System.Windows.Forms.Control.DefaultFont Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
@@ -113,7 +119,9 @@ Partial Public Class duro13
 					ctl.Height = sy * .Height_Renamed3
 				End If
 				
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, sy * .FontSize3, ctl.Font.Style, ctl.Font.Unit)
+				Dim oldFont As System.Drawing.Font = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, sy * .FontSize3, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso ctl.Parent IsNot Nothing AndAlso oldFont IsNot ctl.Parent.Font AndAlso oldFont IsNot System.Windows.Forms.Control.DefaultFont Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
@@ -131,7 +139,9 @@ Partial Public Class duro13
 					ctl.Height = sy * .Height_Renamed4
 				End If
 				
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, sy * .FontSize4, ctl.Font.Style, ctl.Font.Unit)
+				Dim oldFont As System.Drawing.Font = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, sy * .FontSize4, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso ctl.Parent IsNot Nothing AndAlso oldFont IsNot ctl.Parent.Font AndAlso oldFont IsNot System.Windows.Forms.Control.DefaultFont Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
@@ -151,7 +161,9 @@ Partial Public Class duro13
 					ctl.Height = sy * .Height_Renamed5
 				End If
 				
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, sy * .FontSize5, ctl.Font.Style, ctl.Font.Unit)
+				Dim oldFont As System.Drawing.Font = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, sy * .FontSize5, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso ctl.Parent IsNot Nothing AndAlso oldFont IsNot ctl.Parent.Font AndAlso oldFont IsNot System.Windows.Forms.Control.DefaultFont Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
