@@ -50,6 +50,7 @@ Partial Public Class duro13
                 ' Records are numbered from 1. An 1800-byte file gives 3 records. An empty file
                 ' skips the loop and leaves TE at 0.
                 Do While I <= LOF(1) / 600
+                    CADENA1 = Space(600)
                     FileGet(1, CADENA1, I, True)
                     ' The stored name comes from three slices: characters 6–27 (22), 127–141 (15)
                     ' and 506–518 (13). Together they are 50 characters, the same length as VE.
@@ -74,6 +75,7 @@ Partial Public Class duro13
                 Dim TEE As Double = 0
                 I = 1
                 Do While I <= LOF(2) / 600
+                    CADENA1 = Space(600)
                     FileGet(2, CADENA1, I, True)
                     N = Mid(CADENA1, 6, 22) & Mid(CADENA1, 127, 15) + Mid(CADENA1, 506, 13)
                     Dim J As Double
