@@ -225,7 +225,7 @@ calcdolar:
 					End If
 					topedolar = Int(sueldomen * 1.3 * (7 / diassem) * compex + 0.5) / 100
 					If FALTAS1 = 0 Or FALTAS1 = 3 Or FALTAS1 = 2 Then GoTo calcpres
-					If dolar > topedolar Then dolar = topeinf
+					If dolar > topedolar Then dolar = topedolar
 					GoTo calcpres
 dolarquin:
 					If diassem = 10 Then
