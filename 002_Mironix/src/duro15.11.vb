@@ -219,6 +219,7 @@ Partial Friend Class duro15
             FileOpen(1, CurDir() & "\RECORD5.TXT", OpenMode.Output)
             PrintLine(1, 11)
             FileClose(1)
+            Exit Sub
         End If
         
         If KeyCode = System.Windows.Forms.Keys.Down Then
@@ -229,6 +230,7 @@ Partial Friend Class duro15
             FileOpen(1, CurDir() & "\RECORD5.TXT", OpenMode.Output)
             PrintLine(1, 13)
             FileClose(1)
+            Exit Sub
         End If
         
         If KeyCode = System.Windows.Forms.Keys.PageUp Then
@@ -240,7 +242,7 @@ Partial Friend Class duro15
         If KeyCode = System.Windows.Forms.Keys.F1 Then
             Dim texto As String
             Dim r1 As Double
-            Dim r2 As Double = Label50.Text
+            Dim r2 As Double
             r2 = Val(Label50.Text)
             ' The value is rounded to cents before doubling. Str adds a leading space for
             ' non-negative values, so 25.504 becomes 25.5 and then " 51". NUMEROS1 formatting is
