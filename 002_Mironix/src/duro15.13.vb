@@ -229,11 +229,11 @@ findespe:
                 Salario = Lug1
             End If
             If Dias >= 1 And Dias <= 7 Then
-                AyuEsc = Int(Salario * (7 / Dias) * TotXHoras * 10 + 0.5) / 100
+                AyuEsc = Int(Salario * (7 / Dias) * TotXHoras * PreviAS + 0.5) / 100
             ElseIf Dias = 10 Then
-                AyuEsc = Int(Salario * (10 / Dias) * TotXHoras * 10 + 0.5) / 100
+                AyuEsc = Int(Salario * (10 / Dias) * TotXHoras * PreviAS + 0.5) / 100
             ElseIf (Dias = 13 Or Dias = 15) Then
-                AyuEsc = Int(Salario * (15 / Dias) * TotXHoras * 10 + 0.5) / 100
+                AyuEsc = Int(Salario * (15 / Dias) * TotXHoras * PreviAS + 0.5) / 100
             End If
 
             If Dias >= 1 And Dias <= 7 Then
@@ -317,20 +317,20 @@ DescAlim2:
             ' from the employee record is prorated: 700 / Dias 7 * T 7 gives 700.00.
             If feDespensa = 1 Then
 
-            ElseIf PreAS > 0 Then
+            ElseIf PreAS > 0 And Dias > 0 Then
                 Text8.Text = Int(PreAS / Dias * TotXHoras * 100 + 0.5) / 100
             End If
             If DeduccEmp = 1 Then
 
-            ElseIf PrePU > 0 Then
+            ElseIf PrePU > 0 And Dias > 0 Then
                 Text11.Text = Int(PrePU / Dias * TotXHoras * 100 + 0.5) / 100
             End If
             If MAxDespensa = 1 Then
 
             Else
 
-                If AyuTr1 > 0 Then Text12.Text = Int(AyuTr1 / Dias * TotXHoras * 100 + 0.5) / 100
-                If Despe1 > 0 Then Text26.Text = Int(Despe1 / Dias * TotXHoras * 100 + 0.5) / 100
+                If AyuTr1 > 0 And Dias > 0 Then Text12.Text = Int(AyuTr1 / Dias * TotXHoras * 100 + 0.5) / 100
+                If Despe1 > 0 And Dias > 0 Then Text26.Text = Int(Despe1 / Dias * TotXHoras * 100 + 0.5) / 100
             End If
             Text6.Focus()
             Text6.SelectionStart = 0
