@@ -110,8 +110,8 @@ salir:
 	End Sub
 	
 	''' <summary>
-	''' The MCIA.TXT and FEDIA files are read on every key release before the key is checked, so
-	''' arrows and Page Up/Down here fail too if either file is missing.
+	''' The MCIA.TXT and FEDIA files are read only when F1 is released, so arrows and Page Up/Down
+	''' here do not need them.
 	''' </summary>
 	Private Sub Text26_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text26.KeyUp
 		Dim KeyCode As Short = eventArgs.KeyCode
@@ -120,6 +120,7 @@ salir:
 		
 		Dim miles_1 As String
 		Dim FECHA As String
+		If KeyCode = System.Windows.Forms.Keys.F1 Then
 		FileOpen(1, CurDir & "\MCIA.TXT", OpenMode.Input)
 		Input(1, miles_1)
 		FileClose(1)
@@ -128,6 +129,7 @@ salir:
 		FileOpen(1, La400.Text & "FEDIA" & miles_1 & ".TXT", OpenMode.Input)
 		Input(1, FECHA)
 		FileClose(1)
+		End If
 		If KeyCode = System.Windows.Forms.Keys.Up Then
 			Text17.Focus()
 			Text17.SelectionStart = 0
