@@ -332,9 +332,8 @@ Partial Friend Class duro15
 					Case System.Windows.Forms.Keys.F1 ' Presiono la techa F1
 						Dim pp30 As String
 						Dim pp45 As Double
-						' CDbl throws on text it cannot parse in the current culture, so the label
-						' must hold a number before Val runs.
-						Dim valor As Double = CDbl(Label50.Text)
+						' The label's value is read by Val below.
+						Dim valor As Double
 						' Val reads only leading numeric characters and always treats '.' as the
 						' decimal point. Text it cannot read gives 0.
 						valor = Val(Label50.Text)
