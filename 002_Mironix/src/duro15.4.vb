@@ -156,7 +156,7 @@ Partial Friend Class duro15
         TP1 = Mid(campo1, 500, 1)
         If Mid(campo1, 1, 4) <> Text1.Text Then GoTo 4
         clave1 = Val(Mid(campo1, 6, 6))
-        clave2 = Val(Mid(campo1, 10, 4))
+        clave2 = Val(Mid(campo1, 12, 6))
         CLV1 = Str(clave1)
         CLV2 = Str(clave2)
         ' Str puts a sign space before a non-negative number. It is dropped and the text is
@@ -285,7 +285,7 @@ Partial Friend Class duro15
         ANIO1 = Val(Mid(campo2, 380, 2))
         ' DateString is month-day-year, and FECHA1 becomes day, month, four-digit year.
         FECHA1 = Mid(DateString, 4, 2) + Mid(DateString, 1, 2) + Strings.Right(DateString, 4)
-        FECHA2 = Str(Val(Mid(campo1, 73, 6)))
+        FECHA2 = Str(Val(Mid(campo2, 73, 6)))
         FECHA2 = Strings.Right("000000" + Strings.Right(FECHA2, Len(FECHA2) - 1), 6)
         ' Two-digit years up to 25 are read as 20xx and later ones as 19xx.
         If Strings.Right(FECHA2, 2) <= "25" Then ELE1 = "20" Else ELE1 = "19"
@@ -489,7 +489,7 @@ Partial Friend Class duro15
                 TSIS = TSIS * (DT71 + LDP1)
             End If
             If p5 = 1 Then
-                If BASEC = "G" And Str(Int(ISPM17 + 0.5)) <= Str(Int(USMIN * 365 / 12 + 0.5)) Then TFRACC = 0
+                If BASEC = "G" And Int(ISPM17 + 0.5) <= Int(USMIN * 365 / 12 + 0.5) Then TFRACC = 0
             End If
             ' Position 260 of the master record selects the tax handling: "3" or "5" drop
             ' TDN1, "4" and "2" clamp negative tax to zero, and "1" clears tax and DP5.
@@ -577,7 +577,7 @@ Partial Friend Class duro15
             DIFINF = Int(DIFINF * (seg21 / 100))
         End If
         If DT71 = 0 And F2 > 1 And TIPON = "Q" Then
-            DIFINF = Int(PMISPT2 * 15 / tcal * LDP1) - Int(USMIN1 * 10 / tcal * LDP1 * 3)
+            DIFINF = Int(PMISPT2 * 15 / tcal * LDP1) - Int(USMIN1 * 15 / tcal * LDP1 * 3)
             DIFINF = Int(DIFINF * (seg21 / 100))
         End If
 14:
