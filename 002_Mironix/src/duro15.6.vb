@@ -55,6 +55,7 @@ Partial Friend Class duro15
         Dim strSiglo1, strSiglo2, strSiglo3, strExentos, strStatus, strNombre As String
         Dim objFaltas1, objTopeHE, objCantHE As Object
 
+        Try
         ' RECORD1.TXT holding "0" stops before Command1 runs or any data file is opened.
         FileOpen(1, CurDir() & "\" & "RECORD1.TXT", OpenMode.Input)
         Input(1, strRecord)
@@ -515,7 +516,7 @@ Inicio:
             Else
                 GoTo 8
             End If
-            If strTipoSalario = "G" And Str(Int(dblBaseGravable + 0.5)) <= Str(Int(dblMin1 * dblDiasAnio / dblMeses + 0.5)) Then dblIsr = 0
+            If strTipoSalario = "G" And Int(dblBaseGravable + 0.5) <= Int(dblMin1 * dblDiasAnio / dblMeses + 0.5) Then dblIsr = 0
 8:
             ' Master status 3 or 5 gets no subsidy.
             If Mid(strRegMst, 260, 1) = "3" Or Mid(strRegMst, 260, 1) = "5" Then dblSubsidio = 0
@@ -937,7 +938,7 @@ Inicio:
             If objFaltas1 = 0 Then dblBasePension = dblTotalPercep - (dblInfonavit + dblIsrNeg)
             If objFaltas1 = 3 Then dblBasePension = dblTotalPercep - dblIsrNeg
 20:
-            If objFaltas1 = 0 Or objFaltas1 = 3 Then dblPension2 = Int(dblBasePension * (dblPension2Calc / 10000) + 0.5)
+            If objFaltas1 = 0 Or objFaltas1 = 3 Then dblPension2 = Int(dblBasePension * (dblPorcPen2Base * 100 / 10000) + 0.5)
             dblPension2Calc = dblPension2
             ' A zero second percentage uses dblPensionFija, the same fixed amount as for the
             ' first.
@@ -2267,6 +2268,9 @@ Inicio:
 77:
             GoTo 2
         End If
+        Finally
+            FileClose(1, 2, 3, 4, 6, 9)
+        End Try
 78:
         FileClose()
         ' Every exit closes all files and reloads the form through duro15_LOAD1.
