@@ -169,9 +169,8 @@ comoaguinaldo:
         siguiente = LOF(2) / 600 + 1
         FileOpen(1, La400.Text & "MOVNOM" & cia & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
         FileOpen(3, La400.Text & "MSTDEP" & cia & ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 150)
-        ' claveBuscada is the raw text here, not padded. It only equals a stored four-character
-        ' key when Text1 already holds four characters.
-        claveBuscada = Text1.Text
+        ' claveBuscada is padded to four characters here, like the stored keys.
+        claveBuscada = Strings.Left(Text1.Text & Space(4), 4)
         If sinRegistro = 1 Then
             sinRegistro = 0
             MsgBox("No hay Empleado seleccionado.")
@@ -441,10 +440,10 @@ comas:
         sDatoBox2 = Strings.Right(sDatoBox2, Len(sDatoBox2) - 1)
         sDatoBox2 = Strings.Right("  " & sDatoBox2, 2)
         sDato3 = Str(dato3)
-        sDato3 = Strings.Right(sDato3, Len(sDato3) - 1)
+        sDato3 = LTrim(sDato3)
         sDato3 = Strings.Right("        " & sDato3, 8)
         sDato4 = Str(dato4)
-        sDato4 = Strings.Right(sDato4, Len(sDato4) - 1)
+        sDato4 = LTrim(sDato4)
         sDato4 = Strings.Right("        " & sDato4, 8)
         sCampo473 = Str(campo473)
         sCampo473 = Strings.Right(sCampo473, Len(sCampo473) - 1)
@@ -658,9 +657,16 @@ otro1234:
             MsgBox("El Empleado ya existe.")
             GoTo abaco
         End If
-        ' Appends after the last record. The binary search in MOVTOS relies on key order, which is
-        ' kept only if keys are added in ascending order.
-        FilePut(2, registro, LOF(2) / 600 + 1, True)
+        ' Inserts in key order, moving records with higher keys up one place, so the binary search
+        ' in MOVTOS keeps working.
+        posicion = LOF(2) / 600
+        Do While posicion >= 1
+            FileGet(2, registro2, posicion, True)
+            If Mid(registro2, 1, 4) <= clave Then Exit Do
+            FilePut(2, registro2, posicion + 1, True)
+            posicion = posicion - 1
+        Loop
+        FilePut(2, registro, posicion + 1, True)
         ' Text40, Text41, Text47, Text50 to Text55 and TextBox2 keep their values for the next
         ' entry.
         Text1.Text = ""
