@@ -347,7 +347,8 @@ buscaMaestro:
         ' matches, the receipt is built without refreshing the name, RFC or IMSS fields.
         If regMaestroNum > (LOF(2) / 600) Then
             releerMaestro = 0
-            GoTo calculaRecibo
+            modo = 2
+            GoTo leeDepto
         End If
         FileGet(2, regMaestro, regMaestroNum, True)
         ' Any "$" in the stored name is printed as a space.
@@ -369,8 +370,8 @@ buscaMaestro:
         ' With triple hours present, double-hour pay is hours × (daily wage / workday) × 2, and
         ' triples are whatever is left of totalExtras. Example: daily 400, workday 8, 3 double
         ' hours gives 3 × 50 × 2 = 300. With totalExtras 500, that leaves 200 for triples. Without
-        ' triple hours, all of totalExtras counts as double.
-        If Val(horasTriples) > 0 Then
+        ' triple hours or a workday, all of totalExtras counts as double.
+        If Val(horasTriples) > 0 And jornada > 0 Then
             valor = Val(horasDobles) * (Val(salarioDia) / jornada) * 2
             contador = 11
             NUMEROS(textoNum, valor, contador)
@@ -478,15 +479,15 @@ armaConceptos:
             numPercep = numPercep + 1
         End If
         If Val(isrFavorAnual) > 0 Then
-            lineasPercep(numPercep) = "ISR A FAVOR ANUAL   " + isrFavorAnual
+            lineasPercep(numPercep) = "ISR A FAVOR ANUAL  " + isrFavorAnual
             numPercep = numPercep + 1
         End If
         If Val(isrAjusteSubsidio) > 0 Then
-            lineasPercep(numPercep) = "ISR AJUSTADO SUBSID " + isrAjusteSubsidio
+            lineasPercep(numPercep) = "ISR AJUSTADO SUBSID" + isrAjusteSubsidio
             numPercep = numPercep + 1
         End If
         If Val(subsidioError) > 0 Then
-            lineasPercep(numPercep) = "SUBSIDI PAG. ERROR  " + subsidioError
+            lineasPercep(numPercep) = "SUBSIDI PAG. ERROR " + subsidioError
             numPercep = numPercep + 1
         End If
         If Val(ptu) > 0 Then
@@ -572,15 +573,15 @@ armaConceptos:
             numDeduc = numDeduc + 1
         End If
         If Val(isrPagarAnual) > 0 Then
-            lineasDeduc(numDeduc) = "ISR A PAGAR ANUAL   " + isrPagarAnual
+            lineasDeduc(numDeduc) = "ISR A PAGAR ANUAL  " + isrPagarAnual
             numDeduc = numDeduc + 1
         End If
         If Val(ajusteSubsidio) > 0 Then
-            lineasDeduc(numDeduc) = "AJUSTE AL SUBSIDIO  " + ajusteSubsidio
+            lineasDeduc(numDeduc) = "AJUSTE AL SUBSIDIO " + ajusteSubsidio
             numDeduc = numDeduc + 1
         End If
         If Val(ajusteSubPagado) > 0 Then
-            lineasDeduc(numDeduc) = "AJUSTE EN SUB.PAGAD " + ajusteSubPagado
+            lineasDeduc(numDeduc) = "AJUSTE EN SUB.PAGAD" + ajusteSubPagado
             numDeduc = numDeduc + 1
         End If
         If Val(infonavit) > 0 Then
@@ -762,16 +763,33 @@ verificaDepto:
         End If
         GoTo cierra
 finPagina:
-        ' More pages are requested only while records remain after the current one. Reaching end
+        ' More pages are requested only while a record the filter accepts remains after the current one. Reaching end
         ' of file goes through verificaDepto instead, where HasMorePages is left unset.
         If RC < (LOF(1) / 600) Then
-            e.HasMorePages = True
+            e.HasMorePages = HayOtroMovimiento(RC, depto, periodo, claveFiltro)
         Else
             e.HasMorePages = False
         End If
 cierra:
         FileClose()
         ProgressBar1.Visible = False
+        fuenteTexto.Dispose()
+        fuenteTitulo.Dispose()
     End Sub
+
+    Private Function HayOtroMovimiento(ByVal desde As Double, ByVal depto As String, ByVal periodo As String, ByVal claveFiltro As String) As Boolean
+        Dim regSig As String
+        Dim num As Double
+        For num = desde + 1 To LOF(1) / 600
+            regSig = New String(" ", 600)
+            FileGet(1, regSig, num, True)
+            If depto = "" Or depto = "00" Then
+                If claveFiltro = "" Or Microsoft.VisualBasic.Left(regSig, 4) = claveFiltro Then Return True
+            Else
+                If Mid(regSig, 191, 2) = depto And Mid(regSig, 489, 2) = periodo Then Return True
+            End If
+        Next
+        Return False
+    End Function
 
 End Class
