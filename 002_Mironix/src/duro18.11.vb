@@ -515,16 +515,16 @@ Ciclo13:
 		minutos = Val(Mid(variablev, 159, 2))
 		hhhddd = horas + (minutos / 60)
 		
-		' Hours per day are capped at 8. If both time fields are blank, hhhddd is zero and the
-		' Double division yields Infinity or NaN instead of raising.
+		' Hours per day are capped at 8. If both time fields are blank, hhhddd is zero and there
+		' is no hourly rate.
 		If hhhddd > 8 Then
 			hhhddd = 8
 		End If
 		
 		' Double overtime is hours times hourly rate times 2, where the hourly rate is Inf90
 		' divided by hhhddd. Example: subsidrenf 9, Inf90 400, hhhddd 8 gives 9 * 50 * 2 = 900.
-		' Without conse, all of ISRA counts as double.
-		If Val(conse) > 0 Then
+		' Without conse or hours, all of ISRA counts as double.
+		If Val(conse) > 0 And hhhddd > 0 Then
 			iii = Val(subsidrenf) * (Val(Inf90) / hhhddd) * 2
 			factor = 11
 			NUMEROS(fff, iii, factor)
@@ -632,17 +632,17 @@ Ciclo16:
 		End If
 		
 		If Val(letra6) > 0 Then
-			TES8(factor2) = "ISR A FAVOR ANUAL   " & letra6
+			TES8(factor2) = "ISR A FAVOR ANUAL  " & letra6
 			factor2 = factor2 + 1
 		End If
 		
 		If Val(sup39) > 0 Then
-			TES8(factor2) = "ISR AJUSTADO SUBSID " & sup39
+			TES8(factor2) = "ISR AJUSTADO SUBSID" & sup39
 			factor2 = factor2 + 1
 		End If
 		
 		If Val(letra7) > 0 Then
-			TES8(factor2) = "SUBSIDI PAG. ERROR  " & letra7
+			TES8(factor2) = "SUBSIDI PAG. ERROR " & letra7
 			factor2 = factor2 + 1
 		End If
 		
@@ -749,17 +749,17 @@ Ciclo23:
 		End If
 		
 		If Val(isrpagar) > 0 Then
-			TES9(factor3) = "ISR A PAGAR ANUAL   " & isrpagar
+			TES9(factor3) = "ISR A PAGAR ANUAL  " & isrpagar
 			factor3 = factor3 + 1
 		End If
 		
 		If Val(fesp) > 0 Then
-			TES9(factor3) = "AJUSTE AL SUBSIDIO  " & fesp
+			TES9(factor3) = "AJUSTE AL SUBSIDIO " & fesp
 			factor3 = factor3 + 1
 		End If
 		
 		If Val(Val7) > 0 Then
-			TES9(factor3) = "AJUSTE EN SUB.PAGAD " & Val7
+			TES9(factor3) = "AJUSTE EN SUB.PAGAD" & Val7
 			factor3 = factor3 + 1
 		End If
 		
@@ -941,10 +941,10 @@ finio:
 		
 		GoTo fin
 finect: 
-		' RC1 is still the record just printed, so another page is requested only when records
-		' remain after it.
+		' RC1 is still the record just printed, so another page is requested only when a record
+		' after it passes the filter.
 		If RC1 < (LOF(1) / 600) Then
-			e.HasMorePages = True
+			e.HasMorePages = HayOtroRecibo(RC1 + 1, dialc, diaantes, clave)
 		Else
 			e.HasMorePages = False
 		End If
@@ -953,6 +953,23 @@ fin:
 		FileClose()
 		
 		ProgressBar1.Visible = False
+		font5.Dispose()
+		font4.Dispose()
 		
 	End Sub
+	
+	Private Function HayOtroRecibo(ByVal desde As Double, ByVal dialc As String, ByVal diaantes As String, ByVal clave As String) As Boolean
+		Dim registro As String
+		Dim rr As Double
+		registro = New String(" "c, 600)
+		For rr = desde To (LOF(1) / 600)
+			FileGet(1, registro, rr, True)
+			If dialc = "" Or dialc = "00" Then
+				If clave = "" Or VB.Left(registro, 4) = clave Then Return True
+			ElseIf Mid(registro, 191, 2) = dialc And Mid(registro, 489, 2) = diaantes Then
+				Return True
+			End If
+		Next
+		Return False
+	End Function
 End Class
