@@ -49,6 +49,7 @@ Partial Public Class duro18
         Else
             If Mid(IM, t - 2, 1) = "." Then : IM = Microsoft.VisualBasic.Right(Space(t) + IM + "0", t) : Else : If Mid(IM, t - 1, 1) = "." Then : IM = Microsoft.VisualBasic.Right(Space(t) + IM + "00", t) : Else : IM = Microsoft.VisualBasic.Right(Space(t) + IM + ("." & "000"), t) : End If : End If
         End If
+        If RUT < 0 Then Mid(IM, 1, 1) = "-"
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
