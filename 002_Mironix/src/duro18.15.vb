@@ -103,8 +103,8 @@ Partial Public Class duro18
         FileOpen(1, La400.Text & "LINEAS4.TXT", OpenMode.Input)
         Input(1, D9) : Input(1, Y2) : Input(1, Y1) : Input(1, DH7)
         FileClose()
-        ' If logo<MCIA>.bmp cannot be loaded, logo.bmp is used instead. The handler stays active
-        ' for the rest of the procedure, so any later run-time error also branches to L. GDI+
+        ' If logo<MCIA>.bmp cannot be loaded, logo.bmp is used instead. The handler is turned off
+        ' once a logo is loaded, so later run-time errors are not sent to L. GDI+
         ' opens the file itself, so the folder's "\" separators are given as "/" (both work on Windows).
         On Error GoTo L
         Dim BROCHA As Object = Image.FromFile(Replace(La400.Text, "\", "/") & "logo" & MCIA & ".bmp") : GoTo LL
@@ -112,6 +112,7 @@ L:
 27471:  BROCHA = Image.FromFile(Replace(La400.Text, "\", "/") & "logo.bmp")
 LL:
 27472:
+        On Error GoTo 0
         Dim XA As Single
         Dim XA3 As Double, XA4 As Double, XA1 As Double, XA2 As Double, XA5 As Double, BG14 As Double, BG13 As Double, BG12 As Double, BG11 As Double, BG10 As Double, BG9 As Double, BG8 As Double, BG7 As Double, BG6 As Double, BG5 As Double, B17 As Double, Dia1 As Double, Mes1 As Double, Anio1 As Double, EM As Double
         Dim VACS As String
@@ -563,9 +564,9 @@ LL:
 1990:   If Val(C38) > 0 Then B26PER(NPER) = C93 & C38 : NPER += 1
 2000:   If Val(C18) > 0 Then B26PER(NPER) = C94 & C18 : NPER += 1
 2005:   If Val(C17) > 0 Then B26PER(NPER) = C96 & C17 : NPER += 1
-        If Val(B12X) > 0 Then B26PER(NPER) = "ISR A FAVOR ANUAL   " & B12X : NPER += 1
-        If Val(B11X) > 0 Then B26PER(NPER) = "ISR AJUSTADO SUBSID " & B11X : NPER += 1
-        If Val(B10X) > 0 Then B26PER(NPER) = "SUBSIDI PAG. ERROR  " & B10X : NPER += 1
+        If Val(B12X) > 0 Then B26PER(NPER) = "ISR A FAVOR ANUAL  " & B12X : NPER += 1
+        If Val(B11X) > 0 Then B26PER(NPER) = "ISR AJUSTADO SUBSID" & B11X : NPER += 1
+        If Val(B10X) > 0 Then B26PER(NPER) = "SUBSIDI PAG. ERROR " & B10X : NPER += 1
 2010:   If Val(C16) > 0 Then B26PER(NPER) = "PTU                " & C16 : NPER += 1
 2020:   If Val(C36) > 0 Then B26PER(NPER) = "Aguinaldo          " & C36 : NPER += 1
         X2 = Val(C37) - Val(C4) : L5 = 11 : NUMEROS(Y0, X2, L5) : VACS = Y0
@@ -594,9 +595,9 @@ LL:
 2130:   If Val(Strings.Right(ISRS, 11)) > 0 Then B26DED(NDED) = "ISR                " & Strings.Right(ISRS, 11) : NDED += 1
 2150:   If Val(C7) + Val(C11) > 0 Then B26DED(NDED) = "IMSS               " & CE15 : NDED += 1
 2152:   If Val(C10) > 0 Then B26DED(NDED) = G86 & C10 : NDED += 1
-        If Val(B9X) > 0 Then B26DED(NDED) = "ISR A PAGAR ANUAL   " & B9X : NDED += 1
-        If Val(B8X) > 0 Then B26DED(NDED) = "AJUSTE AL SUBSIDIO  " & B8X : NDED += 1
-        If Val(B7X) > 0 Then B26DED(NDED) = "AJUSTE EN SUB.PAGAD " & B7X : NDED += 1
+        If Val(B9X) > 0 Then B26DED(NDED) = "ISR A PAGAR ANUAL  " & B9X : NDED += 1
+        If Val(B8X) > 0 Then B26DED(NDED) = "AJUSTE AL SUBSIDIO " & B8X : NDED += 1
+        If Val(B7X) > 0 Then B26DED(NDED) = "AJUSTE EN SUB.PAGAD" & B7X : NDED += 1
 2160:   If Val(INFO) > 0 Then B26DED(NDED) = "INFONAVIT          " & INFO : NDED += 1
 2170:   If Val(C30) > 0 Then B26DED(NDED) = "FONACOT 1          " & C30 : NDED += 1
 2180:   If Val(C48) > 0 Then B26DED(NDED) = G85 & C48 : NDED += 1
@@ -741,7 +742,6 @@ LL:
         PrintLine(7, A16)
         CONTROLL2 += 1 : GoTo 2431
 24301:  If Val(GA38) > 0 Then
-            YF0 += YA35 : e.Graphics.DrawString(Prefijo & "VALE ELECTRON." & GA38 & " Ahorro Patron " & C3 & " Ahorro Acumulado " & AhorroAcum, G0, Brushes.Black, XF1, YF0)
             YF0 += YA35 : e.Graphics.DrawString(Prefijo & "VALE ELECTRON." & GA38 & " Ahorro Patron " & C3 & " Ahorro Acumulado " & AhorroAcum, G0, Brushes.Black, XF1, YF0)
         Else
             YF0 += YA35 : e.Graphics.DrawString(Prefijo & "                          Ahorro Patron " & C3 & " Ahorro Acumulado " & AhorroAcum, G0, Brushes.Black, XF1, YF0)
