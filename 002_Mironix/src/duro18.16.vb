@@ -95,7 +95,6 @@ Partial Public Class duro18
 
         FileOpen(1, La400.Text + "LINEAS.TXT", OpenMode.Input)
         Input(1, lineas1)
-        imsso = "0"
         Input(1, lineas2)
         Input(1, lineas3)
         Input(1, lineas4)
