@@ -140,6 +140,7 @@ Partial Public Class duro18
         prtDoc9.Print()
 2:
 1:
+        PP4.Dispose()
         FileClose(7)
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
         PrintLine(1, 8)
