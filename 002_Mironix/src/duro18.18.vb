@@ -557,6 +557,11 @@ a13:
         ' the header block is skipped and the body prints anyway.
         If V > LOF(2) / 600 Then
             C13 = 0
+            TOTALX = Val(D1)
+            PPP = 11
+            NUMEROS(U17, TOTALX, PPP)
+            GG16 = U17
+            GG17 = ""
             GoTo a14
         End If
         FileGet(2, MYSTRM, V, True)
@@ -1073,7 +1078,7 @@ a29:
         End If
 
         TOTAL12 = 0
-        TEMP1 = Strings.Left(MYSTRM, 4)
+        TEMP1 = Strings.Left(MYSTR1, 4)
         VARIABLE14 = 4
         GoTo a42
 
@@ -1112,7 +1117,7 @@ a33:
         End If
 
         TOTAL11 = 0
-        TEMP1 = Strings.Left(MYSTRM, 4)
+        TEMP1 = Strings.Left(MYSTR1, 4)
         VARIABLE14 = 2
         GoTo a42
 
@@ -1131,7 +1136,7 @@ a35:
         End If
 
         TOTAL12 = 0
-        TEMP1 = Strings.Left(MYSTRM, 4)
+        TEMP1 = Strings.Left(MYSTR1, 4)
         VARIABLE14 = 3
         GoTo a42
 
@@ -1388,10 +1393,19 @@ a91:
         If VARIABLE14 = 4 Then GoTo a39
 
 a17:
-        ' RC1 is the last record printed, so more pages follow only while records remain after
-        ' it.
+        ' RC1 is the last record printed, so more pages follow only while a record after it
+        ' passes the record filter.
         If RC1 < LOF(1) / 600 Then
-            e.HasMorePages = True
+            e.HasMorePages = False
+            For FILX10 = RC1 + 1 To LOF(1) / 600
+                FileGet(1, MYSTR1, FILX10, True)
+                If SUC = "" Or SUC = "00" Then
+                    If SINO = "" OrElse Strings.Left(MYSTR1, 4) = SINO Then e.HasMorePages = True
+                ElseIf Mid(MYSTR1, 191, 2) = SUC And Mid(MYSTR1, 489, 2) = CUALQUIERO7 Then
+                    e.HasMorePages = True
+                End If
+                If e.HasMorePages Then Exit For
+            Next FILX10
         Else
             e.HasMorePages = False
         End If
@@ -1404,5 +1418,8 @@ a90:
         FileClose(5)
         FileClose(6)
         ProgressBar1.Visible = False
+        MYFONT.Dispose()
+        MYFONT1.Dispose()
+        MYFONTCIA.Dispose()
     End Sub
 End Class
