@@ -126,6 +126,7 @@ Partial Public Class duro18
             End With
         End If
         FileClose(7)
+        PrintPre.Dispose()
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 8)
         FileClose(1)
