@@ -151,7 +151,11 @@ Partial Public Class duro18
                 'resize the font
                 'using same ratio as
                 'for the control itself
-                c.Font = New Font(c.Font.Name, sngYRatio * .FontSize, c.Font.Style, c.Font.Unit)
+                Dim oldFont As Font = c.Font
+                c.Font = New Font(oldFont.Name, sngYRatio * .FontSize, oldFont.Style, oldFont.Unit)
+                If c.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then
+                    oldFont.Dispose()
+                End If
                 ' The font follows the vertical ratio only. For example, an 8 pt font on a form
                 ' going from 400 to 600 high becomes 12 pt.
                 On Error GoTo 0
