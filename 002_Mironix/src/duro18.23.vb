@@ -852,6 +852,7 @@ Partial Public Class duro18
         ' A millions group of exactly 001 takes the singular "MILLON".
         If numero(posu) = "1" And numero(posd) = "0" And numero(posc) = "0" Then millones = "MILLON "
 12500:
+        If numero(posu) = "0" Then y2 = ""
         If Strings.Right(decenas, 1) = "I" Then y2 = ""
 12510:
         LETRA3 = centenas & " " & decenas & y2 & unidades & " " & millones
@@ -935,15 +936,15 @@ Partial Public Class duro18
 12770:
         If digc = "1" Then centenas = "CIEN" & cien
 12780:
-        If digc = "2" Then centenas = "DOCIENTOS"
+        If digc = "2" Then centenas = "DOSCIENTOS"
 12790:
-        If digc = "3" Then centenas = "TRECIENTOS"
+        If digc = "3" Then centenas = "TRESCIENTOS"
 12800:
         If digc = "4" Then centenas = "CUATROCIENTOS"
 12810:
         If digc = "5" Then centenas = "QUINIENTOS"
 12820:
-        If digc = "6" Then centenas = "SEICIENTOS"
+        If digc = "6" Then centenas = "SEISCIENTOS"
 12830:
         If digc = "7" Then centenas = "SETECIENTOS"
 12840:
