@@ -338,10 +338,9 @@ LeeNumSerie:
 		FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 		Input(1, pa62)
 		FileClose(1)
-		' This handler stays active to the end of the routine. Besides the lock test below, any
-		' later runtime error (a missing file, a failed stamping call, a bad index) also ends at
-		' the "Otro usuario" message. It then leaves without hiding the progress bar or deleting
-		' the duro181 marker.
+		' This handler covers the lock test below and the marker check. Once the duro181 marker
+		' is written, later runtime errors (a missing file, a failed stamping call, a bad index)
+		' go to 11113, which closes the files, deletes the marker and reports the error.
 		On Error GoTo 11111
 		errorred = New String(" "c, 5)
 		errorred = "Error"
@@ -362,7 +361,16 @@ LeeNumSerie:
 		FileClose()
 		GoTo 1
 11111:
+		FileClose()
 		MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
+		GoTo 11112
+11113:
+		FileClose()
+		MsgBox(Err.Description)
+		If Dir(La400.Text & "duro181" & pa62 & ".txt", FileAttribute.Normal) <> "" Then
+			Kill(La400.Text & "duro181" & pa62 & ".txt")
+		End If
+		ProgressBar1.Visible = False
 		GoTo 11112
 1:
 		' The duro181 marker exists while a run is in progress. This waits, with no pause or
@@ -373,6 +381,7 @@ LeeNumSerie:
 		FileOpen(1, La400.Text & "duro181" & pa62 & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
+		On Error GoTo 11113
 
 		FileOpen(1, La400.Text & "MIN1" & Strings.Right(carpe3, 2) & ".TXT", OpenMode.Input)
 		Input(1, minimo)
@@ -1124,11 +1133,17 @@ LeeNumSerie:
 		' monthly estimate is within topeMensual × 365.25 ÷ 12, unless the record has no days, no
 		' monthly salary and only overtime. Example: daily 400.00, 8 hours → limit 90000; 60000
 		' paid → 30000 exempt.
-		exentoHorasMax = Int(9 * semanasTope * (2 * (vsbap / horasDiarias)))
-		horasDobNum = Val(horasDobles)
-		importeDobles = Int(horasDobNum * (2 * (vsbap / horasDiarias)) + 0.5)
-		horasTriNum = Val(horasTriples)
-		importeTriples = Int(horasTriNum * (3 * (vsbap / horasDiarias)) + 0.5)
+		If horasDiarias > 0 Then
+			exentoHorasMax = Int(9 * semanasTope * (2 * (vsbap / horasDiarias)))
+			horasDobNum = Val(horasDobles)
+			importeDobles = Int(horasDobNum * (2 * (vsbap / horasDiarias)) + 0.5)
+			horasTriNum = Val(horasTriples)
+			importeTriples = Int(horasTriNum * (3 * (vsbap / horasDiarias)) + 0.5)
+		Else
+			exentoHorasMax = 0
+			importeDobles = 0
+			importeTriples = 0
+		End If
 		importeHoras = importeDobles + importeTriples + Val(imss) * 100
 		If importeHoras > exentoHorasMax Then
 		Else
@@ -1354,17 +1369,17 @@ LeeNumSerie:
 		nomina.setAttribute("Version", "1.2")
 		nomina.setAttribute("TipoNomina", Trim(var113))
 		nomina.setAttribute("FechaPago", Trim(Text2.Text))
-		' Years 00-25 become 20yy and 26-99 become 19yy. dd/mm/yy dates are written as yyyy-mm-dd.
+		' Pay period years are always read as 20yy, as at 25000. dd/mm/yy dates are written as yyyy-mm-dd.
 		If Not Strings.Right(fechaIniPago, 2) > "25" Then
 			AAA = "20"
 		Else
-			AAA = "19"
+			AAA = "20"
 		End If
 		nomina.setAttribute("FechaInicialPago", AAA & Strings.Right(fechaIniPago, 2) & "-" & Mid(fechaIniPago, 4, 2) & "-" & Strings.Left(fechaIniPago, 2))
 		If Not Strings.Right(fechaFinPago, 2) > "25" Then
 			AAA = "20"
 		Else
-			AAA = "19"
+			AAA = "20"
 		End If
 		nomina.setAttribute("FechaFinalPago", AAA & Strings.Right(fechaFinPago, 2) & "-" & Mid(fechaFinPago, 4, 2) & "-" & Strings.Left(fechaFinPago, 2))
 		' Days paid between 0 and 1 are raised to 1.000.
@@ -1796,7 +1811,7 @@ CortaBanco:
 				reto11.setAttribute("Concepto", Trim(grab1))
 				reto11.setAttribute("ImporteGravado", "0")
 				reto11.setAttribute("ImporteExento", Trim(CStr(Val(subsid))))
-				cadPer004 = "|049|004|" & grab1 & "|0|" & Trim(CStr(Val(subsid)))
+				cadPer004 = "|049|004|" & Trim(grab1) & "|0|" & Trim(CStr(Val(subsid)))
 				GoTo 1990
 1972:
 				reto11 = docCfdi.createElement("nomina12:Percepcion")
@@ -2612,6 +2627,9 @@ CortaBanco:
 		cadPrimaVac = ""
 		cadPrimaDom = ""
 		cadIndem90 = ""
+		cadIndem20 = ""
+		cadPrimaAntig = ""
+		cadSepExtra = ""
 		cadSepVacia = ""
 		cadSeparacion = ""
 		cadDeducTot = ""
@@ -2710,7 +2728,7 @@ LeeSello:
 		docCfdi.save(CurDir() & "\cfdi.xml")
 		rsXml = My.Computer.FileSystem.ReadAllText(CurDir() & "\cfdi.xml", System.Text.Encoding.UTF8)
 		' proveedor must be 1 to 4, otherwise timbradoRespuesta stays empty and the indexing below
-		' raises into 11111. As used below, the slots are: 1 status, 2 message, 3 XML, 4 error
+		' raises into 11113. As used below, the slots are: 1 status, 2 message, 3 XML, 4 error
 		' flag, 5 detail, 6 text for Label22.
 		If proveedor = "2" Then
 			timbradoRespuesta = timfink1(Trim(certificado), Trim(llave), CStr(rsXml), True)
