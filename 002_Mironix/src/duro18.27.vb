@@ -177,6 +177,7 @@ LBL77:
             L = 1
         End If
         N = 1
+        W = 1
         If M = 0 Or L = 1 Then
             GoTo LBL5
         End If
@@ -193,9 +194,9 @@ LBL7:
         e1 = e1 + 1
         GoTo LBL1
 LBL5:
-        ' W is never reset between movements, so the master scan resumes where the last match
-        ' stopped. A movement whose key lies before that position is not found, and the
-        ' end-of-file branch goes on with the last master record read.
+        ' W is reset to 1 for each movement, so the master scan starts from the first record.
+        ' A movement whose key is not found reaches the
+        ' end-of-file branch, which goes on with the last master record read.
         If W > (LOF(2) / 600) Then
             L = 0
             GoTo LBL2a
@@ -310,6 +311,8 @@ LBL8:
             If TipoXX = bcert Then
                 ' Both the lowercase and the capitalized attribute names are tried. When both are
                 ' present, the capitalized one wins.
+                Soloneto = ""
+                nombre = ""
                 rss = xmlDoc.selectSingleNode("cfdi:Comprobante/@total")
                 If rss Is Nothing Then
                 Else
