@@ -722,10 +722,10 @@ DatosNomina:
         HTR = HHH + (MMM / 60)
         ' The divisor uses at most 8 hours.
         If HTR > 8 Then HTR = 8
-        ' When TX7 > 0, double hours = TX6 × (TD10 / HTR) × 2 and triple hours take the rest
+        ' When TX7 > 0 and HTR > 0, double hours = TX6 × (TD10 / HTR) × 2 and triple hours take the rest
         ' of NO17. Otherwise all of NO17 is shown as double. Example: TX6 = 4, TD10 = 400 and
         ' HTR = 8 give 400, so NO17 = 700 leaves 300 triple.
-        If Val(TX7) > 0 Then
+        If Val(TX7) > 0 And HTR > 0 Then
             UNI = Val(TX6) * (Val(TD10) / HTR) * 2
             NumeAb = 11
             NUMEROS(Out, UNI, NumeAb)
@@ -1507,6 +1507,9 @@ CierraArchivos:
         FileClose(4)
         FileClose(5)
         FileClose(6)
+        FntNomSm.Dispose()
+        FntNomSmJ.Dispose()
+        FntLeys.Dispose()
         ProgressBar1.Visible = False
     End Sub
 
