@@ -202,6 +202,7 @@ Partial Public Class duro18
 		Dim RegPercep As String
 		Dim RegDeduc As String
 		Dim Despensa As String
+		Dim RegSig As Double
 
 		With List1
 			Indice = .SelectedIndex
@@ -572,9 +573,9 @@ BuscarMaestro:
 		Jornada = HorasJor + MinJor / 60
 		If Jornada > 8 Then Jornada = 8
 		' Double-time pay is hours × hourly rate × 2. For example, 3 hours at a daily wage of
-		' 400.00 over an 8-hour day is 3 × 50 × 2 = 300.00. Without triple hours, all of TotExtras
-		' counts as double time.
-		If Val(HorasTriples) > 0 Then
+		' 400.00 over an 8-hour day is 3 × 50 × 2 = 300.00. Without triple hours or a working day,
+		' all of TotExtras counts as double time.
+		If Val(HorasTriples) > 0 And Jornada > 0 Then
 			Valor = Val(HorasDobles) * (Val(SalDiario) / Jornada) * 2
 			Num = 11
 			NUMEROS(Resultado, Valor, Num)
@@ -690,15 +691,15 @@ ImprimirRecibo:
 			NumPerc += 1
 		End If
 		If Val(IsrFavor) > 0 Then
-			Percepciones(NumPerc) = "ISR A FAVOR ANUAL   " & IsrFavor
+			Percepciones(NumPerc) = "ISR A FAVOR ANUAL  " & IsrFavor
 			NumPerc += 1
 		End If
 		If Val(IsrAjustado) > 0 Then
-			Percepciones(NumPerc) = "ISR AJUSTADO SUBSID " & IsrAjustado
+			Percepciones(NumPerc) = "ISR AJUSTADO SUBSID" & IsrAjustado
 			NumPerc += 1
 		End If
 		If Val(SubsError) > 0 Then
-			Percepciones(NumPerc) = "SUBSIDI PAG. ERROR  " & SubsError
+			Percepciones(NumPerc) = "SUBSIDI PAG. ERROR " & SubsError
 			NumPerc += 1
 		End If
 		If Val(Ptu) > 0 Then
@@ -780,15 +781,15 @@ ImprimirRecibo:
 			NumDed += 1
 		End If
 		If Val(IsrPagar) > 0 Then
-			Deducciones(NumDed) = "ISR A PAGAR ANUAL   " & IsrPagar
+			Deducciones(NumDed) = "ISR A PAGAR ANUAL  " & IsrPagar
 			NumDed += 1
 		End If
 		If Val(AjusteSubs) > 0 Then
-			Deducciones(NumDed) = "AJUSTE AL SUBSIDIO  " & AjusteSubs
+			Deducciones(NumDed) = "AJUSTE AL SUBSIDIO " & AjusteSubs
 			NumDed += 1
 		End If
 		If Val(AjusteSubsPag) > 0 Then
-			Deducciones(NumDed) = "AJUSTE EN SUB.PAGAD " & AjusteSubsPag
+			Deducciones(NumDed) = "AJUSTE EN SUB.PAGAD" & AjusteSubsPag
 			NumDed += 1
 		End If
 		If Val(Infonavit) > 0 Then
@@ -920,7 +921,7 @@ Totales:
 			PosY += AltoLinea
 			e.Graphics.DrawString(Margen & Space(62) & "                  ===========", Fuente, System.Drawing.Brushes.Black, PosX, PosY)
 			PosY += AltoLinea
-			e.Graphics.DrawString(Margen & "Recibi de " & DatosCia & ", como  pago de  Sueldos y Salarios,", Fuente, System.Drawing.Brushes.Black, PosX, PosY)
+			e.Graphics.DrawString(Margen & "Recibi de " & Trim(NombreCia) & ", como  pago de  Sueldos y Salarios,", Fuente, System.Drawing.Brushes.Black, PosX, PosY)
 			PosY += AltoLinea
 			e.Graphics.DrawString(Margen & "Gratificaciones, Aguinaldos, correspondientes al periodo que se señala. No teniendo ninguna", Fuente, System.Drawing.Brushes.Black, PosX, PosY)
 			PosY += AltoLinea
@@ -963,16 +964,23 @@ FinRecibos:
 		GoTo Salir
 
 FinPagina:
-		' More pages are requested while unread movement records remain. The next call resumes at
-		' RC + 1.
-		If RC < LOF(1) / 600 Then
-			e.HasMorePages = True
-		Else
-			e.HasMorePages = False
-		End If
+		' More pages are requested while an unread movement record passes the same filter. The
+		' next call resumes at RC + 1.
+		e.HasMorePages = False
+		For RegSig = RC + 1 To LOF(1) / 600
+			FileGet(1, RegMov, RegSig, True)
+			If Departamento = "" Or Departamento = "00" Then
+				If CodigoEmp = "" Or VB.Left(RegMov, 4) = CodigoEmp Then e.HasMorePages = True
+			ElseIf Mid(RegMov, 191, 2) = Departamento And Mid(RegMov, 489, 2) = Seccion Then
+				e.HasMorePages = True
+			End If
+			If e.HasMorePages Then Exit For
+		Next RegSig
 
 Salir:
 		FileClose()
+		Fuente.Dispose()
+		FuenteTitulo.Dispose()
 		ProgressBar1.Visible = False
 	End Sub
 
