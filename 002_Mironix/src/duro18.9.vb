@@ -597,15 +597,15 @@ IND:
             con1 = con1 + 1
         End If
         If Val(An5) > 0 Then
-            rec1T(con1) = "ISR A FAVOR ANUAL   " & An5
+            rec1T(con1) = "ISR A FAVOR ANUAL  " & An5
             con1 = con1 + 1
         End If
         If Val(An4) > 0 Then
-            rec1T(con1) = "ISR AJUSTADO SUBSID " & An4
+            rec1T(con1) = "ISR AJUSTADO SUBSID" & An4
             con1 = con1 + 1
         End If
         If Val(An3) > 0 Then
-            rec1T(con1) = "SUBSIDI PAG. ERROR  " & An3
+            rec1T(con1) = "SUBSIDI PAG. ERROR " & An3
             con1 = con1 + 1
         End If
         If Val(Che1) > 0 Then
@@ -691,15 +691,15 @@ BOB1:
             con2 = con2 + 1
         End If
         If Val(An31) > 0 Then
-            rec2T(con2) = "ISR A PAGAR ANUAL   " & An31
+            rec2T(con2) = "ISR A PAGAR ANUAL  " & An31
             con2 = con2 + 1
         End If
         If Val(An32) > 0 Then
-            rec2T(con2) = "AJUSTE AL SUBSIDIO  " & An32
+            rec2T(con2) = "AJUSTE AL SUBSIDIO " & An32
             con2 = con2 + 1
         End If
         If Val(An33) > 0 Then
-            rec2T(con2) = "AJUSTE EN SUB.PAGAD " & An33
+            rec2T(con2) = "AJUSTE EN SUB.PAGAD" & An33
             con2 = con2 + 1
         End If
         If Val(che10) > 0 Then
@@ -877,6 +877,7 @@ SIG1:
         duro18_LOAD1(Me, New System.EventArgs)
         GoTo KOP
 FINAL:
+        RC = RC - 1
         If RC < LOF(1) / 600 Then
             e.HasMorePages = True
         Else
@@ -886,6 +887,8 @@ FINAL:
 KOP:
         FileClose()
         ProgressBar1.Visible = False
+        pFu.Dispose()
+        pFuC.Dispose()
     End Sub
 
 #End Region
