@@ -431,7 +431,7 @@ TERCERA2:
                 ANTIG1 = Int(((VIA2 / AJUSTE) * NUMDIAS * 1000) + 0.5) / 1000
                 PRIMAANT2 = ANTIG1 * ANTIG
                 PRIMAANT2 = Int(PRIMAANT2 * 100 + 0.5) / 100
-                PRIMAANT1 = PRIMAANT
+                PRIMAANT1 = PRIMAANT2
             End If
             NUMERO = NUMDIAS
             BN = 8
@@ -759,7 +759,7 @@ YAESTA:
             HALLADO = 1
             GoTo INTS5
 PAGINA:
-            If RECORD = 0 Then GoTo IN12
+            If RECORD = 0 Then GoTo OTRA
             ' Breaks the page when the line count passes LINEASHOJA and records remain. R is
             ' not advanced here.
             If AUMENTO > LINEASHOJA And R < LOF(2) / 600 Then
@@ -790,6 +790,7 @@ CONTINUA41:
 FINES:
             ' Closes the connection under the same test that opened it.
             If ARCHI.FileExists(RUTASUA & "sua.mdb") Then CADENA.Close()
+            CADENA = Nothing
             NUMERO = TOT
             BN = 10
             Call NUMEROS(TE, NUMERO, BN)
@@ -1045,13 +1046,13 @@ CRUZA:
             GoTo CALCULA
 LOGO5:
             DIFERENCIA = NUMDIAS
-            FECHAESPECIAL = Strings.Left(FINANO, 4) & SIGLO2 & Strings.Right(FINANO, 2)
+            FECHAESPECIAL = DIALTAS
             LOX = 5
             GoTo CALCULA
 LOGO6:
             DIFDIAS2 = DIFERENCIA - NUMDIAS
             FECHASUMADAS += NUMFACT - DIFDIAS2
-            FALTAS += NUMFACT - DIFDIAS
+            FALTAS += NUMFACT - DIFDIAS2
 IN7:
             GoTo SIGUEMOV
 CALCULA:
@@ -1209,5 +1210,6 @@ ENCONTRE:
 SALE:
         FileClose()
         ProgressBar1.Visible = False
+        If CADENA IsNot Nothing AndAlso ARCHI.FileExists(RUTASUA & "sua.mdb") Then CADENA.Close()
     End Sub
 End Class
