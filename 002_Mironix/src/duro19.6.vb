@@ -87,6 +87,7 @@ Salir:
         End If
         IM = VB.Right(Space(T1) + IM & ".000", T1)
 Salir:
+        If RUT < 0 Then Mid$(IM, 1, 1) = "-"
     End Function
     ''' <summary>
     ''' J is the day count from 1 January to this month's end in a 365-day year, and N is the
