@@ -115,7 +115,7 @@ Partial Friend Class duro21
         '****************************************************************************************
         FileOpen(1, La400.Text & "MOVNOM" & Cuota & ".TXT", OpenMode.Random, , , 600)
         ' An empty movement file skips all processing.
-        If LOF(1) / 600 = 0 Then GoTo END1
+        If LOF(1) / 600 = 0 Then FileClose(1) : GoTo END1
         ProgressBar1.Minimum = 0
         ProgressBar1.Maximum = LOF(1) / 600
         ProgressBar1.Visible = True
@@ -169,7 +169,7 @@ O3:
         ' digits, for example 7 gives "07".
         Q = Strings.Right("00" & Strings.Right(Str(FTEEXTEMP), Len(Str(FTEEXTEMP)) - 1), 2)
         R1 = Strings.Right("00" & Strings.Right(Str(DIAEXTEMP), Len(Str(DIAEXTEMP)) - 1), 2)
-        D1 = Strings.Right("00" & Strings.Right(Str(N0 + N01), 2), 2)
+        D1 = Strings.Right("00" & Strings.Right(Str(N0 + N01), Len(Str(N0 + N01)) - 1), 2)
         ' The 6-character day code is compared with the one stored at column 486 of the master
         ' record.
         digit = Q & R1 & D1
