@@ -280,6 +280,7 @@ Partial Public Class duro22
         If BAND = 1 Then
             BAND = 0
             MsgBox("El Departamento no Existe.")
+            If NOMBREARCHIVO.FileExists(RUTASUA + "sua.mdb") Then CON.Close()
             GoTo fi
         End If
 105:
@@ -319,6 +320,7 @@ Partial Public Class duro22
         If YACAPT = 1 Then
             YACAPT = 0
             MsgBox("Esta Fecha de la Nomina ya se Capturo")
+            If NOMBREARCHIVO.FileExists(RUTASUA + "sua.mdb") Then CON.Close()
             FileClose()
             GoTo fi
         End If
@@ -912,7 +914,7 @@ Partial Public Class duro22
         GoTo 137
 134:
         DIASBASE = DIASTRAB
-        fechacola = Strings.Left(pot1, 4) + CENT + Strings.Right(pot1, 2)
+        fechacola = CANTI
         sdini = 5
         GoTo 137
 135:
