@@ -60,6 +60,7 @@ Partial Public Class duro23
 					REGISTROASCII = New String(" "c, 600)
 					
 					'Control de uf y periodos de afp
+					FileClose(1, 4, 6, 9)
 					FileOpen(1, CurDir & "\MCIA.TXT", OpenMode.Input)
 					Input(1, Periodo)
 					FileClose(1)
@@ -382,7 +383,7 @@ NUEVONOM:
 							betafin = betafin + deltasnonpre
 						End If
 						If prob > 0 Then
-							dbd2 = prob * 100 - uf * 15
+							dbd2 = prob * 100 - deltasnonpre
 						End If
 						If dbd2 <= 0 Then
 							dbd2 = 0
@@ -428,7 +429,7 @@ CALIMP:
 					End If
 					'calcula impuesto
 					ff = Int(Sueldos * 365 / 12 + 0.5) / 100
-					TOTHABERCI = dbeta / 100 + dbd2 / 100 + TFON_4 + anotra + REGVAC + proeti + grato
+					TOTHABERCI = dbeta / 100 + dbd2 / 100 + TFON_4 + anotra + REGVAC + grato
 					fimp = TOTHABERCI / 12
 					FI = ff + fimp
 					NUMERO = ff
