@@ -7,6 +7,7 @@ Partial Class duro23
         Input(1, l_mcia)
         FileClose(1)
         Dim l_Error As String, s As Double
+        Dim marca_propia As Boolean = False
         ' This handler stays active for the rest of the procedure, so any later runtime error
         ' also ends at the "other user" message and exits.
         On Error GoTo 11111
@@ -31,13 +32,16 @@ Partial Class duro23
         FileClose()
         GoTo 1
 11111:
+        FileClose()
+        If marca_propia Then Kill(La400.Text & "duro23" & l_mcia & ".txt")
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' This spins with no pause or timeout until the other session deletes its duro23
         ' marker.
-        While Dir(La400.Text & "duro23" & l_mcia & ".txt") <> ""
+        While Not CrearMarca(La400.Text & "duro23" & l_mcia & ".txt")
         End While
+        marca_propia = True
         ' This creates the marker that makes other sessions wait in the loop above; it is
         ' deleted at 7000.
         FileOpen(1, La400.Text & "duro23" & l_mcia & ".txt", OpenMode.Output)
@@ -674,6 +678,7 @@ Partial Class duro23
             ' stays within this maximum.
             ProgressBar1.Maximum = CInt((LOF(1) / 600) + (LOF(2) / 600))
             ProgressBar1.Visible = True
+            If Dir(La400.Text & "GRABA" & l_mcia & ".TXT") <> "" Then Kill(La400.Text & "GRABA" & l_mcia & ".TXT")
             FileOpen(3, La400.Text & "GRABA" & l_mcia & ".TXT", OpenMode.Random, , , 600)
 6160:
             If acum_i > LOF(1) / 600 Then
@@ -786,5 +791,15 @@ exist_new:
         End If
 11112:
     End Sub
+
+    Private Function CrearMarca(ByVal ruta As String) As Boolean
+        Try
+            Dim fs As New IO.FileStream(ruta, IO.FileMode.CreateNew)
+            fs.Close()
+            Return True
+        Catch ex As IO.IOException When IO.File.Exists(ruta)
+            Return False
+        End Try
+    End Function
 
 End Class
