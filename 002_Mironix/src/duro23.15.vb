@@ -44,7 +44,8 @@ Partial Public Class duro23
         If ME1 = 10 Then J = 304 : N = 31
         If ME1 = 11 Then J = 334 : N = 30
         If ME1 = 12 Then J = 365 : N = 31
-        If B = 1 And ME1 > 2 Then J = J + 1
+        If B = 1 And ME1 >= 2 Then J = J + 1
+        If B = 1 And ME1 = 2 Then N = 29
         Return Nothing
     End Function
 
