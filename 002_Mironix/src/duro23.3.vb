@@ -141,7 +141,7 @@ Partial Public Class duro23
         FECHAS(FECHAVAL, ERRFECHA)
         If ERRFECHA <> 0 Then
             MsgBox("La fecha del Finiquito esta incorrecta")
-            Text1.Focus()
+            Text16.Focus()
             GoTo SALIR
         End If
         ' Dates in Text1, Text16 and Label17 are DDMMYY, so the last two characters are the
@@ -340,13 +340,13 @@ VALIDATRAB:
         If PRIMAVAC > 0 Then
             FECHAINI = "0101" & Mid(Text1.Text, 5, 2)
             FECHAFIN = Text1.Text
-            CLAVEBUS = Text2.Text
+            CLAVEBUS = CLAVE
             GoTo SUMAPAGOS
         End If
         If AGUINALDO > 0 Then
             FECHAINI = "0101" & Mid(Text1.Text, 5, 2)
             FECHAFIN = Text1.Text
-            CLAVEBUS = Text2.Text
+            CLAVEBUS = CLAVE
             GoTo SUMAPAGOS
         End If
 AJUSTAAGUI:
@@ -1155,7 +1155,7 @@ MOVIMIENTO:
         NUMLEN = 12
         NUMEROS(NUMTXT, NUMVAL, NUMLEN)
         TXT01 = NUMTXT
-        NUMVAL = EXENTOACUM
+        If Val(Text20.Text) < 0 Then NUMVAL = EXENTOACUM / 100 Else NUMVAL = EXENTOACUM
         NUMLEN = 8
         NUMEROS(NUMTXT, NUMVAL, NUMLEN)
         TXTEXENTO = NUMTXT
@@ -1938,6 +1938,7 @@ NOMINAPROCESO:
         FileClose()
 SALIR:
         FileClose()
+        FUENTE.Dispose()
     End Sub
 
 End Class
