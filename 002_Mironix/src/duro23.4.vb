@@ -275,13 +275,13 @@ TrabajadorLeido:
             ' 1 January of the payroll year in DDMMYY; a payroll dated 150324 gives 010124.
             FECINIAN = "0101" & Mid(Text1.Text, 5, 2)
             FECFINAN = Text1.Text
-            CLAVEBUS = Text2.Text
+            CLAVEBUS = CLAVETRAB
             GoTo BuscaAcumulados
         End If
         If AGUINALDO > 0 Then
             FECINIAN = "0101" & Mid(Text1.Text, 5, 2)
             FECFINAN = Text1.Text
-            CLAVEBUS = Text2.Text
+            CLAVEBUS = CLAVETRAB
             GoTo BuscaAcumulados
         End If
 RevisaAguinaldo:
@@ -667,11 +667,11 @@ NombreCentena:
         ' CIENTO.
         If DIGN(CInt(POSU)) = "0" And DIGN(CInt(POSD)) = "0" Then TERMC = "" Else TERMC = "TO"
         If DIGC = "1" Then CENTENAS = "CIEN" & TERMC
-        If DIGC = "2" Then CENTENAS = "DOCIENTOS"
-        If DIGC = "3" Then CENTENAS = "TRECIENTOS"
+        If DIGC = "2" Then CENTENAS = "DOSCIENTOS"
+        If DIGC = "3" Then CENTENAS = "TRESCIENTOS"
         If DIGC = "4" Then CENTENAS = "CUATROCIENTOS"
         If DIGC = "5" Then CENTENAS = "QUINIENTOS"
-        If DIGC = "6" Then CENTENAS = "SEICIENTOS"
+        If DIGC = "6" Then CENTENAS = "SEISCIENTOS"
         If DIGC = "7" Then CENTENAS = "SETECIENTOS"
         If DIGC = "8" Then CENTENAS = "OCHOCIENTOS"
         If DIGC = "9" Then CENTENAS = "NOVECIENTOS"
@@ -944,7 +944,7 @@ Movimiento:
         LARGO = 12
         NUMEROS(CADENA, CANTIDAD, LARGO)
         IMPUS = CADENA
-        CANTIDAD = EXENTO
+        If Val(Text20.Text) < 0 Then CANTIDAD = EXENTO / 100 Else CANTIDAD = EXENTO
         LARGO = 8
         NUMEROS(CADENA, CANTIDAD, LARGO)
         EXENTOS = CADENA
@@ -1310,6 +1310,8 @@ Recibo:
         PrintLine(7, "")
         PrintLine(7, "")
         PrintLine(7, SANGRIA & "R E C I B I de     " & Strings.Left(NOMCIA, 40) & "la cantidad de")
+        REGRESO = 2
+        GoTo CalculaLetra
 TextoRecibo:
         PrintLine(7, SANGRIA & "Por  concepto  de  finiquito de  salarios,  horas extras,  septimos  dias")
         PrintLine(7, SANGRIA & "descansos obligatorios,  Vacaciones  proporcionales y  demas prestaciones")
