@@ -57,7 +57,7 @@ Partial Public Class duro23
                     Text2.Focus()
                 Else
                     MsgBox("La fecha de Finiquito esta incorrecta")
-                    Text1.Focus()
+                    Text16.Focus()
                 End If
         End Select
         eventArgs.KeyChar = Chr(KeyAscii)
@@ -168,6 +168,7 @@ TOTLINEAS2:
                 renglonvacia2 = renglonvacia - renglonvacia1 + 1
                 BLANCO3 = RENGLONES
                 BLANCO4 = renglonvacia
+                If LOF(1) / 600 = 0 Then GoTo TOTLINEAS1
 Line1:
                 If RENGLONES < 1 Then RENGLONES = 1
                 If RENGLONES > LOF(1) / 600 Then RENGLONES = LOF(1) / 600
