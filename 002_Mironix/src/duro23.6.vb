@@ -77,6 +77,7 @@ Partial Public Class duro23
 		' read.
 		If Text20.Text <> "" Then
 			valor = Val(Text20.Text)
+			Tptu = Val(TextBox1.Text) * 100
 			GoTo 2
 		End If
 		
@@ -107,6 +108,7 @@ Partial Public Class duro23
 		SDM1 = 12
 		SDA1 = 365
 		
+		FileClose(4, 6, 9)
 		FileOpen(4, La400.Text & "TAR1" & Microsoft.VisualBasic.Right(FEJER, 2) & ".TXT", OpenMode.Random, , , 48)
 		RECTAR1 = 1
 		FileOpen(6, La400.Text & "TAR2" & Microsoft.VisualBasic.Right(FEJER, 2) & ".TXT", OpenMode.Random, , , 48)
