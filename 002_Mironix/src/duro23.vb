@@ -84,7 +84,9 @@ Partial Public Class duro23
                 If TypeOf ctl Is ComboBox Then Else ctl.Height = CInt(yRatio * .Height_Renamed)
                 ' Fonts scale with the vertical ratio only, e.g. height 400 to 600 turns 8-point
                 ' into 12-point.
-                ctl.Font = New Font(ctl.Font.Name, yRatio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                Dim oldFont As Font = ctl.Font
+                ctl.Font = New Font(oldFont.Name, yRatio * .FontSize, oldFont.Style, oldFont.Unit)
+                If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                 On Error GoTo 0
             End With
 
@@ -142,7 +144,7 @@ Partial Public Class duro23
             .ShowNetwork = True
             .PrinterSettings = prtSettings
             ' Cancelling stops after the preview; nothing reaches the printer.
-            If .ShowDialog <> DialogResult.OK Then Exit Sub
+            If .ShowDialog <> DialogResult.OK Then PrintPreviewDialog1.Dispose() : dlg.Dispose() : Exit Sub
             prtSettings = .PrinterSettings
         End With
 
@@ -159,6 +161,8 @@ Partial Public Class duro23
         ' Mono's preview leaves its own print controller on the document: put the standard one back to reach the printer.
         prtDoc.PrintController = New ControladorImpresion()
         prtDoc.Print()
+        PrintPreviewDialog1.Dispose()
+        dlg.Dispose()
 
     End Sub
 
@@ -203,7 +207,7 @@ Partial Public Class duro23
             .ShowHelp = False
             .ShowNetwork = True
             .PrinterSettings = prtSettings
-            If .ShowDialog <> DialogResult.OK Then Exit Sub
+            If .ShowDialog <> DialogResult.OK Then PrintPreviewDialog1.Dispose() : dlg.Dispose() : Exit Sub
             prtSettings = .PrinterSettings
         End With
 
@@ -220,6 +224,8 @@ Partial Public Class duro23
         ' Mono's preview leaves its own print controller on the document: put the standard one back to reach the printer.
         prtDoc.PrintController = New ControladorImpresion()
         prtDoc.Print()
+        PrintPreviewDialog1.Dispose()
+        dlg.Dispose()
 
     End Sub
 
@@ -453,6 +459,8 @@ Partial Public Class duro23
 		If X > 0 Then B = X * 100 - B3 * 15
 		If B <= 0 Then B = 0
 		If C17 < 1 Then C17 = 0
+		' C13 sums the exempt parts, in hundredths: Text4 and Text10 less their taxed parts C17 and B.
+		C13 = B1 * 100 - C17 + X * 100 - B
 
 		C6 = 0
 		GoTo 2
@@ -466,6 +474,7 @@ Partial Public Class duro23
 		' Only the part of F, CB and AC above the exempt C21 counts, never below zero.
 		If F + CB + AC > 0 Then C20 = ((F + CB + AC) * 100 - C21 * 100) / 100
 		If C20 <= 0 Then C20 = 0
+		C13 = C13 + (F + CB + AC - C20) * 100
 
 		AE = C7 * 365 / 12 + (C20 + C27) * 100 / 12 + (C17 + B) / 12 + Z * 100 / 12 + A5 * 100 / 12
 		' Bases under the threshold, under 1, or with AB "A" skip the tables and leave the
