@@ -216,9 +216,12 @@ Partial Public Class duro27
         Text12.ForeColor = System.Drawing.ColorTranslator.FromOle(CInt(Col1))
 
         FileOpen(1, La400.Text & "SINDIC.TXT", OpenMode.Input)
-        Input(1, ROJO)
-        Input(1, VERDE)
-        FileClose(1)
+        Try
+            Input(1, ROJO)
+            Input(1, VERDE)
+        Finally
+            FileClose(1)
+        End Try
 
         Text12.Text = ROJO
 
@@ -250,8 +253,8 @@ Partial Public Class duro27
 
 
         FileOpen(1, La400.Text & "SINDIC.TXT", OpenMode.Output)
-        ' The text is saved exactly as typed, and the base code already in the file is kept.
-        PrintLine(1, Text12.Text, VERDE)
+        ' The text is saved as the number it starts with, and the base code already in the file is kept.
+        PrintLine(1, Val(Text12.Text), VERDE)
         FileClose(1)
         Me.Close()
     End Sub
