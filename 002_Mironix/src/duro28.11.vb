@@ -45,7 +45,7 @@ Partial Public Class duro28
     Public Function DIAMES(ByRef MM1 As String, ByRef NI As String, ByRef MM As Double)
         MM1 = Mid(NI, 3, 2)
         If MM1 = "01" Then MM = 31
-        If MM1 = "02" Then MM = 28
+        If MM1 = "02" Then MM = IIf(Val(Strings.Left(NI, 2)) Mod 4 = 0, 29, 28)
         If MM1 = "03" Then MM = 31
         If MM1 = "04" Then MM = 30
         If MM1 = "05" Then MM = 31
@@ -62,7 +62,7 @@ Partial Public Class duro28
 
         ' Rounds half up to two decimals, e.g. 3.456 gives 3.46.
         IM = Str(Int(RUT * 100 + 0.5) / 100)
-        ' Drops Str's leading space, or the minus sign, which is restored in column 1 below.
+        ' Drops Str's leading space, or the minus sign, which is restored before the digits below.
         IM = Strings.Right(IM, Len(IM) - 1)
         IM = Strings.Right(Space(t) + IM, t)
         ' Pads to two decimals, e.g. 12.5 becomes "12.50" and 7 becomes "7.00".
@@ -73,7 +73,7 @@ Partial Public Class duro28
             IM = Strings.Right(Space(t) + IM + ".00", t)
         End If
         If RUT < 0 Then
-            Mid$(IM, 1, 1) = "-"
+            IM = Strings.Right(Space(t) + "-" + LTrim(IM), Math.Max(t, Len(LTrim(IM)) + 1))
         End If
 
     End Function
@@ -89,6 +89,9 @@ Partial Public Class duro28
             IM = Strings.Right(Space(t) + IM + "00", t)
         Else
             IM = Strings.Right(Space(t) + IM + ".000", t)
+        End If
+        If RUT < 0 Then
+            IM = Strings.Right(Space(t) + "-" + LTrim(IM), Math.Max(t, Len(LTrim(IM)) + 1))
         End If
 
     End Function
