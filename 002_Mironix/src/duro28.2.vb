@@ -162,7 +162,12 @@ Partial Public Class duro28
                 End If
                 ' The font scales with the vertical factor only. For example, 8.25 points at a
                 ' factor of 1.5 gives 12.375.
+                Dim oldFont As System.Drawing.Font = ctl.Font
                 ctl.Font = New System.Drawing.Font(ctl.Font.Name, yml_Fact * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                ' Release the control's previous font unless it is still in use or is the form's own font.
+                If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then
+                    oldFont.Dispose()
+                End If
 
                 On Error GoTo 0
             End With
