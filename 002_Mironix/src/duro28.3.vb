@@ -116,9 +116,12 @@ Partial Public Class duro28
             If .ShowDialog = DialogResult.OK Then
                 prtSettings = .PrinterSettings
             Else
+                prtPrev.Dispose()
+                prtDlg.Dispose()
                 Exit Sub
             End If
         End With
+        prtDlg.Dispose()
 
         If prtDoc Is Nothing Then
             prtDoc = New DocumentoImpresion
@@ -203,6 +206,7 @@ Partial Public Class duro28
         If prtSettings Is Nothing Then prtSettings = New Printing.PrinterSettings
         prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
+        prtPrev.Dispose()
     End Sub
 
 End Class
