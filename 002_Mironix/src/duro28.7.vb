@@ -92,6 +92,7 @@ Partial Public Class duro28
         ppv.PrintPreviewControl.Zoom = 1.0
         ppv.Text = "Previo de Impresion"
         ppv.ShowDialog()
+        ppv.Dispose()
         If prtSettings Is Nothing Then prtSettings = New PrinterSettings
         With R
             .AllowPrintToFile = False
