@@ -15,11 +15,11 @@ Partial Public Class duro29
                 If Mid(Combo1.Items(CInt(poli)), 3, 2) = Strings.Left(DateString, 2) Then Exit For
             Next poli
             ' Exit For leaves poli on the first matching index.
-            Combo1.Text = Combo1.Items(CInt(poli))
+            If poli < Combo1.Items.Count Then Combo1.Text = Combo1.Items(CInt(poli))
             For poli = 0 To Combo2.Items.Count - 1
                 If Mid(Combo2.Items(CInt(poli)), 3, 2) = Strings.Left(DateString, 2) Then Exit For
             Next poli
-            Combo2.Text = Combo2.Items(CInt(poli))
+            If poli < Combo2.Items.Count Then Combo2.Text = Combo2.Items(CInt(poli))
         Else
             Combo1.Text = Combo1.Items(0)
             ' Combo2 must hold at least twelve entries.
