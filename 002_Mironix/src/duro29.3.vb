@@ -73,6 +73,8 @@ Partial Public Class duro29
 				prtSettings = .PrinterSettings
 			Else
 				' Cancelling leaves after the preview without printing.
+				ppv.Dispose()
+				prtDlg.Dispose()
 				Exit Sub
 			End If
 		End With
@@ -116,5 +118,7 @@ Partial Public Class duro29
 		If prtSettings Is Nothing Then prtSettings = New PrinterSettings
 		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
+		ppv.Dispose()
+		prtDlg.Dispose()
 	End Sub
 End Class
