@@ -4,7 +4,6 @@ Partial Public Class duro29
     Inherits System.Windows.Forms.Form
 
     Private Sub Command3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Me.Finalize()
         Close()
     End Sub
 
@@ -92,9 +91,12 @@ Partial Public Class duro29
                 prtSettings = .PrinterSettings
             Else
                 ' Cancelling here skips printing, even though the preview has already run.
+                .Dispose()
+                vistaprevia.Dispose()
                 Exit Sub
             End If
         End With
+        Dialogo.Dispose()
         Dialogo = Nothing
 
         If prtDoc1 Is Nothing Then
@@ -136,5 +138,6 @@ Partial Public Class duro29
         End If
         prtDoc1.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc1.Print()
+        vistaprevia.Dispose()
     End Sub
 End Class
