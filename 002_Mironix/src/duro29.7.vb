@@ -11,11 +11,11 @@ Partial Public Class duro29
             For a = 0 To Combo1.Items.Count() - 1
                 If Mid(Combo1.Items.Item(a), 3, 2) = VB.Left(DateString, 2) Then Exit For
             Next a
-            Combo1.Text = Combo1.Items.Item(a)
+            If a < Combo1.Items.Count() Then Combo1.Text = Combo1.Items.Item(a)
             For a = 0 To Combo2.Items.Count() - 1
                 If Mid(Combo2.Items.Item(a), 3, 2) = VB.Left(DateString, 2) Then Exit For
             Next a
-            Combo2.Text = Combo2.Items.Item(a)
+            If a < Combo2.Items.Count() Then Combo2.Text = Combo2.Items.Item(a)
         Else
             ' Any other period type spans the first entry to the twelfth, so each list needs at
             ' least 12 items.
