@@ -54,7 +54,14 @@ Private Sub ResizeControls()
             If Not TypeOf ctl Is System.Windows.Forms.ComboBox Then ctl.Height = hgt_rat * .Height_Renamed
             ' Font scales from the saved size, not the current one, so repeated resizes don't
             ' compound.
-            ctl.Font = New System.Drawing.Font(ctl.Font.Name, hgt_rat * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+            Dim oldFont As System.Drawing.Font = ctl.Font
+            Dim newFont As New System.Drawing.Font(oldFont.Name, hgt_rat * .FontSize, oldFont.Style, oldFont.Unit)
+            ctl.Font = newFont
+            If ctl.Font Is newFont Then
+                If oldFont IsNot Me.Font Then oldFont.Dispose()
+            Else
+                newFont.Dispose()
+            End If
         End With
 		i = i + 1
 	Next
