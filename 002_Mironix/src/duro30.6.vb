@@ -69,6 +69,9 @@ Partial Friend Class duro30
         Else
             IM = Strings.Right(Space(t) & IM & ".000", t)
         End If
+        If RUT < 0 Then
+            Mid(IM, 1, 1) = "-"
+        End If
 
     End Function
     ''' <summary>
