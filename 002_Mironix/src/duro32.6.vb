@@ -426,6 +426,7 @@ LABEL8:
         prtDoc1.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc1.Print()
 LABEL8:
+        previo.Dispose()
 
 
         ' With no argument, FileClose closes every open file number.
