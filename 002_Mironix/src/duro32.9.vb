@@ -116,6 +116,9 @@ Partial Public Class duro32
         Else
             IM = Microsoft.VisualBasic.Right(Space(t) & IM & ".000", t)
         End If
+        If RUT < 0 Then
+            Mid(IM, 1, 1) = "-"
+        End If
     End Function
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
