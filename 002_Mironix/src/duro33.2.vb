@@ -106,7 +106,9 @@ Partial Public Class duro33
                 End If
 
                 ' Example: an 8-point font with y_ratio 1.25 becomes 10 points.
-                ctl.Font = New Font(ctl.Font.Name, y_ratio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                Dim oldFont As Font = ctl.Font
+                ctl.Font = New Font(oldFont.Name, y_ratio * .FontSize, oldFont.Style, oldFont.Unit)
+                If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
 
 
                 On Error GoTo 0
