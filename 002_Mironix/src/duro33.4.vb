@@ -119,6 +119,8 @@ Partial Public Class duro33
 		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
 salir1:
+		PrtPreviewDlg.Dispose()
+		prtDiag.Dispose()
 		Me.Close()
 	End Sub
 
@@ -294,7 +296,7 @@ salir1:
 		Next Y
 		Combo1.Text = Combo1.Items.Item(Y)
 		Combo2.Items.Add("3101" & Microsoft.VisualBasic.Right(FEDIA, 2))
-		Combo2.Items.Add("2902" & Microsoft.VisualBasic.Right(FEDIA, 2))
+		Combo2.Items.Add(IIf(Val(FEDIA) Mod 4 = 0, "2902", "2802") & Microsoft.VisualBasic.Right(FEDIA, 2))
 		Combo2.Items.Add("3103" & Microsoft.VisualBasic.Right(FEDIA, 2))
 		Combo2.Items.Add("3004" & Microsoft.VisualBasic.Right(FEDIA, 2))
 		Combo2.Items.Add("3105" & Microsoft.VisualBasic.Right(FEDIA, 2))
