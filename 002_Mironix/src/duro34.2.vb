@@ -112,6 +112,7 @@ Partial Friend Class duro34
 
 ' Cancelling the dialog also jumps here, so the report file is deleted whether or not it printed.
 Salir:
+        p.Dispose()
         FileClose()
         ' Kill raises an error if the file does not exist.
         Kill(La400.Text + "NOMAS" + nom + ".TXT")
