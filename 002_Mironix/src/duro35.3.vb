@@ -420,7 +420,7 @@ adelante2:
             Else
                 FileGet(3, rec7, CLng(convacfina), True)
                 If xdiast >= Val(Strings.Left(rec7, 12)) * 100 Then
-                    If xdiast <= Val(Mid(rec7, 13, 12)) * 100 Then
+                    If xdiast < Val(Mid(rec7, 13, 12)) * 100 + 1 Then
                     Else
                         GoTo salir22222
                     End If
@@ -485,7 +485,7 @@ adelante1:
             Else
                 FileGet(3, rec7, CLng(convacfina), True)
                 If xdiast >= Val(Strings.Left(rec7, 12)) * 100 Then
-                    If xdiast <= Val(Mid(rec7, 13, 12)) * 100 Then
+                    If xdiast < Val(Mid(rec7, 13, 12)) * 100 + 1 Then
                     Else
                         GoTo salir22222x
                     End If
@@ -533,7 +533,7 @@ ince:
             Else
                 FileGet(6, rec8, CLng(xdiasubc), True)
                 If xdiast >= Val(Strings.Left(rec8, 12)) * 100 Then
-                    If xdiast <= Val(Mid(rec8, 13, 12)) * 100 Then
+                    If xdiast < Val(Mid(rec8, 13, 12)) * 100 + 1 Then
                     Else
                         GoTo otrosubsidio
                     End If
@@ -720,14 +720,14 @@ salio1:
         vecesuma = salario / umadiaria
         ' The employer old-age rate steps up with the daily salary expressed as multiples of
         ' min2.
-        If vecesmin >= 1 And vecesmin <= 1.5 Then porcesantia = 0.03413
-        If vecesmin >= 1.51 And vecesmin <= 2 Then porcesantia = 0.04
-        If vecesmin >= 2.01 And vecesmin <= 2.5 Then porcesantia = 0.04353
-        If vecesmin >= 2.51 And vecesmin <= 3 Then porcesantia = 0.04588
-        If vecesmin >= 3.01 And vecesmin <= 3.5 Then porcesantia = 0.04756
-        If vecesmin >= 3.51 And vecesmin <= 4 Then porcesantia = 0.04882
-        If vecesmin > 4.01 Then porcesantia = 0.05331
-        If vecesuma >= 1 And vecesuma <= 1 Then porcesantia = 0.0315
+        If vecesmin <= 1.5 Then porcesantia = 0.03413
+        If vecesmin > 1.5 And vecesmin <= 2 Then porcesantia = 0.04
+        If vecesmin > 2 And vecesmin <= 2.5 Then porcesantia = 0.04353
+        If vecesmin > 2.5 And vecesmin <= 3 Then porcesantia = 0.04588
+        If vecesmin > 3 And vecesmin <= 3.5 Then porcesantia = 0.04756
+        If vecesmin > 3.5 And vecesmin <= 4 Then porcesantia = 0.04882
+        If vecesmin > 4 Then porcesantia = 0.05331
+        If vecesuma / 100 <= 1 Then porcesantia = 0.0315
         pcvp = basecot * porcesantia
         topeb = min2 / 100 * 30
         topeb *= seg3
