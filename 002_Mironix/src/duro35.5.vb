@@ -423,12 +423,12 @@ AplicaSubsidio:
         vecesUma = sueldoDiario / 100 / (uma / 100)
         vecesMinimo = sueldoDiario / minimoInteg
         If vecesUma >= 1 And vecesUma <= 1.5 Then tasaCv = 0.03413
-        If vecesUma >= 1.51 And vecesUma <= 2 Then tasaCv = 0.04
-        If vecesUma >= 2.01 And vecesUma <= 2.5 Then tasaCv = 0.04353
-        If vecesUma >= 2.51 And vecesUma <= 3 Then tasaCv = 0.04588
-        If vecesUma >= 3.01 And vecesUma <= 3.5 Then tasaCv = 0.04756
-        If vecesUma >= 3.51 And vecesUma <= 4 Then tasaCv = 0.04882
-        If vecesUma > 4.01 Then tasaCv = 0.05331
+        If vecesUma > 1.5 And vecesUma <= 2 Then tasaCv = 0.04
+        If vecesUma > 2 And vecesUma <= 2.5 Then tasaCv = 0.04353
+        If vecesUma > 2.5 And vecesUma <= 3 Then tasaCv = 0.04588
+        If vecesUma > 3 And vecesUma <= 3.5 Then tasaCv = 0.04756
+        If vecesUma > 3.5 And vecesUma <= 4 Then tasaCv = 0.04882
+        If vecesUma > 4 Then tasaCv = 0.05331
         ' A wage of exactly one integrated minimum overrides the UMA band.
         If vecesMinimo >= 1 And vecesMinimo <= 1 Then tasaCv = 0.0315
         cvPat = imss * tasaCv
@@ -445,7 +445,7 @@ AplicaSubsidio:
         ' At or below one UMA per day the worker pays nothing. Only the sum and the CV share are
         ' zeroed, and the breakdown later moves the worker columns to the employer when that sum
         ' is zero.
-        If devengado - (exento1 + exento2) <= Int(uma * (diasCotiza / 100) + 0.5) Then
+        If devengado - (exento1 + exento2) <= Int(uma * (diasCotiza / 100) + 0.5) And (aplicaImss = "" Or aplicaImss = "S") Then
             imss = 0
             rcvObr = 0
         Else
@@ -532,7 +532,7 @@ Compara:
         ' The gap is spread over the paid days. It uses one extra day while the net is still far
         ' away, which damps overshoot. Example: target 500000, net 480000 over 15 days adds 1250
         ' cents to the daily wage.
-        If liquido / montoObjetivo > 0.01 Then
+        If Math.Abs(montoObjetivo - liquido) / montoObjetivo > 0.01 Then
             incremento = montoObjetivo - liquido
             incremento /= diasPago + 1
             incremento /= 1
