@@ -236,10 +236,10 @@ Partial Public Class duro36
         Next
         Combo2.Text = Combo2.Items(xr)
 
-        ' Last day of each month in the same DDMMYY form; February always gets day 28 whatever the
-        ' year.
+        ' Last day of each month in the same DDMMYY form; February gets day 29 when the two-digit
+        ' year is divisible by 4, else 28.
         Combo3.Items.Add("3101" + Microsoft.VisualBasic.Right(La, 2))
-        Combo3.Items.Add("2802" + Microsoft.VisualBasic.Right(La, 2))
+        Combo3.Items.Add(If(Val(Microsoft.VisualBasic.Right(La, 2)) Mod 4 = 0, "2902", "2802") + Microsoft.VisualBasic.Right(La, 2))
         Combo3.Items.Add("3103" + Microsoft.VisualBasic.Right(La, 2))
         Combo3.Items.Add("3004" + Microsoft.VisualBasic.Right(La, 2))
         Combo3.Items.Add("3105" + Microsoft.VisualBasic.Right(La, 2))
@@ -469,10 +469,10 @@ Partial Public Class duro36
         FileOpen(1, La400.Text + "GRUPO.TXT", OpenMode.Input)
         Input(1, a)
         FileClose(1)
-        ' Down goes to Text2 only when the file holds exactly 1; any other count, including more
-        ' than one, goes straight to Text3.
+        ' Down goes to Text2 whenever the file holds a nonzero count; with 0 it goes straight to
+        ' Text3.
         Select Case a
-            Case 1   'numero grupos
+            Case Is <> 0   'numero grupos
                 Select Case KeyCode
                     Case 38
                         Combo4.Focus()
