@@ -105,6 +105,7 @@ Partial Public Class duro36
         Else
             IM = VB.Right(Space(t) & IM & ".000", t)
         End If
+        If RUT < 0 Then Mid(IM, 1, 1) = "-"
     End Function
 
     Function DIANAC2(ByRef DAT As String, ByRef DT As Object)
