@@ -50,9 +50,9 @@ Partial Public Class duro36
         Input(1, cr)
         FileClose(1)
 
-        ' From here any run-time error, not only a lock clash, jumps to label 11111, shows the
-        ' busy message and exits at label 11112. That exit passes over the cleanup at label 16000,
-        ' so open files stay open and the duro361 file, once made, is left in place.
+        ' Until the duro361 file is made, a run-time error jumps to label 11111, shows the busy
+        ' message and exits at label 11112. After that, label 11113 shows the error, closes the
+        ' files and removes NOMAS and the duro361 file through label 16000.
         On Error GoTo 11111
         Dim cad As String = New String(" "c, 5)
         cad = "Error"
@@ -79,6 +79,11 @@ Partial Public Class duro36
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text + "NOMAS" + cr + ".TXT") <> "" Then Kill(La400.Text + "NOMAS" + cr + ".TXT")
+        GoTo 16000
 1:
         ' Waits with no delay or timeout while the duro361 file exists; the form does not respond
         ' in the meantime.
@@ -88,6 +93,7 @@ Partial Public Class duro36
         FileOpen(1, La400.Text + "duro361" + cr + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         ' A key typed without a department gets department "00", so nodep still starts with two
         ' characters before the key.
@@ -233,7 +239,7 @@ Partial Public Class duro36
         FileClose(1)
         ka6 = 1
         ' Holds the department codes of the chosen group from index 1, with ka6 - 1 as the count.
-        ' A 101st match raises an error and ends at label 11111.
+        ' A 101st match raises an error and ends at label 11113.
         Dim ccc1(100) As String
 
 
@@ -327,6 +333,7 @@ Partial Public Class duro36
         ProgressBar1.Maximum = LOF(3) / 600
         ProgressBar1.Visible = True
 1470:
+        If Combo5.Text <> "S" And R <= 0 And Dir(La400.Text + "NOMAS" + cr + ".TXT") <> "" Then Kill(La400.Text + "NOMAS" + cr + ".TXT")
         FileOpen(1, La400.Text + "NOMAS" + cr + ".TXT", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
         ka = 1
         lpm1 = 0
@@ -590,6 +597,7 @@ Partial Public Class duro36
         If LAVE = 1 Then LAVE = 0 : GoTo 5212
         retEmp = 1
         depant = nodepa
+        noexis = 1
         GoTo 3690
 5213:
         If noexis = 1 Then
@@ -622,7 +630,7 @@ Partial Public Class duro36
         ' When the record's date at 425-430 is zero, re1777 keeps the value taken from columns
         ' 73-78 of the master record during the last employee scan.
         If Val(fecingre) > 0 Then re1777 = fecingre
-        If Val(retefue) > 0 Then re17771 = fecingre
+        If Val(retefue) > 0 Then re17771 = retefue
         ' Normalises a date to six digits and then to yymmdd: "50324" becomes "050324", then
         ' "240305". Str puts a leading space before non-negative numbers, which Right(..., Len -
         ' 1) drops. An empty or non-numeric field becomes "000000".
@@ -673,16 +681,15 @@ Partial Public Class duro36
         GoTo 19000
 
 5214:
-        ' g subtracts two dates as year-first six-digit numbers, not as calendar days. Within one
-        ' month this gives the day gap (240315 - 240301 = 14); across a month it does not (240401
-        ' - 240325 = 76). When neither date falls in the record's range, g is the department
+        ' g is the gap in calendar days between two dates, each turned back to ddmmyy and counted
+        ' by DIANAC. When neither date falls in the record's range, g is the department
         ' divisor cor.
         If re1777 >= re1788 And re1777 <= re1789 Then
-            g = Val(re1789) - Val(re1777)
+            g = diasYmd(re1789) - diasYmd(re1777)
         Else
             g = cor
             If re17771 >= re1788 And re17771 <= re1789 Then
-                g = Val(re17771) - Val(re1788) + con1
+                g = diasYmd(re17771) - diasYmd(re1788) + con1
             Else
                 g = cor
             End If
@@ -781,9 +788,9 @@ Partial Public Class duro36
         End If
 
 9590:
-        ' With Dp zero and cot70 positive, these divisions give Infinity, since Double division
-        ' raises no error.
-        If Val(cot70) > 0 Then
+        ' Records with Dp zero are left out, since Double division by zero gives Infinity rather
+        ' than an error.
+        If Val(cot70) > 0 And Val(Dp) <> 0 Then
             noprotitu = noprotitu + Val(cot70) / Val(Dp)
             noimpormayor = noimpormayor + Val(cot70) / Val(Dp)
             noprodorti = noprodorti + (Val(cot70) - Val(cot581)) / Val(Dp)
@@ -922,11 +929,11 @@ Partial Public Class duro36
 
         If tpmensa = "22" Then
             Ssb1 = Strings.Right(Space(12) + cot70, 12)
-            floate = Val(cot70) / Val(Dp)
+            If Val(Dp) <> 0 Then floate = Val(cot70) / Val(Dp) Else floate = 0
             longs = 12
             NUMEROS1(longas, floate, longs)
             Ssb2 = longas
-            floate = (Val(cot70) - Val(cot581)) / Val(Dp)
+            If Val(Dp) <> 0 Then floate = (Val(cot70) - Val(cot581)) / Val(Dp) Else floate = 0
             longs = 12
             NUMEROS1(longas, floate, longs)
             Ssb3 = longas
@@ -1581,10 +1588,11 @@ Partial Public Class duro36
         GoTo 20040
 19001:
         cor = Val(fdtp)
+        deaj = 0
 19010:
         ' deaj scales De by the department's divisor: cor 5 with De 10 gives 7 / 5 * 10 = 14, and
         ' cor 10 leaves De as it is. Any other cor, including 0 from a blank fdtp, leaves deaj at
-        ' the previous record's value.
+        ' zero.
         If cor = 4 Or cor = 6 Or cor = 5 Then deaj = 7 / cor * De
 19020:
         If cor = 10 Then deaj = 10 / cor * De
@@ -1595,8 +1603,8 @@ Partial Public Class duro36
 
 20040:
         ' MSTDEP is searched from record 1 for every working record. When the department is not
-        ' found, yu32 is set and fdtp keeps the value from the last match.
-        If dlpto > LOF(4) / 150 Then yu32 = 1 : GoTo 19001
+        ' found, yu32 is set and fdtp is cleared.
+        If dlpto > LOF(4) / 150 Then yu32 = 1 : fdtp = "" : GoTo 19001
 20050:
         FileGet(4, ddn1, dlpto, True)
 20070:
@@ -1643,6 +1651,7 @@ Partial Public Class duro36
         If retEmp = 1 And clave > depant Then GoTo 5213
         If clave <> depant And Mid(imprimo2, 5, 1) = "I" Then GoTo 3702
 3720:
+        If clave = depant Then noexis = 0
         nomie1 = Mid(imprimo2, 6, 22) + Mid(imprimo2, 127, 15)
         ' "$" in the name is shown as a space.
         For ex = 1 To Len(nomie1)
@@ -1734,4 +1743,11 @@ Partial Public Class duro36
         If Dir(La400.Text + "duro361" + cr + ".txt") <> "" Then Kill(La400.Text + "duro361" + cr + ".txt")
 11112:
     End Sub
+
+    Private Function diasYmd(ByVal fyymmdd As String) As Double
+        Dim fcal As String = Strings.Right(fyymmdd, 2) + Mid(fyymmdd, 3, 2) + Strings.Left(fyymmdd, 2)
+        Dim dnum As Double
+        DIANAC(fcal, dnum)
+        Return dnum
+    End Function
 End Class
