@@ -43,7 +43,11 @@ Partial Friend Class duro39
         End If
         If UnPos = "FEBRERO    " Then
             Me.Combo1.Text = "0102" & Microsoft.VisualBasic.Right(bueno3, 2)
-            Me.Combo2.Text = "2902" & Microsoft.VisualBasic.Right(bueno3, 2)
+            If Val(Microsoft.VisualBasic.Right(bueno3, 2)) Mod 4 = 0 Then
+                Me.Combo2.Text = "2902" & Microsoft.VisualBasic.Right(bueno3, 2)
+            Else
+                Me.Combo2.Text = "2802" & Microsoft.VisualBasic.Right(bueno3, 2)
+            End If
         End If
         If UnPos = "MARZO      " Then
             Me.Combo1.Text = "0103" & Microsoft.VisualBasic.Right(bueno3, 2)
@@ -143,10 +147,12 @@ Partial Friend Class duro39
                     c.Height = CInt(Y_Ratio * .Height_Renamed)
                 End If
                 ' Font size scales with the vertical ratio only.
+                Dim oldFont As Font = c.Font
                 c.Font = New Font( _
                     c.Font.Name, _
                     (Y_Ratio * .FontSize), _
                     c.Font.Style, c.Font.Unit)
+                If c.Font IsNot oldFont And oldFont IsNot Me.Font Then oldFont.Dispose()
                 On Error GoTo 0
             End With
             i = i + 1
@@ -239,6 +245,8 @@ Partial Friend Class duro39
         prtDoc3.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc3.Print()
 Continuar:
+        nuevo3.Dispose()
+        nuevo4.Dispose()
         FileOpen(1, CurDir() & "\" & "MCIA.TXT", OpenMode.Input)
         Dim vbu As String
         Input(1, vbu)
