@@ -877,7 +877,7 @@ Partial Friend Class duro39
                 If Val(var) <> 0 Then
                     If Val(CStr(fje)) >= Val(var) And Val(CStr(fje)) <= Val(varfin) Then GoTo 25
                     regreso5 = 2
-                    GoTo 69
+                    GoTo 30
                 End If
 25:
                 linea1 = png + A3A6 + SUELDO + HPV + ACP + AVP + TOT1 + Space(1) + incra + Strings.Right(tarjeta, 3) + ":" + Strings.Right(minutostarjeta, 3) + " " + otrear + saty
@@ -1050,7 +1050,7 @@ Partial Friend Class duro39
                     PrintLine(7, " ")
                 Next
                 linea2 = Space(30) + msg
-                If Text3.Text <> "" Then linea6 = Space(30) + nomdepto
+                If Text3.Text <> "" Then linea6 = Space(30) + nomdepto1
                 linea3 = Space(30) + "RESUMEN GLOBAL PARA POLIZA CONTABLE DEL " + Combo1.Text + " AL " + Combo2.Text
                 PrintLine(7, " ")
                 PrintLine(7, " ")
