@@ -32,7 +32,7 @@ Partial Friend Class duro39
         ' a factor of 1.5 gives 600.
         MJPROPOR = Me.Height * MJPROPOR
         MIPROPOR = Me.Width * MIPROPOR
-        Me.ClientSize = New System.Drawing.Size(MIPROPOR, MJPROPOR)
+        Me.Size = New System.Drawing.Size(MIPROPOR, MJPROPOR)
         ' Centring uses the size after scaling, so it must come after the resize. A 1080-pixel
         ' screen and a 600-pixel form give a top of 240.
         MJPROPOR = (Screen.PrimaryScreen.Bounds.Height / 2) - (Me.Height / 2)
@@ -149,7 +149,7 @@ Partial Friend Class duro39
         ' End dates use the same ddmmyy layout, so positions 3 and 4 are still the month that the
         ' loop below compares.
         Combo2.Items.Add("3101" + Microsoft.VisualBasic.Right(FECHA, 2))
-        Combo2.Items.Add("2902" + Microsoft.VisualBasic.Right(FECHA, 2))
+        Combo2.Items.Add(If(Val(Microsoft.VisualBasic.Right(FECHA, 2)) Mod 4 = 0, "2902", "2802") + Microsoft.VisualBasic.Right(FECHA, 2))
         Combo2.Items.Add("3103" + Microsoft.VisualBasic.Right(FECHA, 2))
         Combo2.Items.Add("3004" + Microsoft.VisualBasic.Right(FECHA, 2))
         Combo2.Items.Add("3105" + Microsoft.VisualBasic.Right(FECHA, 2))
