@@ -224,9 +224,9 @@ Partial Public Class duro40
         p2 = System.Drawing.ColorTranslator.ToOle(Text7.BackColor)
         p1 = System.Drawing.ColorTranslator.ToOle(Text8.BackColor)
 
-        ' Str puts a leading space before each positive number, and the six spaces keep the values
-        ' apart so Load reads them as separate numbers.
-        Registro = Str(p8) & Space(6) & Str(p7) & Space(6) & Str(p6) & Space(6) & Str(p5) & Space(6) & Str(p4) & Space(6) & Str(p3) & Space(6) & Str(p2) & Space(6) & Str(p1) & Space(6) & Chr(13)
+        ' Str puts a leading space before each positive number, and the two spaces keep the values
+        ' apart so Load reads them as separate numbers; LSet pads the line to fill the record.
+        Registro = LSet(Str(p8) & Space(2) & Str(p7) & Space(2) & Str(p6) & Space(2) & Str(p5) & Space(2) & Str(p4) & Space(2) & Str(p3) & Space(2) & Str(p2) & Space(2) & Str(p1), 107) & Chr(13)
 
 
         ' Random mode with a 108-byte record rewrites only record 1 and does not truncate the
