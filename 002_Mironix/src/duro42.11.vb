@@ -45,6 +45,7 @@ Partial Public Class duro42
                 Text20.SelectionStart = 0
                 Text20.SelectionLength = Len(Text20.Text)
             Case 112 ' Funcion F1
+                Try
                 ' The buffers are pre-filled to the record lengths, because FileGet with
                 ' StringIsFixedLength reads as many characters as the string holds.
                 clav3 = New String(" "c, 48)
@@ -330,7 +331,7 @@ nine:
                     Else
                         resmean = resmean + xtopes
                     End If
-                    If xsariz > 0 Then xexcgrav = xsariz * 100 - minw1 * 15
+                    If xsariz > 0 Then xexcgrav = xsariz * 100 - xtopes
                     If xexcgrav <= 0 Then xexcgrav = 0
                     If xagutot < 1 Then xagutot = 0
                 End If
@@ -369,7 +370,7 @@ sigue:
                 xplazo = Int(xsueldo * 365 / 12 + 0.5) / 100
                 ' xtotal is in currency units: the cent amounts are divided by 100 and the rest
                 ' are used as entered.
-                xtotal = xagutot / 100 + xexcgrav / 100 + xutotc + xutotr + xindgrav + xuomd + xotros
+                xtotal = xagutot / 100 + xexcgrav / 100 + xutotc + xutotr + xindgrav + xotros
                 xsueldof = xtotal / 12
                 xsumames = xplazo + xsueldof
                 valor = xplazo : largo = 12 : NUMEROS(cadena, valor, largo) : MSU = cadena
@@ -609,6 +610,9 @@ MEJ3:
 
 vienen:
                 GoTo otro
+                Finally
+                    FileClose()
+                End Try
 
         End Select
     End Sub
