@@ -41,6 +41,7 @@ Partial Public Class duro42
         Dim DatA10 As String = New String(" "c, 600)
         ' Channel 1 is reused for each single-value read, so it must be closed before the next
         ' open. Channels 4, 6 and 9 stay open until the end.
+        FileClose(1, 4, 6, 9)
         FileOpen(1, CurDir() & "\" & "MCIA.TXT", OpenMode.Input)
         Input(1, Ini$)
         FileClose(1)
@@ -515,7 +516,7 @@ SECO12:
         Else
             FileGet(4, DatA2, CLng(PRIMER1), True)
             If TOTALES1 < Val(Strings.Left(DatA2, 12)) * 100 Then GoTo SECO16
-            If TOTALES1 > Val(Mid$(DatA2, 13, 12)) * 100 Then GoTo SECO16
+            If Int(TOTALES1) > Val(Mid$(DatA2, 13, 12)) * 100 Then GoTo SECO16
         End If
         VARI3 = Val(Mid$(DatA2, 1, 12)) * 100
         VARI2 = Val(Mid$(DatA2, 25, 12)) * 100
