@@ -170,7 +170,7 @@ Partial Public Class duro42
         ANO = Microsoft.VisualBasic.Right(ANO, Len(ANO) - 1)
         ANO = Microsoft.VisualBasic.Right("00" & ANO, 2)
 
-        If Len(FIA) <> 6 Then
+        If Len(FIA) <> 6 OrElse Not (FIA Like "######") Then
             C = 1
         Else
             If DIA > "31" Or DIA < "01" Or MES > "12" Or MES < "01" Or ANO < "00" Then
