@@ -23,9 +23,9 @@ Partial Public Class duro42
         FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
         Input(1, mca)
         FileClose(1)
-        ' No other handler is set after this, so any runtime error from here to the end of the Sub
-        ' jumps to 11111 and shows the "other user" message, including a missing COLOR.TXT or a
-        ' bad record read.
+        ' Until the duro421 marker is written, any runtime error jumps to 11111 and shows the
+        ' "other user" message. After that, errors such as a missing COLOR.TXT or a bad record
+        ' read jump to 11113, which shows the error itself.
         On Error GoTo 11111
         Dim pinne, nois, tot2, ba1, ba2, ba3, ba4, ba5, ba6, ba7, ba8, ba9, ba10, ba11, ba12, ba13, ba14, ba15, ba16, ba17, ba18 As String
         Dim nua, canta, nua3, nua4, nua5, nua6, nua7, nua8, nua9, nua10, nua11, nua12, nua13, nua14, nua16, nua17, nua18, nua19, nua20, nua21, nua22, nua23 As String
@@ -54,21 +54,18 @@ Partial Public Class duro42
         GoTo 1
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
-        ' On a conflict, a leftover marker is deleted, Command2_Click runs, and the rest of the
-        ' load is skipped. With no marker, execution falls through to label 1.
-        If Dir(La400.Text + "duro421" + mca + ".txt") <> "" Then
-            Kill(La400.Text + "duro421" + mca + ".txt")
-            Command2_Click(Command2, New System.EventArgs())
-            GoTo 11112
-        End If
+        ' On a conflict, Command2_Click runs and the rest of the load is skipped.
+        Command2_Click(Command2, New System.EventArgs())
+        GoTo 11112
 1:
         ' Waits here on the UI thread for as long as the duro421 marker exists.
         If Dir(La400.Text + "duro421" + mca + ".txt") <> "" Then GoTo 1
         ' The duro421 marker shows the company is in use by this screen. It is removed at the end
-        ' of this Sub, and also on the conflict path and the stamped-receipt path.
+        ' of this Sub, and also on the error path and the stamped-receipt path.
         FileOpen(1, La400.Text + "duro421" + mca + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         'ASEGURA COLORES
         FileOpen(1, La400.Text + "COLOR.TXT", OpenMode.Input)
         ' COLOR.TXT must hold eight values in this order. They are OLE colour numbers, read as
@@ -276,7 +273,7 @@ Partial Public Class duro42
 4210:
         FileGet(1, reg1, ncerx, True)
         ' A "T" at column 499 marks a stamped receipt.
-        If Mid(reg1, 499, 1) = "T" Then
+        If Mid(reg1, 499, 1) = "T" And Mid(reg1, 1, 4) = Text2.Text And (Mid(reg1, 500, 1) = "6" Or Mid(reg1, 500, 1) = "D") Then
             MsgBox("ESTE RECIBO ESTA TIMBRADO.NO PUEDE HACER CAMBIOS")
             fin = 1
             FileClose()
@@ -453,6 +450,12 @@ Partial Public Class duro42
 34:
         ' Removes the company marker once loading has finished.
         If Dir(La400.Text + "duro421" + mca + ".txt") <> "" Then Kill(La400.Text + "duro421" + mca + ".txt")
+        GoTo 11112
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text + "duro421" + mca + ".txt") <> "" Then Kill(La400.Text + "duro421" + mca + ".txt")
+        Command2_Click(Command2, New System.EventArgs())
 11112:
     End Sub
 
