@@ -397,13 +397,13 @@ ValidaTrabajador:
         If prima_vacacional > 0 Then
             fecha_desde = "0101" & Mid(Text1.Text, 5, 2)
             fecha_hasta = Text1.Text
-            clave_trabajador = Text2.Text
+            clave_trabajador = CLAVECIA
             GoTo BuscaMovimientos
         End If
         If aguinaldo > 0 Then
             fecha_desde = "0101" & Mid(Text1.Text, 5, 2)
             fecha_hasta = Text1.Text
-            clave_trabajador = Text2.Text
+            clave_trabajador = CLAVECIA
             GoTo BuscaMovimientos
         End If
 CalculaExentos:
@@ -1944,6 +1944,7 @@ Fin:
         ' FileClose() with no argument closes every open channel and does nothing if none are
         ' open.
         FileClose()
+        If My_Font IsNot Nothing Then My_Font.Dispose()
     End Sub
 
 End Class
