@@ -285,7 +285,7 @@ ValidarClave:
         If importePrimaVacacional > 0 Then
             fechaInicioPeriodo = "0101" & Mid(Text1.Text, 5, 2)
             fechaFinPeriodo = Text1.Text
-            claveBuscada = Text2.Text
+            claveBuscada = claveTrabajador
             GoTo BuscarAltasPeriodo
         End If
         ' Reached only when there is no vacation premium, because the single pass started at 258
@@ -293,7 +293,7 @@ ValidarClave:
         If importeAguinaldo > 0 Then
             fechaInicioPeriodo = "0101" & Mid(Text1.Text, 5, 2)
             fechaFinPeriodo = Text1.Text
-            claveBuscada = Text2.Text
+            claveBuscada = claveTrabajador
             GoTo BuscarAltasPeriodo
         End If
 AjustarAguinaldo:
@@ -531,7 +531,7 @@ ImprimirLetraRenuncia:
         GoTo FirmaRenuncia
 ConvertirLetra:
         importeTexto = Str((totalLiquidacion + sumaAdicionales2) * 100)
-        importeEntero = Int(Val(importeTexto))
+        importeEntero = Math.Round(Val(importeTexto))
         importeTexto = Str(importeEntero)
         ' The value is padded or cut to 11 digits, 9 for pesos and 2 for cents, so pesos of
         ' 1,000,000,000 or more lose their leading digits. Example: 1234.56 becomes 00000123456,
@@ -662,11 +662,11 @@ NombrarCentena:
         ' CIEN, 105 is CIENTO CINCO.
         If cifras(CInt(indiceUnidad)) = "0" And cifras(CInt(indiceDecena)) = "0" Then sufijoCien = "" Else sufijoCien = "TO"
         If digitoCentena = "1" Then palabraCentena = "CIEN" & sufijoCien
-        If digitoCentena = "2" Then palabraCentena = "DOCIENTOS"
-        If digitoCentena = "3" Then palabraCentena = "TRECIENTOS"
+        If digitoCentena = "2" Then palabraCentena = "DOSCIENTOS"
+        If digitoCentena = "3" Then palabraCentena = "TRESCIENTOS"
         If digitoCentena = "4" Then palabraCentena = "CUATROCIENTOS"
         If digitoCentena = "5" Then palabraCentena = "QUINIENTOS"
-        If digitoCentena = "6" Then palabraCentena = "SEICIENTOS"
+        If digitoCentena = "6" Then palabraCentena = "SEISCIENTOS"
         If digitoCentena = "7" Then palabraCentena = "SETECIENTOS"
         If digitoCentena = "8" Then palabraCentena = "OCHOCIENTOS"
         If digitoCentena = "9" Then palabraCentena = "NOVECIENTOS"
@@ -1322,6 +1322,8 @@ ReciboFiniquito:
         PrintLine(7, "")
         PrintLine(7, "")
         PrintLine(7, margen & "R E C I B I de     " & Strings.Left(nombreEmpresa, 40) & "la cantidad de")
+        retornoLetra = 2
+        GoTo ConvertirLetra
 TextoFiniquito:
         PrintLine(7, margen & "Por  concepto  de  finiquito de  salarios,  horas extras,  septimos  dias")
         PrintLine(7, margen & "descansos obligatorios,  Vacaciones  proporcionales y  demas prestaciones")
@@ -1454,9 +1456,9 @@ RevisarMovimientos:
             fechaCapturada = 0
             GoTo VerificarCaptura
         End If
-        ' Only a record with type 6 at position 500 and the payroll date as both start and end
-        ' counts as already captured; a record stored as D is not matched.
-        If claveMovimiento & fechaMovimiento & tipoMovimiento = claveFecha & fechaInvertida2 & "6" Then
+        ' Only a record with type 6 or D at position 500 and the payroll date as both start and end
+        ' counts as already captured.
+        If claveMovimiento & fechaMovimiento = claveFecha & fechaInvertida2 And (tipoMovimiento = "6" Or tipoMovimiento = "D") Then
         Else
             GoTo SiguienteMovimiento
         End If
