@@ -97,7 +97,7 @@ Partial Public Class duro42
                 Text2.Focus()
             Else
                 MsgBox("La fecha de Finiquito esta incorrecta")
-                Text1.Focus()
+                Text16.Focus()
             End If
 
         End If
