@@ -42,11 +42,13 @@ Partial Public Class duro42
 			Dim AJUSTE1, AJUSTE2, AJUSTE3 As Double
 			Dim INICIO, P1, P2, FILE21, FILE22 As Double
 			Dim FDIAETI, LNOMPUN, LNOMPUN1, THAB, THAB1 As String
+			Dim REFORMATO As Boolean = False
 			
 			' A value already in Text20 is only reformatted; the box must be cleared to
 			' recalculate.
 			If Text20.Text <> "" Then
 				DEBE2 = Val(Text20.Text)
+				REFORMATO = True
 				GoTo GRABAR
 			End If
 			
@@ -123,8 +125,10 @@ GRABAR:
 			NUMEROS(STemp, DEBE2, 11)
 			Text20.Text = STemp
 			' LNOMSER accumulates in hundredths.
-			NUMEROS(STemp, LNOMSER / 100, 11)
-			TextBox1.Text = STemp
+			If Not REFORMATO Then
+				NUMEROS(STemp, LNOMSER / 100, 11)
+				TextBox1.Text = STemp
+			End If
 			
 			NTemp = Val(Text4.Text) + Val(Text7.Text) + Val(Text10.Text) + Val(Text12.Text) + Val(Text13.Text) + Val(Text15.Text) + Val(Text17.Text) - (Val(Text19.Text) + Val(Text20.Text))
 			NUMEROS(STemp, NTemp, 11)
