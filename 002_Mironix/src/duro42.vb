@@ -151,6 +151,8 @@ Partial Public Class duro42
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 prtSettings = .PrinterSettings
             Else
+                zoompre.Dispose()
+                DiagoloImpr.Dispose()
                 Exit Sub
             End If
         End With
@@ -166,6 +168,8 @@ Partial Public Class duro42
         End If
         prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
+        zoompre.Dispose()
+        DiagoloImpr.Dispose()
 
     End Sub
     Private Sub Command4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command4.Click
@@ -209,6 +213,8 @@ Partial Public Class duro42
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 prtSettings = .PrinterSettings
             Else
+                zoompre.Dispose()
+                DiagoloImpr.Dispose()
                 Exit Sub
             End If
         End With
@@ -224,6 +230,8 @@ Partial Public Class duro42
         End If
         prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
+        zoompre.Dispose()
+        DiagoloImpr.Dispose()
     End Sub
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
         Dim cal1
@@ -264,6 +272,7 @@ Partial Public Class duro42
         Digi = New String(" ", 48)
         Dt = New String(" ", 48)
         Dd = New String(" ", 48)
+        FileClose(1, 4, 6)
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, nrmn)
         FileClose(1)
