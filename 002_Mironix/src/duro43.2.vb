@@ -37,14 +37,20 @@ Partial Public Class duro43
         ' The first value in this file, read from the current working directory, becomes part of
         ' the next file name. A missing file raises an exception out of this handler.
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, dato2)
-        FileClose(1)
+        Try
+            Input(1, dato2)
+        Finally
+            FileClose(1)
+        End Try
 
 
         ' La400.Text is joined directly, so it must already end with a path separator.
         FileOpen(1, La400.Text & "FEDIA" & dato2 & ".TXT", OpenMode.Input)
-        Input(1, dato1)
-        FileClose(1)
+        Try
+            Input(1, dato1)
+        Finally
+            FileClose(1)
+        End Try
 
         ' The first 11 characters must match exactly, trailing space included.
         selects = Strings.Left(ComboBox2.Text, 11)
@@ -54,7 +60,11 @@ Partial Public Class duro43
             ' Codes are DDMMYY and use only the year's last two characters: a year ending "24"
             ' gives "010124" to "290224".
             Combo1.Text = "0101" & Strings.Right(dato1, 2)
-            Combo2.Text = "2902" & Strings.Right(dato1, 2)
+            If Val(Strings.Right(dato1, 2)) Mod 4 = 0 Then
+                Combo2.Text = "2902" & Strings.Right(dato1, 2)
+            Else
+                Combo2.Text = "2802" & Strings.Right(dato1, 2)
+            End If
         End If
         If selects = "2 BIMESTRE " Then
             Combo1.Text = "0103" & Strings.Right(dato1, 2)
