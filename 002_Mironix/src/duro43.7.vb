@@ -69,13 +69,14 @@ Partial Public Class duro43
         Next
         FileClose()
         ' Loops with no pause until the duro431 marker for this company is gone. The marker is
-        ' created just below and deleted at archivo. A run that ends before archivo leaves it
-        ' behind, and later runs loop here until it is removed.
+        ' created just below and deleted at archivo, or at the end of the routine when a run
+        ' stops early.
         Do While Dir$(La400.Text + "duro431" + MCIA$ + ".txt") <> ""
         Loop
         FileOpen(1, La400.Text + "duro431" + MCIA$ + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        Try
         List1.Items.Clear()
         label7.Text = ""
         Label8.Text = ""
@@ -185,6 +186,7 @@ inicio:
         ' means any department and skips the lookup.
         deptoaa$ = Strings.Left(constr$, 2)
         deptoaa$ = Strings.Right("00" + deptoaa$, 2)
+        If Len(constr$) = 1 Then constr$ = deptoaa$
         If deptoaa$ = "00" Then GoTo rigue
         Write = 1
         indice = 2
@@ -234,7 +236,7 @@ rigue:
             FEC9$ = Strings.Right(FEC9$, 2) + Mid(FEC9$, 3, 2) + Mid(FEC9$, 1, 2)
             DIAMES(FECHACLAV$, FEC9$, KID)
             mesini = Val(Strings.Left(FEC9$, 2))
-            If KIDF < 0 Then
+            If KID < 0 Then
                 fecaux$ = Mid(FEC9$, 3, 2)
                 fecaux$ = Val(fecaux$)
                 fecaux$ = fecaux$ + 1
@@ -396,6 +398,8 @@ Seguir6:
             ' A blank name of the same 37-character width keeps the text columns aligned when
             ' the key is not found.
             Dept$ = Space$(37)
+            ASIG7$ = Space$(11)
+            ASIG8$ = Space$(18)
         End If
 SEGUIR10:
         TAB$ = Mid(Record1$, 191, 2)
@@ -596,7 +600,7 @@ SIGA2:
             nfec2 = "20"
         End If
         FECHAINI$ = Strings.Left(FECHAINI$, 2) + "/" + Mid(FECHAINI$, 3, 2) + "/" + ninicio + Strings.Right(FECHAINI$, 2)
-        FECHfin$ = Strings.Left(FECHfin$, 2) + "/" + Mid(FECHfin$, 3, 2) + "/" + ninicio + Strings.Right(FECHfin$, 2)
+        FECHfin$ = Strings.Left(FECHfin$, 2) + "/" + Mid(FECHfin$, 3, 2) + "/" + nfin + Strings.Right(FECHfin$, 2)
         fecha1 = Strings.Left(Combo1.Text, 2) + "/" + Mid(Combo1.Text, 3, 2) + "/" + nfec1 + Strings.Right(Combo1.Text, 2)
         fecha2 = Strings.Left(Combo2.Text, 2) + "/" + Mid(Combo2.Text, 3, 2) + "/" + nfec2 + Strings.Right(Combo2.Text, 2)
         ' zona T and metodo 3 print no detail rows. Under zona T each employee gets one line,
@@ -1060,12 +1064,12 @@ pens:
             ci = VLN5
             GoTo PAF
         End If
-        ' PERIODO$ is only replaced on a match, so a department missing from MSTDEP keeps the
-        ' period code of the last department found.
+        ' A department missing from MSTDEP clears PERIODO$, so its amount is used unscaled.
         Write = 1
         Do
             If Write > LOF(4) / 150 Then
                 key4 = 1
+                PERIODO$ = ""
                 GoTo calcula
             End If
             FileGet(4, RECORDT$, Write, True)
@@ -1080,7 +1084,8 @@ calcula:
         ' The department's period code scales the amount from columns 18-25. Codes 1-6 give
         ' 7/n of it (n = 5 and 400 give 560). Codes 13 and 15 give 15/n of it (n = 13 and 260
         ' give 300). Codes 7 and 10 leave it as is. Any other code, blank or 0 included,
-        ' leaves ci with the previous record's value.
+        ' leaves it as is too.
+        ci = VLN5
         n = Val(PERIODO$)
         If n >= 1 And n <= 6 Then ci = 7 / n * VLN5
         If n = 10 Then ci = 10 / n * VLN5
@@ -1164,6 +1169,10 @@ archivo:
         MsgBox("!! EL ARCHIVO REIMS1" + MCIA$ + ".TXT SE GUARDO EN " + La400.Text + "!!")
         duro63.ShowDialog()
         duro63.Close()
+        Finally
+            FileClose()
+            If Dir$(La400.Text + "duro431" + MCIA$ + ".txt") <> "" Then Kill(La400.Text + "duro431" + MCIA$ + ".txt")
+        End Try
 tad:
     End Sub
 End Class
