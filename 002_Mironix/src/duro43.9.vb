@@ -148,6 +148,9 @@ Partial Public Class duro43
                 End If
             End If
         End If
+        If (RUT < 0) Then
+            Mid(IM, 1, 1) = "-"
+        End If
 
     End Function
 
