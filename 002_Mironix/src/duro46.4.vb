@@ -37,6 +37,7 @@ Partial Public Class duro46
         ' session holds them, so the jump to 11111 signals that the company is busy. This handler
         ' stays active for the rest of the procedure, so any later file error also ends at 11111.
         Dim archerr As String
+        Dim marcado As Boolean = False
         archerr = New String(" ", 5)
         archerr = "Error"
         Dim red As Double
@@ -59,6 +60,10 @@ Partial Public Class duro46
         FileClose()
         GoTo 1
 11111:
+        FileClose()
+        If marcado Then
+            Kill(La400.Text & "duro461" & NEmpresa & ".txt")
+        End If
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 
@@ -72,6 +77,7 @@ Partial Public Class duro46
         FileOpen(1, La400.Text & "duro461" & NEmpresa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        marcado = True
 4000:
         ' FileGet with the fixed-length flag reads as many characters as the string already holds,
         ' so each buffer is preset to 600 spaces to match the record length.
