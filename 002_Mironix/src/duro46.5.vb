@@ -20,8 +20,8 @@ Partial Public Class duro46
         FileOpen(1, CurDir() & "\" & "MCIA" & ".TXT", OpenMode.Input)
         Input(1, empresa)
         FileClose(1)
-        ' This handler stays active for the rest of the routine, so any later file error also ends
-        ' at the "company in use" message.
+        ' This handler covers only the writes to the errorred files below; it is replaced before
+        ' the duro462 marker is created.
         On Error GoTo 11111
         Dim textoError As String
         textoError = Space(5)
@@ -40,6 +40,7 @@ Partial Public Class duro46
             Rename(La400.Text & "errorred1" & empresa & ".txt", La400.Text & "errorred" & empresa & ".txt")
         Next intento
         FileClose()
+        On Error GoTo 0
         GoTo 1
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo", MsgBoxStyle.OkOnly)
@@ -51,6 +52,7 @@ Partial Public Class duro46
         FileOpen(1, La400.Text & "duro462" & empresa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 9000
 4000:
         Dim claveMaestro As String
         Dim numRegistro As Double
@@ -280,14 +282,13 @@ Partial Public Class duro46
             claveA = Mid(bloqueA(posOrigen), 1, 4)
 4530:
             If claveA = "9999" And posTabla = limiteTabla Then
-                GoTo 4750
+                GoTo 4670
             End If
 4540:
-            ' A key of 9999 ends the source block like "*". Block entries from there on are not
-            ' carried into the destination.
+            ' A key of 9999 is compared like any other key, so those block entries are carried
+            ' into the destination.
             If claveA = "9999" Then
-                claveA = "        "
-                GoTo 4680
+                GoTo 4620
             End If
 4550:
             ' Once the table is used up, eight z's make every remaining block key compare lower,
@@ -510,12 +511,11 @@ Partial Public Class duro46
             claveA = Mid(bloqueB(posOrigen), 1, 4)
 5400:
             If claveA = "9999" And posTabla = limiteTabla Then
-                GoTo 4750
+                GoTo 5540
             End If
 5410:
             If claveA = "9999" Then
-                claveA = "        "
-                GoTo 5550
+                GoTo 5490
             End If
 5420:
             If posTabla = limiteTabla Then
@@ -804,5 +804,13 @@ Partial Public Class duro46
             Kill(La400.Text & "duro462" & empresa & ".txt")
         End If
 11112:
+        Exit Sub
+9000:
+        FileClose()
+        ProgressBar1.Visible = False
+        If Dir(La400.Text & "duro462" & empresa & ".txt") <> "" Then
+            Kill(La400.Text & "duro462" & empresa & ".txt")
+        End If
+        MsgBox(Err.Description, MsgBoxStyle.OkOnly)
     End Sub
 End Class
