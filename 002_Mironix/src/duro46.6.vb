@@ -9,7 +9,7 @@ Partial Public Class duro46
         FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
         Input(1, Archivo)
         FileClose(1)
-        ' From here on, any run-time error also jumps to 11111 and leaves the routine.
+        ' Until the lock file is created, any run-time error also jumps to 11111 and leaves the routine.
         On Error GoTo 11111
         Dim ERRO As String = New String(" ", 5)
 
@@ -41,6 +41,7 @@ Partial Public Class duro46
         FileOpen(1, La400.Text + "duro463" + Archivo + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
 4000:
         Dim AlmacenTrab As String = New String(" ", 600)
@@ -58,7 +59,7 @@ Partial Public Class duro46
         Dim DA As Double = 1
         Dim IB As Double = 1
         Dim BDA As Double = 1
-        Dim IA As Double = 1
+        Dim IA As Double = 0
 4090:
         Dim IC As Double = 1
         Dim PTR As Double = 2
@@ -102,6 +103,8 @@ Partial Public Class duro46
         Dim Cargados As Double = 1
         Dim MQC As Double
 4140:
+        If "" <> Dir(La400.Text + ArchMov) Then Kill(La400.Text + ArchMov)
+        If "" <> Dir(La400.Text + "GRABA2" + Archivo + ".TXT") Then Kill(La400.Text + "GRABA2" + Archivo + ".TXT")
         FileOpen(2, La400.Text + ArchMov, OpenMode.Random, , , 600)
         FileOpen(3, La400.Text + "GRABA2" + Archivo + ".TXT", OpenMode.Random, , , 600)
 
@@ -291,7 +294,7 @@ Partial Public Class duro46
         IMaximo = "zzzzzzzz"
         IMinimo = "        "
 4800:
-        GoTo 4260
+        GoTo 4250
 4830:
         GoTo 4930
 4840:
@@ -401,7 +404,7 @@ Partial Public Class duro46
         ' This reads again the record that was fetched, but not stored, when the limit was
         ' hit.
         FileGet(1, AlmacenTrab, TBJA, True)
-        GoTo 4260
+        GoTo 4250
 5280:
         ' RESMOV is closed and then replaced by the fully merged, sorted TEMPO file.
         FileClose()
@@ -542,7 +545,7 @@ Partial Public Class duro46
         Matriz3(1) = "*"
         IMinimo = "        "
         FileGet(1, AlmacenTrab, TBJA, True)
-        GoTo 4260
+        GoTo 4250
 5970:
         FileClose()
         Kill(La400.Text + ArchMov)
@@ -675,6 +678,14 @@ Partial Public Class duro46
 6480:
         ProgressBar1.Visible = False
 7000:
+        If "" <> Dir(La400.Text + "duro463" + Archivo + ".txt") Then
+            Kill(La400.Text + "duro463" + Archivo + ".txt")
+        End If
+        GoTo 11112
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        ProgressBar1.Visible = False
         If "" <> Dir(La400.Text + "duro463" + Archivo + ".txt") Then
             Kill(La400.Text + "duro463" + Archivo + ".txt")
         End If
