@@ -44,6 +44,7 @@ Public Class duro47
 		Dim ctl As System.Windows.Forms.Control
 		Dim X_ratio As Single
 		Dim Y_ratio As Single
+		Dim oldFont As System.Drawing.Font
 		' A minimized form has a zero client size, which would shrink every control to nothing.
 		If (Me.WindowState = System.Windows.Forms.FormWindowState.Minimized) Then Exit Sub
 		' Ratios are taken against the saved client size: 632 wide, now 948, gives 1.5, so a
@@ -63,7 +64,9 @@ Public Class duro47
 				' A combo box's height follows its font, so only its width is set.
 				If TypeOf ctl Is System.Windows.Forms.ComboBox = False Then ctl.Height = Y_ratio * .Height_Renamed
 				' Fonts scale with the vertical ratio only: 8 pt at Y_ratio 1.5 becomes 12 pt.
+				oldFont = ctl.Font
 				ctl.Font = New System.Drawing.Font(ctl.Font.Name, Y_ratio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+				If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                 'UPGRADE_WARNING: No Error object has been declared. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
                 On Error GoTo 0
             End With
@@ -430,7 +433,11 @@ Public Class duro47
 		CUI = 1
 		GoTo DEPARTAMENTO
 DEPTOS:
-		DEPA = Text3.Text & Text4.Text
+		If Len(Text3.Text) = 1 Then
+			DEPA = "0" & Text3.Text & Text4.Text
+		Else
+			DEPA = Text3.Text & Text4.Text
+		End If
 GRUPO1:
 		If DEPA = "" Then GoTo NUMERO
 		NU = 0
@@ -640,6 +647,7 @@ NOEXISTE1:
 			CUE11 = 0
 			MsgBox("LA CLAVE " & CLAVE2 & " NO EXISTE")
 			NOMEMP = Space(37)
+			CF = 0
 		End If
 DATOS:
 		DCAR = Mid(LOAD2, 191, 2)
@@ -1037,8 +1045,10 @@ SUBTOTAL:
 			' The stored value plus this run's INFONP1 sum goes back into the same master record:
 			' old 100.00 plus 50.25 gives "  150.25". Every run adds again on top of what is
 			' stored.
-			Mid(LOAD1, 227, 8) = CINFNUE
-			FilePut(2, LOAD1, CInt(CP3), True)
+			If CF > 0 Then
+				Mid(LOAD1, 227, 8) = CINFNUE
+				FilePut(2, LOAD1, CInt(CP3), True)
+			End If
 		Else
 			' "T" prints one line per employee with key and name; "A" prints the record lines
 			' above and then a SUB-TOTAL line.
@@ -1293,7 +1303,8 @@ DIASPER:
 BUSCADEP:
 		If CUI1 > LOF(4) / 150 Then
 			CUI11 = 1
-			GoTo DIASPER
+			HORAS = HOPA
+			GoTo ACUMULA
 		End If
 		FileGet(4, LOAD3, CUI1, True)
 		' A linear scan from the first department record runs for every payroll record, so MSTDEP
