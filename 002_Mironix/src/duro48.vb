@@ -208,10 +208,10 @@ Public Class duro48
 		Input(1, Res)
 		FileClose(1)
 		
-		' The outer size is multiplied and then assigned as the client size. For example, a Height
-		' of 350 with a factor of 1.2 gives a client height of 420.
-		hgt = Me.Height * Contador
-		wid = Me.Width * Res
+		' The client size is multiplied and then assigned back as the client size. For example, a
+		' client height of 350 with a factor of 1.2 gives a client height of 420.
+		hgt = Me.ClientSize.Height * Contador
+		wid = Me.ClientSize.Width * Res
 		Me.ClientSize = New System.Drawing.Size(CInt(wid), CInt(hgt))
 		' The form is centred on the primary screen using its new outer size. For example, a 1080
 		' screen and a 470 form give a top of 305.
