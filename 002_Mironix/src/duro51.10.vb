@@ -467,11 +467,12 @@ nextrecord:
         GoTo fjk
 
 uufoo:
-        ' zeta is never reset during a page, so the search only moves forward. Both files must
-        ' hold employees in the same order. With no match, the header is skipped and the flow
-        ' goes straight to the concept rows.
+        ' zeta only moves forward while matches are found, so both files should hold employees
+        ' in the same order. With no match, zeta restarts at 1, the header is skipped and the
+        ' flow goes straight to the concept rows.
         If zeta > LOF(2) / 600 Then
             jfoo = 0
+            zeta = 1
             GoTo nexte
         End If
 
@@ -926,8 +927,10 @@ finArchivo:
         GoTo FIN
 
 masPaginas:
-        ' More pages are requested only while unread records remain.
-        If RC < LOF(1) / 600 Then
+        ' More pages are requested only while unprinted records remain. The record that ended
+        ' this page is read again at the start of the next one.
+        If RC <= LOF(1) / 600 Then
+            RC = RC - 1
             e.HasMorePages = True
         Else
             e.HasMorePages = False
