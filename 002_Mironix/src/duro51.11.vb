@@ -1016,19 +1016,25 @@ jupi8:
         GoTo jupi27
 
 jupi54:
-        ' Pages continue while records remain after RC. With 50 records, the page that printed
-        ' record 50 is the last.
-        If RC < LOF(1) / 600 Then
-            e.HasMorePages = True
-        Else
-
-            e.HasMorePages = False
-        End If
+        ' Pages continue while a record after RC still matches the selection, so the page that
+        ' printed the last matching record is the last.
+        Dim sigfprin As String
+        sigfprin = New String(" ", 600)
+        e.HasMorePages = False
+        For masrc As Double = RC + 1 To LOF(1) / 600
+            FileGet(1, sigfprin, masrc, True)
+            If (dato19 <> "" And Strings.Left(sigfprin, 4) = dato19) Or (dato19 = "" And (poor = "" Or poor = "00" Or (Mid(sigfprin, 191, 2) = poor And Mid(sigfprin, 489, 2) = infonu7))) Then
+                e.HasMorePages = True
+                Exit For
+            End If
+        Next
 
 jupi27:
         ' Closes every file opened in this call. The next page reopens them and resumes from
         ' RC.
         FileClose()
+        pfont3.Dispose()
+        pfont8.Dispose()
 
         ProgressBar1.Visible = False
 
