@@ -122,6 +122,8 @@ Partial Public Class duro51
         Input(1, Lineas2)
         FileClose(1)
         FileClose(1)
+        ' The bold flag is the eleventh value of LINEAS.TXT, as in the other receipt layouts.
+        FileOpen(1, La400.Text & "LINEAS.TXT", OpenMode.Input) : For indice4 = 1 To 11 : Input(1, NEGRITAS) : Next indice4 : FileClose(1)
 
         MARGEN1 = e.MarginBounds.Left
         If NEGRITAS = 0 Then
@@ -384,7 +386,7 @@ IMPRE9:
         ' indice1 is never moved back while a page is printed, so the master file must be in
         ' the same key order as the NOMAS records. Once the scan passes the end, each later
         ' receipt on the page is printed without its header and employee lines.
-        If indice1 > LOF(2) / 600 Then Cont_Inter = 0 : GoTo IMPRE4
+        If indice1 > LOF(2) / 600 Then Cont_Inter = 0 : NOM_ENTERO_MSTRCOMP = LINEA_21_COLUMNAS_1_A_7 : NOM_DECI_MSTRCOMP = "" : GoTo IMPRE4
         FileGet(2, CAMPO2, indice1, True)
         ' A master record matches when its first 4 characters equal the employee key in the
         ' first 4 characters of the payroll record. A match prints the header, and a miss
@@ -409,7 +411,7 @@ IMPRE13:
         ' Hours plus minutes over 60, capped at 8. For example, "07" and "30" give 7.5.
         DecimasEHoras = HORAS1 + (hora1000 / 60)
         If DecimasEHoras > 8 Then DecimasEHoras = 8
-        If Val(NUMERO_BANCO) > 0 Then
+        If Val(NUMERO_BANCO) > 0 And DecimasEHoras > 0 Then
             ' With Val(IMSS) = 3, LINEA_19_ = 400 and 8 hours, this gives 3 × 50 × 2 = 300.
             XSUELDO = Val(IMSS) * (Val(LINEA_19_) / DecimasEHoras) * 2
             indice = 11
@@ -497,15 +499,15 @@ IMPRE18:
         End If
 
         If Val(ISR_A_FAVOR) > 0 Then
-            LINEA_8(NUM_LINEAS_DEL_RECIBO_1) = "ISR A FAVOR ANUAL   " & ISR_A_FAVOR
+            LINEA_8(NUM_LINEAS_DEL_RECIBO_1) = "ISR A FAVOR ANUAL  " & ISR_A_FAVOR
             NUM_LINEAS_DEL_RECIBO_1 += 1
         End If
         If Val(ISR_AJUSTADO) > 0 Then
-            LINEA_8(NUM_LINEAS_DEL_RECIBO_1) = "ISR AJUSTADO SUBSID " & ISR_AJUSTADO
+            LINEA_8(NUM_LINEAS_DEL_RECIBO_1) = "ISR AJUSTADO SUBSID" & ISR_AJUSTADO
             NUM_LINEAS_DEL_RECIBO_1 += 1
         End If
         If Val(SUBSIDIO_ERROR) > 0 Then
-            LINEA_8(NUM_LINEAS_DEL_RECIBO_1) = "SUBSIDI PAG. ERROR  " & SUBSIDIO_ERROR
+            LINEA_8(NUM_LINEAS_DEL_RECIBO_1) = "SUBSIDI PAG. ERROR " & SUBSIDIO_ERROR
             NUM_LINEAS_DEL_RECIBO_1 += 1
         End If
 
@@ -601,15 +603,15 @@ IMPRE33:
         End If
 
         If Val(ISR_A_PAGAR) > 0 Then
-            LINEA_9(NUMERO_DEL_SALTO) = "ISR A PAGAR ANUAL   " & ISR_A_PAGAR
+            LINEA_9(NUMERO_DEL_SALTO) = "ISR A PAGAR ANUAL  " & ISR_A_PAGAR
             NUMERO_DEL_SALTO += 1
         End If
         If Val(AJUSTE_SUBSIDIO) > 0 Then
-            LINEA_9(NUMERO_DEL_SALTO) = "AJUSTE AL SUBSIDIO  " & AJUSTE_SUBSIDIO
+            LINEA_9(NUMERO_DEL_SALTO) = "AJUSTE AL SUBSIDIO " & AJUSTE_SUBSIDIO
             NUMERO_DEL_SALTO += 1
         End If
         If Val(AJUSTE_SUB_PAGADO) > 0 Then
-            LINEA_9(NUMERO_DEL_SALTO) = "AJUSTE EN SUB.PAGAD " & AJUSTE_SUB_PAGADO
+            LINEA_9(NUMERO_DEL_SALTO) = "AJUSTE EN SUB.PAGAD" & AJUSTE_SUB_PAGADO
             NUMERO_DEL_SALTO += 1
         End If
         If Val(LINEA_11_COLUMNAS_5_A_7) > 0 Then
@@ -784,9 +786,13 @@ LINEAS_IMPRESAS:
         GoTo FINAL
 ANOTACIONES_2012:
         ' RC1 still points at the record just printed, so more pages are requested only while
-        ' later records exist. The next page skips those records again through the filter.
+        ' a later record passes the filter. The next page skips the others again through the filter.
         If RC1 < LOF(1) / 600 Then
-            e.HasMorePages = True
+            e.HasMorePages = False
+            For indice3 = RC1 + 1 To LOF(1) / 600
+                FileGet(1, CAMPO1, indice3, True)
+                If (Clv_Departamento2 = "" Or Clv_Departamento2 = "00" Or (Mid(CAMPO1, 191, 2) = Clv_Departamento2 And Mid(CAMPO1, 489, 2) = CLV_NOMINA)) And (CAMPO3 = "" Or Microsoft.VisualBasic.Left(CAMPO1, 4) = CAMPO3) Then e.HasMorePages = True : Exit For
+            Next indice3
         Else
             e.HasMorePages = False
         End If
@@ -796,6 +802,8 @@ FINAL:
         ' them, so the reading position is carried only by RC1.
         FileClose()
         ProgressBar1.Visible = False
+        fuente.Dispose()
+        fuente1.Dispose()
     End Sub
 
 End Class
