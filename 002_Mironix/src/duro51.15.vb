@@ -76,6 +76,9 @@ Partial Public Class duro51
             IM = Microsoft.VisualBasic.Right(Space((t)) & IM & ".000", (t))
 
         End If
+        If RUT < 0 Then
+            Mid(IM, 1, 1) = "-"
+        End If
     End Function
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
