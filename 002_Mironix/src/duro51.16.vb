@@ -127,9 +127,8 @@ Partial Public Class duro51
         Input(1, Rengdel71)
         FileClose(1)
 
-        ' If the company logo can't be loaded, the generic logo.bmp is used. When the company
-        ' logo does load, this handler stays in effect, so a later runtime error also jumps to
-        ' L0.
+        ' If the company logo can't be loaded, the generic logo.bmp is used. The handler is
+        ' turned off at L1, once either logo has loaded.
         On Error GoTo L0
 
         logo = Image.FromFile(Replace(La400.Text, "\", "/") & "logo" & numCia & ".bmp")
@@ -142,6 +141,7 @@ L0:
 
 L1:
 27472:
+        On Error GoTo 0
         margenIzq = e.MarginBounds.Left
 
         If negritas = 0 Then
@@ -2136,6 +2136,16 @@ L62:
         ' false.
         If RC1 < LOF(1) / 600 Then
             e.HasMorePages = True
+            If deptoFiltro <> "" And deptoFiltro <> "00" Then
+                e.HasMorePages = False
+                For recSig As Double = RC1 + 1 To LOF(1) / 600
+                    FileGet(1, regNomina, recSig, True)
+                    If Mid(regNomina, 191, 2) = deptoFiltro And Mid(regNomina, 489, 2) = turnoFiltro Then
+                        e.HasMorePages = True
+                        Exit For
+                    End If
+                Next recSig
+            End If
         Else
             e.HasMorePages = False
         End If
@@ -2154,6 +2164,11 @@ L63:
         FileClose(5)
 
         FileClose(6)
+
+        CType(logo, Image).Dispose()
+        fuente.Dispose()
+        fuenteSub.Dispose()
+        fuenteNeto.Dispose()
 
         ProgressBar1.Visible = False
 
