@@ -76,7 +76,6 @@ Partial Public Class duro51
         'lineas & renglon inicio**************************************************
         FileOpen(1, La400.Text + "LINEAS.TXT", OpenMode.Input)
         Input(1, tope_a8)
-        REC = "0"
         Input(1, list_con_pesos)
         Input(1, le_h)
         Input(1, L_H)
@@ -233,8 +232,13 @@ Partial Public Class duro51
         rfc14 = Mid(acepta, 86, 14)
         regPat = Mid(SAL, 307, 18)
 
-        ' Every receipt line is also written as plain text to this file.
-        FileOpen(7, La400.Text + "RECIBO" + FC + ".TXT", OpenMode.Output)
+        ' Every receipt line is also written as plain text to this file. The first page starts it
+        ' anew and later pages add to it.
+        If RC1 = 0 Then
+            FileOpen(7, La400.Text + "RECIBO" + FC + ".TXT", OpenMode.Output)
+        Else
+            FileOpen(7, La400.Text + "RECIBO" + FC + ".TXT", OpenMode.Append)
+        End If
 
         arch = "MSTNOM" + FC + ".TXT"
         FileOpen(2, La400.Text + arch, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
@@ -516,7 +520,7 @@ Siguiente13:
             horas = 8
         End If
 
-        If Val(DESC) > 0 Then
+        If Val(DESC) > 0 And horas > 0 Then
             ' The double-time amount is BCA × (EXENTO / horas) × 2. For example 100 × (3 / 8) × 2
             ' = 75. Whatever is left of hdom goes to the triple-time line.
             BASE = Val(BCA) * (Val(EXENTO) / horas) * 2
