@@ -187,6 +187,7 @@ Partial Public Class duro51
 			End With
 		End If
 
+		Preview.Dispose()
 		FileClose(7)
 		'GUARDA NUMERO DE POLIZA
 		FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
