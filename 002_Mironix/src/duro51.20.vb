@@ -807,15 +807,15 @@ ImprimirDetalle:
         End If
 
         If Val(isrFavorAnual) > 0 Then
-            percepciones(numPercepciones) = "ISR A FAVOR ANUAL   " + isrFavorAnual
+            percepciones(numPercepciones) = "ISR A FAVOR ANUAL  " + isrFavorAnual
             numPercepciones += 1
         End If
         If Val(isrAjustadoSubsidio) > 0 Then
-            percepciones(numPercepciones) = "ISR AJUSTADO SUBSID " + isrAjustadoSubsidio
+            percepciones(numPercepciones) = "ISR AJUSTADO SUBSID" + isrAjustadoSubsidio
             numPercepciones += 1
         End If
         If Val(subsidioPagadoError) > 0 Then
-            percepciones(numPercepciones) = "SUBSIDI PAG. ERROR  " + subsidioPagadoError
+            percepciones(numPercepciones) = "SUBSIDI PAG. ERROR " + subsidioPagadoError
             numPercepciones += 1
         End If
 
@@ -907,16 +907,16 @@ ListaDeducciones:
             numDeducciones += 1
         End If
         If Val(isrPagarAnual) > 0 Then
-            deducciones(numDeducciones) = "ISR A PAGAR ANUAL   " + isrPagarAnual
+            deducciones(numDeducciones) = "ISR A PAGAR ANUAL  " + isrPagarAnual
             numDeducciones += 1
         End If
 
         If Val(ajusteSubsidio) > 0 Then
-            deducciones(numDeducciones) = "AJUSTE AL SUBSIDIO  " + ajusteSubsidio
+            deducciones(numDeducciones) = "AJUSTE AL SUBSIDIO " + ajusteSubsidio
             numDeducciones += 1
         End If
         If Val(ajusteSubsidioPagado) > 0 Then
-            deducciones(numDeducciones) = "AJUSTE EN SUB.PAGAD " + ajusteSubsidioPagado
+            deducciones(numDeducciones) = "AJUSTE EN SUB.PAGAD" + ajusteSubsidioPagado
             numDeducciones += 1
         End If
 
@@ -1346,6 +1346,9 @@ CerrarArchivos:
         FileClose(5)
         FileClose(6)
         ProgressBar1.Visible = False
+        letraNormal.Dispose()
+        letraSubrayada.Dispose()
+        letraChica.Dispose()
     End Sub
 
 End Class
