@@ -137,6 +137,8 @@ FIN:
 
 NOIMP:
 
+        PRD2.Dispose()
+        PVD2.Dispose()
         FileClose(7)
         FileOpen(1, CurDir() + "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 8)
