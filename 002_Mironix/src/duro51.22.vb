@@ -377,6 +377,7 @@ Partial Public Class duro51
 debe1:
         PTUP2 = Mid(DATOSNOMI, 191, 2)
         AUX1 = 1
+        PROVI2 = ""
         GoTo debe12
 
 debe2:
@@ -837,7 +838,7 @@ debe11:
 debe12:
         While True
             ' Linear scan of the department file from record 1. When no code matches, PROVI2
-            ' keeps the previous receipt's value, which is empty on the first receipt.
+            ' stays empty.
             If AUX1 > LOF(3) / 150 Or AUX1 < 1 Then
                 GoTo debe2
             End If
@@ -1575,6 +1576,9 @@ debe9999:
         FileClose(5)
         FileClose(6)
         ProgressBar1.Visible = False
+        FontX.Dispose()
+        FontZ.Dispose()
+        FontN.Dispose()
 
     End Sub
 
