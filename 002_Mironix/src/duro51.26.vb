@@ -18,11 +18,12 @@ Partial Public Class duro51
         Dim Xt, kj, hd, ab, cd, lp, ja, hc, Re As Double
         Dim jk, wow, u5, yt2, r5, s0, s1, s2, s3, rdp, procs As Double
         Dim j1, jj, yt, yy, kji, u, ut, t9, y, j, a2, cont, rec As Double
+        Dim bloqueo As Boolean = False
 
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, nomempr)
         FileClose(1)
-        ' Any error after this point, not only a locked file, ends at the busy message.
+        ' Errors before the lock file is created end at the busy message; later errors show their own description.
         On Error GoTo 11111
 
         Dim wux As String = Space(5)
@@ -48,15 +49,23 @@ Partial Public Class duro51
         FileClose()
 
         GoTo 1
-11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
+11111:  If bloqueo Then
+            MsgBox(Err.Description)
+            FileClose()
+            Kill(La400.Text & "duro51" & nomempr & ".txt")
+        Else
+            FileClose()
+            MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
+        End If
         GoTo 11112
 1:      pathsis = Dir(La400.Text & "duro51" & nomempr & ".txt", FileAttribute.Normal)
         ' Loops with no delay until no duro51 lock file exists.
         If pathsis <> "" Then GoTo 1
-        ' This lock file is deleted only when the sort completes.
+        ' This lock file is deleted when the sort completes or stops on an error.
         FileOpen(1, La400.Text & "duro51" & nomempr & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        bloqueo = True
 
 
         Dim Acc As Object
