@@ -10,9 +10,9 @@ Partial Public Class duro51
     ''' </summary>
     Private Sub PDF(ByRef ARCHIVO As String)
 
-        ' Any runtime error jumps to label 7000, which only closes file 8. That includes
-        ' reading .text from a required attribute that is absent. No PDF is produced and no
-        ' message is shown.
+        ' Any runtime error jumps to label 7000, which shows the error and closes file 8. That
+        ' includes reading .text from a required attribute that is absent. No PDF is
+        ' produced.
         On Error GoTo 7000
         Dim LINEA As String = New String(" ", 108)
         Dim a(20) As String
@@ -1151,6 +1151,7 @@ Partial Public Class duro51
         ' Only a millions group of exactly 001 takes the singular MILLON.
         If a(jj) = "1" And a(kk) = "0" And a(hh) = "0" Then eu = "MILLON "
 12500:
+        If a(jj) = "0" Then tn = ""
         If Microsoft.VisualBasic.Right(Local2, 1) = "I" Then tn = ""
 12510:
         literal = Local1 & " " & Local2 & tn & Local3 & " " & eu
@@ -1369,6 +1370,9 @@ Partial Public Class duro51
 7000:
         ' Both the normal end and the error path close file 8 here. That lets the next run
         ' delete and recreate cfdi2.txt.
+        If Err.Number <> 0 Then
+            MsgBox("NO SE PUDO GENERAR EL PDF: " & Err.Description)
+        End If
         FileClose(8)
     End Sub
 End Class
