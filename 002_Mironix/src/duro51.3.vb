@@ -96,6 +96,7 @@ Partial Public Class duro51
         Dim Ctl As Control
         Dim FormWidScale As Single
         Dim FormHgtScale As Single
+        Dim OldFont As Font
         ' A minimized form has a zero client area, and scaling by it would collapse every control
         ' and font to zero.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
@@ -116,7 +117,9 @@ Partial Public Class duro51
                 End If
                 ' Font size follows the height scale only, so a saved 8 pt at a height scale of
                 ' 1.5 becomes 12 pt.
+                OldFont = Ctl.Font
                 Ctl.Font = New Font(Ctl.Font.Name, FormHgtScale * .FontSize, Ctl.Font.Style, Ctl.Font.Unit)
+                If Ctl.Font IsNot OldFont AndAlso OldFont IsNot Me.Font AndAlso OldFont IsNot Control.DefaultFont Then OldFont.Dispose()
             End With
             On Error GoTo 0
             I = I + 1
