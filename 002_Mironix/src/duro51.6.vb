@@ -80,6 +80,7 @@ Partial Public Class duro51
 		End With
 Mida:
 FIN:
+		PRESS1.Dispose()
 		FileClose(7)
 		FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
 		PrintLine(1, 8)
