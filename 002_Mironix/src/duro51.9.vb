@@ -384,6 +384,9 @@ Partial Public Class duro51
         ' a header.
         If HH > LOF(2) / 600 Then
             NP2 = 0
+            a = Space(37) : a3 = Space(13) : CONJNT = Space(11)
+            longitudc = NT
+            v1 = ""
             GoTo 10
         End If
         FileGet(2, Sueldo, HH, True)
@@ -402,10 +405,10 @@ Partial Public Class duro51
         HORAS2 = horas + minutos / 60
         ' Shift length in hours, capped at 8: 7 h 30 min gives 7.5 and 9 h gives 8.
         If HORAS2 > 8 Then HORAS2 = 8
-        If Val(Dalias) > 0 Then
+        If Val(Dalias) > 0 And HORAS2 > 0 Then
             ' Double-time pay on the Tot2 hours. A daily 400 over 8 hours is 50 an hour,
-            ' doubled to 100, so 3 hours give 300. Without Dalias hours the whole NT amount
-            ' counts as double time.
+            ' doubled to 100, so 3 hours give 300. Without Dalias hours or shift hours the
+            ' whole NT amount counts as double time.
             Y = (Val(Tot2) * (Val(Titulo1) / HORAS2) * 2)
             DECIMO9 = 11
             NUMEROS(Dia, Y, DECIMO9)
@@ -516,15 +519,15 @@ Partial Public Class duro51
             CONTP = CONTP + 1
         End If
         If Val(lista2) > 0 Then
-            claveperce(CONTP) = "ISR A FAVOR ANUAL   " & lista2
+            claveperce(CONTP) = "ISR A FAVOR ANUAL  " & lista2
             CONTP = CONTP + 1
         End If
         If Val(lista3) > 0 Then
-            claveperce(CONTP) = "ISR AJUSTADO SUBSID " & lista3
+            claveperce(CONTP) = "ISR AJUSTADO SUBSID" & lista3
             CONTP = CONTP + 1
         End If
         If Val(MultImss) > 0 Then
-            claveperce(CONTP) = "SUBSIDI PAG. ERROR  " & MultImss
+            claveperce(CONTP) = "SUBSIDI PAG. ERROR " & MultImss
             CONTP = CONTP + 1
         End If
         If Val(Ingre) > 0 Then
@@ -609,15 +612,15 @@ Partial Public Class duro51
             CONTD2 = CONTD2 + 1
         End If
         If Val(multgraci) > 0 Then
-            clavefaltan(CONTD2) = "ISR A PAGAR ANUAL   " & multgraci
+            clavefaltan(CONTD2) = "ISR A PAGAR ANUAL  " & multgraci
             CONTD2 = CONTD2 + 1
         End If
         If Val(suspencion) > 0 Then
-            clavefaltan(CONTD2) = "AJUSTE AL SUBSIDIO  " & suspencion
+            clavefaltan(CONTD2) = "AJUSTE AL SUBSIDIO " & suspencion
             CONTD2 = CONTD2 + 1
         End If
         If Val(IMSSPATRON) > 0 Then
-            clavefaltan(CONTD2) = "AJUSTE EN SUB.PAGAD " & IMSSPATRON
+            clavefaltan(CONTD2) = "AJUSTE EN SUB.PAGAD" & IMSSPATRON
             CONTD2 = CONTD2 + 1
         End If
         If Val(Raz) > 0 Then
@@ -756,7 +759,7 @@ Partial Public Class duro51
         LinC = LinC + CEN
         e.Graphics.DrawString(ELCAMPO & Space(62) & "                  ===========", fontrenglon, Brushes.Black, lista1, LinC)
         LinC = LinC + CEN
-        e.Graphics.DrawString(ELCAMPO & "Recibi de " & h5 & ", como  pago de  Sueldos y Salarios,", fontrenglon, Brushes.Black, lista1, LinC)
+        e.Graphics.DrawString(ELCAMPO & "Recibi de " & h & ", como  pago de  Sueldos y Salarios,", fontrenglon, Brushes.Black, lista1, LinC)
         LinC = LinC + CEN
         e.Graphics.DrawString(ELCAMPO & "Gratificaciones, Aguinaldos, correspondientes al periodo que se señala. No teniendo ninguna", fontrenglon, Brushes.Black, lista1, LinC)
         LinC = LinC + CEN
@@ -797,12 +800,24 @@ Partial Public Class duro51
         duro51_LOAD1(Me, New EventArgs())
         GoTo 31
 30:
-        ' RC is the record just printed, so more pages follow only while records remain after
-        ' it.
+        ' RC is the record just printed, so more pages follow only while a record after it
+        ' passes the same filters.
         If RC < LOF(1) / 600 Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
+        End If
+        If e.HasMorePages Then
+            e.HasMorePages = False
+            For pos = RC + 1 To LOF(1) / 600
+                FileGet(1, LantK, pos, True)
+                If c = "" Or c = "00" Then
+                    If NumeroRe2 = "" Or Microsoft.VisualBasic.Left(LantK, 4) = NumeroRe2 Then e.HasMorePages = True
+                ElseIf Mid(LantK, 191, 2) = c And Mid(LantK, 489, 2) = c2 Then
+                    e.HasMorePages = True
+                End If
+                If e.HasMorePages Then Exit For
+            Next
         End If
 31:
         FileClose(1)
@@ -812,6 +827,8 @@ Partial Public Class duro51
         FileClose(5)
         FileClose(6)
         ProgressBar1.Visible = False
+        fontrenglon.Dispose()
+        fontrenglon2.Dispose()
     End Sub
 
 End Class
