@@ -153,6 +153,7 @@ Public Class duro52
         FileOpen(2, La400.Text & "MSTNOM" & mcia & ".TXT", OpenMode.Random, , , 600)
         FileOpen(1, La400.Text & "MOVITOS.TXT", OpenMode.Random, , , 86)
         posicion3 = 1
+        posicion = 1
         If (LOF(1) / 86) = 0 Then
         Else
             ProgressBar1.Minimum = 0
