@@ -240,9 +240,11 @@ Partial Friend Class duropag2
     Me.Enabled = False
 
     Dim direccion As String
-    FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-    Input(1, direccion)
-    FileClose(1)
+    If Dir(la400.Text & "DIURL.TXT") <> "" Then
+      FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+      Input(1, direccion)
+      FileClose(1)
+    End If
     If VB.Right(direccion, 1) = "0" Then
       direccion = VB.Left(direccion, VB.Len(direccion) - 1)
     End If
@@ -259,7 +261,14 @@ Partial Friend Class duropag2
     FileClose()
     Kill(CurDir() & "\mironix2.zip")
     FileClose()
-    My.Computer.Network.DownloadFile("FTP://files.example/mironix2.zip", CurDir() & "\mironix2.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+    Try
+      My.Computer.Network.DownloadFile("FTP://files.example/mironix2.zip", CurDir() & "\mironix2.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+    Catch ex As Exception
+      Me.Enabled = True
+      Me.Text = "Descarga no completada"
+      MsgBox(ex.Message)
+      Exit Sub
+    End Try
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -287,9 +296,11 @@ Partial Friend Class duropag2
     Me.Enabled = False
 
     Dim direccion As String
-    FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-    Input(1, direccion)
-    FileClose(1)
+    If Dir(la400.Text & "DIURL.TXT") <> "" Then
+      FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+      Input(1, direccion)
+      FileClose(1)
+    End If
     If VB.Right(direccion, 1) = "0" Then
       direccion = VB.Left(direccion, VB.Len(direccion) - 1)
     End If
@@ -306,7 +317,14 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2022.zip")
     FileClose()
-    My.Computer.Network.DownloadFile("FTP://files.example/tari2022.zip", la400.Text & "tari2022.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+    Try
+      My.Computer.Network.DownloadFile("FTP://files.example/tari2022.zip", la400.Text & "tari2022.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+    Catch ex As Exception
+      Me.Enabled = True
+      Me.Text = "Descarga no completada"
+      MsgBox(ex.Message)
+      Exit Sub
+    End Try
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -345,9 +363,11 @@ Partial Friend Class duropag2
     Me.Enabled = False
 
     Dim direccion As String
-    FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-    Input(1, direccion)
-    FileClose(1)
+    If Dir(la400.Text & "DIURL.TXT") <> "" Then
+      FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+      Input(1, direccion)
+      FileClose(1)
+    End If
     If VB.Right(direccion, 1) = "0" Then
       direccion = VB.Left(direccion, VB.Len(direccion) - 1)
     End If
@@ -364,7 +384,14 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2023.zip")
     FileClose()
-    My.Computer.Network.DownloadFile("FTP://files.example/tari2023.zip", la400.Text & "tari2023.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+    Try
+      My.Computer.Network.DownloadFile("FTP://files.example/tari2023.zip", la400.Text & "tari2023.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+    Catch ex As Exception
+      Me.Enabled = True
+      Me.Text = "Descarga no completada"
+      MsgBox(ex.Message)
+      Exit Sub
+    End Try
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -403,9 +430,11 @@ Partial Friend Class duropag2
     Me.Enabled = False
 
     Dim direccion As String
-    FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-    Input(1, direccion)
-    FileClose(1)
+    If Dir(la400.Text & "DIURL.TXT") <> "" Then
+      FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+      Input(1, direccion)
+      FileClose(1)
+    End If
     If VB.Right(direccion, 1) = "0" Then
       direccion = VB.Left(direccion, VB.Len(direccion) - 1)
     End If
@@ -422,7 +451,14 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2024.zip")
     FileClose()
-    My.Computer.Network.DownloadFile("FTP://files.example/tari2024.zip", la400.Text & "tari2024.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+    Try
+      My.Computer.Network.DownloadFile("FTP://files.example/tari2024.zip", la400.Text & "tari2024.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+    Catch ex As Exception
+      Me.Enabled = True
+      Me.Text = "Descarga no completada"
+      MsgBox(ex.Message)
+      Exit Sub
+    End Try
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -461,9 +497,11 @@ Partial Friend Class duropag2
         Me.Enabled = False
 
         Dim direccion As String
-        FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-        Input(1, direccion)
-        FileClose(1)
+        If Dir(la400.Text & "DIURL.TXT") <> "" Then
+            FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+            Input(1, direccion)
+            FileClose(1)
+        End If
         If VB.Right(direccion, 1) = "0" Then
             direccion = VB.Left(direccion, VB.Len(direccion) - 1)
         End If
@@ -480,7 +518,14 @@ Partial Friend Class duropag2
   FileClose()
         Kill(CurDir() & "\mironix4.zip")
         FileClose()
-        My.Computer.Network.DownloadFile("FTP://files.example/mironix4.zip", CurDir() & "\mironix4.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Try
+            My.Computer.Network.DownloadFile("FTP://files.example/mironix4.zip", CurDir() & "\mironix4.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+        Catch ex As Exception
+            Me.Enabled = True
+            Me.Text = "Descarga no completada"
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         Me.Enabled = True
         Me.Text = "Finalizado"
 
@@ -508,9 +553,11 @@ Partial Friend Class duropag2
         Me.Enabled = False
 
         Dim direccion As String
-        FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
-        Input(1, direccion)
-        FileClose(1)
+        If Dir(la400.Text & "DIURL.TXT") <> "" Then
+            FileOpen(1, la400.Text & "DIURL.TXT", OpenMode.Input)
+            Input(1, direccion)
+            FileClose(1)
+        End If
         If VB.Right(direccion, 1) = "0" Then
             direccion = VB.Left(direccion, VB.Len(direccion) - 1)
         End If
@@ -547,7 +594,14 @@ Partial Friend Class duropag2
             Kill(Carpeta & "\insnp.exe")
         End If
 
-        My.Computer.Network.DownloadFile("FTP://files.example/insnp.zip", Carpeta & "\insnp.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Try
+            My.Computer.Network.DownloadFile("FTP://files.example/insnp.zip", Carpeta & "\insnp.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+        Catch ex As Exception
+            Me.Enabled = True
+            Me.Text = "Descarga no completada"
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         Dim Unzip As New CGZipLibrary.CGUnzipFiles
         Unzip.ZipFileName = Carpeta & "\insnp.zip"
         Unzip.ExtractDir = Carpeta
