@@ -559,7 +559,7 @@ O4:
 	Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 		Dim I As Object, AV1 As String, ARCHIVONOMINA As String, Valor As String
 		
-		Valor = MsgBox("BORRA LOS SALDOS DE LAS APORTACIONES A LA CAJA DE AHORROS", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "DESEA CONTINUAR.")
+		Valor = MsgBox("BORRA LOS SALDOS DE LAS APORTACIONES A LA CAJA DE AHORROS", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "DESEA CONTINUAR.")
 		' MsgBox returns 1 for OK. Any other answer leaves the file unchanged.
 		If Valor = CStr(1) Then
 		Else
