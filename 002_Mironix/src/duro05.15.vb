@@ -107,7 +107,7 @@ Partial Public Class duro05
         tira1 = New String(" ", 600)
         tira2 = New String(" ", 150)
 
-        op = MsgBox("Inicia Proceso de Eliminacion" & vbLf & "¡¡Se recomienda hacer un Respaldo¡¡", vbOKCancel + vbCritical + vbQuestion + vbMsgBoxRight)
+        op = MsgBox("Inicia Proceso de Eliminacion" & vbLf & "¡¡Se recomienda hacer un Respaldo¡¡", vbOKCancel + vbCritical + vbMsgBoxRight)
         If op = vbOK Then
         Else
             GoTo 18000
