@@ -66,6 +66,24 @@ Public Class PartQTests
                         mst.Select(Function(r) r.Substring(0, 4) & " " & r.Substring(37, 11) & " |" & r.Substring(500, 5) & "|").ToArray())
     End Sub
 
+    ' Importar Datos del SUA into a company with no workers yet: the first insured had a salary change (07) and then
+    ' left (02, no 08), so he is not imported; the second, with no movement, gets the base of his own salary.
+    <Test>
+    Public Sub M58_CadaAltaConLaBaseDeSuSalario()
+        Dim prog = PartJTests.Programa("M58b")
+        File.WriteAllText(prog & "MSTNOM1.TXT", "")
+        PartITests.SuaDeLaEmpresa(prog,
+            "INSERT INTO Asegura VALUES ('Y5410001101','12345678901','PELA800101XX1','1','PELA800101MNLRPN01','PEREZ LOPEZ ANA',330.25,'2020-01-01','C1')",
+            "INSERT INTO Asegura VALUES ('Y5410001101','12345678902','GARL810202XX2','1','GARL810202HNLRZS02','GARCIA RUIZ LUIS',300,'2020-03-15','C1')",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','07','2025-03-01',0,500,'',0,'')",
+            "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','02','2025-07-31',0,0,'',0,'')")
+        Dialogos.Responder("OK", "=N")
+        Desde(Sub(f) f.Command36.PerformClick())
+        ' Base 300 / 1.0493 = 285.90 at column 49, the salary at 61.
+        Assert.AreEqual({"0001 12345678902|      285.90      300.00|"},
+                        Leer(prog & "MSTNOM1.TXT").Select(Function(r) r.Substring(0, 4) & " " & r.Substring(37, 11) & "|" & r.Substring(48, 24) & "|").ToArray())
+    End Sub
+
     ' The company's CFDI data saved in duro77 (Datos para CFDI): the exit mail names the company, not its tax regime.
     <Test>
     Public Sub M61_ElCorreoDeSalidaNombraLaEmpresa()
