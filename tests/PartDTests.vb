@@ -208,6 +208,19 @@ Public Class PartDTests
         otra.Close()
     End Sub
 
+    ' White (a light colour, eight digits) chosen for the first and third boxes is saved with the other six.
+    <Test>
+    Public Sub M20_ColoresClarosSeGuardan()
+        Dim prog = Preparar("M20B")
+        Iniciales(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro40
+        f.Show()
+        f.Text1.BackColor = Color.White
+        f.Text3.BackColor = Color.White
+        f.Command1.PerformClick()
+        Assert.AreEqual({16777215, 16777215, 16777215, 9408399, 16777215, 16777215, 0, 12632256}, Numeros(prog & "COLOR.TXT", 8))
+    End Sub
+
     <Test>
     Public Sub M20_ImssEnLosArchivosDelAnioDeLaEmpresa()
         Dim prog = Preparar("M20I")
