@@ -399,12 +399,12 @@ VERIFICA:
 
 
         If VPREPAT >= 1 And VPREPAT <= 7 Then
-            VPREFR = Int(VPREPREm * (7 / VPREPAT) * VMIN1 * 10 + 0.5) / 100
+            VPREFR = Int(VPREPREm * (7 / VPREPAT) * VMIN1 * BUF5 + 0.5) / 100
         ElseIf VPREPAT = 10 Then
-            VPREFR = Int(VPREPREm * (10 / VPREPAT) * VMIN1 * 10 + 0.5) / 100
+            VPREFR = Int(VPREPREm * (10 / VPREPAT) * VMIN1 * BUF5 + 0.5) / 100
 
         ElseIf VPREPAT = 13 Or VPREPAT = 15 Then
-            VPREFR = Int(VPREPREm * (15 / VPREPAT) * VMIN1 * 10 + 0.5) / 100
+            VPREFR = Int(VPREPREm * (15 / VPREPAT) * VMIN1 * BUF5 + 0.5) / 100
 
         End If
         If VPREPAT >= 1 And VPREPAT <= 7 Then
