@@ -115,6 +115,7 @@ Sigue1:
 		A = G + Val(Text4.Text)
 		EM = se * 60
 		CXT = EM + ad
+		If CXT = 0 Then GoTo Sigue3
 		H = A / CXT
 		H = Int((H * 1000) + 0.5)
 Sigue2: 
