@@ -540,7 +540,7 @@ Partial Public Class duro62
 970:    If PAGO_SUS = "D" Then ntxt3 = ntxt4 * meses / dias_anio : ntxt3 = ntxt3 * 10 / SUES : ntxt3 = ntxt3 * (jueves7 + sind)
 980:    If PAGO_SUS = "Q" Then ntxt3 = ntxt4 * meses / dias_anio : ntxt3 = ntxt3 * 15 / SUES : ntxt3 = ntxt3 * (jueves7 + sind)
 990:    If mon_hor = 1 Then Else GoTo 992
-991:    If ntxt41 = "G" And Str(Int(ntxt17 + 0.5)) <= Str(Int(uma07 * dias_anio / meses + 0.5)) Then ntxt8 = 0
+991:    If ntxt41 = "G" And Int(ntxt17 + 0.5) <= Int(uma07 * dias_anio / meses + 0.5) Then ntxt8 = 0
 992:    If Mid(x4, 260, 1) = "3" Or Mid(x4, 260, 1) = "5" Then ntxt9 = 0
 993:    ntxt8 = ntxt8 - ntxt9
 9931:   If no_com = 1 Then
