@@ -140,11 +140,17 @@ Partial Friend Class duro15
             ' La400.Text is prefixed as it stands, so it must end with a path separator. The file
             ' must exist or FileOpen throws.
             FileOpen(1, La400.Text & "SUA.TXT", OpenMode.Input)
-            Input(1, real7)
-            FileClose(1)
+            Try
+                Input(1, real7)
+            Finally
+                FileClose(1)
+            End Try
             FileOpen(1, La400.Text & "PREPU.TXT", OpenMode.Input)
-            Input(1, real2)
-            FileClose(1)
+            Try
+                Input(1, real2)
+            Finally
+                FileClose(1)
+            End Try
             ' A zero in SUA.TXT selects Label40 as the base, and any other value selects Label41.
             If real7 = 0 Then
                 real5 = Val(Label40.Text)
