@@ -173,11 +173,17 @@ Partial Friend Class duro15
                 ' La400.Text is used directly as a prefix, so it must end with a path separator.
                 ' Both files must exist and start with a number; Input reads only the first value.
                 FileOpen(1, La400.Text & "SUA.TXT", OpenMode.Input)
-                Input(1, SUAV)
-                FileClose(1)
+                Try
+                    Input(1, SUAV)
+                Finally
+                    FileClose(1)
+                End Try
                 FileOpen(1, La400.Text & "PREAS.TXT", OpenMode.Input)
-                Input(1, PRECIO)
-                FileClose(1)
+                Try
+                    Input(1, PRECIO)
+                Finally
+                    FileClose(1)
+                End Try
                 ' A SUA value of 0 selects the rate in Label40, any other value the one in
                 ' Label41.
                 If SUAV = 0 Then
