@@ -146,4 +146,38 @@ Public Class PartNTests
         StringAssert.Contains("QUINCE MIL CIENTO SESENTA Y TRES PESOS 84", pdf)
         CollectionAssert.AreEqual(movs, Movimientos(prog))
     End Sub
+
+    ' The employees' master records with one change in each (MSTNOM1 rewritten in the same order).
+    Private Sub Maestro(prog As String, cambio As Func(Of String, String))
+        Dim t = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, Enumerable.Range(0, t.Length \ 600).Select(Function(i) cambio(t.Substring(i * 600, 600))).ToList())
+    End Sub
+
+    ' "Calcular ISR a Salario Minimo" (MON.TXT 1, duro67) and employees on the general minimum wage (MSTNOM 79 "G"): only
+    ' a monthly base up to the minimum's month (113.14 x 365 / 12 = 3,441.35) pays no ISR; 450.00 a day (13,687.50 a
+    ' month) still pays its 303.22, and 820.50 a day its ISR too.
+    <Test>
+    Public Sub N7_IsrASalarioMinimoSoloHastaElMinimo()
+        Dim prog = Compania("N7")
+        File.WriteAllText(prog & "MON.TXT", "1" & vbCrLf)
+        Maestro(prog, Function(r) r.Substring(0, 78) & "G" & r.Substring(79))
+        NominaAutomatica("Command1")
+        Dim movs = Movimientos(prog)
+        Assert.AreEqual(3, movs.Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(303.22, Val(Mid(movs(0), 131, 12)))
+        Assert.Greater(Val(Mid(movs(1), 131, 12)), 0)
+    End Sub
+
+    ' FALTAS1 0 makes field 18 of the employee (MSTNOM 408-413) a second alimony percentage: Calcular takes it off the
+    ' week's pay, 10% of 3,150.00 = 315.00 (movement 337-344).
+    <Test>
+    Public Sub N8_SegundaPensionAlimenticiaDelPorcentaje()
+        Dim prog = Compania("N8")
+        File.WriteAllText(prog & "FALTAS1.TXT", "0" & vbCrLf)
+        Maestro(prog, Function(r) If(r.StartsWith("0101"), r.Substring(0, 407) & " 10.00" & r.Substring(413), r))
+        NominaAutomatica("Command1")
+        Dim movs = Movimientos(prog)
+        Assert.AreEqual(3150.0, Val(Mid(movs(0), 119, 12)), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(315.0, Val(Mid(movs(0), 337, 8)))
+    End Sub
 End Class
