@@ -180,4 +180,28 @@ Public Class PartNTests
         Assert.AreEqual(3150.0, Val(Mid(movs(0), 119, 12)), String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual(315.0, Val(Mid(movs(0), 337, 8)))
     End Sub
+
+    ' Enter on the days of a movement in the changes to the payroll in process (duro15) works out the attendance bonus
+    ' (PERCEA's first concept, PRE.ASIST; GENPRE 1) at the rate duro69 keeps in PREAS.TXT: 5% of the integrated salary
+    ' (SUA.TXT 1) 472.19 for the 6 days of a 6-day week, 165.27.
+    <Test>
+    Public Sub N10_PremioDeAsistenciaConLaTasaDePreas()
+        Dim prog = Compania("N10")
+        File.WriteAllText(prog & "GENPRE1.TXT", "1" & vbCrLf)
+        File.WriteAllText(prog & "PREAS.TXT", "5" & vbCrLf)
+        File.WriteAllText(prog & "PREFI1.TXT", "0,0,0" & vbCrLf)
+        NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, {NominaPrueba.Nomina("0101", "080925", "140925", "01", 6, 2700)})
+        For Each r In {"RECORD2", "RECORD7"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        File.WriteAllText(prog & "RECORD1.TXT", "CAMBIOS" & vbCrLf)
+        File.WriteAllText(prog & "DANOM.TXT", """""" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro15
+        f.Show()
+        Assert.AreEqual("0101", f.Text1.Text, String.Join("|", Dialogos.Mensajes))
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.Text2, {New KeyPressEventArgs(ChrW(13))})
+        Dim premio = Val(f.Text8.Text)
+        f.Close()
+        Assert.AreEqual(165.27, premio, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class
