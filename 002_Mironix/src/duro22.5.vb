@@ -836,10 +836,9 @@ Partial Public Class duro22
         ' and FECINIC becomes "150324".
         FECINIR = Strings.Right(FECINIC, 2) + Mid(FECINIC, 4, 2) + Strings.Left(FECINIC, 2)
         FECINIC = Mid(FECINIC, 1, 2) + Mid(FECINIC, 4, 2) + Strings.Right(FECINIC, 2)
-        ' Only disabilities that start between the clamped hire date and December 31 are
-        ' considered. All three values are YYMMDD text, so the string comparison follows date
-        ' order.
-        If FECINIR >= FECINGR And FECINIR <= FECFINANO Then
+        ' Only disabilities that start by December 31 are considered. Both values are YYMMDD
+        ' text, so the string comparison follows date order.
+        If FECINIR <= FECFINANO Then
         Else
             GoTo 136
         End If
@@ -874,14 +873,14 @@ Partial Public Class duro22
         Else
             GoTo 133
         End If
-        ' If the disability starts before the window, only the days from the payroll date
+        ' If the disability starts before the window, only the days from the window start
         ' onward are counted (labels 130 and 131). Otherwise, all NUM_DIAS days are counted at
         ' label 132.
         If FECINIR < FECINGR Then
         Else
             GoTo 132
         End If
-        fechacola = Strings.Left(FECHANOM, 4) + SIGLONOM + Strings.Right(FECHANOM, 2)
+        fechacola = Strings.Right(FECINGR, 2) + Mid(FECINGR, 3, 2) + SIGLONOM + Strings.Left(FECINGR, 2)
         sdini = 2
         GoTo 137
 130:
