@@ -881,11 +881,11 @@ NOMCENTENAS:
         ' scratch and again later by DIASMES.
         If DIGITOS(IDXUNI) = "0" And DIGITOS(IDXDEC) = "0" Then TEMPA = "" Else TEMPA = "TO"
         If DIGCEN = "1" Then CENTENA = "CIEN" & TEMPA
-        If DIGCEN = "2" Then CENTENA = "DOCIENTOS"
-        If DIGCEN = "3" Then CENTENA = "TRECIENTOS"
+        If DIGCEN = "2" Then CENTENA = "DOSCIENTOS"
+        If DIGCEN = "3" Then CENTENA = "TRESCIENTOS"
         If DIGCEN = "4" Then CENTENA = "CUATROCIENTOS"
         If DIGCEN = "5" Then CENTENA = "QUINIENTOS"
-        If DIGCEN = "6" Then CENTENA = "SEICIENTOS"
+        If DIGCEN = "6" Then CENTENA = "SEISCIENTOS"
         If DIGCEN = "7" Then CENTENA = "SETECIENTOS"
         If DIGCEN = "8" Then CENTENA = "OCHOCIENTOS"
         If DIGCEN = "9" Then CENTENA = "NOVECIENTOS"
