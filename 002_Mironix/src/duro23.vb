@@ -246,6 +246,7 @@ Partial Public Class duro23
 		Dim CK, REG, AD1, C3, C1, C2, C4, C, C8, SD, AB, CG As String
 		If Text20.Text <> "" Then 'En caso que exista cantidad, se omite el cálculo de autorizada
 			C5 = Val(Text20.Text)
+			C13 = Val(TextBox1.Text) * 100
 			' An entered amount skips the table files and the clamping below.
 			GoTo 1
 		End If
