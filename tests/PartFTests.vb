@@ -154,6 +154,23 @@ Public Class PartFTests
         Assert.AreEqual(ana, Val(Mid(mov(0), 60, 11)), 0.001)
         Assert.AreEqual(luis, Val(Mid(mov(1), 60, 11)), 0.001)
     End Sub
+    ' An incapacity that began the year before, or runs past 31 December, takes off only its days inside the year: 18 and
+    ' 12 of its 30, from 0101's 15 days at 300.
+    <TestCase("2024-12-20", 4278.0)>
+    <TestCase("2025-12-20", 4352.1)>
+    Public Sub M30_AguinaldoMenosIncapacidadQueCruzaElAnio(inicio As String, ana As Double)
+        Dim prog = Carpetas.Preparar("M30d" & inicio)
+        NominaPrueba.AnioDePrueba(prog)
+        Sua(prog, "'12345678901', '11', '" & inicio & "', 30, '1'")
+        Dim f = Mironix.My.MyProject.Forms.duro22
+        f.Show()
+        f.Text1.Text = "151225"
+        f.Text2.Text = ""
+        f.Text3.Text = "15"
+        f.Text4.Text = "N"
+        f.Command1.PerformClick()
+        Assert.AreEqual(ana, Val(Mid(Leer(prog & "MOVNOM1.TXT")(0), 60, 11)), 0.001)
+    End Sub
     ' duro05's "Nomina de PTU" -> duro33: 43,200 to share, half by days (equal for the three), half by the year's income
     ' (108,000 / 144,000 / 180,000); with a cap on each one's income (Text10), 0201 counts 150,000 (factor to 6 decimals),
     ' and the cents left over are shared out, so the three add up to the 43,200.
@@ -243,6 +260,37 @@ Public Class PartFTests
         Assert.AreEqual(37822.5, Val(Mid(mov(0), 374, 11)), 0.001)
         Assert.AreEqual(prima, Val(Mid(mov(0), 398, 11)), 0.001)
         Assert.AreEqual("D", Mid(mov(0), 500, 1))
+    End Sub
+    ' The settlement's I.S.R. button keeps the exempt total (Exento Acumulado) when it takes the tax already in Text20, and
+    ' works it out with the tax from the tables: the bonus up to 30 UMA (3,394.20) and the whole vacation premium
+    ' (1,663.56, under 15 UMA). Grabar records it at 473.
+    <Test>
+    Public Sub M32_FiniquitoIsrConservaElExentoQueSeGraba()
+        Dim prog = Carpetas.Preparar("M32c")
+        NominaPrueba.AnioDePrueba(prog)
+        Banderas("RECORD6", "3", "RECORD7", "0")
+        Dialogos.Responder("=151225")
+        Dim antes = "", tomado = "", calculado = ""
+        Cuando("duro23", Sub(f)
+                             Dim d = CType(f, Mironix.duro23)
+                             d.Text1.Text = "151225"
+                             d.Command7.PerformClick()
+                             antes = d.TextBox1.Text
+                             d.Command6.PerformClick()
+                             tomado = d.TextBox1.Text
+                             d.Text20.Text = ""
+                             d.Command6.PerformClick()
+                             calculado = d.TextBox1.Text
+                             Cuando("duro63", Sub(v) v.Close())
+                             d.Command1.PerformClick()
+                         End Sub, Function(f) CType(f, Mironix.duro23).Text16.Text <> "")
+        HacerNomina("0102")
+        Mironix.My.MyProject.Forms.duro23.Close()
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.Greater(Val(antes), 0)
+        Assert.AreEqual(Val(antes), Val(tomado), 0.001)
+        Assert.AreEqual(5057.76, Val(calculado), 0.001)
+        Assert.AreEqual(5057.76, Val(Mid(Leer(prog & "MOVNOM1.TXT")(0), 473, 8)), 0.001)
     End Sub
     ' duro29: the annual report of the year's income, then "saldo a favor": DANOM with the payment date, duro61 (RECORD6 5)
     ' for 0102, and its balance movement (type "9") in MOVNOM for duro15 to work out.
