@@ -31,6 +31,7 @@ Partial Public Class duro42
             Dim REM_Renamed, vacio As Double
             Dim DI, MI, AI, DF, AF, AD, CI, CF, D, d2 As Double
             Dim FECHAIMSSC, FECHABAJAC, STR_Renamed As String
+            Try
             'ABRE INFOR PERSONAL
             FileOpen(1, La400.Text & "VACA.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
             Input(1, CXP4)
@@ -52,6 +53,9 @@ Partial Public Class duro42
             FileOpen(1, La400.Text & "INDEM.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
             Input(1, INDEM)
             FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             ' INDEM 2, 3 and 5 take Label15 as it is. The others take Label16 when Combo1 reads
             ' exactly "N", and Label25 otherwise. Val turns non-numeric text into 0.
             If INDEM = 2 Or INDEM = 3 Or INDEM = 5 Then
@@ -216,6 +220,7 @@ REGRESA:
             Dim IMSS, SDI, SDIT, IDIAS4, SMIN4, SMINT As Double
             Dim DI, MI, AI, DF, AF, AD, CI, CF, D, d2 As Double
             Dim FECHAIMSSC, STR_Renamed, FECHABAJAC As String
+            Try
             'ABRIR Salarios minimos
             FileOpen(1, CurDir() & "\" & "MCIA.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
             Input(1, NUMERO)
@@ -240,6 +245,9 @@ REGRESA:
             FileOpen(1, La400.Text & "INDEM.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
             Input(1, INDEM)
             FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             If INDEM = 2 Or INDEM = 3 Or INDEM = 5 Then
                 SDI = Val(Label15.Text) 'debe ser sdi tal cual
             Else
