@@ -131,6 +131,7 @@ COMP:
 		REGNOM3 = CONTANO - REGNOM2 + 1
 		MENOS = REGNOM
 		MAS = CONTANO
+		If LOF(1) / 600 = 0 Then GoTo codigo
 busca1: 
 		' Record numbers start at 1; the clamp keeps each probe between 1 and the record count.
 		If REGNOM < 1 Then REGNOM = 1
