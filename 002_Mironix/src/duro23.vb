@@ -255,6 +255,7 @@ Partial Public Class duro23
 		REG = New String(" "c, 48)
 		AD1 = New String(" "c, 48)
 		C3 = New String(" "c, 48)
+		FileClose(1, 4, 6)
 		FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 		Input(1, C1)
 		FileClose(1)
