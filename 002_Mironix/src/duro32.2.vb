@@ -229,6 +229,7 @@ Partial Public Class duro32
                     End If
 
                 End With
+                oPrvDoc.Dispose()
 
 
                 ' With no argument, every open file number is closed.
