@@ -429,8 +429,8 @@ AplicaSubsidio:
         If vecesUma > 3 And vecesUma <= 3.5 Then tasaCv = 0.04756
         If vecesUma > 3.5 And vecesUma <= 4 Then tasaCv = 0.04882
         If vecesUma > 4 Then tasaCv = 0.05331
-        ' A wage of exactly one integrated minimum overrides the UMA band.
-        If vecesMinimo >= 1 And vecesMinimo <= 1 Then tasaCv = 0.0315
+        ' A wage at or below one integrated minimum (the ratio is in cents) overrides the UMA band.
+        If vecesMinimo / 100 <= 1 Then tasaCv = 0.0315
         cvPat = imss * tasaCv
         tope = uma / 100 * 30
         tope *= topeUmas
@@ -601,7 +601,7 @@ BuscaTarifa:
             Else
                 FileGet(3, registro1, CLng(regIsr), True)
                 If baseMensual < Val(Strings.Left(registro1, 12)) * 100 Then GoTo SiguienteTarifa
-                If baseMensual > Val(Mid(registro1, 13, 12)) * 100 Then GoTo SiguienteTarifa
+                If baseMensual >= Val(Mid(registro1, 13, 12)) * 100 + 1 Then GoTo SiguienteTarifa
             End If
             limInferior = Val(Mid(registro1, 1, 12)) * 100
             cuotaFijaIsr = Val(Mid(registro1, 25, 12)) * 100
@@ -649,7 +649,7 @@ BuscaTarifa2:
             Else
                 FileGet(3, registro1, CLng(regIsr), True)
                 If baseMensual < Val(Strings.Left(registro1, 12)) * 100 Then GoTo SiguienteTarifa2
-                If baseMensual > Val(Mid(registro1, 13, 12)) * 100 Then GoTo SiguienteTarifa2
+                If baseMensual >= Val(Mid(registro1, 13, 12)) * 100 + 1 Then GoTo SiguienteTarifa2
             End If
             limInferior = Val(Strings.Left(registro1, 12)) * 100
             cuotaFijaIsr = Val(Mid(registro1, 25, 12)) * 100
@@ -725,7 +725,7 @@ Subsidio:
             Else
                 FileGet(6, registro3, CLng(regTabla2), True)
                 If baseMensual < Val(Strings.Left(registro3, 12)) * 100 Then GoTo SiguienteSubsidio
-                If baseMensual > Val(Mid(registro3, 13, 12)) * 100 Then GoTo SiguienteSubsidio
+                If baseMensual >= Val(Mid(registro3, 13, 12)) * 100 + 1 Then GoTo SiguienteSubsidio
                 limInfSub = Val(Mid(registro3, 1, 12)) * 100
                 subsidioTabla = Val(Mid(registro3, 25, 12)) * 100
             End If
