@@ -742,7 +742,7 @@ salio1:
         ' At or below one min2 per period, no IMSS is withheld from the employee: basecot and
         ' rcvtrab become 0, while the employer amounts stay. The report later sees totalimss =
         ' 0 and moves each employee share into the employer column.
-        If bruto - (sema2 + brutoextra) <= Int(min2 * (diasper / 100) + 0.5) Then
+        If bruto - (sema2 + brutoextra) <= Int(min2 * (diasper / 100) + 0.5) And (p15 = "" Or p15 = "S") Then
             basecot = 0
             rcvtrab = 0
         Else
@@ -834,10 +834,10 @@ compara:
             GoTo resumen
         End If
         ' The gap is spread over the period days. With a target of 450000 cents, neto 430000
-        ' and tope 15, salario grows by 20000 / 16 = 1250 cents per day. While neto is above
-        ' 1% of the target the step divides by tope + 1, a slightly smaller step; otherwise it
-        ' divides by tope.
-        If neto / diasnomina > 0.01 Then
+        ' and tope 15, salario grows by 20000 / 16 = 1250 cents per day. While neto is more than
+        ' 1% away from the target the step divides by tope + 1, a slightly smaller step; otherwise
+        ' it divides by tope.
+        If Math.Abs(diasnomina - neto) / diasnomina > 0.01 Then
             ajuste = diasnomina - neto
             ajuste /= tope + 1
             ajuste /= 1
