@@ -67,8 +67,9 @@ Partial Public Class duro36
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, TRI)
         FileClose(1)
-        ' From here on any run-time error in this method jumps to label 11111, shows the
-        ' other-user message and leaves, since no other handler is set later.
+        ' Until the duro362 file is made, any run-time error in this method jumps to label 11111,
+        ' shows the other-user message and leaves. After that, label 11113 shows the error, closes
+        ' the files and removes NOMAS and the duro362 file through label 16000.
         On Error GoTo 11111
         Dim nootro As String = Space(5)
         nootro = "Error"
@@ -92,6 +93,11 @@ Partial Public Class duro36
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text + "NOMAS" + TRI + ".TXT") <> "" Then Kill(La400.Text + "NOMAS" + TRI + ".TXT")
+        GoTo 16000
 1:
         ' Waits with no time limit until no other session's duro362 file exists, then creates
         ' it as this session's lock. Dir returns an empty string when nothing matches. Every
@@ -102,6 +108,7 @@ Partial Public Class duro36
         FileOpen(1, La400.Text + "duro362" + TRI + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         ' Must run before clavsel is built from Text3 and Text4. An employee key with no
         ' department becomes department 00, which later means any department: Text4 "0123"
@@ -388,6 +395,7 @@ Partial Public Class duro36
             ' is opened on every page, filled only on the first one, and deleted once the
             ' grand total is done. With Combo5 set to S the filter is skipped and whatever
             ' NOMAS holds on disk is printed.
+            If Combo5.Text <> "S" And R <= 0 And Dir(La400.Text + "NOMAS" + TRI + ".TXT") <> "" Then Kill(La400.Text + "NOMAS" + TRI + ".TXT")
             FileOpen(1, La400.Text + "NOMAS" + TRI + ".TXT", OpenMode.Random, , , 600)
             R1 = 1
             TP2 = 0
@@ -743,6 +751,7 @@ Partial Public Class duro36
             End If
             TABSAL1 = 1
             CLAVEB = CLAVE
+            TABMST1 = 1
             GoTo 3690
 5213:
             If TABMST1 = 1 Then
@@ -783,7 +792,7 @@ Partial Public Class duro36
                 FECALTA4 = FECALTA
             End If
             If Val(FECHAI) > 0 Then
-                FECALTA5 = FECALTA
+                FECALTA5 = FECHAI
             End If
             ' Normalises a date field to six digits and reverses it to YYMMDD. Str puts a sign
             ' position in front, which Right drops: "050324" becomes 50324, then "050324",
@@ -830,11 +839,11 @@ Partial Public Class duro36
             GoTo 19000
 5214:
             If FECALTA4 >= FECING1 And FECALTA4 <= FECBAJ1 Then
-                DIAS5 = Val(FECBAJ1) - Val(FECALTA4)
+                DIAS5 = diasYmd(FECBAJ1) - diasYmd(FECALTA4)
             Else
                 DIAS5 = MAXDIAS
                 If FECALTA5 >= FECING1 And FECALTA5 <= FECBAJ1 Then
-                    DIAS5 = Val(FECALTA5) - Val(FECING1) + DESGASTE1
+                    DIAS5 = diasYmd(FECALTA5) - diasYmd(FECING1) + DESGASTE1
                 Else
                     DIAS5 = MAXDIAS
                 End If
@@ -935,7 +944,7 @@ Partial Public Class duro36
 9590:
             ' These sums feed the "Dias" and "Dias sin 7mo" columns of the subtotal and total.
             ' With VACAP1 1500, Diasd5 300 and DIASDIVA 300 they grow by 5 and 4.
-            If Val(VACAP1) > 0 Then
+            If Val(VACAP1) > 0 And Val(DIASDIVA) <> 0 Then
                 TDIVA = TDIVA + Val(VACAP1) / Val(DIASDIVA)
                 TTDIVA = TTDIVA + Val(VACAP1) / Val(DIASDIVA)
                 TDIVA1 = TDIVA1 + (Val(VACAP1) - Val(Diasd5)) / Val(DIASDIVA)
@@ -1069,11 +1078,11 @@ Partial Public Class duro36
             End If
             If clav = "22" Then
                 conc1 = Strings.Right(Space(12) & VACAP1, 12)
-                NUMD = Val(VACAP1) / Val(DIASDIVA)
+                If Val(DIASDIVA) <> 0 Then NUMD = Val(VACAP1) / Val(DIASDIVA) Else NUMD = 0
                 DECD = 12
                 Call NUMEROS1(NUME, NUMD, DECD)
                 cocycocy = NUME
-                NUMD = (Val(VACAP1) - Val(Diasd5)) / Val(DIASDIVA)
+                If Val(DIASDIVA) <> 0 Then NUMD = (Val(VACAP1) - Val(Diasd5)) / Val(DIASDIVA) Else NUMD = 0
                 DECD = 12
                 Call NUMEROS1(NUME, NUMD, DECD)
                 cocycocy1 = NUME
@@ -1751,11 +1760,12 @@ Partial Public Class duro36
             GoTo 20040
 19001:
             MAXDIAS = Val(GroupD)
+            ctaanv = 0
 19010:
             ' GroupD, columns 132-133 of the department record, scales PMP1. For 4, 5 or 6 it
             ' is scaled by 7/MAXDIAS, so MAXDIAS 5 with PMP1 10 gives 14. For 10 it is kept as
             ' is. For 13 or 15 it is scaled by 15/MAXDIAS, so MAXDIAS 13 with PMP1 13 gives
-            ' 15. Any other value leaves ctaanv as it was for the previous record.
+            ' 15. Any other value leaves ctaanv at zero.
             If MAXDIAS = 4 Or MAXDIAS = 6 Or MAXDIAS = 5 Then
                 ctaanv = 7 / MAXDIAS * PMP1
             End If
@@ -1770,10 +1780,10 @@ Partial Public Class duro36
 19040:
             GoTo 5214
 20040:
-            ' A department missing from MSTDEP leaves GroupD, and with it MAXDIAS, at the
-            ' previous value.
+            ' A department missing from MSTDEP clears GroupD, and with it MAXDIAS.
             If xdep > LOF(4) / 150 Then
                 tabmst = 1
+                GroupD = ""
                 GoTo 19001
             End If
 20050:
@@ -1824,6 +1834,7 @@ Partial Public Class duro36
                 GoTo 3702
             End If
 3720:
+            If CLAVET = CLAVEB Then TABMST1 = 0
             ' The name is 22 plus 15 characters, the same 37 as the blank name used for a
             ' missing key; $ characters become blanks.
             nomEmp = Mid(CAMPOMST, 6, 22) & Mid(CAMPOMST, 127, 15)
