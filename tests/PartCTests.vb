@@ -278,6 +278,32 @@ Public Class PartCTests
         f.Close()
         StringAssert.Contains("LIQUIDO", PdfNuevo(antes, lineas(liquido + 1).Trim().Split(" "c).Last()))
     End Sub
+    ' 5487.79 a fortnight taken as gross is 11128.0186 a month, between two rows of the shipped ISR table (11128.01 and
+    ' 11128.02): the first pass (DEVENGADO) is taxed by the row below, on screen and on paper, not by the table's last row.
+    <Test>
+    Public Sub M51_BaseEntreDosRenglonesDeLaTarifa()
+        Dim prog = Empresa("M51c")
+        File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro35
+        f.Show()
+        f.Combo1.Text = "Q"
+        f.Text3.Text = "5487.79"
+        f.Combo2.Text = "S"
+        f.Combo3.Text = "S"
+        f.Text7.Text = "0.5"
+        f.Text9.Text = "010120"
+        f.Button1.PerformClick()
+        Dim lineas = f.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).ToList()
+        Dim devengado = lineas.FindIndex(Function(l) l.Contains("QUINCENAL DEVENGADO"))
+        Assert.That(devengado, [Is].GreaterThan(-1))
+        ' 371.83 + (11128.0186 - 6332.06) x 10.88% = 893.63 a month, 440.69 for the fortnight (12 / 365 x 15).
+        StringAssert.IsMatch("^ +ISR +440\.69 ", lineas.Skip(devengado).First(Function(l) l.Trim().StartsWith("ISR ")))
+        Dim antes = DateTime.Now.AddSeconds(-1)
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.IsMatch("QUINCENAL DEVENGADO[^\f]*?\n +ISR +440\.69 ", PdfNuevo(antes, "5487.79"))
+    End Sub
     <Test>
     Public Sub M16_CambioDeClaveEnMaestroYNominas()
         Dim prog = Empresa("M16")
