@@ -134,6 +134,30 @@ Public Class PartGTests
         StringAssert.Contains("2400.00", Impreso(desde, "REPORTE DE VACACIONES"))
     End Sub
 
+    ' A vacation paid with no day divisor in columns 213-220 (0201's August) adds its amount but no days: no Infinity
+    ' in its line, the sub-total or the total, on screen and on paper.
+    <Test>
+    Public Sub M42_VacacionSinDivisorDeDias()
+        Dim prog = Carpetas.Preparar("M42b")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom.Insert(32, NominaPrueba.Nomina("0201", "150825", "310825", "02", 0, 0, 47, 12, 1000.0))
+        NominaPrueba.Escribir(prog & "NOM" & NominaPrueba.Anio & NominaPrueba.Cia & ".TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro36
+        f.Show()
+        f.Combo2.Text = "010125"
+        f.Combo3.Text = "311225"
+        f.Combo4.Text = "A"
+        f.Button1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.IsMatch("\n02 +150825 +310825 +0 +1000\.00 +0\.000 +0\.000", pantalla)
+        StringAssert.IsMatch("SUB-TOTAL +1000\.00 +0\.000 +0\.000", pantalla)
+        StringAssert.IsMatch("\n +TOTAL +3400\.00 +6\.000 +6\.000", pantalla)
+        StringAssert.IsMatch("\n +TOTAL +3400\.00 +6\.000 +6\.000", Impreso(desde, "3400.00"))
+    End Sub
+
     <Test>
     Public Sub M43_ResumenParaPolizaImpresoYEnArchivo()
         ' The data folder is not the program folder: LETRAS, FONTS and LINEAS must be read from the data folder.
