@@ -133,9 +133,9 @@ Partial Public Class duro43
             If Mid(Combo1.Items.Item(i), 3, 2) = Microsoft.VisualBasic.Left(DateAndTime.DateString, 2) Then Exit For
         Next
         Combo1.Text = Combo1.Items.Item(i)
-        ' End dates are fixed day numbers for each month; February is always listed as the 29th.
+        ' End dates are fixed day numbers for each month; February ends on the 29th in leap years.
         Combo2.Items.Add("3101" & Microsoft.VisualBasic.Right(rec, 2))
-        Combo2.Items.Add("2902" & Microsoft.VisualBasic.Right(rec, 2))
+        Combo2.Items.Add(If(Val(Microsoft.VisualBasic.Right(rec, 2)) Mod 4 = 0, "2902", "2802") & Microsoft.VisualBasic.Right(rec, 2))
         Combo2.Items.Add("3103" & Microsoft.VisualBasic.Right(rec, 2))
         Combo2.Items.Add("3004" & Microsoft.VisualBasic.Right(rec, 2))
         Combo2.Items.Add("3105" & Microsoft.VisualBasic.Right(rec, 2))
@@ -198,7 +198,7 @@ Partial Public Class duro43
         ' last day of the selected two-month period.
         If ComboBox2.Text = "1 BIMESTRE " & Microsoft.VisualBasic.Right(rec, 2) Then
             Combo1.Text = "0101" & Microsoft.VisualBasic.Right(rec, 2)
-            Combo2.Text = "2902" & Microsoft.VisualBasic.Right(rec, 2)
+            Combo2.Text = If(Val(Microsoft.VisualBasic.Right(rec, 2)) Mod 4 = 0, "2902", "2802") & Microsoft.VisualBasic.Right(rec, 2)
         End If
         If ComboBox2.Text = "2 BIMESTRE " & Microsoft.VisualBasic.Right(rec, 2) Then
             Combo1.Text = "0103" & Microsoft.VisualBasic.Right(rec, 2)
