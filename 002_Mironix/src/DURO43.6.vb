@@ -12,13 +12,19 @@ Partial Public Class duro43
         ' MCIA.TXT is read from the current directory, so the result depends on CurDir when the
         ' month is picked.
         FileOpen(1, CurDir() & "\" & "MCIA.TXT", OpenMode.Input)
-        Input(1, au)
-        FileClose(1)
+        Try
+            Input(1, au)
+        Finally
+            FileClose(1)
+        End Try
         ' The file name is built from La400.Text plus the company code. For example, code 01 gives
         ' FEDIA01.TXT.
         FileOpen(1, La400.Text & "FEDIA" & au & ".TXT", OpenMode.Input)
-        Input(1, PER)
-        FileClose(1)
+        Try
+            Input(1, PER)
+        Finally
+            FileClose(1)
+        End Try
         ' Month names are matched padded to 11 characters, so list entries must carry the trailing
         ' spaces. Text that matches no case leaves both date boxes unchanged.
         Select Case Microsoft.VisualBasic.Left(ComboBox1.Text, 11)
