@@ -434,7 +434,7 @@ ULA3:
                     Else
                         FileGet(4, clav3, xufin, True)
                         If xumst < Val(Strings.Left(clav3, 12)) * 100 Then GoTo ULA2
-                        If xumst > Val(Mid(clav3, 13, 12)) * 100 Then GoTo ULA2
+                        If Int(xumst) > Val(Mid(clav3, 13, 12)) * 100 Then GoTo ULA2
                     End If
                     xmu = Val(Mid(clav3, 1, 12)) * 100
                     xmt = Val(Mid(clav3, 25, 12)) * 100
