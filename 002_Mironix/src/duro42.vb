@@ -553,7 +553,7 @@ CALT:
             ' Limits are multiplied by 100 so they compare in cents with sbase; a record whose
             ' range does not hold sbase sends the scan on to the next record.
             If sbase < Val(Microsoft.VisualBasic.Left(Digi, 12)) * 100 Then GoTo CNT18
-            If sbase > Val(Mid(Digi, 13, 12)) * 100 Then GoTo CNT18
+            If Int(sbase) > Val(Mid(Digi, 13, 12)) * 100 Then GoTo CNT18
         End If
 CLP8:
         topeq1 = Val(Mid(Digi, 1, 12)) * 100
