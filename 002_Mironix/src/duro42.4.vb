@@ -755,12 +755,12 @@ ImprimeLetraRenuncia:
         'IMPORTE CON LETRA
 ImporteLetra:
         ' Spells the net total plus total_otras. Str puts a leading space before non-negative
-        ' values, which Right(DEC, Len - 1) strips, and Int truncates the centavos rather than
-        ' rounding. Example: 1234.56 gives 123456, padded to 00000123456, so CENTAVO is 56 and
+        ' values, which Right(DEC, Len - 1) strips, and the centavos are rounded, not cut.
+        ' Example: 1234.56 gives 123456, padded to 00000123456, so CENTAVO is 56 and
         ' the pesos are 000001234. Only nine peso digits survive the padding. A negative total
         ' loses its sign and is spelled as positive.
         DEC = Str((TOTAL11 + total_otras) * 100)
-        DEC_entero = Int(Val(DEC))
+        DEC_entero = Math.Round(Val(DEC))
         DEC = Str(DEC_entero)
         DEC = Strings.Right("0000000000" & Strings.Right(DEC, Len(DEC) - 1), 11)
         CENTAVO = Strings.Right(DEC, 2)
@@ -834,7 +834,7 @@ GrupoUnidades:
         GoTo ProcesaGrupo
 GrupoMiles:
         ' MIL is added only when the thousands group is non-zero, so 1000234 reads UN MILLON
-        ' followed by DOCIENTOS TREINTA Y CUATRO.
+        ' followed by DOSCIENTOS TREINTA Y CUATRO.
         If LISTA_400(pos_unidad) = "0" And LISTA_400(pos_decena) = "0" And LISTA_400(pos_centena) = "0" Then
             mil_texto = ""
         Else
@@ -911,11 +911,11 @@ TextoCentena:
             sufijo_cien = "TO"
         End If
         If digito_centena = "1" Then centenas_texto = "CIEN" & sufijo_cien
-        If digito_centena = "2" Then centenas_texto = "DOCIENTOS"
-        If digito_centena = "3" Then centenas_texto = "TRECIENTOS"
+        If digito_centena = "2" Then centenas_texto = "DOSCIENTOS"
+        If digito_centena = "3" Then centenas_texto = "TRESCIENTOS"
         If digito_centena = "4" Then centenas_texto = "CUATROCIENTOS"
         If digito_centena = "5" Then centenas_texto = "QUINIENTOS"
-        If digito_centena = "6" Then centenas_texto = "SEICIENTOS"
+        If digito_centena = "6" Then centenas_texto = "SEISCIENTOS"
         If digito_centena = "7" Then centenas_texto = "SETECIENTOS"
         If digito_centena = "8" Then centenas_texto = "OCHOCIENTOS"
         If digito_centena = "9" Then centenas_texto = "NOVECIENTOS"
