@@ -252,9 +252,9 @@ candado1:
                 bandera = 0
                 GoTo kev2
             End If
-            ' A matching record counts as already entered only when character 500 is "6"; other
+            ' A matching record counts as already entered only when character 500 is "6" or "D"; other
             ' matches are stepped over.
-            If reng2 & renglon6 & reng4 = renglon5 & clabe1 & "6" Then
+            If reng2 & renglon6 = renglon5 & clabe1 And (reng4 = "6" Or reng4 = "D") Then
                 bandera = 1
                 GoTo kev2
             End If
