@@ -377,8 +377,8 @@ Label4:
                 Else
                     ' A payroll counts as already captured only when the record's key and date
                     ' match, its characters 12–17 (reversed) equal the same date, and character
-                    ' 500 is "6". Any other record with the same key and date is skipped.
-                    If ordenar & apltn & dfg = dec & nbu & "6" Then
+                    ' 500 is "6" or "D". Any other record with the same key and date is skipped.
+                    If ordenar & apltn = dec & nbu And (dfg = "6" Or dfg = "D") Then
                         existe = 1
                         GoTo Label0
                     Else
