@@ -285,9 +285,9 @@ reviso:
 			REPETIDO = 0
 			GoTo comp1
 		End If 
-		' Only a record with the same key, the same date in both date fields and "6" in column 500
+		' Only a record with the same key, the same date in both date fields and "6" or "D" in column 500
 		' counts as already captured.
-		If FECHAN & CLAVE & MARCA = FECHABUSCA & CLAVEBUSCA & "6" Then
+		If FECHAN & CLAVE = FECHABUSCA & CLAVEBUSCA And (MARCA = "6" Or MARCA = "D") Then
 			REPETIDO = 1
 			GoTo comp1
 		End If
