@@ -264,9 +264,10 @@ Partial Public Class duro42
         Dim topeq1, canton1, impcalc, DP3, iva, rifs, ivasub, canCC, DiffT, DiffE, ovfn2 As Double
         Dim ivas, diffp1, dif1, nqn, iat As Double
         ' A value already in Text20 is taken as the tax and the table lookup is skipped; only the
-        ' totals are recomputed.
+        ' totals are recomputed, and TextBox1's exempt total is only reformatted.
         If Text20.Text <> "" Then
             monto = Val(Text20.Text)
+            difdev = Val(TextBox1.Text) * 100
             GoTo FIN
         End If
         Digi = New String(" ", 48)
