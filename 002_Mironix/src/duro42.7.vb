@@ -57,6 +57,7 @@ Partial Public Class duro42
 			MANO1 = New String(" "c, 48)
 			SOMETHING13 = New String(" "c, 48)
 			
+			FileClose(1, 4, 6, 9)
 			FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
 			Input(1, MNO)
 			FileClose(1)
