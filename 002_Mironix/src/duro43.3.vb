@@ -83,6 +83,7 @@ Partial Public Class duro43
         FileOpen(1, La400.Text & "duro434" & pass1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        Try
 
         List1.Items.Clear()
         label7.Text = ""
@@ -1087,5 +1088,9 @@ et:         FileClose()
             duro63.ShowDialog()
             duro63.Close()
         End If
+        Finally
+            FileClose()
+            If Dir(La400.Text & "duro434" & pass1 & ".txt") <> "" Then Kill(La400.Text & "duro434" & pass1 & ".txt")
+        End Try
     End Sub
 End Class
