@@ -52,11 +52,12 @@ Error19:
 Error22:
         ' Waits while duro433<Li>.txt exists and then creates it, so two runs for the same Li
         ' do not overlap. Only the end of the routine removes it, and every way out passes
-        ' there. A marker left by a run that stopped early keeps this loop waiting.
+        ' there, and a run that stops on an error removes it on its way out.
         If Dir(La400.Text + "duro433" & Li & ".txt") <> "" Then GoTo Error22
         FileOpen(1, La400.Text + "duro433" & Li & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        Try
         List1.Items.Clear()
         Label7.Text = ""
         Label8.Text = ""
@@ -1128,5 +1129,9 @@ Error12:
             duro63.ShowDialog()
             duro63.Close()
         End If
+        Finally
+            FileClose()
+            If Dir(La400.Text + "duro433" & Li & ".txt") <> "" Then Kill(La400.Text + "duro433" & Li & ".txt")
+        End Try
     End Sub
 End Class
