@@ -37,6 +37,7 @@ Partial Public Class duro43
         FileOpen(1, La400.Text + "duro432" + ky1 + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        Try
 
 
         List1.Items.Clear()
@@ -1107,6 +1108,10 @@ XX:
             duro63.ShowDialog()
             duro63.Close()
         End If
+        Finally
+            FileClose()
+            If Dir(La400.Text + "duro432" + ky1 + ".txt", vbNormal) <> "" Then Kill(La400.Text + "duro432" + ky1 + ".txt")
+        End Try
     End Sub
 
 End Class
