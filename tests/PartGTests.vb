@@ -181,6 +181,22 @@ Public Class PartGTests
         StringAssert.Contains("373800.00", pdf)
     End Sub
 
+    ' A one-digit department (Text3 "1") is department 01: the summary takes its employees 0101 and 0102, sueldo
+    ' 252,000.00 plus 0102's vacations and premium, 3,000.00.
+    <Test>
+    Public Sub M43_ResumenDeUnDepartamentoDeUnDigito()
+        Dim prog = Carpetas.Preparar("M43d")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro39
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Text3.Text = "1"
+        f.Command8.PerformClick()
+        f.Close()
+        StringAssert.Contains("TOTAL PERCEPCIONES             255000.00", visto, String.Join("|", Dialogos.Mensajes))
+    End Sub
+
     <Test>
     Public Sub M44_ConstanciasDeRetencion()
         Dim prog = Carpetas.Preparar("M44")
@@ -276,6 +292,26 @@ Public Class PartGTests
         StringAssert.IsMatch("TOTAL +1260\.000 .* 432000\.00 ", Leer(prog & "REIMS21.TXT"))
         StringAssert.IsMatch("TOTAL .* 432000\.00 .* 2400\.00", Leer(prog & "REIMS31.TXT"))
         Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS41.TXT SE GUARDO"))
+    End Sub
+
+    ' REIMS1 of payrolls whose key (0202) is not in the master: their lines carry a blank name, IMSS number and CURP,
+    ' not those of the employee listed before them (0201's IMSS number 12345678903).
+    <Test>
+    Public Sub M48_ReimsDeUnaClaveQueNoExisteNoLlevaDatosDeOtro()
+        Dim prog = Carpetas.Preparar("M48c")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom.Add(NominaPrueba.Nomina("0202", "010125", "310125", "02", 30, 9000))
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro43
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Command7.PerformClick()
+        f.Close()
+        Assert.IsTrue(Dialogos.Dijo("LA CLAVE 0202 NO EXISTE"), String.Join("|", Dialogos.Mensajes))
+        Dim lineas = Leer(prog & "REIMS11.TXT").Split({vbCrLf, vbLf}, StringSplitOptions.None)
+        Dim linea = lineas.First(Function(l) l.StartsWith("""0202"))
+        StringAssert.DoesNotContain("12345678903", linea)
     End Sub
 
     <Test>

@@ -204,4 +204,28 @@ Public Class PartNTests
         f.Close()
         Assert.AreEqual(165.27, premio, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Recibo de Finiquito of the same movement: the receipt spells the amount "la cantidad de", here 15,263.84, whose
+    ' hundreds digit is a 2 (DOSCIENTOS).
+    <Test>
+    Public Sub N5_ReciboDeFiniquitoDeletreaLosCientos()
+        Dim prog = Compania("N5")
+        Dim fin = NominaPrueba.Nomina("0101", "151225", "151225", "01", 0, 0, 59, 12, 5836.99, 47, 12, 7763.29, 95, 12, 1663.56)
+        NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, {fin.Substring(0, 499) & "6" & fin.Substring(500)})
+        File.WriteAllText(prog & "RECORD7.TXT", "0" & vbCrLf)
+        Dim desde = Now
+        PartJTests.AlMostrarse(Of duro17)(Sub(d)
+                                              Dialogos.Responder("=0101")
+                                              d.Command8.PerformClick()
+                                          End Sub)
+        PartJTests.AlMostrarse(Of duro42)(Sub(d)
+                                              d.Text1.Text = "151225"
+                                              d.Command4.PerformClick()
+                                          End Sub)
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.Command27.PerformClick()
+        f.Close()
+        StringAssert.Contains("QUINCE MIL DOSCIENTOS SESENTA Y TRES PESOS 84", NominaPrueba.Impreso(desde, "MORA VEGA IRMA", 120), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class
