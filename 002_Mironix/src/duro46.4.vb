@@ -138,6 +138,8 @@ Partial Public Class duro46
         val3 = 1
         Cod_barras = 1
 4140:
+        If Dir(La400.Text & GR10) <> "" Then Kill(La400.Text & GR10)
+        If Dir(La400.Text & "GRABA2" & NEmpresa & ".TXT") <> "" Then Kill(La400.Text & "GRABA2" & NEmpresa & ".TXT")
         FileOpen(2, La400.Text & GR10, OpenMode.Random, , , 600)
         FileOpen(3, La400.Text & "GRABA2" & NEmpresa & ".TXT", OpenMode.Random, , , 600)
 4200:
@@ -355,7 +357,7 @@ Partial Public Class duro46
         val1 = 1
         clavered1 = "zzzzzzzz"
         clavered = "        "
-        GoTo 4260
+        GoTo 4250
 4800:
 4830:
         GoTo 4930
@@ -491,7 +493,7 @@ Partial Public Class duro46
             clavered = "        "
             ' Re-reads the record that hit the 1000 limit so it is keyed first in the new block.
             FileGet(1, cad0, correl1, True)
-            GoTo 4260
+            GoTo 4250
         End If
 5280:
         ' All files are closed first because Kill and Rename fail on a file that is still open.
@@ -677,7 +679,7 @@ Partial Public Class duro46
             Ci3(1) = "*"
             clavered = "        "
             FileGet(1, cad0, correl1, True)
-            GoTo 4260
+            GoTo 4250
         End If
 
 5970:
