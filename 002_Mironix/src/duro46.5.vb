@@ -140,6 +140,8 @@ Partial Public Class duro46
         posDestino = 1
         contadorBloque = 1
 4140:
+        If Dir(La400.Text & archivo) <> "" Then Kill(La400.Text & archivo)
+        If Dir(La400.Text & "GRABA2" & empresa & ".TXT") <> "" Then Kill(La400.Text & "GRABA2" & empresa & ".TXT")
         FileOpen(2, La400.Text & archivo, OpenMode.Random, , , 600)
         FileOpen(3, La400.Text & "GRABA2" & empresa & ".TXT", OpenMode.Random, , , 600)
 4190:
