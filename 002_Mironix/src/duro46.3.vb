@@ -18,8 +18,8 @@ Partial Public Class duro46
         Input(1, cia)
         FileClose(1)
 
-        ' The handler stays in force for the whole procedure. Any later file error also ends
-        ' at this message and skips removing the duro46 marker.
+        ' Until the duro46 marker is created, any file error ends at this message; later ones
+        ' show their own and remove the marker.
         On Error GoTo 11111
 
         ' The 5-character mark matches the record length of 5 used for the lock files.
@@ -53,6 +53,7 @@ Partial Public Class duro46
         FileOpen(1, Me.La400.Text + "duro46" & cia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
 4000:
         Dim claveMaestro As String
@@ -143,6 +144,8 @@ Partial Public Class duro46
         destino = 1
         leidos = 1
 4140:
+        If Dir(Me.La400.Text + archivo) <> "" Then Kill(Me.La400.Text + archivo)
+        If Dir(Me.La400.Text + "GRABA2" & cia & ".TXT") <> "" Then Kill(Me.La400.Text + "GRABA2" & cia & ".TXT")
         FileOpen(2, Me.La400.Text + archivo, OpenMode.Random, , , 600)
         FileOpen(3, Me.La400.Text + "GRABA2" & cia & ".TXT", OpenMode.Random, , , 600)
 4190:
@@ -850,5 +853,10 @@ Partial Public Class duro46
             Kill(Me.La400.Text + "duro46" & cia & ".txt")
         End If
 11112:
+        Exit Sub
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        Resume 7000
     End Sub
 End Class
