@@ -944,6 +944,7 @@ Public Class duro76
 		' A millions group of exactly 001 takes the singular MILLON.
 		If A1(PosUnidad) = "1" And A1(PosDecena) = "0" And A1(PosCentena) = "0" Then MILLON = "MILLON "
 12500:
+		If A1(PosUnidad) = "0" Then Conector2 = ""
 		If Strings.Right(RCLDecena, 1) = "I" Then Conector2 = ""
 12510:
 		CADSAT = RCLCentena & " " & RCLDecena & Conector2 & RCLUnidad & " " & MILLON
@@ -2191,6 +2192,7 @@ Public Class duro76
 12490:
 		If A1(PosUnidad) = "1" And A1(PosDecena) = "0" And A1(PosCentena) = "0" Then MILLON = "MILLON "
 12500:
+		If A1(PosUnidad) = "0" Then Conector2 = ""
 		If Strings.Right(RCLDecena, 1) = "I" Then Conector2 = ""
 12510:
 		CADSAT = RCLCentena & " " & RCLDecena & Conector2 & RCLUnidad & " " & MILLON
