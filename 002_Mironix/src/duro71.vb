@@ -127,8 +127,8 @@ Partial Friend Class duro71
         Input(1, peri)
         FileClose(1)
         Dim pprr As Double
-        ' This handler stays active for the rest of the procedure, so any later run-time error
-        ' also lands on the "another user" message.
+        ' Until the duro712 marker is created, any run-time error lands on the "another user"
+        ' message; later ones show their own and remove the marker.
         On Error GoTo 11111
 
         Dim CADF As New String(" ", 5)
@@ -176,6 +176,7 @@ Partial Friend Class duro71
         FileOpen(1, La400.Text + "duro712" + peri + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         ' Dates are DDMMYY, so the last four characters are month and year. For example, "010324"
         ' and "310324" both give "0324".
@@ -228,6 +229,11 @@ Partial Friend Class duro71
 
 20:
 11112:
+        Exit Sub
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text + "duro712" + peri + ".txt") <> "" Then Kill(La400.Text + "duro712" + peri + ".txt")
     End Sub
 
 
