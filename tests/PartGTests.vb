@@ -413,4 +413,23 @@ Public Class PartGTests
         StringAssert.Contains("0102 GARCIA RUIZ LUIS                          0.00  2400.00", pantalla)
         Assert.AreEqual("2400.00", Maestro(prog, "0102", 227, 8))
     End Sub
+
+    ' A payroll key that is not in MSTNOM (0150, between 0102 and 0201): its contributions go to no one, neither to
+    ' the record the search stopped at nor to a copy of it at the end.
+    <Test>
+    Public Sub M54_ClaveQueNoEstaEnElMaestroNoSumaAOtro()
+        Dim prog = Carpetas.Preparar("M54b")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom.Insert(24, NominaPrueba.Nomina("0150", "010125", "310125", "01", 30, 6000, 353, 8, 100))
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro47
+        f.Show()
+        f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
+        f.Command10.PerformClick()
+        f.Close()
+        Assert.AreEqual(1800, Leer(prog & "MSTNOM1.TXT").Length)
+        Assert.AreEqual("1800.00", Maestro(prog, "0101", 227, 8))
+        Assert.AreEqual("2400.00", Maestro(prog, "0102", 227, 8))
+        Assert.AreEqual("3000.00", Maestro(prog, "0201", 227, 8))
+    End Sub
 End Class
