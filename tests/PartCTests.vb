@@ -322,6 +322,24 @@ Public Class PartCTests
         StringAssert.StartsWith("PEREZ$LOPEZ$ANA", Leer(prog & "MSTNOM1.TXT", 600)(1).Substring(5))
         Assert.AreEqual({"0003", "0005", "0005"}, Leer(prog & "NOM251.TXT", 600).Select(Function(r) r.Substring(0, 4)).OrderBy(Function(c) c).ToArray())
     End Sub
+    ' Recuperacion (key 9999) of an employee with 250 payroll records in RESMOV: all of them reach the payroll file.
+    <Test>
+    Public Sub M16_RecuperacionConMasDe200Movimientos()
+        Dim prog = Empresa("M16r")
+        Plantilla(prog)
+        Dim nomina = Function(clave As String, periodo As String) Left(clave & "0" & periodo & Space(600), 599) & "$"
+        Registros(prog & "NOM251.TXT", 600, nomina("0001", "010125150125"))
+        Registros(prog & "RESTRA.TXT", 600, Left("9999A" & "RUIZ$SOSA$EVA" & Space(600), 599) & "$")
+        Registros(prog & "RESMOV1.TXT", 600, Enumerable.Range(0, 250).Select(Function(i) nomina("9999", New Date(2020, 1, 6).AddDays(7 * i).ToString("ddMMyy") & New Date(2020, 1, 12).AddDays(7 * i).ToString("ddMMyy"))).ToArray())
+        Dim f = Mironix.My.MyProject.Forms.duro46
+        f.Show()
+        f.Command7.PerformClick()
+        f.Close()
+        Dim claves = Leer(prog & "NOM251.TXT", 600).Select(Function(r) r.Substring(0, 4)).ToList()
+        Assert.AreEqual(250, claves.Where(Function(c) c = "9999").Count(), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(251, claves.Count)
+        FileAssert.DoesNotExist(prog & "duro4631.txt")
+    End Sub
     <Test>
     Public Sub M15_ListaDeAsistenciaDeUnDepartamento()
         Dim prog = Empresa("M15")
