@@ -146,6 +146,20 @@ Public Class PartHTests
         StringAssert.Contains("0001_2026-12_1.xml", nuevos(0))
         StringAssert.Contains("0001_2026-12_1.pdf", nuevos(0))
     End Sub
+    ' A receipt of 30,000,000.00: its PDF words the total with no "Y" before the millions.
+    <Test>
+    Public Sub M35_TotalDeTreintaMillonesEnLetra()
+        Dim prog = Empresa("M35m", Movimiento("0001", "071226", "131226", 30000100, 50, 50, "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Dim texto = NominaPrueba.TextoPdf(prog & "RECCFD01/0001_2026-12_1.pdf")
+        StringAssert.Contains("TREINTA MILLONES", texto, lista)
+        Assert.IsFalse(Dialogos.Dijo("NO SE PUDO GENERAR EL PDF"), String.Join("|", Dialogos.Mensajes))
+    End Sub
     ' Stamps the two receipts of the payroll through Timbrar CFDI, then leaves duro51 open.
     Private Shared Function Timbrados(nombre As String) As String
         Dim prog = Empresa(nombre, Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
