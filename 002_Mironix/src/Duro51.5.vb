@@ -410,6 +410,7 @@ Partial Public Class duro51
 EncontroNomina:
         departamento = Mid(registroEmpleado, 191, 2)
         posDepto = 1
+        nombreDeptoBuscado = ""
         GoTo BuscaDepto
 
 ImprimeEncabezado:
@@ -739,9 +740,11 @@ AvanzaRegistro:
 BuscaNomina:
         ' Linear scan of MSTNOM by the four-character key. posNomina is not reset between
         ' employees on a page, so a later employee is only found if its master record does not
-        ' come before the previous one's; it restarts at 1 on each page.
+        ' come before the previous one's; it restarts at 1 on each page and after a key that is
+        ' not found, whose overtime then all counts as double.
         If posNomina > LOF(2) / 600 Then
             banderaSalto = 0
+            posNomina = 1 : importeDobles = importeHorasExtra : importeTriples = ""
             ' No master record: the receipt prints without boxes, heading, legend or employee
             ' lines, going straight to the earnings.
             GoTo SinNomina
@@ -776,7 +779,7 @@ DatosEmpleado:
         ' rest of the overtime amount is treated as triple; otherwise all of it is double. 4
         ' double hours at a daily salary of 400.00 over 8 hours give 400.00, leaving 500.00 of
         ' a 900.00 total as triple.
-        If Val(horasTriples) > 0 Then
+        If Val(horasTriples) > 0 And horasJornada > 0 Then
             valorNumero = Val(horasDobles) * (Val(salarioDiario) / horasJornada) * 2
             indice = 11
             NUMEROS(textoNumero, valorNumero, indice)
@@ -1556,6 +1559,14 @@ MasPaginas:
         ' record count.
         If RC1 < LOF(1) / 600 Then
             e.HasMorePages = True
+            ' With a payroll type filter, only while a later record passes it.
+            If Not (tipoNomina = "" Or tipoNomina = "00") Then
+                e.HasMorePages = False
+                For posNomina = RC1 + 1 To LOF(1) / 600
+                    FileGet(1, registroEmpleado, CLng(posNomina), True)
+                    If Mid(registroEmpleado, 191, 2) = tipoNomina And Mid(registroEmpleado, 489, 2) = nivelTabulador Then e.HasMorePages = True : Exit For
+                Next
+            End If
         Else
             e.HasMorePages = False
         End If
