@@ -363,6 +363,7 @@ JI12_7:
 DEPTO:
         UU = Mid(JI, 191, 2)
         wcont2 = 1
+        WPUESDOSPD = ""
         GoTo BUSCADEP
 
 ENCAB:
@@ -672,10 +673,11 @@ AVANZA:
 
 BUSCAEMP:
         ' wcont5 only moves forward, so detail records must come in the master file's key order.
-        ' Once it runs past the end, this receipt and every later one on the page print without
-        ' the employee and department header.
+        ' A key that is not found prints this receipt without the employee and department
+        ' header, all its overtime as double, and restarts the search at 1.
         If wcont5 > LOF(2) / 600 Then
             wbandera = 0
+            wcont5 = 1 : WHAI2 = wimssp : WSDSUMI = ""
             GoTo PERCEP0
         End If
         FileGet(2, JH, wcont5, True)
@@ -711,7 +713,7 @@ EMPLEADO:
         ' total at 180 is shown as triple time. Example: 3, 400.00 and an 8-hour shift give
         ' 300.00. With no value at 481, the whole total is shown as double time. The shift length
         ' must not be zero.
-        If Val(wvacas1) > 0 Then
+        If Val(wvacas1) > 0 And WHORAS > 0 Then
             RESUL6 = Val(wperapag) * (Val(WINYA3) / WHORAS) * 2
             I = 11
             NUMEROS(stri1, RESUL6, I)
@@ -774,7 +776,7 @@ CORTE2:
 BUSCADEP:
         Do
             ' Linear search of the department file from the start. If no code matches, WPUESDOSPD
-            ' keeps the previous receipt's name.
+            ' stays empty.
             If wcont2 > LOF(3) / 150 Or wcont2 < 1 Then GoTo ENCAB
             FileGet(3, DEP1, wcont2, True)
             If Mid(DEP1, 4, 2) = UU Then
@@ -834,15 +836,15 @@ PERCEP:
             wnomcont += 1
         End If
         If Val(winy3) > 0 Then
-            LAR1(wnomcont) = "ISR A FAVOR ANUAL   " + winy3
+            LAR1(wnomcont) = "ISR A FAVOR ANUAL  " + winy3
             wnomcont += 1
         End If
         If Val(WINY6) > 0 Then
-            LAR1(wnomcont) = "ISR AJUSTADO SUBSID " + WINY6
+            LAR1(wnomcont) = "ISR AJUSTADO SUBSID" + WINY6
             wnomcont += 1
         End If
         If Val(winy5) > 0 Then
-            LAR1(wnomcont) = "SUBSIDI PAG. ERROR  " + winy5
+            LAR1(wnomcont) = "SUBSIDI PAG. ERROR " + winy5
             wnomcont += 1
         End If
         If Val(wvacpend) > 0 Then
@@ -922,15 +924,15 @@ DEDUC:
             wcont4 += 1
         End If
         If Val(winy2) > 0 Then
-            LAR2(wcont4) = "ISR A PAGAR ANUAL   " + winy2
+            LAR2(wcont4) = "ISR A PAGAR ANUAL  " + winy2
             wcont4 += 1
         End If
         If Val(WINY) > 0 Then
-            LAR2(wcont4) = "AJUSTE AL SUBSIDIO  " + WINY
+            LAR2(wcont4) = "AJUSTE AL SUBSIDIO " + WINY
             wcont4 += 1
         End If
         If Val(WINY1) > 0 Then
-            LAR2(wcont4) = "AJUSTE EN SUB.PAGAD " + WINY1
+            LAR2(wcont4) = "AJUSTE EN SUB.PAGAD" + WINY1
             wcont4 += 1
         End If
         If Val(WINFON) > 0 Then
