@@ -490,6 +490,7 @@ L6:
 360:
         claveDepto = Mid(regNomina, 191, 2)
         recDepto = 1
+        deptoLeido = ""
         GoTo L35
 
 L7:
@@ -998,11 +999,11 @@ L29:
 L30:
 940:
         ' recMaestro only moves forward within a page, so MSTNOM must follow the same key
-        ' order as NOMAS. A key that is not found leaves the pointer past the end, and the
-        ' stub prints without header, boxes or employee lines. Later stubs on the same page
-        ' are not matched either.
+        ' order as NOMAS. A key that is not found prints the stub without header, boxes or
+        ' employee lines, all its overtime as double, and restarts the scan at 1.
         If recMaestro > LOF(2) / 600 Then
             marca = 0
+            recMaestro = 1 : doblesImporte = extras : triplesImporte = ""
             GoTo L26
         End If
 
@@ -1053,7 +1054,7 @@ L31:
         ' (salarioDia / horasMax), and the rest of extras is triple time. Without triple
         ' hours, all of extras is double time and the triple row works out to zero. A 7:30
         ' shift and salarioDia 300 give 40 an hour, so 2 double hours pay 160.
-        If Val(horasTriples) > 0 Then
+        If Val(horasTriples) > 0 And horasMax > 0 Then
             importe = Val(horasDobles) * (Val(salarioDia) / horasMax) * 2
 
             indice = 11
@@ -1146,8 +1147,7 @@ L34:
 L35:
 1680:
         ' Linear scan of MSTDEP by the two-character code at positions 4 and 5. When nothing
-        ' matches, deptoLeido keeps the previous stub's name, or stays empty on the first stub
-        ' of a page.
+        ' matches, deptoLeido stays empty.
         If recDepto > LOF(3) / 150 Or recDepto < 1 Then GoTo L7
 1690:
         FileGet(3, regDepto, recDepto, True)
@@ -1238,17 +1238,17 @@ L37:
         End If
 
         If Val(isrFavor) > 0 Then
-            PREPT1(numPercep) = "ISR A FAVOR ANUAL   " & isrFavor
+            PREPT1(numPercep) = "ISR A FAVOR ANUAL  " & isrFavor
             numPercep += 1
         End If
 
         If Val(isrAjustado) > 0 Then
-            PREPT1(numPercep) = "ISR AJUSTADO SUBSID " & isrAjustado
+            PREPT1(numPercep) = "ISR AJUSTADO SUBSID" & isrAjustado
             numPercep += 1
         End If
 
         If Val(subsidioError) > 0 Then
-            PREPT1(numPercep) = "SUBSIDI PAG. ERROR  " & subsidioError
+            PREPT1(numPercep) = "SUBSIDI PAG. ERROR " & subsidioError
             numPercep += 1
         End If
 2010:
@@ -1354,17 +1354,17 @@ L38:
         End If
 
         If Val(isrPagar) > 0 Then
-            PREPT2(numDeduc) = "ISR A PAGAR ANUAL   " & isrPagar
+            PREPT2(numDeduc) = "ISR A PAGAR ANUAL  " & isrPagar
             numDeduc += 1
         End If
 
         If Val(ajusteSubsidio) > 0 Then
-            PREPT2(numDeduc) = "AJUSTE AL SUBSIDIO  " & ajusteSubsidio
+            PREPT2(numDeduc) = "AJUSTE AL SUBSIDIO " & ajusteSubsidio
             numDeduc += 1
         End If
 
         If Val(ajusteSubPagado) > 0 Then
-            PREPT2(numDeduc) = "AJUSTE EN SUB.PAGAD " & ajusteSubPagado
+            PREPT2(numDeduc) = "AJUSTE EN SUB.PAGAD" & ajusteSubPagado
             numDeduc += 1
         End If
 2160:
