@@ -445,6 +445,7 @@ FiltroListo:
 BuscarDepto:
         depto = Mid(registroNomina, 191, 2)
         regDepto = 1
+        nombreDepto = ""
         GoTo LeerDepto
 
 Encabezado:
@@ -627,11 +628,11 @@ AvanzarRegistro:
         GoTo LeerNomina
 ' The master scan resumes from the last matched record, not from record 1, so it finds an employee
 ' only at or after the previous one in MSTNOM. When nothing matches, the detail prints without
-' header or employee lines. Because regEmpleado then stays past the end, the same happens to the
-' remaining receipts on this page.
+' header or employee lines, all overtime as doubles, and the scan restarts at record 1.
 BuscarEmpleado:
         If regEmpleado > LOF(2) / 600 Then
             bandera = 0
+            regEmpleado = 1 : importeDobles = tiempoExtra : importeTriples = ""
             GoTo InicioDetalle
         End If
         FileGet(2, registroEmpleado, regEmpleado, True)
@@ -665,7 +666,7 @@ DatosEmpleado:
         If jornada > 8 Then jornada = 8
         ' Overtime is split only when triple hours exist. Otherwise all of tiempoExtra is
         ' shown as doubles and the triple amount comes out zero.
-        If Val(horasTriples) > 0 Then
+        If Val(horasTriples) > 0 And jornada > 0 Then
             valor = Val(horasDobles) * (Val(salarioDiario) / jornada) * 2
             indice = 11
             NUMEROS(cifra, valor, indice)
@@ -734,8 +735,7 @@ RevisarSalida:
         ' payroll file is exhausted.
         If motivoSalida = 2 Then GoTo TomarDatos
 LeerDepto:
-        ' A department missing from MSTDEP falls through to the header, and nombreDepto keeps
-        ' its previous value.
+        ' A department missing from MSTDEP falls through to the header with nombreDepto empty.
         If regDepto > LOF(3) / 150 Or regDepto < 1 Then GoTo Encabezado
         FileGet(3, registroDepto, regDepto, True)
         If Mid(registroDepto, 4, 2) = depto Then nombreDepto = Mid(registroDepto, 12, 40) Else GoTo OtroDepto
@@ -1334,6 +1334,14 @@ RegresarBusqueda:
 MasPaginas:
         If RC1 < LOF(1) / 600 Then
             e.HasMorePages = True
+            ' With a department filter, only while a later record passes it.
+            If Not (deptoFiltro = "" Or deptoFiltro = "00") Then
+                e.HasMorePages = False
+                For regEmpleado = RC1 + 1 To LOF(1) / 600
+                    FileGet(1, registroNomina, regEmpleado, True)
+                    If Mid(registroNomina, 191, 2) = deptoFiltro And Mid(registroNomina, 489, 2) = turnoFiltro Then e.HasMorePages = True : Exit For
+                Next
+            End If
         Else
             e.HasMorePages = False
         End If
