@@ -730,11 +730,12 @@ ausaaxx:
         RC1 += 1
         GoTo ausaa
 ausaxa:
-        ' RWT is reset only once per page, so the scan resumes after the previous match; NOMAS
-        ' and MSTNOM must share key order. Once the scan reaches the end, the heading and
-        ' employee lines are skipped for this receipt and every later one on the page.
+        ' The scan resumes after the previous match; NOMAS and MSTNOM must share key order.
+        ' Once the scan reaches the end, the heading and employee lines are skipped for this
+        ' receipt, its overtime is all double, and the scan restarts at 1.
         If RWT > LOF(2) / 600 Then
             MiFecha1 = 0
+            RWT = 1 : FONO5 = MAX57 : QUINCENA4 = ""
             GoTo ausaa3
         End If
         FileGet(2, DATOSNOMI2, RWT, True)
@@ -767,7 +768,7 @@ debe10:
             CLAVERX = 8
         End If
         'HORAS EXTRAS DOBLES
-        If Val(DISEOLA) > 0 Then
+        If Val(DISEOLA) > 0 And CLAVERX > 0 Then
             ' Example: CLAVERX 7.5, DIA5 300 and PRIMDVAC 4 give 4 × 40 × 2 = 320. With MAX57
             ' at 500 the triple row is 180. CLAVERX must be non-zero on this branch.
             GG1 = Val(PRIMDVAC) * (Val(DIA5) / CLAVERX) * 2
@@ -901,15 +902,15 @@ debe13:
             RXZ1 = RXZ1 + 1
         End If
         If Val(AGUI4) > 0 Then
-            TODOS1(RXZ1) = "ISR A FAVOR ANUAL   " + AGUI4
+            TODOS1(RXZ1) = "ISR A FAVOR ANUAL  " + AGUI4
             RXZ1 = RXZ1 + 1
         End If
         If Val(VACAS4) > 0 Then
-            TODOS1(RXZ1) = "ISR AJUSTADO SUBSID " + VACAS4
+            TODOS1(RXZ1) = "ISR AJUSTADO SUBSID" + VACAS4
             RXZ1 = RXZ1 + 1
         End If
         If Val(VACAS3) > 0 Then
-            TODOS1(RXZ1) = "SUBSIDI PAG. ERROR  " + VACAS3
+            TODOS1(RXZ1) = "SUBSIDI PAG. ERROR " + VACAS3
             RXZ1 = RXZ1 + 1
         End If
         If Val(VACATIEM) > 0 Then
@@ -992,15 +993,15 @@ debe14:
             RXZ2 = RXZ2 + 1
         End If
         If Val(INES1) > 0 Then
-            TODOS2(RXZ2) = "ISR A PAGAR ANUAL   " + INES1
+            TODOS2(RXZ2) = "ISR A PAGAR ANUAL  " + INES1
             RXZ2 = RXZ2 + 1
         End If
         If Val(INEM1) > 0 Then
-            TODOS2(RXZ2) = "AJUSTE AL SUBSIDIO  " + INEM1
+            TODOS2(RXZ2) = "AJUSTE AL SUBSIDIO " + INEM1
             RXZ2 = RXZ2 + 1
         End If
         If Val(INCAP) > 0 Then
-            TODOS2(RXZ2) = "AJUSTE EN SUB.PAGAD " + INCAP
+            TODOS2(RXZ2) = "AJUSTE EN SUB.PAGAD" + INCAP
             RXZ2 = RXZ2 + 1
         End If
         If Val(DAVAT7) > 0 Then
@@ -1563,6 +1564,14 @@ debe9000:
         ' False.
         If RC1 < LOF(1) / 600 Then
             e.HasMorePages = True
+            ' With a department filter, only while a later record passes it.
+            If Not (USERNOM = "" Or USERNOM = "00") Then
+                e.HasMorePages = False
+                For RWT = RC1 + 1 To LOF(1) / 600
+                    FileGet(1, DATOSNOMI, RWT, True)
+                    If Mid(DATOSNOMI, 191, 2) = USERNOM And Mid(DATOSNOMI, 489, 2) = SUCURSALACTUAL Then e.HasMorePages = True : Exit For
+                Next
+            End If
         Else
             e.HasMorePages = False
         End If
