@@ -288,6 +288,7 @@ Partial Public Class duro51
 jlk:
         depto = Mid(letnomp, 191, 2)
         xy = 1
+        nomdept = ""
         GoTo zzzz
 
 siguelo:
@@ -472,7 +473,7 @@ uufoo:
         ' flow goes straight to the concept rows.
         If zeta > LOF(2) / 600 Then
             jfoo = 0
-            zeta = 1
+            zeta = 1 : Horasdoble = horasext : HorasTriple = ""
             GoTo nexte
         End If
 
@@ -510,7 +511,7 @@ encabezado:
         End If
 
         '''''''''''''''''' SEC PARA ANALIZAR SI TIENE HORAS DOBLES
-        If Val(FLcta7) > 0 Then
+        If Val(FLcta7) > 0 And Hrs3 > 0 Then
             ' Example: cta3 = 4, FLcta16 = 400 and Hrs3 = 8 give 4 × 50 × 2 = 400.
             CalculaCampo = Val(cta3) * (Val(FLcta16) / Hrs3) * 2
             Call NUMEROS(RESULT, CalculaCampo, 11)
@@ -584,7 +585,7 @@ ssas:
 zzzz:
         Do
             ' The department table is searched from the start for every receipt. If no code
-            ' matches, nomdept keeps the name from the previous receipt.
+            ' matches, nomdept stays empty.
             If xy > LOF(3) / 150 Or xy < 1 Then GoTo siguelo
             FileGet(3, letdep, xy, True)
             If Mid(letdep, 4, 2) = depto Then
@@ -637,15 +638,15 @@ conceptos:
             xyz = xyz + 1
         End If
         If Val(cta11) > 0 Then
-            perme(xyz) = "ISR A FAVOR ANUAL   " + cta11
+            perme(xyz) = "ISR A FAVOR ANUAL  " + cta11
             xyz = xyz + 1
         End If
         If Val(cta10) > 0 Then
-            perme(xyz) = "ISR AJUSTADO SUBSID " + cta10
+            perme(xyz) = "ISR AJUSTADO SUBSID" + cta10
             xyz = xyz + 1
         End If
         If Val(cta9) > 0 Then
-            perme(xyz) = "SUBSIDI PAG. ERROR  " + cta9
+            perme(xyz) = "SUBSIDI PAG. ERROR " + cta9
             xyz = xyz + 1
         End If
         If Val(ptu) > 0 Then
@@ -736,15 +737,15 @@ israzo:
             aeia = aeia + 1
         End If
         If Val(cta8) > 0 Then
-            perme1(aeia) = "ISR A PAGAR ANUAL   " + cta8
+            perme1(aeia) = "ISR A PAGAR ANUAL  " + cta8
             aeia = aeia + 1
         End If
         If Val(cta6) > 0 Then
-            perme1(aeia) = "AJUSTE AL SUBSIDIO  " + cta6
+            perme1(aeia) = "AJUSTE AL SUBSIDIO " + cta6
             aeia = aeia + 1
         End If
         If Val(cta5) > 0 Then
-            perme1(aeia) = "AJUSTE EN SUB.PAGAD " + cta5
+            perme1(aeia) = "AJUSTE EN SUB.PAGAD" + cta5
             aeia = aeia + 1
         End If
         If Val(fonaco1) > 0 Then
@@ -940,6 +941,8 @@ FIN:
         ' FileClose with no argument closes every open file, including files 1, 2 and 3.
         FileClose()
         ProgressBar1.Visible = False
+        Thisfont4.Dispose()
+        Thisfont5.Dispose()
 
     End Sub
 
