@@ -505,6 +505,7 @@ jupi59:
         ' this file's fields.
         If IREC > LOF(2) / 600 Then
             indicevt3 = 0
+            Num30 = Space(37) : Num10 = Space(13) : Num1 = Space(11) : tresoo11 = Num94 : cuamil2 = ""
             GoTo jupi15
 
         End If
@@ -529,7 +530,7 @@ jupi59:
         If Horat > 8 Then
             Horat = 8
         End If
-        If Val(Num14) > 0 Then
+        If Val(Num14) > 0 And Horat > 0 Then
             ' Double overtime is Num60 times twice the rate tresoo7 / Horat. For example, 3 ×
             ' (400 / 8) × 2 = 300.
             dosuncom3 = Val(Num60) * (Val(tresoo7) / Horat) * 2
@@ -674,15 +675,15 @@ jupi13:
             jypartida += 1
         End If
         If Val(infonu8) > 0 Then
-            titulos(jypartida) = "ISR A FAVOR ANUAL   " & infonu8
+            titulos(jypartida) = "ISR A FAVOR ANUAL  " & infonu8
             jypartida += 1
         End If
         If Val(infonu5) > 0 Then
-            titulos(jypartida) = "ISR AJUSTADO SUBSID " & infonu5
+            titulos(jypartida) = "ISR AJUSTADO SUBSID" & infonu5
             jypartida += 1
         End If
         If Val(infonu2) > 0 Then
-            titulos(jypartida) = "SUBSIDI PAG. ERROR  " & infonu2
+            titulos(jypartida) = "SUBSIDI PAG. ERROR " & infonu2
             jypartida += 1
         End If
         If Val(Num69) > 0 Then
@@ -776,17 +777,17 @@ jupi57_1:
             dosmiltotal += 1
         End If
         If Val(infonu6) > 0 Then
-            titulos1(dosmiltotal) = "ISR A PAGAR ANUAL   " & infonu6
+            titulos1(dosmiltotal) = "ISR A PAGAR ANUAL  " & infonu6
             dosmiltotal += 1
         End If
 
         If Val(cuamil) > 0 Then
-            titulos1(dosmiltotal) = "AJUSTE AL SUBSIDIO  " & cuamil
+            titulos1(dosmiltotal) = "AJUSTE AL SUBSIDIO " & cuamil
             dosmiltotal += 1
         End If
 
         If Val(cuamil1) > 0 Then
-            titulos1(dosmiltotal) = "AJUSTE EN SUB.PAGAD " & cuamil1
+            titulos1(dosmiltotal) = "AJUSTE EN SUB.PAGAD" & cuamil1
             dosmiltotal += 1
         End If
 
@@ -958,7 +959,7 @@ jupi25:
             e.Graphics.DrawString(divilinea & Space(62) & "                  ===========", pfont3, Brushes.Black, zd, zb1)
 
             zb1 = zb1 + zb2
-            e.Graphics.DrawString(divilinea & "Recibi de " & sfprin1 & ", como  pago de  Sueldos y Salarios,", pfont3, Brushes.Black, zd, zb1)
+            e.Graphics.DrawString(divilinea & "Recibi de " & Nomimo & ", como  pago de  Sueldos y Salarios,", pfont3, Brushes.Black, zd, zb1)
             zb1 = zb1 + zb2
             e.Graphics.DrawString(divilinea & "Gratificaciones, Aguinaldos, correspondientes al periodo que se seña" & _
             "la. No teniendo ninguna", pfont3, Brushes.Black, zd, zb1)
