@@ -200,7 +200,8 @@ Partial Public Class duro51
         ' The characters at 307–324 lie beyond the first 255 characters kept in
         ' NOM_CIA_MSTRCIA, so they are read from the full record.
         DOMICILIO3 = Mid(CAMPO, 307, 18)
-        FileOpen(7, La400.Text & "RECIBO" & MONEDA & ".TXT", OpenMode.Output)
+        ' The first page starts the text copy anew and later pages add to it.
+        If RC1 = 0 Then FileOpen(7, La400.Text & "RECIBO" & MONEDA & ".TXT", OpenMode.Output) Else FileOpen(7, La400.Text & "RECIBO" & MONEDA & ".TXT", OpenMode.Append)
 
         MSTNOM = "MSTNOM" & MONEDA & ".TXT"
         FileOpen(2, La400.Text & MSTNOM, OpenMode.Random, , , 600)
@@ -383,10 +384,10 @@ IMPRE12:
         GoTo IMPRE1
 
 IMPRE9:
-        ' indice1 is never moved back while a page is printed, so the master file must be in
-        ' the same key order as the NOMAS records. Once the scan passes the end, each later
-        ' receipt on the page is printed without its header and employee lines.
-        If indice1 > LOF(2) / 600 Then Cont_Inter = 0 : NOM_ENTERO_MSTRCOMP = LINEA_21_COLUMNAS_1_A_7 : NOM_DECI_MSTRCOMP = "" : GoTo IMPRE4
+        ' indice1 moves back only when a key is not found, so the master file must be in the
+        ' same key order as the NOMAS records. A receipt whose key is not found is printed
+        ' without its header and employee lines, and the next one is searched from 1.
+        If indice1 > LOF(2) / 600 Then Cont_Inter = 0 : NOM_ENTERO_MSTRCOMP = LINEA_21_COLUMNAS_1_A_7 : NOM_DECI_MSTRCOMP = "" : indice1 = 1 : GoTo IMPRE4
         FileGet(2, CAMPO2, indice1, True)
         ' A master record matches when its first 4 characters equal the employee key in the
         ' first 4 characters of the payroll record. A match prints the header, and a miss
