@@ -113,7 +113,7 @@ Partial Public Class duro51
             If REC = 0 Then
                 lineas_parte_abajo = New Font(pil, 2, FontStyle.Regular)
             Else
-                lineas_parte_media = New Font(pil, l_6, FontStyle.Underline)
+                lineas_parte_abajo = New Font(pil, l_6, FontStyle.Underline)
             End If
         Else
             'negrita*******************************************************************
@@ -130,7 +130,7 @@ Partial Public Class duro51
             If REC = 0 Then
                 lineas_parte_abajo = New Font(pil, 2, FontStyle.Bold)
             Else
-                lineas_parte_media = New Font(pil, l_6, FontStyle.Bold)
+                lineas_parte_abajo = New Font(pil, l_6, FontStyle.Bold)
             End If
         End If
 
@@ -278,6 +278,7 @@ Depto:
         ' record.
         d2 = Mid(TEM, 191, 2)
         recDep = 1
+        TXTprima = ""
         GoTo Pako1
 
 Encabezado:
@@ -485,8 +486,10 @@ BuscaNom:
         ' are not found.
         If uno > LOF(2) / 600 Then
             ' Key not found: the header and name lines are skipped, but the earnings and
-            ' deductions are still printed.
+            ' deductions are still printed, all overtime as double; the next key is searched
+            ' from record 1.
             Banderita11 = 0
+            uno = 1 : sindiciTSueldo = hdom : isrTsueldo = ""
             GoTo Pin0
         End If
         FileGet(2, tem1, uno, True)
@@ -598,7 +601,7 @@ Phart1:
             GoTo Next1
         End If
 ' A linear scan of the 150-byte department records for the code at position 4. If nothing matches,
-' TXTprima keeps its previous value.
+' TXTprima stays empty.
 Pako1:
         Do
             If recDep > LOF(3) / 150 Or recDep < 1 Then
@@ -685,17 +688,17 @@ Arriba1:
         End If
 
         If Val(Adg) > 0 Then
-            sueldo33(renglonA) = "ISR A FAVOR ANUAL   " + Adg
+            sueldo33(renglonA) = "ISR A FAVOR ANUAL  " + Adg
             renglonA += 1
         End If
 
         If Val(Asr) > 0 Then
-            sueldo33(renglonA) = "ISR AJUSTADO SUBSID " + Asr
+            sueldo33(renglonA) = "ISR AJUSTADO SUBSID" + Asr
             renglonA += 1
         End If
 
         If Val(Asr1) > 0 Then
-            sueldo33(renglonA) = "SUBSIDI PAG. ERROR  " + Asr1
+            sueldo33(renglonA) = "SUBSIDI PAG. ERROR " + Asr1
             renglonA += 1
         End If
 
@@ -792,17 +795,17 @@ Arriba1:
         End If
 
         If Val(Asr2) > 0 Then
-            sueldo34(renglonD) = "ISR A PAGAR ANUAL   " + Asr2
+            sueldo34(renglonD) = "ISR A PAGAR ANUAL  " + Asr2
             renglonD += 1
         End If
 
         If Val(Asr3) > 0 Then
-            sueldo34(renglonD) = "AJUSTE AL SUBSIDIO  " + Asr3
+            sueldo34(renglonD) = "AJUSTE AL SUBSIDIO " + Asr3
             renglonD += 1
         End If
 
         If Val(Asr4) > 0 Then
-            sueldo34(renglonD) = "AJUSTE EN SUB.PAGAD " + Asr4
+            sueldo34(renglonD) = "AJUSTE EN SUB.PAGAD" + Asr4
             renglonD += 1
         End If
 
@@ -1347,6 +1350,14 @@ Salir1:
         'hoja siguiente
         If RC1 < LOF(1) / 600 Then
             e.HasMorePages = True
+            ' With a department filter, only while a later record passes it.
+            If Not (TRASP = "" Or TRASP = "00") Then
+                e.HasMorePages = False
+                For uno = RC1 + 1 To LOF(1) / 600
+                    FileGet(1, TEM, uno, True)
+                    If Mid(TEM, 191, 2) = TRASP And Mid(TEM, 489, 2) = RP Then e.HasMorePages = True : Exit For
+                Next
+            End If
         Else
             e.HasMorePages = False
         End If
@@ -1355,6 +1366,9 @@ Fuera:
         ' With no arguments this closes every open file number, including the text copy.
         FileClose()
         Me.ProgressBar1.Visible = False
+        lineas_parte_Arriba.Dispose()
+        lineas_parte_media.Dispose()
+        lineas_parte_abajo.Dispose()
 
     End Sub
 End Class
