@@ -314,4 +314,56 @@ Public Class PartHTests
         doc.Load(prog & "RECCFD01/0001_2026-12_1.xml")
         Assert.AreEqual(2, doc.GetElementsByTagName("nomina12:Nomina").Count, "one Nomina a payroll of the month")
     End Sub
+
+    ' The receipt layouts read the settings the receipt forms keep (LINEAS, LINEAS4, VACA) and print, as a user does.
+    Private Shared Function Imprimir(prog As String, boton As Func(Of Mironix.duro51, Button), marca As String) As String
+        File.WriteAllText(prog & "VACA.TXT", "2,2" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55 44 50 80 55 13 16 0 13 0 0 9.9" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS4.TXT", "5 9.9 11 3" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Cuando("duro63", Sub(v) v.Close(), False)
+        Dim desde = Now
+        boton(f).PerformClick()
+        f.Close()
+        Return Text.RegularExpressions.Regex.Replace(NominaPrueba.Impreso(desde, marca, 60), " +", " ")
+    End Function
+
+    ' The annual ISR adjustment of a payroll record (501-508) on the receipt of Imprimir (imprimir1), whole: the
+    ' record used to be read 500 characters long, and the label one character too long cut the amount's last digit.
+    <Test>
+    Public Sub M35_ReciboImpresoMuestraElIsrAnualCompleto()
+        Dim mov = Movimiento("0001", "071226", "131226", 2100, 876.54, 60.1, "01").ToCharArray()
+        Poner(mov, 501, "  987.65")
+        Dim prog = Empresa("M35isr", New String(mov))
+        ' This layout reads the period date as a number, written unquoted as the program writes it (duro05.3).
+        File.WriteAllText(prog & "FEDIA01.TXT", "151226" & vbCrLf)
+        Dim impreso = Imprimir(prog, Function(f) f.Command1, "876.54")
+        StringAssert.Contains("ISR A FAVOR ANUAL 987.65", impreso)
+    End Sub
+
+    ' An employee whose master record has no shift hours (157-160) with triple overtime hours: the receipt (Graficos,
+    ' imprimir7) shows the whole overtime as double time, not an amount divided by zero.
+    <Test>
+    Public Sub M35_ReciboSinJornadaMuestraLasHorasExtrasDobles()
+        Dim mov = Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01").ToCharArray()
+        Poner(mov, 26, "    4.00") : Poner(mov, 180, "     543.21") : Poner(mov, 297, "  400.00") : Poner(mov, 481, "    2.00")
+        Dim prog = Empresa("M35jor", New String(mov))
+        Dim mst = File.ReadAllText(prog & "MSTNOM01.TXT", Latin).ToCharArray()
+        Poner(mst, 157, "    ")
+        File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
+        Dim impreso = Imprimir(prog, Function(f) f.Button1, "543.21")
+        StringAssert.Contains("Horas Extras Dobles 543.21", impreso)
+        StringAssert.DoesNotContain("Horas Extras Triple", impreso)
+    End Sub
+
+    ' A payroll record whose department is not in MSTDEP, after another employee's on the same page (Recibos,
+    ' imprimir10): its heading carries no department name, not the previous receipt's.
+    <Test>
+    Public Sub M35_ReciboDeDepartamentoQueFaltaNoLlevaElDelAnterior()
+        Dim prog = Empresa("M35dep", Movimiento("0001", "071226", "131226", 2100, 765.43, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "09"))
+        Dim impreso = Imprimir(prog, Function(f) f.Button4, "765.43")
+        Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(impreso, "ADMINISTRACION").Count, impreso)
+        StringAssert.Contains("HERNANDEZ RUIZ JOSE", impreso)
+    End Sub
 End Class
