@@ -836,15 +836,15 @@ ImprimeConceptos:
             En = En + 1
         End If
         If Val(TX14) > 0 Then
-            LP10(En) = "ISR A FAVOR ANUAL   " + TX14
+            LP10(En) = "ISR A FAVOR ANUAL  " + TX14
             En = En + 1
         End If
         If Val(TX13) > 0 Then
-            LP10(En) = "ISR AJUSTADO SUBSID " + TX13
+            LP10(En) = "ISR AJUSTADO SUBSID" + TX13
             En = En + 1
         End If
         If Val(TX12) > 0 Then
-            LP10(En) = "SUBSIDI PAG. ERROR  " + TX12
+            LP10(En) = "SUBSIDI PAG. ERROR " + TX12
             En = En + 1
         End If
         If Val(NO14) > 0 Then
@@ -930,17 +930,17 @@ SinSubsidio:
         End If
 
         If Val(TX11A) > 0 Then
-            LP(Es1) = "ISR A PAGAR ANUAL   " + TX11A
+            LP(Es1) = "ISR A PAGAR ANUAL  " + TX11A
             Es1 = Es1 + 1
         End If
 
         If Val(TX10) > 0 Then
-            LP(Es1) = "AJUSTE AL SUBSIDIO  " + TX10
+            LP(Es1) = "AJUSTE AL SUBSIDIO " + TX10
             Es1 = Es1 + 1
         End If
 
         If Val(TX9A) > 0 Then
-            LP(Es1) = "AJUSTE EN SUB.PAGAD " + TX9A
+            LP(Es1) = "AJUSTE EN SUB.PAGAD" + TX9A
             Es1 = Es1 + 1
         End If
 
