@@ -566,15 +566,15 @@ bigorras1:
             maap = maap + 1
         End If
         If Val(isrfavor) > 0 Then
-            cm9(maap) = "ISR A FAVOR ANUAL   " + isrfavor
+            cm9(maap) = "ISR A FAVOR ANUAL  " + isrfavor
             maap = maap + 1
         End If
         If Val(israjusub) > 0 Then
-            cm9(maap) = "ISR AJUSTADO SUBSID " + israjusub
+            cm9(maap) = "ISR AJUSTADO SUBSID" + israjusub
             maap = maap + 1
         End If
         If Val(subserror) > 0 Then
-            cm9(maap) = "SUBSIDI PAG. ERROR  " + subserror
+            cm9(maap) = "SUBSIDI PAG. ERROR " + subserror
             maap = maap + 1
         End If
         If Val(ptu) > 0 Then
@@ -655,15 +655,15 @@ cont:
             maustot = maustot + 1
         End If
         If Val(isrpagar) > 0 Then
-            cm10(maustot) = "ISR A PAGAR ANUAL   " + isrpagar
+            cm10(maustot) = "ISR A PAGAR ANUAL  " + isrpagar
             maustot = maustot + 1
         End If
         If Val(ajusub) > 0 Then
-            cm10(maustot) = "AJUSTE AL SUBSIDIO  " + ajusub
+            cm10(maustot) = "AJUSTE AL SUBSIDIO " + ajusub
             maustot = maustot + 1
         End If
         If Val(ajusubpag) > 0 Then
-            cm10(maustot) = "AJUSTE EN SUB.PAGAD " + ajusubpag
+            cm10(maustot) = "AJUSTE EN SUB.PAGAD" + ajusubpag
             maustot = maustot + 1
         End If
         If Val(infonavit) > 0 Then
