@@ -744,15 +744,15 @@ a18:
         End If
 
         If Val(D22) > 0 Then
-            YY(V5) = "ISR A FAVOR ANUAL   " + D22
+            YY(V5) = "ISR A FAVOR ANUAL  " + D22
             V5 += 1
         End If
         If Val(D21) > 0 Then
-            YY(V5) = "ISR AJUSTADO SUBSID " + D21
+            YY(V5) = "ISR AJUSTADO SUBSID" + D21
             V5 += 1
         End If
         If Val(D20) > 0 Then
-            YY(V5) = "SUBSIDI PAG. ERROR  " + D20
+            YY(V5) = "SUBSIDI PAG. ERROR " + D20
             V5 += 1
         End If
         If Val(D5) > 0 Then
@@ -841,15 +841,15 @@ a19090:
             M5 += 1
         End If
         If Val(D19) > 0 Then
-            YY1(M5) = "ISR A PAGAR ANUAL   " + D19
+            YY1(M5) = "ISR A PAGAR ANUAL  " + D19
             M5 += 1
         End If
         If Val(D18) > 0 Then
-            YY1(M5) = "AJUSTE AL SUBSIDIO  " + D18
+            YY1(M5) = "AJUSTE AL SUBSIDIO " + D18
             M5 += 1
         End If
         If Val(D17) > 0 Then
-            YY1(M5) = "AJUSTE EN SUB.PAGAD " + D17
+            YY1(M5) = "AJUSTE EN SUB.PAGAD" + D17
             M5 += 1
         End If
         If Val(Z1) > 0 Then
