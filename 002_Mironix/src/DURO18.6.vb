@@ -661,7 +661,7 @@ Partial Public Class duro18
         ' Caps the workday at 8 hours, so the hourly rate is never below SALARIO / 8. "07" and
         ' "30" give 7.5.
         If JORNADA > 8 Then JORNADA = 8
-        If Val(HORASEXT) > 0 Then
+        If Val(HORASEXT) > 0 And JORNADA > 0 Then
             ' Double overtime is paid at twice the hourly rate, for example 3 hours with a
             ' SALARIO of 400 over 8 hours gives 300. The rest of TOTHEX is shown as triple.
             NUM1 = Val(HORASDOB) * (Val(SALARIO) / JORNADA) * 2
