@@ -508,7 +508,7 @@ LL:
         ' The work day comes from HHMM in columns 157-160 of the master record and is capped at 8
         ' hours: 0830 gives 8.5, used as 8.
         If JORN > 8 Then JORN = 8
-        If Val(C39) > 0 Then
+        If Val(C39) > 0 And JORN > 0 Then
             ' With hours in C39, the double-time share is C40 hours at twice the rate C46 / JORN.
             ' For example, 9 hours, 400 and an 8-hour day give 900. Otherwise all of C22 counts as
             ' double time.
