@@ -595,7 +595,7 @@ a16:
         If TEMPDIA > 8 Then TEMPDIA = 8
         ' With X20 above 0, double-time pay is X12 × (A1 / TEMPDIA) × 2, e.g. 4 × (400 / 8) ×
         ' 2 = 400. Otherwise all of D1 counts as double time. Triple time is the rest of D1.
-        If Val(X20) > 0 Then 'ojo y luego
+        If Val(X20) > 0 And TEMPDIA > 0 Then 'ojo y luego
             TOTALX = Val(X12) * (Val(A1) / TEMPDIA) * 2
             PPP = 11
             NUMEROS(U17, TOTALX, PPP)
