@@ -745,7 +745,7 @@ DATOSEMP:
 		' When XZ3 is positive, double overtime is XZ2 × (IDIASTRAB / SRARO) × 2 and the rest of
 		' IM1 is triple: XZ2 9, IDIASTRAB 100, SRARO 8 give 225, so IM1 300 leaves 75. Otherwise
 		' all of IM1 is double.
-		If Val(XZ3) > 0 Then
+		If Val(XZ3) > 0 And SRARO > 0 Then
 			NUM2 = Val(XZ2) * (Val(IDIASTRAB) / SRARO) * 2
 			ME1 = 11
 			NUMEROS(X1, NUM2, ME1)
