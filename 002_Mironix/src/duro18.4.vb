@@ -1491,13 +1491,19 @@ CuentaDias:
         If CDbl(PasoDia) = 1 Then GoTo VacPaso2
         If CDbl(PasoDia) = 2 Then GoTo VacPaso3
 
-' More pages are requested only while records remain after RC1, the last record printed.
+' More pages are requested only while a record after RC1, the last record printed, passes the
+' same filter.
 MasPaginas:
-        If RC1 < LOF(1) / 600 Then
-            e.HasMorePages = True
-        Else
-            e.HasMorePages = False
-        End If
+        e.HasMorePages = False
+        For NumeAb = RC1 + 1 To LOF(1) / 600
+            FileGet(1, REG, NumeAb, True)
+            If REG2 = "" Or REG2 = "00" Then
+                If FiltroCia = "" Or Strings.Left(REG, 4) = FiltroCia Then e.HasMorePages = True
+            ElseIf Mid(REG, 191, 2) = REG2 And Mid(REG, 489, 2) = REG3 Then
+                e.HasMorePages = True
+            End If
+            If e.HasMorePages Then Exit For
+        Next NumeAb
 
 ' #7 is not closed here, so later pages keep adding to the text copy.
 CierraArchivos:
