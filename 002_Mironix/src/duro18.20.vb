@@ -1479,12 +1479,17 @@ DIASEMANA:
 		If CDbl(DIAPAGO) = 2 Then GoTo CALCDIAS3
 
 MASPAGINAS:
-		' More pages follow while RC1 is below the MOVNOM record count.
-		If RC1 < (LOF(1) / 600) Then
-			e.HasMorePages = True
-		Else
-			e.HasMorePages = False
-		End If
+		' More pages follow while a MOVNOM record after RC1 passes the same filter.
+		e.HasMorePages = False
+		For ME1 = RC1 + 1 To LOF(1) / 600
+			FileGet(1, JO, ME1, True)
+			If DEPTO <> "" And DEPTO <> "00" Then
+				If Mid(JO, 191, 2) = DEPTO And Mid(JO, 489, 2) = MESSEL Then e.HasMorePages = True
+			ElseIf PPP = "" Or Strings.Left(JO, 4) = PPP Then
+				e.HasMorePages = True
+			End If
+			If e.HasMorePages Then Exit For
+		Next
 
 CIERRA:
 		FileClose(1)
