@@ -697,6 +697,11 @@ BuscaNomina:
         ' found, the header and employee lines are skipped and only the concepts print.
         If TNOMINA > LOF(2) / 600 Then
             NumeDep = 0
+            UNI = Val(NO17)
+            NumeAb = 11
+            NUMEROS(Out, UNI, NumeAb)
+            TEX3 = Out
+            TEX4 = ""
             GoTo Conceptos
         End If
         FileGet(2, MSTNOMINA, TNOMINA, True)
@@ -1119,7 +1124,7 @@ Totales:
 
         ' calculo del ahorro del empleado
         ahpa1 = 0
-        XY1NUM2 = Strings.Left(MSTNOMINA, 4)
+        XY1NUM2 = Strings.Left(REG, 4)
         COUN = 1
         GoTo BuscaAhorro
 
@@ -1142,7 +1147,7 @@ ChecaAhorroPatron:
             GoTo Firma
         End If
         AHPD1 = 0
-        XY1NUM2 = Strings.Left(MSTNOMINA, 4)
+        XY1NUM2 = Strings.Left(REG, 4)
         COUN = 4
         GoTo BuscaAhorro
 
@@ -1191,7 +1196,7 @@ PagoNormal:
             GoTo ChecaAhorroPatron2
         End If
         ahpa1 = 0
-        XY1NUM2 = Strings.Left(MSTNOMINA, 4)
+        XY1NUM2 = Strings.Left(REG, 4)
         COUN = 2
         GoTo BuscaAhorro
 
@@ -1207,7 +1212,7 @@ ChecaAhorroPatron2:
             GoTo PieRecibo
         End If
         AHPD1 = 0
-        XY1NUM2 = Strings.Left(MSTNOMINA, 4)
+        XY1NUM2 = Strings.Left(REG, 4)
         COUN = 3
         GoTo BuscaAhorro
 
