@@ -631,6 +631,11 @@ Partial Public Class duro18
         '******* BUSCA AL TRABAJADOR EN EL MAESTRO
         If REGMST > LOF(2) / 600 Then
             FIS5 = 0
+            NUM1 = Val(TOTHEX)
+            NUMDSC1 = 11
+            Call NUMEROS(A, NUM1, NUMDSC1)
+            HEDOB = A
+            HETRI = ""
             GoTo 1022
         End If
         FileGet(2, LINEA2, REGMST, True)
@@ -1043,7 +1048,7 @@ Partial Public Class duro18
             GoTo 1041
         End If
         AHOR = 0
-        PRI = Strings.Left(LINEA2, 4)
+        PRI = Strings.Left(LINEA3, 4)
         XX4 = 1
         GoTo 1052
 1038:
@@ -1063,7 +1068,7 @@ Partial Public Class duro18
             GoTo 1041
         End If
         AHOR2 = 0
-        PRI = Strings.Left(LINEA2, 4)
+        PRI = Strings.Left(LINEA3, 4)
         XX4 = 4
         GoTo 1052
 1040:
@@ -1112,7 +1117,7 @@ Partial Public Class duro18
             GoTo 1044
         End If
         AHOR = 0
-        PRI = Strings.Left(LINEA2, 4)
+        PRI = Strings.Left(LINEA3, 4)
         XX4 = 2
         GoTo 1052
 1043:
@@ -1126,7 +1131,7 @@ Partial Public Class duro18
             GoTo 1046
         End If
         AHOR2 = 0
-        PRI = Strings.Left(LINEA2, 4)
+        PRI = Strings.Left(LINEA3, 4)
         XX4 = 3
         GoTo 1052
 1045:
