@@ -489,7 +489,7 @@ LL:
         GoTo 903
 902:    If CONT1 = 3 OrElse RC1 > LOF(1) / 600 Then GoTo 55
 903:    ProgressBar1.Value = RC1 : RC1 += 1 : GoTo 480
-940:    If F30 > LOF(2) / 600 Then SW1 = 0 : GoTo 770
+940:    If F30 > LOF(2) / 600 Then SW1 = 0 : X2 = Val(C22) : CE11 = 11 : NUMEROS(Y0, X2, CE11) : HXD = Y0 : HXT = "" : GoTo 770
         ' MSTNOM is read forward from F30, which is never rewound within a page. An employee is
         ' therefore found only when MSTNOM is in the same key order as MOVNOM. Reaching its end
         ' sends the record straight to the concept lines, without the header or employee lines.
@@ -697,7 +697,7 @@ LL:
         End If
         PrintLine(7, Space(62) & "                   ===========")
         GoTo 2412
-24111:  BI6 = 0 : CLV = Strings.Left(REG2, 4) : RET1 = 1 : GoTo 6700
+24111:  BI6 = 0 : CLV = Strings.Left(B7, 4) : RET1 = 1 : GoTo 6700
 2413:   X2 = BI6 * 2 + Val(C3) * 2 : L5 = 11 : NUMEROS(Y0, X2, L5) : AhorroAcum = Y0
         ' The accumulated balance doubles history plus this period: history 500 and current 100
         ' give 1,200.
@@ -706,7 +706,7 @@ LL:
         PrintLine(7, A16)
 2414:   If (CS1 = 1 Or CS1 = 2) And Val(T9) > 0 Then GoTo 24112
         GoTo 2412
-24112:  NO3 = 0 : CLV = Strings.Left(REG2, 4) : RET1 = 4 : GoTo 6700
+24112:  NO3 = 0 : CLV = Strings.Left(B7, 4) : RET1 = 4 : GoTo 6700
 2415:   X2 = NO3 * 2 + Val(T9) * 2 : L5 = 11 : NUMEROS(Y0, X2, L5) : AhorroAcum2 = Y0
         YF0 += YA35 : e.Graphics.DrawString(Prefijo & "                          Ahorro Patron " & T9 & " Ahorro Acumulado " & AhorroAcum2, G0, Brushes.Black, XF1, YF0)
         A16 = "                          Ahorro Patron " & T9 & " Ahorro Acumulado " & AhorroAcum2 & "==========="
@@ -724,11 +724,11 @@ LL:
         PrintLine(7, A16)
         If (Z2 = 1 Or Z2 = 2) And Val(C3) > 0 Then GoTo 24201
         GoTo 2422
-24201:  BI6 = 0 : CLV = Strings.Left(REG2, 4) : RET1 = 2 : GoTo 6700
+24201:  BI6 = 0 : CLV = Strings.Left(B7, 4) : RET1 = 2 : GoTo 6700
 2421:   X2 = BI6 * 2 + Val(C3) * 2 : L5 = 11 : NUMEROS(Y0, X2, L5) : AhorroAcum = Y0
 2422:   If (CS1 = 1 Or CS1 = 2) And Val(T9) > 0 Then GoTo 24202
         GoTo 2430
-24202:  NO3 = 0 : CLV = Strings.Left(REG2, 4) : RET1 = 3 : GoTo 6700
+24202:  NO3 = 0 : CLV = Strings.Left(B7, 4) : RET1 = 3 : GoTo 6700
 2423:   X2 = NO3 * 2 + Val(T9) * 2 : L5 = 11 : NUMEROS(Y0, X2, L5) : AhorroAcum2 = Y0
 2430:   If (Z2 = 1 Or Z2 = 2) And Val(C3) > 0 Then GoTo 24301
         ' If both C3 and T9 are savings, only the C3 balance is printed.
