@@ -717,6 +717,11 @@ BUSCAMST:
 		' BUSQUEDA DEL EMPLEADO EN EL MAESTRO
 		If DO2 > LOF(2) / 600 Then
 			M1 = 0
+			NUM2 = Val(IM1)
+			ME1 = 11
+			NUMEROS(X1, NUM2, ME1)
+			DEXT = X1
+			DEXT200 = ""
 			GoTo IMPRIMEMOV
 		End If
 		FileGet(2, REGMST, DO2, True)
@@ -1127,7 +1132,7 @@ LLLL:
 			GoTo RECIBIDE
 		End If
 		IFOND1 = 0
-		TDP = Strings.Left(REGMST, 4)
+		TDP = Strings.Left(JO, 4)
 		LPP = 1
 		GoTo DESDESDES
 AHORRO1:
@@ -1147,7 +1152,7 @@ AHORRO2CHK:
 			GoTo RECIBIDE
 		End If
 		IFOND2 = 0
-		TDP = Strings.Left(REGMST, 4)
+		TDP = Strings.Left(JO, 4)
 		LPP = 4
 		GoTo DESDESDES
 AHORRO4:
@@ -1198,7 +1203,7 @@ COSA99:
 		PrintLine(7, LINEA1)
 		If Not ((FN = 1 Or FN = 2) And Val(IFON) > 0) Then GoTo AHORRO3CHK
 		IFOND1 = 0
-		TDP = Strings.Left(REGMST, 4)
+		TDP = Strings.Left(JO, 4)
 		LPP = 2
 		GoTo DESDESDES
 AHORRO2:
@@ -1212,7 +1217,7 @@ AHORRO3CHK:
 			GoTo VALES
 		End If
 		IFOND2 = 0
-		TDP = Strings.Left(REGMST, 4)
+		TDP = Strings.Left(JO, 4)
 		LPP = 3
 		GoTo DESDESDES
 AHORRO3:
