@@ -444,7 +444,7 @@ monit:
         ' Workday is hours plus minutes from the master record, capped at 8: 09 and 30 give
         ' 9.5, which is cut to 8.
         If Auxmedm > 8 Then Auxmedm = 8
-        If Val(cveiae2) > 0 Then
+        If Val(cveiae2) > 0 And Auxmedm > 0 Then
             ' With cveiae2 above zero, double time is competefonac × (diastrab / workday
             ' hours) × 2; with 10, 16 and 8 that gives 40. Otherwise all of salhoras counts as
             ' double. Triple is the rest of salhoras, so with salhoras 100 it is 60.
