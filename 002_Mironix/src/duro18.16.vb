@@ -418,6 +418,11 @@ lbl2m:
         ' either.
         If sumsa > LOF(2) / 600 Then
             seterfasae3 = 0
+            auxcom = Val(salhoras)
+            ba = 11
+            NUMEROS(Auxopera, auxcom, ba)
+            hextdob = Auxopera
+            hexttrip = ""
             GoTo bigorras
         End If
         FileGet(2, email, sumsa, True)
@@ -808,7 +813,7 @@ lagn:
             GoTo bien7
         End If
         faux5 = 0
-        mastsdm = Strings.Left(email, 4)
+        mastsdm = Strings.Left(masedo, 4)
         mascen = 1
         GoTo sisti12
 areae:
@@ -828,7 +833,7 @@ bien3:
             GoTo bien7
         End If
         faux3 = 0
-        mastsdm = Strings.Left(email, 4)
+        mastsdm = Strings.Left(masedo, 4)
         mascen = 4
         GoTo sisti12
 areaw:
@@ -881,7 +886,7 @@ bienaho:
             GoTo bienete
         End If
         faux3 = 0
-        mastsdm = Strings.Left(email, 4)
+        mastsdm = Strings.Left(masedo, 4)
         mascen = 3
         GoTo sisti12
 agie:
