@@ -1040,9 +1040,18 @@ fing:
         If mascen = 3 Then GoTo agie
         If mascen = 4 Then GoTo areaw
 finpag:
-        ' RC1 still points at the last record printed, so a value equal to the record count
-        ' means none remain.
-        If RC1 < LOF(1) / 600 Then e.HasMorePages = True Else e.HasMorePages = False
+        ' RC1 still points at the last record printed, so more pages follow only while a record
+        ' after it passes the same filter.
+        e.HasMorePages = False
+        For sumsa = RC1 + 1 To LOF(1) / 600
+            FileGet(1, masedo, sumsa, True)
+            If regss = "" Or regss = "00" Then
+                If regaux1 = "" Or Strings.Left(masedo, 4) = regaux1 Then e.HasMorePages = True
+            ElseIf Mid(masedo, 191, 2) = regss And Mid(masedo, 489, 2) = regss2 Then
+                e.HasMorePages = True
+            End If
+            If e.HasMorePages Then Exit For
+        Next
 qqqqqq:
         ' Closes every open file number, including the text copy.
         FileClose()
