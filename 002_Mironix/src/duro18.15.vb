@@ -902,6 +902,7 @@ LL:
         Next
 6000:
 6010:   FileClose(1) : FileClose(2) : FileClose(3) : FileClose(4) : FileClose(5) : FileClose(6) : ProgressBar1.Visible = False
+        G0.Dispose() : G1.Dispose() : FF2.Dispose()
     End Sub
 
 End Class
