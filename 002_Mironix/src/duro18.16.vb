@@ -1056,5 +1056,8 @@ qqqqqq:
         ' Closes every open file number, including the text copy.
         FileClose()
         ProgressBar1.Visible = False
+        fuentereporte.Dispose()
+        fuenterayado.Dispose()
+        If fuenteraya IsNot Nothing Then fuenteraya.Dispose()
     End Sub
 End Class
