@@ -1504,6 +1504,9 @@ CIERRA:
 		FileClose(5)
 		FileClose(6)
 		ProgressBar1.Visible = False
+		HFONT2.Dispose()
+		HFONT3.Dispose()
+		HFONT4.Dispose()
 
 	End Sub
 #End Region
