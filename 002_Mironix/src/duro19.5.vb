@@ -688,6 +688,7 @@ BuscaDepto:
             Loop
 Totales:
             If Fso.FileExists(RutaSua & "sua.mdb") Then Cn.Close()
+            Cn = Nothing
             Valor = TOT
             Largo = 10
             NUMEROS(Numero, Valor, Largo)
@@ -889,13 +890,13 @@ OtroCaso:
             GoTo CalcJuliano
 Regreso4:
             DiasRef = DiasVac
-            FechaCalc = Strings.Left(FechaVacia, 4) & Siglo & Strings.Right(FechaVacia, 2)
+            FechaCalc = FechaFin
             Retorno = 5
             GoTo CalcJuliano
 Regreso5:
             DiasDif2 = DiasRef - DiasVac
             DiasTomados += DiasMov - DiasDif2
-            DiasGoz += DiasMov - DiasDif
+            DiasGoz += DiasMov - DiasDif2
 FinMov:
             GoTo SigMovSua
 ' Retorno selects which Regreso label this shared day-serial calculation jumps back to.
@@ -1037,5 +1038,6 @@ FinMes:
 Salir:
         FileClose()
         ProgressBar1.Visible = False
+        If Cn IsNot Nothing AndAlso Fso.FileExists(RutaSua & "sua.mdb") Then Cn.Close()
     End Sub
 End Class
