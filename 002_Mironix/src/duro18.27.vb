@@ -265,7 +265,7 @@ LBL8:
         ListBox2.Items.Clear()
         ' Only files named <key>_<Text3><Text4>_*.xml in the top level of RECCFD<MCIA> are taken.
         ' The names are stored relative to that folder.
-        files = System.IO.Directory.GetFiles(La400.Text + "RECCFD" + MCIA, RTrim(Strings.Left(H1, 4)) + "_" + Text3.Text & Text4.Text + "_*" + ".xml", System.IO.SearchOption.TopDirectoryOnly)
+        files = System.IO.Directory.GetFiles(La400.Text + "RECCFD" + MCIA, RTrim(Strings.Left(H2, 4)) + "_" + Text3.Text & Text4.Text + "_*" + ".xml", System.IO.SearchOption.TopDirectoryOnly)
         For Each fil As String In files
             ListBox2.Items.Add(Strings.Right(fil, Len(fil) - Len(La400.Text + "RECCFD" + MCIA) - 1))
         Next
