@@ -720,7 +720,7 @@ pie:
             posY = posY + altoLinea
             e.Graphics.DrawString(margen + Space(62) + "                  ===========", fuenteTexto, Brushes.Black, posX, posY)
             posY = posY + altoLinea
-            e.Graphics.DrawString(margen + "Recibi de " + datosCia + ", como  pago de  Sueldos y Salarios,", fuenteTexto, Brushes.Black, posX, posY)
+            e.Graphics.DrawString(margen + "Recibi de " + Trim(ciaNombre) + ", como  pago de  Sueldos y Salarios,", fuenteTexto, Brushes.Black, posX, posY)
             posY = posY + altoLinea
             e.Graphics.DrawString(margen + "Gratificaciones, Aguinaldos, correspondientes al periodo que se señala. No teniendo ninguna", fuenteTexto, Brushes.Black, posX, posY)
             posY = posY + altoLinea
