@@ -101,6 +101,7 @@ Partial Public Class duro18
 		prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
 		prtDoc.Print()
 desecho1: 
+		PrintPreviewDialog1.Dispose()
 		FileClose(7)
 		
 		FileOpen(1, CurDir & "\RECORD1.TXT", OpenMode.Output)
