@@ -87,6 +87,7 @@ Partial Public Class duro18
         prtDoc2.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc2.Print()
 Cierre:
+        printDialog.Dispose()
         FileClose(7)
 
         ' Reached on every path; Output mode overwrites the file.
