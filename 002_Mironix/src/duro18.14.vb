@@ -137,6 +137,7 @@ Partial Public Class duro18
             prtDoc7.Print()
         End If
 sigue:
+        PrintPreviewDialog7.Dispose()
         FileClose(7)
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 8)
