@@ -252,6 +252,7 @@ Partial Public Class duro18
         recordFound = 1
 760:
         If employeeDone = 0 Or searchMaster = 1 Then
+            masterRecordNo = 1
             GoTo 940
         End If
 770:
@@ -268,9 +269,9 @@ Partial Public Class duro18
         recordNo = recordNo + 1
         GoTo 480
 940:
-        ' masterRecordNo is never reset, so the master scan only moves forward. Movement records
-        ' must appear in the same employee order as the master file. Once the end is reached, the
-        ' previous masterRecord stays in use.
+        ' masterRecordNo is set to 1 before each search, so the movement records may be in any
+        ' order. When no master record matches, the last one read stays in masterRecord, so the
+        ' receipts are looked up under the movement's own key.
         If masterRecordNo > LOF(2) / 600 Then
             searchMaster = 0
             GoTo 770
@@ -395,7 +396,7 @@ PeriodDates:
         Dim strFile() As String
         ' Matches files named employee_<Text3><Text4>_*.xml in RECCFD<company>. ListBox2 keeps
         ' each name without the folder and its backslash.
-        strFile = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & companyCode, RTrim(Strings.Left(masterRecord, 4)) & "_" & Text3.Text & Text4.Text & "_*.xml", IO.SearchOption.TopDirectoryOnly)
+        strFile = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & companyCode, RTrim(Strings.Left(movementRecord, 4)) & "_" & Text3.Text & Text4.Text & "_*.xml", IO.SearchOption.TopDirectoryOnly)
         Dim file As String
         For Each file In strFile
             ListBox2.Items.Add(Strings.Right(file, Len(file) - Len(La400.Text & "RECCFD" & companyCode) - 1))
@@ -565,9 +566,9 @@ PeriodDates:
                     failedCount = failedCount + 1
                     If pacType = 1 Then
                         ' ERROR.TXT on channel 10 receives one line per failed employee.
-                        PrintLine(10, response(5) & " Empleado no. " & Mid(masterRecord, 1, 4))
+                        PrintLine(10, response(5) & " Empleado no. " & Mid(movementRecord, 1, 4))
                     Else
-                        PrintLine(10, resultCode & " Empleado no. " & Mid(masterRecord, 1, 4))
+                        PrintLine(10, resultCode & " Empleado no. " & Mid(movementRecord, 1, 4))
                     End If
                 End If
 2485:
