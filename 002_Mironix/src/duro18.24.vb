@@ -583,6 +583,7 @@ LeeNumSerie:
 		indem20 = Mid(movim, 386, 11)
 		primaAntigSep = Mid(movim, 398, 11)
 		If diaFlag = 0 Or buscaNom = 1 Then
+			kkaux = 1
 			GoTo 940
 		End If
 770:
@@ -598,9 +599,9 @@ LeeNumSerie:
 		kk = kk + 1
 		GoTo 350
 940:
-		' MSTNOM is searched from kkaux, which is never reset, so each search resumes at the last
-		' match. MSTNOM must list employees in the same order as MOVNOM. If the end of the file is
-		' reached, buscaNom is cleared and nuc keeps the previous employee's master record.
+		' MSTNOM is searched from its first record for each movement. If the end of the file is
+		' reached, buscaNom is cleared and nuc keeps the last master record read; such a movement
+		' is not stamped (see the check after the "T" mark below).
 		If kkaux > LOF(2) / 600 Then
 			buscaNom = 0
 			GoTo 770
@@ -2660,6 +2661,10 @@ CortaBanco:
 		' folio is used.
 		If Mid(movim, 499, 1) = "T" Then
 			List2.Items.Add("COMPROBANTE TIMBRADO EMPLEADO " & Mid(movim, 1, 4))
+			GoTo 2490
+		End If
+		If Strings.Left(nuc, 4) <> Strings.Left(movim, 4) Then
+			List2.Items.Add("EMPLEADO " & Mid(movim, 1, 4) & " NO EXISTE EN EL MAESTRO")
 			GoTo 2490
 		End If
 		' The cadena is put into a namespace URI and saved through MSXML, so it is written to disk
