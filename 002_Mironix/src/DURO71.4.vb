@@ -172,6 +172,9 @@ salir5:
 
             IM = Strings.Right(Space(t) & IM & ".000", t)
         End If
+        If RUT < 0 Then
+            Mid(IM, 1, 1) = "-"
+        End If
     End Function
     Public Function OTRO(ByRef DBAA As Double, ByRef DTA As Double, ByRef DT As String)
 
