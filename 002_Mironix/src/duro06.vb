@@ -1111,7 +1111,7 @@ Partial Public Class duro06
 
     ''' <summary>
     ''' Like NUMEROS with three decimals. For example, 7.5 with t 8 gives "   7.500". The sign is
-    ''' not restored.
+    ''' restored as in NUMEROS.
     ''' </summary>
     Public Function NUMEROS1(ByRef IM As String, ByRef RUT As Double, ByRef t As Double) As Object
         IM = Str(Int(RUT * 1000 + 0.5) / 1000)
@@ -1129,5 +1129,6 @@ Partial Public Class duro06
                 End If
             End If
         End If
+        If RUT < 0 Then Mid(IM, 1, 1) = "-"
     End Function
 End Class
