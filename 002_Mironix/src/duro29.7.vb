@@ -328,7 +328,7 @@ unorg:
     End Function
     ''' <summary>
     ''' Same as NUMEROS with three decimals; t must be at least 4. The minus sign of a negative
-    ''' amount is dropped and not restored.
+    ''' amount is put back in the first column.
     ''' </summary>
     Function NUMEROS1(ByRef IM As String, ByRef RUT As Double, ByRef t As Double)
         IM = Str(Int(RUT * 1000 + 0.5) / 1000)
@@ -345,6 +345,9 @@ unorg:
                     IM = VB.Right(Space(t) & IM & ".000", t)
                 End If
             End If
+        End If
+        If RUT < 0 Then
+            Mid(IM, 1, 1) = "-"
         End If
     End Function
     ''' <summary>
