@@ -1753,7 +1753,7 @@ DEPTO:
     End Function
     ''' <summary>
     ''' NUMEROS1 works like NUMEROS with three decimals, e.g. 7.5 with t = 8 gives "   7.500". It
-    ''' never writes a minus sign.
+    ''' puts the minus sign back the same way.
     ''' </summary>
     Function NUMEROS1(ByRef IM As String, ByRef RUT As Double, ByRef t As Double)
         IM = Str(Int(RUT * 1000 + 0.5) / 1000)
@@ -1767,6 +1767,9 @@ DEPTO:
             IM = Microsoft.VisualBasic.Right(Space(t) & IM & "00", t)
         Else
             IM = Microsoft.VisualBasic.Right(Space(t) & IM & ".000", t)
+        End If
+        If RUT < 0 Then
+            Mid(IM, 1, 1) = "-"
         End If
     End Function
 	Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object,ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
