@@ -202,7 +202,7 @@ ESSA:
 		If RUT < 0 Then Mid(IM, 1, 1) = "-"
 	End Function
 	''' <summary>
-	''' Same layout as NUMEROS with three decimals. No sign is put back.
+	''' Same layout as NUMEROS with three decimals. The sign is put back the same way.
 	''' </summary>
 	Function NUMEROS1(ByRef IM As String, ByRef RUT As Double, ByRef t As Double) As Object
 		IM = Str(Int(RUT * 1000 + 0.5) / 1000)
@@ -217,6 +217,7 @@ ESSA:
 		Else
 			IM = VB.Right(VB.Space(t) & IM & ".000", t)
 		End If
+		If RUT < 0 Then Mid(IM, 1, 1) = "-"
 	End Function
 	''' <summary>
 	''' Turns a DDMMYYYY string into a day count returned through DT. The year is the last four
