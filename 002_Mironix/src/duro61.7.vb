@@ -123,6 +123,7 @@ Partial Friend Class duro61
 				End If
 			End If
 		End If
+		If (RUT < 0) Then Mid(IM, 1, 1) = "-"
 	End Function
 	' funcion para numeros
 	Function NUMEROS2(ByRef IM As String, ByRef RUT As Double, ByRef t As Double)
