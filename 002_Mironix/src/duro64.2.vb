@@ -498,6 +498,7 @@ Partial Class duro64
                 End If
             End If
         End If
+        If RUT < 0 Then Mid(IM, 1, 1) = "-"
     End Function
     Public Function NUMEROS(ByRef IM As String, ByRef RUT As Double, ByRef t As Double)
         ' Rounds half up to two decimals, right-aligns the result in a field t wide and pads the
