@@ -118,6 +118,9 @@ Friend Module Rutinas
 		Else 
 			IM = Microsoft.VisualBasic.Right(Space(T1) & IM & ".000", T1)
 		End If
+		If RUT < 0 Then
+			Mid(IM, 1, 1) = "-"
+		End If
 	End Function
 	Public Function NUMEROS(ByRef IM As String, ByRef RUT As Double, ByRef T1 As Double) As Object
 		IM = Str(Int((RUT * 100) + 0.5) / 100)
