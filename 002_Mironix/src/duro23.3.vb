@@ -827,6 +827,7 @@ TERNA3FIN:
         ' A millions group of exactly 001 takes the singular MILLON. A group of 000 leaves the
         ' word out.
         If DIGITOS(IDXUNI) = "1" And DIGITOS(IDXDEC) = "0" And DIGITOS(IDXCEN) = "0" Then TXTMILLON = "MILLON "
+        If DIGITOS(IDXUNI) = "0" Then UNION2 = ""
         If Strings.Right(DECENA, 1) = "I" Then UNION2 = ""
         TXTLETRAS = CENTENA & " " & DECENA & UNION2 & UNIDAD & " " & TXTMILLON
         ' The final text has the form "( SON: <words> PESOS 56/100 M.N.)", with centavos
