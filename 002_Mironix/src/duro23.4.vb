@@ -613,6 +613,7 @@ GrupoMillones:
         If DIGN(CInt(POSU)) = "0" And DIGN(CInt(POSD)) = "0" And DIGN(CInt(POSC)) = "0" Then MILLTXT = "" Else MILLTXT = "MILLONES "
         ' Exactly one million is singular; any other nonzero millions group is plural.
         If DIGN(CInt(POSU)) = "1" And DIGN(CInt(POSD)) = "0" And DIGN(CInt(POSC)) = "0" Then MILLTXT = "MILLON "
+        If DIGN(CInt(POSU)) = "0" Then CONJ2 = ""
         If Strings.Right(DECENAS, 1) = "I" Then CONJ2 = ""
         LETRA = CENTENAS & " " & DECENAS & CONJ2 & UNIDADES & " " & MILLTXT
         ' For 21.50, GRUPOU holds VEINTIUN and CENTS holds 50.
