@@ -856,6 +856,7 @@ GrupoMillones:
         End If
         ' Exactly 001 in the millions group gives the singular MILLON.
         If LISTA_400(pos_unidad) = "1" And LISTA_400(pos_decena) = "0" And LISTA_400(pos_centena) = "0" Then millones_texto = "MILLON "
+        If LISTA_400(pos_unidad) = "0" Then conector_decena = ""
         If Strings.Right(decenas_texto, 1) = "I" Then conector_decena = ""
         importe_letra = centenas_texto & " " & decenas_texto & conector_decena & unidades_texto & " " & millones_texto
         importe_letra = " ( SON:  " & importe_letra & texto_miles & texto_unidades & " PESOS " & CENTAVO & "/100 M.N.)"
