@@ -613,6 +613,7 @@ GrupoMillones:
         If cifras(CInt(indiceUnidad)) = "0" And cifras(CInt(indiceDecena)) = "0" And cifras(CInt(indiceCentena)) = "0" Then textoMillones = "" Else textoMillones = "MILLONES "
         ' The singular MILLON is used only when the millions group is exactly 001.
         If cifras(CInt(indiceUnidad)) = "1" And cifras(CInt(indiceDecena)) = "0" And cifras(CInt(indiceCentena)) = "0" Then textoMillones = "MILLON "
+        If cifras(CInt(indiceUnidad)) = "0" Then conectorDecenas = ""
         If Strings.Right(palabraDecena, 1) = "I" Then conectorDecenas = ""
         cantidadLetra = palabraCentena & " " & palabraDecena & conectorDecenas & palabraUnidad & " " & textoMillones
         cantidadLetra = " ( SON: " & cantidadLetra & textoMiles & textoUnidades & " PESOS " & centavos & "/100 M.N.)"
