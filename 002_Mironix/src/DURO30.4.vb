@@ -71,7 +71,6 @@ Partial Friend Class duro30
     prtDoc.Print()
   End Sub
 	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-		Me.Finalize()
     Me.Close()
 	End Sub
 	Private Sub Command4_Click()
