@@ -124,7 +124,6 @@ Partial Public Class duro43
     End Sub
 	
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Me.Finalize()
         Me.Close()
     End Sub
 	
