@@ -92,7 +92,6 @@ On Error GoTo 0
         FileOpen(1, (CurDir() & "\RECORD1.TXT"), OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
-        Finalize()
         Me.Close()
     End Sub
 
