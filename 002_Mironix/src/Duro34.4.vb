@@ -18,7 +18,6 @@ Partial Friend Class duro34
 	Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
 
 	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-		Finalize()
 		Me.Close()
 	End Sub
 	
