@@ -114,7 +114,6 @@ Partial Public Class duro03
     ''' Command2 is both AcceptButton and CancelButton, so Enter and Esc also close the form.
     ''' </summary>
     Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-        Me.Finalize()
         Me.Close()
     End Sub
 
