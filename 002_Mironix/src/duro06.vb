@@ -81,7 +81,6 @@ Partial Public Class duro06
     End Sub
 
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Me.Finalize()
         Me.Close()
     End Sub
 
