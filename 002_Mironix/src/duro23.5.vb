@@ -17,7 +17,6 @@ Partial Public Class duro23
         FileOpen(1, CurDir() & "\RECORD7.TXT", OpenMode.Output)
         PrintLine(1, 0)
         FileClose(1)
-        Finalize()
         Me.Close()
     End Sub
 
