@@ -14,7 +14,6 @@ Partial Public Class duro28
         ' Always ten characters: "AB" gains eight spaces, and longer text is cut.
         PrintLine(1, Strings.Left(TextBox1.Text & Space(10), 10))
         FileClose(1)
-        Me.Finalize()
         Me.Close()
     End Sub
 End Class
