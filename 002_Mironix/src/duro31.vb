@@ -289,7 +289,6 @@ Partial Public Class duro31
         prtDoc.Print()
     End Sub
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Me.Finalize()
         Me.Close()
     End Sub
     Private Sub imprimir(ByVal sender As Object, ByVal e1 As System.Drawing.Printing.PrintPageEventArgs)
