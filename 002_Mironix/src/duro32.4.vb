@@ -5,7 +5,6 @@ Partial Public Class duro32
 	Inherits System.Windows.Forms.Form
 
     Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-		Finalize()
 		Me.Close()
 	End Sub
 	
