@@ -510,7 +510,6 @@ Partial Public Class duro36
     End Sub
 
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Me.Finalize()
         Me.Close()
     End Sub
 
