@@ -105,7 +105,6 @@ Partial Public Class duro37
     End Sub
 
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Finalize()
         Me.Close()
     End Sub
 
