@@ -164,7 +164,6 @@ Partial Friend Class duro39
     End Sub
 
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Me.Finalize()
         Me.Close()
     End Sub
 
