@@ -60,7 +60,6 @@ Partial Public Class duro42
         WriteLine(1, 0)
         FileClose(1)
 
-        Finalize()
         Me.Close()
     End Sub
 
