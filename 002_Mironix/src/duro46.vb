@@ -324,7 +324,6 @@ FileOpen(1, CurDir() + "\CHECK.TXT", OpenMode.Random, OpenAccess.Default, OpenSh
 		end if
 
 fin2:
-Finalize()
             Close()
 
 	End Sub
