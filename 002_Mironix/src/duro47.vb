@@ -86,7 +86,6 @@ Public Class duro47
 		Call EXCEL_Click()
 	End Sub
 	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-		Finalize()
 		Me.Close()
 	End Sub
 	''' <summary>
