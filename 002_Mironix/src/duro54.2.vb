@@ -522,7 +522,6 @@ Partial Friend Class duro54
         prtDoc.Print()
     End Sub
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Finalize()
         Me.Close()
     End Sub
 
