@@ -104,7 +104,6 @@ Partial Friend Class duro71
 	End Sub
 	
 	Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-		Finalize()
 		Me.Close()
 	End Sub
 
