@@ -259,7 +259,6 @@ ciclo_fin1:
 		Text1.SelectionLength = Len(Text1.Text)
 	End Sub
 	Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-		Finalize()
 		Me.Close()
 	End Sub
 	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
