@@ -252,6 +252,62 @@ Public Class PartHTests
         Assert.AreEqual("TT", mov.Substring(498, 1) & mov.Substring(600 + 498, 1))
     End Sub
 
+    ' duro18 stamps a payroll in process whose movements are not in MSTNOM's order: each receipt carries its own
+    ' employee (the master search went on from the last match and stamped 0001's pay under another employee's name
+    ' and RFC), and its pay period of December 2026 is written as 2026 (two-digit years past 25 were taken as 19xx).
+    <Test>
+    Public Sub M35_Duro18TimbraMovimientosFueraDeOrdenConSusDatos()
+        Dim prog = Empresa("M35o", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        File.WriteAllText(prog & "MOVNOM01.TXT", Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02") & Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Latin)
+        Dim f = Mironix.My.MyProject.Forms.duro18
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command17.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Dim xml = Directory.GetFiles(prog & "RECCFD01", "0001_*.xml")
+        Assert.AreEqual(1, xml.Length, lista)
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(xml(0))
+        Assert.AreEqual("GALM850315MJ4", CType(doc.GetElementsByTagName("cfdi:Receptor")(0), Xml.XmlElement).GetAttribute("Rfc"))
+        Dim nomina = CType(doc.GetElementsByTagName("nomina12:Nomina")(0), Xml.XmlElement)
+        Assert.AreEqual("2026-12-07", nomina.GetAttribute("FechaInicialPago"))
+        Assert.AreEqual("2026-12-13", nomina.GetAttribute("FechaFinalPago"))
+    End Sub
+
+    ' duro18's resend of its stamped receipts with the payroll in process out of MSTNOM's order: each employee gets
+    ' his own receipt (the master search went on from the last match, so 0001's turn mailed the last employee's
+    ' receipt to 0002's address).
+    <Test>
+    Public Sub M37_Duro18ReenvioConMovimientosFueraDeOrden()
+        Dim movs = {Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"),
+                    Movimiento("0003", "071226", "131226", 1800, 120.4, 50.3, "01")}
+        Dim prog = Empresa("M37o", movs)
+        Dim mst = File.ReadAllText(prog & "MSTNOM01.TXT", Latin).ToCharArray()
+        Poner(mst, 600 + 437, "jose@gmail.com")
+        File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
+        File.WriteAllText(prog & "MOVNOM01.TXT", String.Join("", movs), Latin)
+        Dim f = Mironix.My.MyProject.Forms.duro18
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command17.PerformClick()
+        Dim timbrados = Directory.GetFiles(prog & "RECCFD01", "*.xml").Select(Function(a) Path.GetFileName(a)).ToList()
+        Assert.AreEqual(3, timbrados.Count, String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        File.WriteAllText(prog & "MOVNOM01.TXT", movs(1) & movs(0), Latin)
+        Dim antes = Correos()
+        Dialogos.Responder("OK")
+        f.Command23.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Dim nuevos = Correos().Except(antes).Select(Function(a) File.ReadAllText(a)).ToList()
+        Dim jose = nuevos.Where(Function(t) t.Contains("jose@gmail.com")).ToList()
+        Dim maria = nuevos.Where(Function(t) t.Contains("maria@gmail.com")).ToList()
+        Assert.AreEqual(1, jose.Count, lista)
+        StringAssert.Contains(timbrados.Single(Function(a) a.StartsWith("0002_")), jose(0))
+        Assert.AreEqual(1, maria.Count, lista)
+        StringAssert.Contains(timbrados.Single(Function(a) a.StartsWith("0001_")), maria(0))
+    End Sub
+
     ' A key that is not the certificate's: the PAC refuses the seal, nothing is kept, the folio does not move and
     ' the refusal is logged in ERROR.TXT (shown through duro63).
     <Test>
