@@ -120,6 +120,25 @@ Public Class DescargaTests
         FileAssert.Exists(marca)
     End Sub
 
+    ' A download that fails (the year's zip isn't on the server yet), on a folder where "Direccion Url" was never set:
+    ' the screen says so and stays usable, and once the zip is there the same button downloads it.
+    <Test>
+    Public Sub D6_DescargaFallidaDejaLaPantallaActiva()
+        Dim prog = Carpetas.Preparar("D6")
+        File.Delete(Path.Combine(Servidas, "tari2025.zip"))
+        Dim f = Global.My.MyProject.Forms.duropag2
+        f.Show()
+        f.Command1.PerformClick()
+        Assert.IsTrue(f.Enabled)
+        Assert.AreEqual("Descarga no completada", f.Text)
+        Dim tarifa = "0.01".PadLeft(12) & "746.04".PadLeft(12) & "0.00".PadLeft(12) & "25.00".PadLeft(10) & vbCrLf
+        Publicar("tari2025.zip", "TAR125.TXT", tarifa)
+        f.Command1.PerformClick()
+        f.Close()
+        Assert.AreEqual(tarifa, File.ReadAllText(prog & "TAR125.TXT"))
+        Assert.AreEqual("Descarga finalizada.", Dialogos.Mensajes.Last())
+    End Sub
+
     ' Puts a zip on the FTP stand-in, with these files (name, then text), starting the stand-in if it isn't running.
     Friend Shared Sub Publicar(nombre As String, ParamArray nombresYTextos() As String)
         Directory.CreateDirectory(Servidas)
