@@ -370,6 +370,7 @@ Partial Public Class duro18
 BuscaDepto:
         CveDep = Mid(REG, 191, 2)
         TPG = 1
+        DEPT = ""
         GoTo LeeDepto
 
 Encabezado:
@@ -781,8 +782,7 @@ CuentaRenglones:
 
 LeeDepto:
         Do
-            ' If no department matches, DEPT keeps its previous value, which is empty on the
-            ' page's first receipt.
+            ' If no department matches, DEPT stays empty.
             If TPG > LOF(3) / 150 Or TPG < 1 Then GoTo Encabezado
             FileGet(3, MSTDEP, TPG, True)
             If Mid(MSTDEP, 4, 2) = CveDep Then
