@@ -305,6 +305,7 @@ Partial Public Class duro18
 ALV:
         depo = Mid(it1, 191, 2) 'GENERA EL RECIBO POR DEPARTAMENTO
         Ren3 = 1
+        TOT = ""
         GoTo BUSCAD
 VA:
         N = TOT
@@ -541,8 +542,8 @@ DUT:
         If Kla = 2 Then GoTo SINP
 BUSCAD:
         While 1
-            ' Linear search of the department file from record 1. If no record matches, TOT keeps
-            ' the last name found, which is empty on the first slip of a call.
+            ' Linear search of the department file from record 1. If no record matches, TOT stays
+            ' empty.
             If Ren3 > LOF(3) / 150 Or Ren3 < 1 Then GoTo VA
             FileGet(3, it3, Ren3, True)
             If Mid(it3, 4, 2) = depo Then
