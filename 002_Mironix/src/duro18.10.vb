@@ -189,6 +189,7 @@ Partial Public Class duro18
 leeDepto:
         deptoEmp = Mid(regMov, 191, 2)
         regDeptoNum = 1
+        nombreDepto = ""
         GoTo buscaDepto
 encabezado:
         deptoImpreso = nombreDepto
@@ -428,7 +429,7 @@ buscaDepto:
         While 1 = 1
             If regDeptoNum > (LOF(3) / 150) Or regDeptoNum < 1 Then GoTo encabezado
             FileGet(3, regDepto, regDeptoNum, True)
-            ' If no department record matches, nombreDepto keeps its previous value.
+            ' If no department record matches, nombreDepto stays empty.
             If Mid(regDepto, 4, 2) = deptoEmp Then nombreDepto = Mid(regDepto, 12, 40) Else GoTo siguienteDepto
             GoTo encabezado
 siguienteDepto:
