@@ -346,7 +346,8 @@ NEXTE1:
 		KQ = Mid(KP, 86, 14)
 
 		KO = Mid(SSS, 307, 18)
-		FileOpen(7, Me.La400.Text & "RECIBO" & FO & ".TXT", OpenMode.Output)
+		' The first page starts the text copy anew and later pages add to it.
+		If RC1 = 0 Then FileOpen(7, Me.La400.Text & "RECIBO" & FO & ".TXT", OpenMode.Output) Else FileOpen(7, Me.La400.Text & "RECIBO" & FO & ".TXT", OpenMode.Append)
 		FEE = "MSTNOM" & FO & ".TXT"
 		FileOpen(2, Me.La400.Text & FEE, OpenMode.Random, , , 600)
 
@@ -378,6 +379,7 @@ NEXTE1:
 BUSCADEP:
 		IF67 = Mid(JO, 191, 2)
 		NUMDEP = 1
+		NOMDEP = ""
 		GoTo LEEDEP
 
 ENCABEZADO:
@@ -814,7 +816,7 @@ LEEDEP:
 		' NOMBRE DEL DEPARTAMENTO
 		Do
 			' This is a linear search from the first department record. With no match, NOMDEP
-			' keeps its last value.
+			' stays empty.
 			If NUMDEP > LOF(3) / 150 Or NUMDEP < 1 Then GoTo ENCABEZADO
 			FileGet(3, REGDEP, NUMDEP, True)
 			If Mid(REGDEP, 4, 2) = IF67 Then
