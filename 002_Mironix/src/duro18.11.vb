@@ -141,6 +141,8 @@ Partial Public Class duro18
 		FileClose(1)
 		
 		FileClose(1)
+		' The bold flag is the eleventh value of LINEAS.TXT, as in the other receipt layouts.
+		FileOpen(1, La400.Text & "LINEAS.TXT", OpenMode.Input) : For indice4 As Integer = 1 To 11 : Input(1, negrita) : Next indice4 : FileClose(1)
 		comoimpri2 = e.MarginBounds.Left
 		If negrita = 0 Then
 			font5 = New Font(vargeneral, flet5, FontStyle.Regular)
