@@ -375,28 +375,7 @@ Public Class PartETests
     Public Sub M24_RecibosDeLaNominaEnProcesoEnCadaFormato()
         Empresa("M24r")
         Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
-        Dim visor As New Timer With {.Interval = 100}
-        AddHandler visor.Tick, Sub()
-                                   For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If d.Name = "duro63" AndAlso d.Visible Then d.DialogResult = DialogResult.Cancel
-                                   Next
-                               End Sub
-        visor.Start()
-        Dim textos As New List(Of String)
-        Cuando("duro18", Sub(d)
-                             For Each cual In {"Command1", "Command3", "Button1", "Button3", "Button4"}
-                                 Dim desde = Date.Now.AddSeconds(-1)
-                                 CType(d.Controls(cual), Button).PerformClick()
-                                 textos.Add(cual & ":" & PdfCon(desde, "PEREZ LOPEZ JUAN"))
-                                 Threading.Thread.Sleep(1000)
-                             Next
-                             d.DialogResult = DialogResult.Cancel
-                         End Sub, 1500)
-        Dim f = Mironix.My.MyProject.Forms.duro17
-        f.Show()
-        f.Command2.PerformClick()
-        f.Close()
-        visor.Stop()
+        Dim textos = RecibosEnCadaFormato()
         Assert.AreEqual(5, textos.Count, String.Join("|", Dialogos.Mensajes))
         For Each t In textos
             StringAssert.Contains("GARCIA RUIZ ANA", t, t.Substring(0, 8))
@@ -409,15 +388,8 @@ Public Class PartETests
         Next
     End Sub
 
-    ' The annual-adjustment lines (ISR a favor anual 777.77 among the earnings, ISR a pagar anual 555.55 among the
-    ' deductions) print their whole amount in every receipt layout: the slips cut a concept at 19 characters and take
-    ' the amount after it, and these labels had 20 (the amounts lost their last digit).
-    <Test>
-    Public Sub M24_RecibosConAjusteAnualImprimenElImporteCompleto()
-        Empresa("M24a")
-        Dim m = Movimiento("0001", "071226", "131226", 3500, "01").ToCharArray()
-        Poner(m, 501, "  777.77") : Poner(m, 525, "  555.55")
-        Escribir("MOVNOM01.TXT", 600, New String(m))
+    ' duro17's Recibos, then each receipt layout's print button on duro18: the text of each PDF, after its button's name.
+    Private Function RecibosEnCadaFormato() As List(Of String)
         Dim visor As New Timer With {.Interval = 100}
         AddHandler visor.Tick, Sub()
                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -440,6 +412,19 @@ Public Class PartETests
         f.Command2.PerformClick()
         f.Close()
         visor.Stop()
+        Return textos
+    End Function
+
+    ' The annual-adjustment lines (ISR a favor anual 777.77 among the earnings, ISR a pagar anual 555.55 among the
+    ' deductions) print their whole amount in every receipt layout: the slips cut a concept at 19 characters and take
+    ' the amount after it, and these labels had 20 (the amounts lost their last digit).
+    <Test>
+    Public Sub M24_RecibosConAjusteAnualImprimenElImporteCompleto()
+        Empresa("M24a")
+        Dim m = Movimiento("0001", "071226", "131226", 3500, "01").ToCharArray()
+        Poner(m, 501, "  777.77") : Poner(m, 525, "  555.55")
+        Escribir("MOVNOM01.TXT", 600, New String(m))
+        Dim textos = RecibosEnCadaFormato()
         Assert.AreEqual(5, textos.Count, String.Join("|", Dialogos.Mensajes))
         For Each t In textos
             StringAssert.Contains("777.77", t, t.Substring(0, 8))
