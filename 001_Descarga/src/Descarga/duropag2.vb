@@ -131,6 +131,19 @@ Partial Friend Class duropag2
   End Sub
 
 
+  ' Downloads one file from the FTP server; a failure or a cancel says so, gives the screen back and returns False.
+  Private Function Descargado(ByVal url As String, ByVal destino As String) As Boolean
+    Try
+      My.Computer.Network.DownloadFile(url, destino, "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+    Catch ex As Exception
+      Me.Enabled = True
+      Me.Text = "Descarga no completada"
+      MsgBox(ex.Message)
+      Return False
+    End Try
+    Return True
+  End Function
+
   Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 
     Me.Text = "Descargando..."
@@ -158,14 +171,7 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2025.zip")
     FileClose()
-    Try
-      My.Computer.Network.DownloadFile("FTP://files.example/tari2025.zip", la400.Text & "tari2025.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-    Catch ex As Exception
-      Me.Enabled = True
-      Me.Text = "Descarga no completada"
-      MsgBox(ex.Message)
-      Exit Sub
-    End Try
+    If Not Descargado("FTP://files.example/tari2025.zip", la400.Text & "tari2025.zip") Then Exit Sub
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -261,14 +267,7 @@ Partial Friend Class duropag2
     FileClose()
     Kill(CurDir() & "\mironix2.zip")
     FileClose()
-    Try
-      My.Computer.Network.DownloadFile("FTP://files.example/mironix2.zip", CurDir() & "\mironix2.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-    Catch ex As Exception
-      Me.Enabled = True
-      Me.Text = "Descarga no completada"
-      MsgBox(ex.Message)
-      Exit Sub
-    End Try
+    If Not Descargado("FTP://files.example/mironix2.zip", CurDir() & "\mironix2.zip") Then Exit Sub
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -317,14 +316,7 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2022.zip")
     FileClose()
-    Try
-      My.Computer.Network.DownloadFile("FTP://files.example/tari2022.zip", la400.Text & "tari2022.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-    Catch ex As Exception
-      Me.Enabled = True
-      Me.Text = "Descarga no completada"
-      MsgBox(ex.Message)
-      Exit Sub
-    End Try
+    If Not Descargado("FTP://files.example/tari2022.zip", la400.Text & "tari2022.zip") Then Exit Sub
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -384,14 +376,7 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2023.zip")
     FileClose()
-    Try
-      My.Computer.Network.DownloadFile("FTP://files.example/tari2023.zip", la400.Text & "tari2023.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-    Catch ex As Exception
-      Me.Enabled = True
-      Me.Text = "Descarga no completada"
-      MsgBox(ex.Message)
-      Exit Sub
-    End Try
+    If Not Descargado("FTP://files.example/tari2023.zip", la400.Text & "tari2023.zip") Then Exit Sub
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -451,14 +436,7 @@ Partial Friend Class duropag2
     FileClose()
     Kill(la400.Text & "tari2024.zip")
     FileClose()
-    Try
-      My.Computer.Network.DownloadFile("FTP://files.example/tari2024.zip", la400.Text & "tari2024.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-    Catch ex As Exception
-      Me.Enabled = True
-      Me.Text = "Descarga no completada"
-      MsgBox(ex.Message)
-      Exit Sub
-    End Try
+    If Not Descargado("FTP://files.example/tari2024.zip", la400.Text & "tari2024.zip") Then Exit Sub
     Me.Enabled = True
     Me.Text = "Finalizado"
 
@@ -518,14 +496,7 @@ Partial Friend Class duropag2
   FileClose()
         Kill(CurDir() & "\mironix4.zip")
         FileClose()
-        Try
-            My.Computer.Network.DownloadFile("FTP://files.example/mironix4.zip", CurDir() & "\mironix4.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-        Catch ex As Exception
-            Me.Enabled = True
-            Me.Text = "Descarga no completada"
-            MsgBox(ex.Message)
-            Exit Sub
-        End Try
+        If Not Descargado("FTP://files.example/mironix4.zip", CurDir() & "\mironix4.zip") Then Exit Sub
         Me.Enabled = True
         Me.Text = "Finalizado"
 
@@ -594,14 +565,7 @@ Partial Friend Class duropag2
             Kill(Carpeta & "\insnp.exe")
         End If
 
-        Try
-            My.Computer.Network.DownloadFile("FTP://files.example/insnp.zip", Carpeta & "\insnp.zip", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD", False, 10000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
-        Catch ex As Exception
-            Me.Enabled = True
-            Me.Text = "Descarga no completada"
-            MsgBox(ex.Message)
-            Exit Sub
-        End Try
+        If Not Descargado("FTP://files.example/insnp.zip", Carpeta & "\insnp.zip") Then Exit Sub
         Dim Unzip As New CGZipLibrary.CGUnzipFiles
         Unzip.ZipFileName = Carpeta & "\insnp.zip"
         Unzip.ExtractDir = Carpeta
