@@ -1380,16 +1380,7 @@ Partial Public Class duro18
 1057:
         ' More pages are requested only while an unread movement record passes the same filter.
         ' If the last record was just printed, RC1 equals the count and printing stops.
-        e.HasMorePages = False
-        For X9 = RC1 + 1 To LOF(1) / 600
-            FileGet(1, LINEA3, X9, True)
-            If reg88 = "" Or reg88 = "00" Then
-                If REGSEL = "" Or Strings.Left(LINEA3, 4) = REGSEL Then e.HasMorePages = True
-            ElseIf Mid(LINEA3, 191, 2) = reg88 And Mid(LINEA3, 489, 2) = CVESUP2 Then
-                e.HasMorePages = True
-            End If
-            If e.HasMorePages Then Exit For
-        Next
+        e.HasMorePages = QuedaRecibo(RC1, reg88, CVESUP2, REGSEL)
 1058:
         FileClose(1)
         FileClose(2)

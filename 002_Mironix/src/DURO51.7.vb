@@ -1422,14 +1422,7 @@ DIAS:
 PAGINAS:
         ' More pages follow while unread records that pass the establishment filter remain. The
         ' next call resumes at RC1 + 1.
-        e.HasMorePages = False
-        For wpos = RC1 + 1 To LOF(1) / 600
-            FileGet(1, JI, wpos, True)
-            If wnumeroest = "" Or wnumeroest = "00" Or (Mid(JI, 191, 2) = wnumeroest And Mid(JI, 489, 2) = WNUMEMP) Then
-                e.HasMorePages = True
-                Exit For
-            End If
-        Next wpos
+        e.HasMorePages = QuedaRecibo(RC1, wnumeroest, WNUMEMP, "")
 
 CIERRA:
         FileClose(1)

@@ -1561,11 +1561,7 @@ MasPaginas:
             e.HasMorePages = True
             ' With a payroll type filter, only while a later record passes it.
             If Not (tipoNomina = "" Or tipoNomina = "00") Then
-                e.HasMorePages = False
-                For posNomina = RC1 + 1 To LOF(1) / 600
-                    FileGet(1, registroEmpleado, CLng(posNomina), True)
-                    If Mid(registroEmpleado, 191, 2) = tipoNomina And Mid(registroEmpleado, 489, 2) = nivelTabulador Then e.HasMorePages = True : Exit For
-                Next
+                e.HasMorePages = QuedaRecibo(RC1, tipoNomina, nivelTabulador, "")
             End If
         Else
             e.HasMorePages = False

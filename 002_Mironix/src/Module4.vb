@@ -61,4 +61,20 @@ ErrorHandler:
 
     End Function
 
+    ' Whether a payroll movement after record desde of file number 1 (600-byte records) passes a receipts print's
+    ' filter: with a department (columns 191-192, not blank or "00"), the records of that department and section
+    ' (489-490); else those of the employee key (blank: every record). The receipt layouts ask for another page only
+    ' while one is left. The filter values come as the layout keeps them (some as numbers), and compare as they did there.
+    Public Function QuedaRecibo(ByVal desde As Integer, ByVal depto As Object, ByVal seccion As Object, ByVal clave As Object) As Boolean
+        Dim registro As String = Space(600)
+        For r As Integer = desde + 1 To LOF(1) / 600
+            FileGet(1, registro, r, True)
+            If depto <> "" And depto <> "00" Then
+                If Mid(registro, 191, 2) = depto And Mid(registro, 489, 2) = seccion Then Return True
+            ElseIf clave = "" Or Strings.Left(registro, 4) = clave Then
+                Return True
+            End If
+        Next
+        Return False
+    End Function
 End Module

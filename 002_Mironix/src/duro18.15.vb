@@ -890,16 +890,7 @@ LL:
         If EO1 = 2 Then GoTo 19052
         ' More pages are requested only while a record after RC1, the last one printed, passes the
         ' same filter.
-55:     e.HasMorePages = False
-        For CE11 = RC1 + 1 To LOF(1) / 600
-            FileGet(1, B7, CE11, True)
-            If F52 = "" Or F52 = "00" Then
-                If RU400 = "" Or Strings.Left(B7, 4) = RU400 Then e.HasMorePages = True
-            ElseIf Mid(B7, 191, 2) = F52 And Mid(B7, 489, 2) = Opcio Then
-                e.HasMorePages = True
-            End If
-            If e.HasMorePages Then Exit For
-        Next
+55:     e.HasMorePages = QuedaRecibo(RC1, F52, Opcio, RU400)
 6000:
 6010:   FileClose(1) : FileClose(2) : FileClose(3) : FileClose(4) : FileClose(5) : FileClose(6) : ProgressBar1.Visible = False
         G0.Dispose() : G1.Dispose() : FF2.Dispose()

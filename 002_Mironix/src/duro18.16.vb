@@ -1042,16 +1042,7 @@ fing:
 finpag:
         ' RC1 still points at the last record printed, so more pages follow only while a record
         ' after it passes the same filter.
-        e.HasMorePages = False
-        For sumsa = RC1 + 1 To LOF(1) / 600
-            FileGet(1, masedo, sumsa, True)
-            If regss = "" Or regss = "00" Then
-                If regaux1 = "" Or Strings.Left(masedo, 4) = regaux1 Then e.HasMorePages = True
-            ElseIf Mid(masedo, 191, 2) = regss And Mid(masedo, 489, 2) = regss2 Then
-                e.HasMorePages = True
-            End If
-            If e.HasMorePages Then Exit For
-        Next
+        e.HasMorePages = QuedaRecibo(RC1, regss, regss2, regaux1)
 qqqqqq:
         ' Closes every open file number, including the text copy.
         FileClose()

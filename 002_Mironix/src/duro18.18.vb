@@ -1396,16 +1396,7 @@ a17:
         ' RC1 is the last record printed, so more pages follow only while a record after it
         ' passes the record filter.
         If RC1 < LOF(1) / 600 Then
-            e.HasMorePages = False
-            For FILX10 = RC1 + 1 To LOF(1) / 600
-                FileGet(1, MYSTR1, FILX10, True)
-                If SUC = "" Or SUC = "00" Then
-                    If SINO = "" OrElse Strings.Left(MYSTR1, 4) = SINO Then e.HasMorePages = True
-                ElseIf Mid(MYSTR1, 191, 2) = SUC And Mid(MYSTR1, 489, 2) = CUALQUIERO7 Then
-                    e.HasMorePages = True
-                End If
-                If e.HasMorePages Then Exit For
-            Next FILX10
+            e.HasMorePages = QuedaRecibo(RC1, SUC, CUALQUIERO7, SINO)
         Else
             e.HasMorePages = False
         End If

@@ -1487,16 +1487,7 @@ DIASEMANA:
 
 MASPAGINAS:
 		' More pages follow while a MOVNOM record after RC1 passes the same filter.
-		e.HasMorePages = False
-		For ME1 = RC1 + 1 To LOF(1) / 600
-			FileGet(1, JO, ME1, True)
-			If DEPTO <> "" And DEPTO <> "00" Then
-				If Mid(JO, 191, 2) = DEPTO And Mid(JO, 489, 2) = MESSEL Then e.HasMorePages = True
-			ElseIf PPP = "" Or Strings.Left(JO, 4) = PPP Then
-				e.HasMorePages = True
-			End If
-			If e.HasMorePages Then Exit For
-		Next
+		e.HasMorePages = QuedaRecibo(RC1, DEPTO, MESSEL, PPP)
 
 CIERRA:
 		FileClose(1)

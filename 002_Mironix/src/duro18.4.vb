@@ -1499,16 +1499,7 @@ CuentaDias:
 ' More pages are requested only while a record after RC1, the last record printed, passes the
 ' same filter.
 MasPaginas:
-        e.HasMorePages = False
-        For NumeAb = RC1 + 1 To LOF(1) / 600
-            FileGet(1, REG, NumeAb, True)
-            If REG2 = "" Or REG2 = "00" Then
-                If FiltroCia = "" Or Strings.Left(REG, 4) = FiltroCia Then e.HasMorePages = True
-            ElseIf Mid(REG, 191, 2) = REG2 And Mid(REG, 489, 2) = REG3 Then
-                e.HasMorePages = True
-            End If
-            If e.HasMorePages Then Exit For
-        Next NumeAb
+        e.HasMorePages = QuedaRecibo(RC1, REG2, REG3, FiltroCia)
 
 ' #7 is not closed here, so later pages keep adding to the text copy.
 CierraArchivos:

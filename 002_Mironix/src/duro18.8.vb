@@ -202,7 +202,6 @@ Partial Public Class duro18
 		Dim RegPercep As String
 		Dim RegDeduc As String
 		Dim Despensa As String
-		Dim RegSig As Double
 
 		With List1
 			Indice = .SelectedIndex
@@ -966,16 +965,7 @@ FinRecibos:
 FinPagina:
 		' More pages are requested while an unread movement record passes the same filter. The
 		' next call resumes at RC + 1.
-		e.HasMorePages = False
-		For RegSig = RC + 1 To LOF(1) / 600
-			FileGet(1, RegMov, RegSig, True)
-			If Departamento = "" Or Departamento = "00" Then
-				If CodigoEmp = "" Or VB.Left(RegMov, 4) = CodigoEmp Then e.HasMorePages = True
-			ElseIf Mid(RegMov, 191, 2) = Departamento And Mid(RegMov, 489, 2) = Seccion Then
-				e.HasMorePages = True
-			End If
-			If e.HasMorePages Then Exit For
-		Next RegSig
+		e.HasMorePages = QuedaRecibo(RC, Departamento, Seccion, CodigoEmp)
 
 Salir:
 		FileClose()

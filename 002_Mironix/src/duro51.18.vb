@@ -1352,11 +1352,7 @@ Salir1:
             e.HasMorePages = True
             ' With a department filter, only while a later record passes it.
             If Not (TRASP = "" Or TRASP = "00") Then
-                e.HasMorePages = False
-                For uno = RC1 + 1 To LOF(1) / 600
-                    FileGet(1, TEM, uno, True)
-                    If Mid(TEM, 191, 2) = TRASP And Mid(TEM, 489, 2) = RP Then e.HasMorePages = True : Exit For
-                Next
+                e.HasMorePages = QuedaRecibo(RC1, TRASP, RP, "")
             End If
         Else
             e.HasMorePages = False

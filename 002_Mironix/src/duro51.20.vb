@@ -1336,11 +1336,7 @@ MasPaginas:
             e.HasMorePages = True
             ' With a department filter, only while a later record passes it.
             If Not (deptoFiltro = "" Or deptoFiltro = "00") Then
-                e.HasMorePages = False
-                For regEmpleado = RC1 + 1 To LOF(1) / 600
-                    FileGet(1, registroNomina, regEmpleado, True)
-                    If Mid(registroNomina, 191, 2) = deptoFiltro And Mid(registroNomina, 489, 2) = turnoFiltro Then e.HasMorePages = True : Exit For
-                Next
+                e.HasMorePages = QuedaRecibo(RC1, deptoFiltro, turnoFiltro, "")
             End If
         Else
             e.HasMorePages = False

@@ -1566,11 +1566,7 @@ debe9000:
             e.HasMorePages = True
             ' With a department filter, only while a later record passes it.
             If Not (USERNOM = "" Or USERNOM = "00") Then
-                e.HasMorePages = False
-                For RWT = RC1 + 1 To LOF(1) / 600
-                    FileGet(1, DATOSNOMI, RWT, True)
-                    If Mid(DATOSNOMI, 191, 2) = USERNOM And Mid(DATOSNOMI, 489, 2) = SUCURSALACTUAL Then e.HasMorePages = True : Exit For
-                Next
+                e.HasMorePages = QuedaRecibo(RC1, USERNOM, SUCURSALACTUAL, "")
             End If
         Else
             e.HasMorePages = False

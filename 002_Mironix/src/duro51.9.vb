@@ -808,16 +808,7 @@ Partial Public Class duro51
             e.HasMorePages = False
         End If
         If e.HasMorePages Then
-            e.HasMorePages = False
-            For pos = RC + 1 To LOF(1) / 600
-                FileGet(1, LantK, pos, True)
-                If c = "" Or c = "00" Then
-                    If NumeroRe2 = "" Or Microsoft.VisualBasic.Left(LantK, 4) = NumeroRe2 Then e.HasMorePages = True
-                ElseIf Mid(LantK, 191, 2) = c And Mid(LantK, 489, 2) = c2 Then
-                    e.HasMorePages = True
-                End If
-                If e.HasMorePages Then Exit For
-            Next
+            e.HasMorePages = QuedaRecibo(RC, c, c2, NumeroRe2)
         End If
 31:
         FileClose(1)
