@@ -42,7 +42,7 @@ Partial Friend Class duro54
         End If
         If x1 = "FEBRERO    " Then
             Combo2.Text = "0102" & Strings.Right(NOMItexto, 2)
-            Combo3.Text = "2902" & Strings.Right(NOMItexto, 2)
+            Combo3.Text = IIf(CInt(Strings.Right(NOMItexto, 2)) Mod 4 = 0, "29", "28") & "02" & Strings.Right(NOMItexto, 2)
         End If
         If x1 = "MARZO      " Then
             Combo2.Text = "0103" & Strings.Right(NOMItexto, 2)
@@ -125,6 +125,7 @@ Partial Friend Class duro54
         Dim ctl As Control
         Dim xratio As Single
         Dim yratio As Single
+        Dim oldFont As Font
 
         ' Get the form's current scale factor.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
@@ -150,9 +151,11 @@ Partial Friend Class duro54
                     End If
                     ' Fonts scale only with height: 8 points saved, with the form 1.5 times
                     ' taller, becomes 12 points.
+                    oldFont = ctl.Font
                     ctl.Font = New Font(
                         ctl.Font.Name, yratio * .FontSize,
                         ctl.Font.Style, ctl.Font.Unit)
+                    If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                     On Error GoTo 0
                 End If
             End With
@@ -203,7 +206,7 @@ Partial Friend Class duro54
 
         TDIVA = 0.0
         TDIVA1 = 0.0
-        TDIVA1 = 0.0
+        TTDIVA = 0.0
         TTDIVA1 = 0.0
         D1 = 0.0
         D2 = 0.0
@@ -372,6 +375,8 @@ Partial Friend Class duro54
             Else
                 ' Cancelling the printer dialog ends without printing; the preview has already
                 ' been shown.
+                Vista.Dispose()
+                Dialogo.Dispose()
                 Exit Sub
             End If
         End With
@@ -388,8 +393,9 @@ Partial Friend Class duro54
         s = 0.0
         ANT = ""
         LAVE = 0.0
+        TDIVA = 0.0
         TDIVA1 = 0.0
-        TDIVA1 = 0.0
+        TTDIVA = 0.0
         TTDIVA1 = 0.0
         D1 = 0.0
         D2 = 0.0
@@ -398,7 +404,7 @@ Partial Friend Class duro54
         SALDOT = 0.0
         SALDO43 = ""
         SALDOT43 = ""
-        SALDO43 = ""
+        SALDO43A = ""
 
         T1 = 0.0
         T2 = 0.0
@@ -520,6 +526,8 @@ Partial Friend Class duro54
 
         prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()
+        Vista.Dispose()
+        Dialogo.Dispose()
     End Sub
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
         Me.Close()
