@@ -87,9 +87,9 @@ Partial Friend Class duro54
 		Input(1, Punto37)
 		FileClose(1)
 
-		' This handler stays active for the rest of the method. Any later runtime error, not only
-		' a busy lock file, shows the "other user" message and leaves through 11112, skipping the
-		' cleanup at 16000.
+		' Until the duro542 lock file exists, a run-time error shows the "other user" message and
+		' leaves through 11112. After that, 11113 shows the error, closes the files and removes NOMAS
+		' and the lock through 16000.
 		On Error GoTo 11111
 		' errorred bloque crea archivos y revisa disponibilidad de la empresa
 		NO = New String(" "c, 5)
@@ -113,6 +113,11 @@ Partial Friend Class duro54
 11111:
 		MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
 		GoTo 11112
+11113:
+		MsgBox(Err.Description)
+		FileClose()
+		If Dir(La400.Text + "NOMAS" + Punto37 + ".TXT") <> "" Then Kill(La400.Text + "NOMAS" + Punto37 + ".TXT")
+		GoTo 16000
 1:
 		'  se verifica a continuacion si alguien esta usando el programa para
 		'  evitar dos usuarios simultaneos
@@ -122,6 +127,7 @@ Partial Friend Class duro54
 		FileOpen(1, La400.Text + "duro542" + Punto37 + ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
+		On Error GoTo 11113
 
 		' Entering only a key in Text4 gives department "00", which 315 and 646 treat as a match
 		' on the employee key alone.
@@ -1135,7 +1141,7 @@ Partial Friend Class duro54
 9590:
 		' These are the same ratios shown in the concept 22 row columns, accumulated per employee
 		' and overall.
-		If Val(VAL22) > 0 Then
+		If Val(VAL22) > 0 And Val(BASE3) <> 0 Then
 			TDIVA += Val(VAL22) / Val(BASE3)
 			TTDIVA += Val(VAL22) / Val(BASE3)
 			TDIVA1 += (Val(VAL22) - Val(VAL14)) / Val(BASE3)
@@ -1231,6 +1237,9 @@ Partial Friend Class duro54
 		VAL46 = Strings.Right(Space(12) + Mid(REGNOM, 491, 8), 12)
 		T42 += Val(VAL46)
 		TT42 += Val(VAL46)
+		VAL47 = Strings.Right(Space(12) + Mid(REGNOM, 473, 8), 12)
+		T43 += Val(VAL47)
+		TT43 += Val(VAL47)
 		' When CON1 is "1", the minutes field is treated as hundredths. For example, 8 and 30 give
 		' 8.30 here but 8.50 when divided by 60.
 		If CON1 = "1" Then
@@ -1271,7 +1280,7 @@ Partial Friend Class duro54
 		If Punto56 = "03" Then VALOR1 = Strings.Right(Space(12) + VAL03, 12)
 		If Punto56 = "04" Then VALOR1 = Strings.Right(Space(12) + VAL04, 12)
 		If Punto56 = "05" Then VALOR1 = Strings.Right(Space(12) + VAL05, 12)
-		If Punto56 = "06" Then VALOR1 = Strings.Right(Space(12) + VAL34, 12)
+		If Punto56 = "06" Then VALOR1 = Strings.Right(Space(12) + VAL06, 12)
 		' For concept 07 with FALTAS1 set to 1 or 2, and concept 41 with FALTAS set to 1 or 2, the
 		' row shows the amount, the same amount under Patron, and twice the amount under Total.
 		If (FALTAS1 = 1 Or FALTAS1 = 2) And Punto56 = "07" Then
