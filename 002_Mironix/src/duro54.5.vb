@@ -176,7 +176,7 @@ ESSA:
 			CU = 1
 		ElseIf (AMES = "04" Or AMES = "06" Or AMES = "09" Or AMES = "11") And ADIA = "31" Then 
 			CU = 1
-		ElseIf ADIA > "29" And AMES = "02" Then 
+		ElseIf (ADIA > "29" Or (ADIA = "29" And ANO Mod 4 <> 0)) And AMES = "02" Then 
 			CU = 1
 		Else
 			FUA = ""
