@@ -114,6 +114,7 @@ Partial Public Class duro55
             prtDoc3.Print()
         End If
 out3:
+        ppd.Dispose()
         If TI = 1 Then
             MsgBox("SE GENERO EL ARCHIVO TARJETA" & I40 & " EN LA CARPETA " & La400.Text)
         End If
