@@ -53,8 +53,8 @@ Partial Public Class duro55
         Input(1, NOCIA)
         FileClose(1)
 
-        ' Every later runtime error in this method, not only the lock test, jumps to 11111 and
-        ' leaves without reaching 6000, so the duro553 file is not deleted.
+        ' Runtime errors in the lock test jump to 11111. Once the duro553 file exists, errors
+        ' jump to 11113, which shows the error and resumes at 6000 so the file is deleted.
         On Error GoTo 11111
 
         Dim errtxt As New String(" "c, 5)
@@ -76,6 +76,9 @@ Partial Public Class duro55
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+11113:
+        MsgBox(Err.Description)
+        Resume 6000
 
 1:
         ' Waits with no timeout while another run's duro553 file exists, then creates its own.
@@ -84,6 +87,7 @@ Partial Public Class duro55
         FileOpen(1, La400.Text & "duro553" & NOCIA & ".txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
         Input(1, CHEC)
@@ -241,8 +245,8 @@ Partial Public Class duro55
             GoTo 6000
         End If
 
-        ' Opened for output on each call, so any earlier TARJETA file is replaced.
-        FileOpen(7, La400.Text & "TARJETA" & NOCIA & ".TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+        ' Opened for output in transfer mode only, so any earlier TARJETA file is replaced then.
+        If CHEC = 1 Then FileOpen(7, La400.Text & "TARJETA" & NOCIA & ".TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
 321:
         SECU = 1
         ' DateString is mm-dd-yyyy, so this yields mmddyyyy.
@@ -255,7 +259,7 @@ Partial Public Class duro55
         clave = Strings.Left(Text1.Text & Space(8), 8)
         ' Header record: "1", the 5-digit sequence, "E", the 8-character date, Text36 cut to
         ' 16 and Text1 cut to 8. That is 39 characters in all.
-        PrintLine(7, "1" & numero & "E" & fecha & MM81 & clave)
+        If CHEC = 1 Then PrintLine(7, "1" & numero & "E" & fecha & MM81 & clave)
 322:
         ProgressBar1.Minimum = 0
         ProgressBar1.Maximum = LOF(1) / 600
@@ -465,7 +469,7 @@ Partial Public Class duro55
         numero = Strings.Right("00000" & numero, 5)
         ' The amount is in cents with no decimal point, zero-filled to 18 characters: 1234.5
         ' gives "000000000000123450".
-        SUELDONETO = Str(X3 * 100)
+        SUELDONETO = Str(Math.Round(X3 * 100))
         SUELDONETO = Strings.Right(SUELDONETO, Len(SUELDONETO) - 1)
         SUELDONETO = Strings.Right("000000000000000000" & SUELDONETO, 18)
 
@@ -503,7 +507,7 @@ Partial Public Class duro55
 940:
         ' The search resumes from the last matched master record and never moves back, so
         ' movement records must follow the master file's key order. A key with no later match
-        ' reads past the end, and the error handler then shows the busy message.
+        ' reads past the end, and the error handler then shows the error and ends the run.
         FileGet(2, NG1, reg, True)
 970:
         If Strings.Left(NG1, 4) = Strings.Left(NG11, 4) Then
@@ -611,7 +615,7 @@ Partial Public Class duro55
 42160:
         NG3(2) = Strings.Left(NG3(2) & Space(25), 25)
 42170:
-        For I = 3 To nparte
+        For I = 3 To nparte - 1
 42180:
             concepto = concepto & NG3(I)
 42190:
@@ -629,14 +633,15 @@ Partial Public Class duro55
         concepto = Strings.Left(concepto & Space(30), 30)
         GoTo 777
 55:
-        ' More pages follow only while records remain after RC.
-        If RC < LOF(1) / 600 Then
+        ' More pages follow while records or the grand total remain after RC.
+        If RC <= LOF(1) / 600 Then
             e1.HasMorePages = True
         Else
             e1.HasMorePages = False
         End If
 6000:
         FileClose()
+        If printAfont IsNot Nothing Then printAfont.Dispose()
         ProgressBar1.Visible = False
         If Dir(La400.Text & "duro553" & NOCIA & ".txt") <> "" Then
             Kill(La400.Text & "duro553" & NOCIA & ".txt")
