@@ -128,6 +128,7 @@ Partial Public Class duro55
             BP1 = 1
 9:          If BP1 > LOF(1) / 600 Then GoTo 5
             FileGet(1, MOV, BP1, True)
+            u = 1
             GoTo 4
 1:          If Val(CUENTA) > 0 Then
 
@@ -252,7 +253,11 @@ Partial Public Class duro55
             End If
             BP1 = BP1 + 1
             GoTo 9
-4:          FileGet(2, MOV1, u, True)
+4:          If u > LOF(2) / 600 Then
+                CUENTA = ""
+                GoTo 1
+            End If
+            FileGet(2, MOV1, u, True)
             If Strings.Left(MOV1, 4) <> Strings.Left(MOV, 4) Then GoTo 8
             ' The account is 10 characters at 302 plus 8 at 385, trimmed and left-padded with
             ' zeros to 18, so "12345" becomes "000000000000012345".
