@@ -72,6 +72,7 @@ Partial Public Class duro55
                 Else
                     ' Cancelling the print dialog leaves without printing, and RECORD1.TXT keeps
                     ' the saved choice.
+                    dialogo.Dispose()
                     Exit Sub
                 End If
             End With
@@ -94,6 +95,7 @@ Partial Public Class duro55
             prtDoc2.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
             prtDoc2.Print()
         End If
+        dialogo.Dispose()
         ' Left returns the whole text when Text36 holds fewer than seven characters.
         If REPO = 1 Then MsgBox("SE GENERO EL ARCHIVO" & La400.Text & "NI" & Strings.Left(Text36.Text, 7) & ".pag EN LA CARPETA " & La400.Text)
 
