@@ -354,7 +354,9 @@ Partial Public Class duro55
                     ctl.Height = CInt(yratio * .Height_Renamed)
                 End If
                 ' Font size follows yratio only.
+                Dim oldFont As Font = ctl.Font
                 ctl.Font = New Font(ctl.Font.Name, yratio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                 On Error GoTo 0
             End With
             On Error GoTo 0
@@ -371,8 +373,11 @@ Partial Public Class duro55
         ' MCIA.TXT is read from the current directory, not the program folder. Input reads only
         ' its first field, and a missing file raises an error here.
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, RECORD2)
-        FileClose(1)
+        Try
+            Input(1, RECORD2)
+        Finally
+            FileClose(1)
+        End Try
         Dim A As String
         Dim R9 As Single
         ' MsgBox returns MsgBoxResult.Ok, whose value is 1, for Aceptar. So OK sets R9 = 0 (print
@@ -438,6 +443,8 @@ Partial Public Class duro55
                 prtSettings = objnsdialog.PrinterSettings
             Else
                 ' Cancelling the print dialog leaves without printing. RECORD1.TXT still holds 0.
+                dlgPrvw.Dispose()
+                objnsdialog.Dispose()
                 Exit Sub
             End If
         End With
@@ -459,6 +466,8 @@ Partial Public Class duro55
         prtDoc1.Print()
 
 7070:
+        dlgPrvw.Dispose()
+        objnsdialog.Dispose()
         If R9 = 1 Then
             MsgBox("SE GENERO EL ARCHIVO TARJETA" & RECORD2 & " EN LA CARPETA " & Me.La400.Text)
         End If
