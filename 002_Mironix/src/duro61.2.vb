@@ -40,11 +40,13 @@ Partial Friend Class duro61
         Input(1, comp)
         FileClose(1)
         ' From here on, any error jumps to the "another user" message and leaves the load,
-        ' including errors while reading colours or employee records.
+        ' including errors while reading colours or employee records; once the duro612 marker
+        ' is made (marca), it is removed at 5350.
         On Error GoTo 11111
 
         Dim pll As String
         Dim nw As Double
+        Dim marca As Boolean
         pll = New String(" ", 5)
 
         pll = "Error"
@@ -64,7 +66,9 @@ Partial Friend Class duro61
         FileClose()
         GoTo 1
 11111:
+        FileClose()
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
+        If marca Then GoTo 5350
         GoTo 11112
 1:
         ' Waits until no other screen holds the duro612 marker. It loops with no limit.
@@ -73,6 +77,7 @@ Partial Friend Class duro61
         FileOpen(1, CStr(La400.Text) & "duro612" & CStr(comp) & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        marca = True
 
         Combo1.Items.Clear()
         Combo1.Items.Add("S")
