@@ -122,7 +122,7 @@ Partial Class duro61
         ' Swaps the outer two-character pairs so that string comparison follows the calendar.
         ' Later code reads this as year, month, day: "150324" becomes "240315".
         Quinasaux = Microsoft.VisualBasic.Right(Quinasaux, 2) + Mid(Quinasaux, 3, 2) + Microsoft.VisualBasic.Left(Quinasaux, 2)
-        Fecha8 = Quinasaux
+        Fecha8 = Microsoft.VisualBasic.Right(Fecha3, 2) + Mid(Fecha3, 3, 2) + Microsoft.VisualBasic.Left(Fecha3, 2)
         ' The key is padded or cut to exactly 4 characters so it compares equal to the 4-character
         ' key field in the files.
         tmpNumEmpresaN = Microsoft.VisualBasic.Left(tmpNumEmpresaN + Space(4), 4)
@@ -256,11 +256,6 @@ Iniciod:
         cDeptoEmp = Mid(LineaMaestro, 142, 2)
         Horas = Val(Mid(LineaMaestro, 157, 2))
         Minutos = Val(Mid(LineaMaestro, 159, 2))
-        HorasTot = Horas * DiasDepto * 60
-        MinutosTot = Minutos * DiasDepto
-        MinutosTot = HorasTot + MinutosTot
-        HorasTot = Int(MinutosTot / 60)
-        MinutosTot = Int(MinutosTot - HorasTot * 60 + 0.5)
         Deduccion1 = Val(Mid(LineaMaestro, 203, 8))
         Deduccion2 = Val(Mid(LineaMaestro, 149, 8))
         Deduccion3 = Val(Mid(LineaMaestro, 219, 8))
@@ -345,6 +340,11 @@ Secuencial:
         Loop
         cNombreDepto = Mid(LineaDep, 12, 15)
         DiasDepto = Val(Mid(LineaDep, 132, 2))
+        HorasTot = Horas * DiasDepto * 60
+        MinutosTot = Minutos * DiasDepto
+        MinutosTot = HorasTot + MinutosTot
+        HorasTot = Int(MinutosTot / 60)
+        MinutosTot = Int(MinutosTot - HorasTot * 60 + 0.5)
         cDiasDepto = Str(DiasDepto)
         cDepto = lConsecutivo
         cDescDepto = Mid(LineaDep, 12, 30)
