@@ -116,7 +116,7 @@ Partial Friend Class duro61
 		' chronological, e.g. "150324" becomes "240315". Record dates compared against it get the
 		' same reordering.
 		fecha1 = Microsoft.VisualBasic.Right(fecha1, 2) & Mid(fecha1, 3, 2) & Microsoft.VisualBasic.Left(fecha1, 2)
-		fecha3 = fecha1
+		fecha3 = Microsoft.VisualBasic.Right(PR4, 2) & Mid(PR4, 3, 2) & Microsoft.VisualBasic.Left(PR4, 2)
 		' The key is padded or cut to exactly 4 characters to match columns 1-4 of the payroll and
 		' master records.
 		dato1 = Microsoft.VisualBasic.Left(dato1 & Space(4), 4)
@@ -355,6 +355,13 @@ INCAPAC:
 
 		nombreDep = Mid(MUESTRA666, 12, 15)
 		jx = Val(Mid(MUESTRA666, 132, 2))
+		' Scales hours and minutes by jx, then splits the total back out: 2 h 30 min with jx = 3
+		' is 450 minutes, or 7 h 30 min.
+		horasT = a61 * jx * 60
+		minutosT = a6 * jx
+		minutosT = horasT + minutosT
+		horasT = Int(minutosT / 60)
+		minutosT = Int(minutosT - horasT * 60 + 0.5)
 		one = Str(jx)
 		tr = ShIn
 		t1 = Mid(MUESTRA666, 12, 30)
@@ -402,13 +409,6 @@ FECHADB:
 		Auto2 = Mid(MUESTRA64, 142, 2)
 		a61 = Val(Mid(MUESTRA64, 157, 2))
 		a6 = Val(Mid(MUESTRA64, 159, 2))
-		' Scales hours and minutes by jx, then splits the total back out: 2 h 30 min with jx = 3
-		' is 450 minutes, or 7 h 30 min.
-		horasT = a61 * jx * 60
-		minutosT = a6 * jx
-		minutosT = horasT + minutosT
-		horasT = Int(minutosT / 60)
-		minutosT = Int(minutosT - horasT * 60 + 0.5)
 		faltas = Val(Mid(MUESTRA64, 203, 8))
 		Incapacidad = Val(Mid(MUESTRA64, 149, 8))
 		prestamo = Val(Mid(MUESTRA64, 219, 8))
