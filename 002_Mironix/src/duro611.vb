@@ -258,8 +258,8 @@ Partial Friend Class duro61
         Input(1, A)
         FileClose(1)
 
-        ' From here on any runtime error jumps to the other-user message, including errors raised
-        ' after the lock file is created.
+        ' From here on any runtime error jumps to the other-user message; errors raised after the
+        ' lock file is created remove that lock file first.
         On Error GoTo 11111
         Dim S As String = New String(Chr(32), 5)
         S = "Error"
@@ -277,12 +277,14 @@ Partial Friend Class duro61
         Next XO
         FileClose()
         GoTo 1
-11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
+11111:  FileClose()
+        MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro611" & A & ".txt") = "" Then
             FileOpen(1, La400.Text & "duro611" & A & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
         Else
             GoTo 1
         End If
@@ -308,6 +310,9 @@ Partial Friend Class duro61
 18:         If I = 5 Then RUTINA4()
 20:     End With
         If Dir(La400.Text & "duro611" & A & ".txt") <> "" Then Kill(La400.Text & "duro611" & A & ".txt")
+        GoTo 11112
+11113:  If Dir(La400.Text & "duro611" & A & ".txt") <> "" Then Kill(La400.Text & "duro611" & A & ".txt")
+        GoTo 11111
 11112:
     End Sub
 End Class
