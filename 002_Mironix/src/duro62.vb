@@ -261,6 +261,8 @@ Partial Public Class duro62
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 prtSettings = .PrinterSettings
             Else
+                preview.Dispose()
+                .Dispose()
                 Exit Sub
             End If
         End With
@@ -275,6 +277,8 @@ Partial Public Class duro62
         End If
         prtDoc.PrintController = New ControladorImpresion() ' Mono's preview keeps its own controller on the document
         prtDoc.Print()  'Calls the print document
+        preview.Dispose()
+        locprtdg.Dispose()
     End Sub
 
 End Class
