@@ -495,6 +495,10 @@ Partial Public Class duro66
 	''' Saves only the text fields. Radio-button settings are written at once by their own handlers.
 	''' </summary>
 	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+		If Not IsNumeric(Text24.Text) Then
+			Text24.Focus()
+			Exit Sub
+		End If
 		Dim MCIA As String
 		FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, MCIA)
@@ -532,7 +536,7 @@ Partial Public Class duro66
 		End If
 		FileOpen(1, La400.Text & "MIN2" & VB.Right(A3, 2) & ".TXT", OpenMode.Output)
         ' The value is written back times 100, so 123.45 is stored as 12345. Empty or non-numeric
-        ' text makes CDbl throw here, after the SEG and INFO files have already been written. CDbl
+        ' text is turned away at the start, before any file is written. CDbl
         ' reads the decimal separator of the current culture.
         PrintLine(1, CDbl(Text24.Text) * 100)
 		FileClose(1)
