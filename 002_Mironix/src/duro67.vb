@@ -331,13 +331,13 @@ Public Class duro67
         Text1.BackColor = System.Drawing.ColorTranslator.FromOle(Color6)
         Text1.ForeColor = System.Drawing.ColorTranslator.FromOle(Color7)
         Option1.BackColor = System.Drawing.ColorTranslator.FromOle(Color1)
-        Option1.ForeColor = System.Drawing.ColorTranslator.FromOle(Color1)
+        Option1.ForeColor = System.Drawing.ColorTranslator.FromOle(Color5)
         Option2.BackColor = System.Drawing.ColorTranslator.FromOle(Color1)
-        Option2.ForeColor = System.Drawing.ColorTranslator.FromOle(Color1)
+        Option2.ForeColor = System.Drawing.ColorTranslator.FromOle(Color5)
         Option3.BackColor = System.Drawing.ColorTranslator.FromOle(Color1)
-        Option3.ForeColor = System.Drawing.ColorTranslator.FromOle(Color1)
+        Option3.ForeColor = System.Drawing.ColorTranslator.FromOle(Color5)
         Option4.BackColor = System.Drawing.ColorTranslator.FromOle(Color1)
-        Option4.ForeColor = System.Drawing.ColorTranslator.FromOle(Color1)
+        Option4.ForeColor = System.Drawing.ColorTranslator.FromOle(Color5)
         Label6.BackColor = System.Drawing.ColorTranslator.FromOle(Color1)
         Label6.ForeColor = System.Drawing.ColorTranslator.FromOle(Color5)
 		FileOpen(1, CurDir & "\MCIA.TXT", OpenMode.Input)
@@ -414,11 +414,12 @@ Public Class duro67
         End If
         ' Written both to the data folder and to the current directory, as the same amount times
         ' 100. CDbl throws on non-numeric text after the S/N files above have already been saved.
+        Dim MIN1 As Double = CDbl(Text1.Text) * 100
         FileOpen(1, La400.Text & "MIN1" & VB.Right(CE, 2) & ".TXT", OpenMode.Output)
-		PrintLine(1, CDbl(Text1.Text) * 100)
+		PrintLine(1, MIN1)
 		FileClose(1)
         FileOpen(1, CurDir() + "\MIN1" & VB.Right(CE, 2) & ".TXT", OpenMode.Output)
-        PrintLine(1, CDbl(Text1.Text) * 100)
+        PrintLine(1, MIN1)
 		FileClose(1)
         Close()
 	End Sub
