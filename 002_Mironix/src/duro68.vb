@@ -179,7 +179,9 @@ Partial Public Class duro68
                 End If
                 ' Font size follows the height ratio only, so widening the form alone leaves text
                 ' the same size.
+                Dim oldFont As System.Drawing.Font = ctl.Font
                 ctl.Font = New System.Drawing.Font(ctl.Font.Name, hgt_ratio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                 On Error GoTo 0
             End With
             i = i + 1
@@ -204,7 +206,9 @@ Partial Public Class duro68
 				If Not TypeOf ctl Is ComboBox Then
 					ctl.Height = hgt_ratio * .Height_Renamed1
 				End If
+				Dim oldFont As System.Drawing.Font = ctl.Font
 				ctl.Font = New System.Drawing.Font(ctl.Font.Name, hgt_ratio * .FontSize1, ctl.Font.Style, ctl.Font.Unit)
+				If ctl.Font IsNot oldFont AndAlso oldFont IsNot Frame1.Font Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
@@ -228,7 +232,9 @@ Partial Public Class duro68
 				If Not TypeOf ctl Is ComboBox Then
 					ctl.Height = hgt_ratio * .Height_Renamed3
 				End If
+				Dim oldFont As System.Drawing.Font = ctl.Font
 				ctl.Font = New System.Drawing.Font(ctl.Font.Name, hgt_ratio * .FontSize3, ctl.Font.Style, ctl.Font.Unit)
+				If ctl.Font IsNot oldFont AndAlso oldFont IsNot Frame3.Font Then oldFont.Dispose()
 				On Error GoTo 0
 			End With
 			i = i + 1
