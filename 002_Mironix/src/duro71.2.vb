@@ -175,7 +175,7 @@ numeros:
 
 nagrupa:
         Dim vque As String
-        vque = Text3.Text + Text4.Text
+        vque = Strings.Right("00" & Text3.Text, 2) + Text4.Text
 Paso1:
         If vque = "" Then GoTo Siguiente1
         Cont = 0
@@ -499,11 +499,11 @@ apa2:
     Private Sub COMBO2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         Dim Rango As String
-        Dim Boton As Object, Lim As Double
+        Dim Lim As Double
         If KeyAscii = 13 Then
             Rango = Combo2.Text : Call FECHAS(Rango, Lim)
             If Lim = 0 Then
-                Boton.SetFocus()
+                Button1.Focus()
             Else
                 MsgBox("La fecha Final esta incorrecta")
                 Combo2.Focus()
