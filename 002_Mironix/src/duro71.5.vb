@@ -390,11 +390,14 @@ Partial Friend Class duro71
 
                 ' By this point depto is at least "00" (see 346), so "00" lists every record. Any
                 ' other value keeps only records whose columns 191-192 equal depto and whose
-                ' columns 489-490 equal sueldocia. Skipped records still pass through 110.
+                ' columns 489-490 equal sueldocia. Skipped records only advance the record count
+                ' and return to 101.
                 If depto = "" Or depto = "00" Then
                 Else
                     If Mid(movalla, 191, 2) = depto And Mid(movalla, 489, 2) = sueldocia Then GoTo 104
-                    GoTo 110
+                    ProgressBar1.Value = car2
+                    car2 = car2 + 1
+                    GoTo 101
                 End If
 104:
                 Primeravez = 1
@@ -685,8 +688,7 @@ Partial Friend Class duro71
                 If flag0 = "2" Then contrato = "   EVENTUAL   "
                 If flag0 = "3" Then contrato = "E.CONSTRUCCION"
                 ' The shift length comes from the master's hours and minutes and is capped at 8. A
-                ' blank field gives 0, and the division at 623 then yields Infinity or NaN,
-                ' because Double division by zero does not raise an error.
+                ' blank field gives 0, and then all of totaliss1 counts as doubles.
                 dia1 = Val(Mid(vv8, 157, 2))
                 dia2 = Val(Mid(vv8, 159, 2))
                 diaf = dia1 + dia2 / 60
@@ -697,7 +699,7 @@ Partial Friend Class duro71
                 ' titu3 * (faltat / diaf) * 2 and triples get the rest of totaliss1. Example: diaf
                 ' 7.5, faltat 600 and titu3 4 give 4 * 80 * 2 = 640. Without triple hours, all of
                 ' totaliss1 counts as doubles.
-                If Val(nominabase) > 0 Then
+                If Val(nominabase) > 0 And diaf > 0 Then
                     recibo = Val(titu3) * (Val(faltat) / diaf) * 2
                     Numpos = 11
                     NUMEROS(resp, recibo, Numpos)
@@ -1008,9 +1010,9 @@ Partial Friend Class duro71
                 tindem20 += Val(indem20)
                 tprimaant += Val(primaant)
                 tptu3 += Val(ptu3)
-                ' Unlike its neighbours, this total is subtracted, so taguinaldo3 holds minus the
-                ' aguinaldo3 sum. The base at 1886 depends on that sign.
-                taguinaldo3 -= Val(aguinaldo3)
+                ' Like its neighbours, this total is added, so taguinaldo3 holds the aguinaldo3
+                ' sum. The base at 1886 depends on that sign.
+                taguinaldo3 += Val(aguinaldo3)
                 tprima2do3 += Val(prima2do3)
                 textra += Val(extratxt)
                 tsubtotal2 += Val(subtotal1)
@@ -2068,7 +2070,7 @@ Partial Friend Class duro71
                 PrintLine(7, Space(30) + "TOTAL DEDUCCIONES            " + stotded)
                 PrintLine(7, Space(30) + "                             -----------")
                 PrintLine(7, Space(30) + "N E T O                      " + sneto)
-                If Val(svale) > 9 Then
+                If Val(svale) > 0 Then
                     PrintLine(7, Space(30) + "VALE ELECTRONICO             " + svale)
                 Else
                 End If
@@ -2087,8 +2089,8 @@ Partial Friend Class duro71
 188:
                 ' The contribution base is stotper less sexento4, sindem90, sindem20, sprimaant,
                 ' ssubsidioneg and sisr84, and less the tsubsidio, tptu3, taguinaldo3 and
-                ' tprima2do3 totals. taguinaldo3 is kept negative (see 914), so subtracting it
-                ' adds the aguinaldo3 sum back. Int(x * 100 + 0.5) / 100 rounds a positive amount
+                ' tprima2do3 totals. taguinaldo3 is kept positive (see 914), so subtracting it
+                ' excludes the aguinaldo3 sum. Int(x * 100 + 0.5) / 100 rounds a positive amount
                 ' half up to cents.
                 base1 = Int((Val(stotper) - (Val(sexento4) + Val(sindem90) + Val(sindem20) + Val(sprimaant) + Val(ssubsidioneg) + Val(sisr84) + tsubsidio + tptu3 + taguinaldo3 + tprima2do3)) * 0.01 * 100 + 0.5) / 100
                 ' cuotapat is porcentaje percent of the base, and cuotaaj is that amount times
