@@ -38,6 +38,7 @@ Public Class duro73
 		Dim ctl As System.Windows.Forms.Control
 		Dim x_ratio As Single
 		Dim y_ratio As Single
+		Dim oldFont As System.Drawing.Font
 		If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
 		x_ratio = Me.ClientRectangle.Width / m_FormWid
 		y_ratio = Me.ClientRectangle.Height / m_FormHgt
@@ -53,7 +54,9 @@ Public Class duro73
 					ctl.Height = y_ratio * .Height_Renamed
 				End If
 				' Fonts scale by height only, so a form twice as tall gets fonts twice the size.
-				ctl.Font = New System.Drawing.Font(ctl.Font.Name, y_ratio * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+				oldFont = ctl.Font
+				ctl.Font = New System.Drawing.Font(oldFont.Name, y_ratio * .FontSize, oldFont.Style, oldFont.Unit)
+				If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
 			End With
 			On Error GoTo 0
 			I = I + 1
@@ -194,10 +197,15 @@ Ciclo_DO2:
 		' On an empty file, Campo33 stays all spaces, so Val gives 0 for the limits, fee and rate,
 		' and the tax is 0.
 		If LOF(3) / 48 = 0 Then GoTo ciclo_fin
-		' An income that matches no record, including one below the first lower limit, uses the
-		' last record. It then falls through to Registro1 with that record's limit and fee.
+		' An income that matches no record and is not below its lower limit uses the last record.
+		' It then falls through to Registro1 with that record's limit and fee. A lower income gets
+		' a blank record, so the tax is 0.
 		If contador7 > LOF(3) / 48 Then
 			FileGet(3, Campo33, LOF(3) / 48, True)
+			If INGRESO < Val(Strings.Left(Campo33, 12)) * 100 Then
+				Campo33 = Space(48)
+				GoTo ciclo_fin
+			End If
 		Else
 			FileGet(3, Campo33, contador7, True)
 			' Both bounds are inclusive, and the first matching record in file order wins.
