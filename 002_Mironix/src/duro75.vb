@@ -218,10 +218,16 @@ Public Class duro75
 errores:
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+errores2:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text & "duro752" & QUI & ".txt") <> "" Then Kill(La400.Text & "duro752" & QUI & ".txt")
+        GoTo 11112
 1:      If Dir(La400.Text & "duro752" & QUI & ".txt") <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro752" & QUI & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)                     'FILEBAN
+        On Error GoTo errores2
 7940:   Dim AD As String = New String(" ", 150)
         Dim AA As String = New String(" ", 600)
         Dim record5 As String = New String(" ", 325)
@@ -804,11 +810,17 @@ errores:
 errores:
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+errores2:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text & "duro751" & QUI & ".txt") <> "" Then Kill(La400.Text & "duro751" & QUI & ".txt")
+        GoTo 11112
 
 1:      If Dir(La400.Text & "duro751" & QUI & ".txt") <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro751" & QUI & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)                     'FILEBAN
+        On Error GoTo errores2
         FileOpen(1, La400.Text & "LINEAS.TXT", OpenMode.Input)
         Input(1, P12)
         Input(1, P7)
