@@ -20,8 +20,8 @@ Partial Friend Class duro61
 		FileClose(1)
 		
 		
-		' This handler stays in force for the whole routine, so any later run-time error also
-		' shows the other-user message and closes the form.
+		' Until the duro61 marker is created, any run-time error shows the other-user message and
+		' closes the form; later ones first remove the marker (11113).
 		On Error GoTo 11111
 		
 		varerror = New String(" "c, 5)
@@ -43,8 +43,12 @@ Partial Friend Class duro61
 		GoTo 1
 		
 11111: 
+		FileClose()
 		MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
 		GoTo 11112
+11113: 
+		If Dir(La400.Text & "duro61" & EMP & ".txt") <> "" Then Kill(La400.Text & "duro61" & EMP & ".txt")
+		GoTo 11111
 1: 
 		
 		' Waits, with no delay or limit, until the duro61 marker of another session is gone. The
@@ -54,6 +58,7 @@ Partial Friend Class duro61
 		FileOpen(1, La400.Text & "duro61" & EMP & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
+		On Error GoTo 11113
 		
 		
 		
