@@ -366,6 +366,26 @@ Public Class PartFTests
         Assert.AreEqual(2000.0, Val(Mid(mov(0), 96, 11)), 0.001)
         Assert.AreEqual("5", Mid(mov(0), 500, 1))
     End Sub
+    ' The vacation (RECORD6 1) and balance (5) movements carry the worker's time over the department's days: 7:30 a day
+    ' (MSTNOM 157-160) over the 6 days of department 01 (MSTDEP 132-133) is 45 hours, 0 minutes (columns 197 and 205).
+    <TestCase("1", "5")>
+    <TestCase("5", "9")>
+    Public Sub M29_MovimientoDeUnTrabajadorLlevaSusHoras(rutina As String, tipo As String)
+        Dim prog = Carpetas.Preparar("M29h" & rutina)
+        NominaPrueba.AnioDePrueba(prog)
+        Dim emp = Leer(prog & "MSTNOM1.TXT")
+        emp(1) = emp(1).Substring(0, 156) & "0730" & emp(1).Substring(160)
+        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, emp)
+        Banderas("RECORD6", rutina)
+        File.WriteAllText(prog & "DANOM.TXT", "151225151225" & "0000" & "  " & Space(8) & vbCrLf)
+        HacerNomina("0102")
+        Dim mov = Leer(prog & "MOVNOM1.TXT")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.AreEqual(1, mov.Count)
+        Assert.AreEqual(tipo, Mid(mov(0), 500, 1))
+        Assert.AreEqual(45, Val(Mid(mov(0), 197, 8)))
+        Assert.AreEqual(0, Val(Mid(mov(0), 205, 8)))
+    End Sub
     ' The screen list of the vacations (Button1) takes the incapacities of SUA off the days worked, as the printed run does.
     <Test>
     Public Sub M29_PantallaDeVacacionesDescuentaIncapacidades()
