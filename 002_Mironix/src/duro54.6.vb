@@ -96,9 +96,9 @@ Partial Class duro54
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, companyCode)
         FileClose(1)
-        ' From here on, every runtime error in this method goes to 11111. That includes errors
-        ' well past the locking step, such as a missing file or a bad record. Each one shows the
-        ' "another user" message and leaves through 11112.
+        ' Until the duro541 marker exists, a runtime error shows the "another user" message and
+        ' leaves through 11112. After that, 11113 shows the error, closes the files and removes
+        ' NOMAS and the marker through 16000.
         On Error GoTo 11111
         ' The 5-character text matches the record length of 5 given to FileOpen, so FilePut fills
         ' exactly one record.
@@ -123,6 +123,11 @@ Partial Class duro54
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
+11113:
+        MsgBox(Err.Description)
+        FileClose()
+        If Dir(La400.Text & "NOMAS" & companyCode & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & companyCode & ".TXT")
+        GoTo 16000
 1:
         ' Waits while another run's duro541 marker exists, then creates this run's marker. 16000
         ' deletes the marker when the run ends normally.
@@ -132,6 +137,7 @@ Partial Class duro54
         FileOpen(1, La400.Text & "duro541" & companyCode & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         ' When only Text4 is filled, Text3 becomes "00". The combined filter then starts with
         ' "00", which 518 and 606 treat as "no department, match the rest of the key".
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then Text3.Text = "00"
@@ -1073,7 +1079,7 @@ Partial Class duro54
 9590:
         ' Days and net days for concept 22. Net days subtract the field at 465 before dividing.
         ' Example: (900 - 300) / 150 = 4.
-        If Val(amount22) > 0 Then
+        If Val(amount22) > 0 And Val(dailyWage) <> 0 Then
             daysSubtotal += Val(amount22) / Val(dailyWage)
             daysTotal += Val(amount22) / Val(dailyWage)
             netDaysSubtotal += (Val(amount22) - Val(amount14)) / Val(dailyWage)
@@ -1168,6 +1174,9 @@ Partial Class duro54
         amount46 = Strings.Right(Space(12) & Mid(payrollRecord, 491, 8), 12)
         T42 += Val(amount46)
         TT42 += Val(amount46)
+        amount47 = Strings.Right(Space(12) & Mid(payrollRecord, 473, 8), 12)
+        T43 += Val(amount47)
+        TT43 += Val(amount47)
         ' timeFormat "1" treats the second field as hundredths, and any other value as minutes.
         ' Example: 7 and 30 give 7.30 or 7.50.
         If timeFormat = "1" Then
