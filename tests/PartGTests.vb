@@ -113,6 +113,36 @@ Public Class PartGTests
         StringAssert.Contains("SUB-TOTAL                                   180000.00", Impreso(desde, "REPORTE DE CONCEPTOS DE NOMINA"))
     End Sub
 
+    ' One amount of a concept in 0102's July payroll (22, vacations, is already there): its row, sub-total and total,
+    ' on screen and on paper. The print showed concept 06's row with the IMSS amount, blanked concept 47, and added
+    ' the preview's days of concept 22 to its printed total.
+    <TestCase(5, 329, 8, 150, "150\.00")>
+    <TestCase(21, 47, 12, 2400, "2400\.00\s+6\.000\s+6\.000")>
+    <TestCase(46, 473, 8, 500, "500\.00")>
+    Public Sub M41_ElConceptoIgualEnPantallaYEnPapel(indice As Integer, columna As Integer, ancho As Integer, importe As Double, esperado As String)
+        Dim prog = Carpetas.Preparar("M41c" & indice)
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom(18) = nom(18).Substring(0, columna - 1) & Right(Space(ancho) & importe.ToString("0.00", Globalization.CultureInfo.InvariantCulture), ancho) &
+                  nom(18).Substring(columna - 1 + ancho)
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro54
+        f.Show()
+        f.Combo1.SelectedIndex = indice
+        f.Combo2.Text = "010125"
+        f.Combo3.Text = "311225"
+        f.Combo4.Text = "A"
+        f.Button1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command2.PerformClick()
+        f.Close()
+        Dim papel = Impreso(desde, "REPORTE DE CONCEPTOS DE NOMINA")
+        For Each linea In {"310725 +", "SUB-TOTAL +", "(?m)^ *TOTAL +"}
+            StringAssert.IsMatch(linea & esperado, pantalla)
+            StringAssert.IsMatch(linea & esperado, papel)
+        Next
+    End Sub
+
     <Test>
     Public Sub M42_VacacionesPagadasEnElEjercicio()
         Dim prog = Carpetas.Preparar("M42")
@@ -360,6 +390,24 @@ Public Class PartGTests
         f.Close()
         ' (144,000.00 - 133,536.08) x 16% + 10,723.55 = 12,397.77 (cents cut).
         StringAssert.Contains("12397.77", pantalla)
+    End Sub
+
+    ' An income of 0, below the tariff's first lower limit, matches no record: no tax, not the last record's rate on
+    ' an income less its lower limit (a large negative tax).
+    <Test>
+    Public Sub M52_IngresoBajoElPrimerLimiteNoPagaImpuesto()
+        Dim prog = Carpetas.Preparar("M52b")
+        NominaPrueba.Empresa(prog)
+        Dim tarifa = {"0.01 8952.49 0.00 1.92", "8952.50 999999999.00 171.88 6.40"}
+        NominaPrueba.Escribir(prog & "TAR325.TXT", 48, tarifa.Select(Function(t) String.Concat(t.Split(" "c).Select(Function(c) Right(Space(12) & c, 12)))))
+        Dim f = Mironix.My.MyProject.Forms.duro73
+        f.Show()
+        f.Text1.Text = "0"
+        f.Text3.Text = "0"
+        f.Command1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        f.Close()
+        StringAssert.IsMatch("^ +0\.00 ", pantalla)
     End Sub
 
     <Test>
