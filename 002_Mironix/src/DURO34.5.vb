@@ -225,8 +225,8 @@ Er:
 		I = Microsoft.VisualBasic.Left(Combo3.Text, 11)
 		If I = "1 BIMESTRE " Then
 			Combo1.Text = "0101" & Microsoft.VisualBasic.Right(CBI, 2)
-			' The first bimester always ends on 29 Feb, whatever the year.
-			Combo2.Text = "2902" & Microsoft.VisualBasic.Right(CBI, 2)
+			' The first bimester ends on February's last day, the 29th in years divisible by 4.
+			Combo2.Text = IIf(Val(Microsoft.VisualBasic.Right(CBI, 2)) Mod 4 = 0, "29", "28") & "02" & Microsoft.VisualBasic.Right(CBI, 2)
 		End If
 		If I = "2 BIMESTRE " Then
 			Combo1.Text = "0103" & Microsoft.VisualBasic.Right(CBI, 2)
