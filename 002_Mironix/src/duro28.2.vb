@@ -58,7 +58,7 @@ Partial Public Class duro28
                 Combo2.Text = "3101" & Microsoft.VisualBasic.Right(Dat1, 2)
             Case "FEBRERO    "
                 Combo1.Text = "0102" & Microsoft.VisualBasic.Right(Dat1, 2)
-                Combo2.Text = "2902" & Microsoft.VisualBasic.Right(Dat1, 2)
+                Combo2.Text = IIf(Val(Microsoft.VisualBasic.Right(Dat1, 2)) Mod 4 = 0, "29", "28") & "02" & Microsoft.VisualBasic.Right(Dat1, 2)
             Case "MARZO      "
                 Combo1.Text = "0103" & Microsoft.VisualBasic.Right(Dat1, 2)
                 Combo2.Text = "3103" & Microsoft.VisualBasic.Right(Dat1, 2)
