@@ -28,7 +28,7 @@ Partial Public Class duro32
 		End If
 		If F = "FEBRERO    " Then
 			Combo1.Text = "0102" & Strings.Right(FEE, 2)
-			Combo2.Text = "2902" & Strings.Right(FEE, 2)
+			Combo2.Text = IIf(Val(Strings.Right(FEE, 2)) Mod 4 = 0, "29", "28") & "02" & Strings.Right(FEE, 2)
 		End If
 		If F = "MARZO      " Then
 			Combo1.Text = "0103" & Strings.Right(FEE, 2)
