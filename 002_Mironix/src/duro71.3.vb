@@ -215,8 +215,8 @@ Partial Friend Class duro71
                 Combo2.Text = "3101" & Strings.Right(IM, 2)
             Case "FEBRERO    "
                 Combo1.Text = "0102" & Strings.Right(IM, 2)
-                ' This period always ends on the 29th, a date that FECHAS accepts.
-                Combo2.Text = "2902" & Strings.Right(IM, 2)
+                ' This period ends on February's last day, the 29th in years divisible by 4.
+                Combo2.Text = IIf(Val(Strings.Right(IM, 2)) Mod 4 = 0, "29", "28") & "02" & Strings.Right(IM, 2)
             Case "MARZO      "
                 Combo1.Text = "0103" & Strings.Right(IM, 2)
                 Combo2.Text = "3103" & Strings.Right(IM, 2)
