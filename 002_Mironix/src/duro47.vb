@@ -1789,7 +1789,7 @@ DEPTO:
 		End If
 		If MObje = "FEBRERO    " Then
 			Combo1.Text = "0102" & Microsoft.VisualBasic.Right(Año, 2)
-			Combo2.Text = "2902" & Microsoft.VisualBasic.Right(Año, 2)
+			Combo2.Text = IIf(Val(Microsoft.VisualBasic.Right(Año, 2)) Mod 4 = 0, "29", "28") & "02" & Microsoft.VisualBasic.Right(Año, 2)
 		End If
 		If MObje = "MARZO      " Then
 			Combo1.Text = "0103" & Microsoft.VisualBasic.Right(Año, 2)
