@@ -45,7 +45,7 @@ Partial Public Class duro36
         End If
         If mes = "FEBRERO    " Then
             Combo2.Text = "0102" & VB.Right(Addío, 2)
-            Combo3.Text = "2902" & VB.Right(Addío, 2)
+            Combo3.Text = IIf(Val(VB.Right(Addío, 2)) Mod 4 = 0, "29", "28") & "02" & VB.Right(Addío, 2)
         End If
         If mes = "MARZO      " Then
             Combo2.Text = "0103" & VB.Right(Addío, 2)
