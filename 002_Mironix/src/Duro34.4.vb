@@ -218,7 +218,7 @@ Partial Friend Class duro34
 		' 3rd bimester runs from 0105YY to 3006YY.
 		If Combo3.Text = "1 BIMESTRE " & Strings.Right(ANO, 2) Then
 			Combo1.Text = "0101" & Strings.Right(ANO, 2)
-			Combo2.Text = "2902" & Strings.Right(ANO, 2)
+			Combo2.Text = IIf(Val(Strings.Right(ANO, 2)) Mod 4 = 0, "29", "28") & "02" & Strings.Right(ANO, 2)
 		End If
 		If Combo3.Text = "2 BIMESTRE " & Strings.Right(ANO, 2) Then
 			Combo1.Text = "0103" & Strings.Right(ANO, 2)
