@@ -311,6 +311,7 @@ Partial Public Class duro55
         If RC > LOF(1) / 600 Then GoTo 1100
 490:
         FileGet(1, NG11, RC, True)
+        reg = 1
         rec = 1
 560:
         rec1 = 1
@@ -505,9 +506,9 @@ Partial Public Class duro55
         RC = RC + 1
         GoTo 480
 940:
-        ' The search resumes from the last matched master record and never moves back, so
-        ' movement records must follow the master file's key order. A key with no later match
-        ' reads past the end, and the error handler then shows the error and ends the run.
+        ' Each movement searches the master from its first record; a key with no master record
+        ' gets no line and no transfer record.
+        If reg > LOF(2) / 600 Then GoTo 900
         FileGet(2, NG1, reg, True)
 970:
         If Strings.Left(NG1, 4) = Strings.Left(NG11, 4) Then
