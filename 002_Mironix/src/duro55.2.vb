@@ -64,6 +64,9 @@ Partial Public Class duro55
 11111:
 		MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
 		GoTo 11112
+11113:
+		MsgBox(Err.Description)
+		Resume 6000
 1:
 		' Retries this line as long as the duro554 lock file for this company exists. The lock is
 		' created next and deleted at 6000.
@@ -72,6 +75,7 @@ Partial Public Class duro55
 		FileOpen(1, La400.Text & "duro554" & Dim_access & ".txt", OpenMode.Output)
 		PrintLine(1, 1)
 		FileClose(1)
+		On Error GoTo 11113
 		FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input)
 
 		Input(1, LISTA2)
@@ -213,8 +217,8 @@ Partial Public Class duro55
 			FileClose()
 			GoTo 6000
 		End If
-		' OpenMode.Output empties any existing transfer file for this company.
-		FileOpen(7, La400.Text & "TARJETA" & Dim_access & ".TXT", OpenMode.Output)
+		' OpenMode.Output empties any existing transfer file for this company, in transfer mode only.
+		If LISTA2 = 1 Then FileOpen(7, La400.Text & "TARJETA" & Dim_access & ".TXT", OpenMode.Output)
 		ProgressBar1.Minimum = 0
 		ProgressBar1.Maximum = CInt(LOF(1) / 600)
 		ProgressBar1.Visible = True
@@ -387,7 +391,7 @@ Partial Public Class duro55
 		SECU1 = VB.Right("000000000" & SECU1, 9)
 		' Writes the amount in cents as 15 digits. For example, 1234.5 gives Str " 123450", the
 		' leading space is dropped, and the result is "000000000123450".
-		LETRA2 = Str(SUELDO * 100)
+		LETRA2 = Str(Math.Round(SUELDO * 100))
 		LETRA2 = VB.Right(LETRA2, Len(LETRA2) - 1)
 		LETRA2 = VB.Right("000000000000000" & LETRA2, 15)
 		RES = NOMBRE_CTA
@@ -457,15 +461,16 @@ Partial Public Class duro55
 1111:
 		GoTo 890
 55:
-		' RC still points at the last listed record here, so another page is requested only if
-		' records remain after it.
-		If RC < LOF(1) / 600 Then
+		' RC still points at the last listed record here, so another page is requested while
+		' records or the grand total remain after it.
+		If RC <= LOF(1) / 600 Then
 			e1.HasMorePages = True
 		Else
 			e1.HasMorePages = False
 		End If
 6000:
 		FileClose()
+		If Font1 IsNot Nothing Then Font1.Dispose()
 		ProgressBar1.Visible = False
 		If Dir(La400.Text & "duro554" & Dim_access & ".txt") <> "" Then
 			Kill(La400.Text & "duro554" & Dim_access & ".txt")
