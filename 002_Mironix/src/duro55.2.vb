@@ -258,6 +258,7 @@ Partial Public Class duro55
 		If RC > LOF(1) / 600 Then GoTo 1100
 490:
 		FileGet(1, I1, CLng(RC), True)
+		reco2 = 1
 		reco1 = 1
 560:
 		reco = 1
@@ -421,6 +422,8 @@ Partial Public Class duro55
 		RC = RC + 1
 		GoTo 480
 940:
+		' Each movement searches the master from its first record; a key not found gets no line.
+		If reco2 > LOF(2) / 600 Then GoTo 900
 		FileGet(2, CIA1, CLng(reco2), True)
 970:
 		If VB.Left(CIA1, 4) = VB.Left(I1, 4) Then
