@@ -12,8 +12,11 @@ Partial Public Class duro55
         ' there.
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         ' Open file for input.
-        Input(1, I40)
-        FileClose(1)
+        Try
+            Input(1, I40)
+        Finally
+            FileClose(1)
+        End Try
 
         Dim X9 As String
 
@@ -115,6 +118,7 @@ Partial Public Class duro55
         End If
 out3:
         ppd.Dispose()
+        pdi.Dispose()
         If TI = 1 Then
             MsgBox("SE GENERO EL ARCHIVO TARJETA" & I40 & " EN LA CARPETA " & La400.Text)
         End If
