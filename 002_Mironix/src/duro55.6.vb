@@ -8,8 +8,11 @@ Partial Public Class duro55
 
         Dim cul As String
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, cul)
-        FileClose(1)
+        Try
+            Input(1, cul)
+        Finally
+            FileClose(1)
+        End Try
         Dim simpab As String
         simpab = MsgBox("Si teclea aceptar Imprime Reporte, si teclea cancelar, Genera archivo. ", MsgBoxStyle.OkCancel, "Iprimir Reporte del Banco o Generar ASCII.")
         Dim REPO As Single
@@ -73,6 +76,7 @@ Partial Public Class duro55
                     ' Cancelling the print dialog leaves without printing, and RECORD1.TXT keeps
                     ' the saved choice.
                     dialogo.Dispose()
+                    PrintDialog1.Dispose()
                     Exit Sub
                 End If
             End With
@@ -96,6 +100,7 @@ Partial Public Class duro55
             prtDoc2.Print()
         End If
         dialogo.Dispose()
+        PrintDialog1.Dispose()
         ' Left returns the whole text when Text36 holds fewer than seven characters.
         If REPO = 1 Then MsgBox("SE GENERO EL ARCHIVO" & La400.Text & "NI" & Strings.Left(Text36.Text, 7) & ".pag EN LA CARPETA " & La400.Text)
 
