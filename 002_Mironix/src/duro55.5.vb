@@ -292,8 +292,11 @@ Partial Public Class duro55
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         Dim NUM As String
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, NUM)
-        FileClose(1)
+        Try
+            Input(1, NUM)
+        Finally
+            FileClose(1)
+        End Try
 
         Dim TA As String
         ' Style 1 is OK/Cancel. OK returns 1 and selects the report (BA1 = 0), and any other
@@ -372,6 +375,8 @@ Partial Public Class duro55
         prtDoc.Print()
 sigue:
 PUM:
+        prevDialog2.Dispose()
+        prtDialog.Dispose()
         If BA1 = 1 Then MsgBox("SE GENERO EL ARCHIVO TARJETA" & NUM & " EN LA CARPETA " & La400.Text)
         If BA1 = 1 Then
             FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
