@@ -209,7 +209,9 @@ Partial Public Class duro62
                 End If
                 ' Font size follows the vertical factor only. An 8-point font at fy = 2 becomes 16
                 ' points.
+                Dim oldFont As Font = ctl.Font
                 ctl.Font = New Font(ctl.Font.Name, fy * .FontSize, ctl.Font.Style, ctl.Font.Unit)
+                If ctl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
                 On Error GoTo 0
             End With
             i = i + 1
