@@ -520,4 +520,71 @@ Public Class PartETests
         Assert.AreEqual(338.49, Val(m.Substring(130, 12)), String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual(3500.0, Val(m.Substring(118, 12)))
     End Sub
+
+    ' Presses one of duro55's bank buttons: the preview draws its pages once (these handlers write the file then, and a
+    ' second drawing would start past the last record), then is closed; the boxes take the answers given (OK prints
+    ' the report, Cancel writes the file) and the print dialog is accepted.
+    Private Sub BotonDelBanco(cual As String, ParamArray respuestas() As String)
+        Dim reloj = CType(GetType(Dialogos).GetField("_reloj", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timer)
+        reloj.Stop()
+        Dim cola As New Queue(Of String)(respuestas)
+        Dim propio As New Timer With {.Interval = 100}
+        AddHandler propio.Tick, Sub()
+                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If TypeOf d Is PrintPreviewDialog Then
+                                            CType(d, PrintPreviewDialog).PrintPreviewControl.Refresh()
+                                            d.DialogResult = DialogResult.Cancel
+                                        ElseIf d.GetType().Name = "MessageBoxForm" Then
+                                            Boton(d, If(cola.Count > 0, cola.Dequeue(), "OK")).PerformClick()
+                                        ElseIf d.Name = "duro63" AndAlso d.Visible Then
+                                            d.DialogResult = DialogResult.Cancel
+                                        ElseIf d.GetType().FullName.StartsWith("System.Windows.Forms.") AndAlso d.Modal Then
+                                            Boton(d, "OK").PerformClick()
+                                        End If
+                                    Next
+                                End Sub
+        propio.Start()
+        Dim f = Mironix.My.MyProject.Forms.duro55
+        f.Show()
+        f.Text36.Text = "1234567"
+        CType(f.Controls(cual), Button).PerformClick()
+        f.Close()
+        propio.Stop()
+        reloj.Start()
+    End Sub
+
+    ' Santander (Command5) and Bancomer (Command4) with two employees a page (LINEAS.TXT) and two employees: the page is
+    ' full, and the grand total follows on the next page. Printing the report leaves the transfer file made before.
+    <TestCase("Command5")>
+    <TestCase("Command4")>
+    Public Sub M34_ReporteDelBancoConLaPaginaLlenaImprimeElTotal(cual As String)
+        Empresa("M34p" & cual)
+        Cuentas()
+        File.WriteAllText(prog & "CUBAN01.TXT", """1234567""" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55,44,50,80,2,13,16,0,13,9.9,0,9.9" & vbCrLf)
+        File.WriteAllText(prog & "TARJETA01.TXT", "ARCHIVO ANTERIOR" & vbCrLf)
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
+        Dim desde = Date.Now.AddSeconds(-1)
+        BotonDelBanco(cual, "OK")
+        Dim texto = PdfCon(desde, "NO.DE CUENTA")
+        StringAssert.Contains("2438.50", texto)
+        StringAssert.Contains("5923.50", texto)
+        Assert.AreEqual("ARCHIVO ANTERIOR" & vbCrLf, File.ReadAllText(prog & "TARJETA01.TXT"))
+    End Sub
+
+    ' A movement of an employee the master holds before the last one matched (0001 after 0002), and one of a key the
+    ' master lacks (0009): the screen and the transfer files of Santander and Bancomer take the two employees and end.
+    <TestCase("Command5", 4), TestCase("Command4", 2), Timeout(120000)>
+    Public Sub M34_ArchivoDelBancoConMovimientosFueraDeOrden(cual As String, lineas As Integer)
+        Empresa("M34o" & cual)
+        Cuentas()
+        File.WriteAllText(prog & "CUBAN01.TXT", """1234567""" & vbCrLf)
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0002", "071226", "131226", 2453.5, "02"), Movimiento("0001", "071226", "131226", 3500, "01"),
+                 Movimiento("0009", "071226", "131226", 100, "01"))
+        BotonDelBanco(cual, "Cancel", "OK")
+        Dim t = File.ReadAllText(prog & "TARJETA01.TXT")
+        Assert.AreEqual(lineas, File.ReadAllLines(prog & "TARJETA01.TXT").Length, t)
+        StringAssert.Contains("0012345601", t)
+        StringAssert.Contains("0012345602", t)
+    End Sub
 End Class
