@@ -414,11 +414,13 @@ Partial Friend Class duro39
                 Num8 = Strings.Right(Num8, Len(Num8) - 1)
                 Num8 = Strings.Right("0000" + Num8, 4)
                 ' A record is taken when every department is selected, or when columns 191-192
-                ' match fipnom and columns 489-490 are blank. Other records go to label 10,
-                ' which moves to the next record.
+                ' match fipnom and columns 489-490 are blank. Other records only move to the
+                ' next record.
                 If fipnom = "" Or fipnom = "00" Then GoTo 4
                 If Mid(tipo7, 191, 2) = fipnom And Mid(tipo7, 489, 2) = tratempleado Then GoTo 4
-                GoTo 10
+                ProgressBar1.Value = CInt(ultlim)
+                ultlim = ultlim + 1
+                GoTo 1
 4:
                 protrab1 = 1
                 If tb <> 1 Then
@@ -700,8 +702,8 @@ Partial Friend Class duro39
 
                 ' When triple hours exist, double-time pay is the double hours times twice the
                 ' hourly rate apvn / hp. For 3 hours, apvn 400 and hp 8 that is 3 × 50 × 2 =
-                ' 300. Without triple hours, all of A3A6 counts as double time.
-                If Val(saty) > 0 Then
+                ' 300. Without triple hours or a shift, all of A3A6 counts as double time.
+                If Val(saty) > 0 And hp > 0 Then
                     mes11 = Val(otrear) * (Val(apvn) / hp) * 2
                     conta = 11
                     NUMEROS(mes31, mes11, conta)
@@ -983,9 +985,7 @@ Partial Friend Class duro39
                 a20 = a20 + Val(tot6)
                 a12 = a12 + Val(tot7)
                 aisrfav = aisrfav + Val(adh)
-                ' aisraj accumulates adj with a minus sign. Adding it to the excluded amounts
-                ' in the tax base therefore reduces the exclusion by the adj total.
-                aisraj = aisraj - Val(adj)
+                aisraj = aisraj + Val(adj)
                 asuberr = asuberr + Val(adi)
                 acol1 = acol1 + Val(subcal)
                 acol2 = acol2 + Val(TDF)
@@ -1817,9 +1817,7 @@ Partial Friend Class duro39
                 PrintLine(7, Space(30) + "TOTAL DEDUCCIONES            " + ttded)
                 PrintLine(7, Space(30) + "                             -----------")
                 PrintLine(7, Space(30) + "N E T O                      " + tneto)
-                ' The written summary shows the voucher only when it is above 9. The listbox
-                ' summary shows it when it is above 0.
-                If Val(tvale) > 9 Then PrintLine(7, Space(30) + "VALE ELECTRONICO             " + tvale)
+                If Val(tvale) > 0 Then PrintLine(7, Space(30) + "VALE ELECTRONICO             " + tvale)
                 PrintLine(7, " ")
                 PrintLine(7, Space(30) + "TOTAL GRAVADO                " + tgravado)
                 PrintLine(7, Space(30) + "TOTAL EXENTO                  " + texento)
