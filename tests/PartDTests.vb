@@ -234,6 +234,22 @@ Public Class PartDTests
         Assert.AreEqual({11314}, Numeros(prog & "MIN225.TXT", 1))
     End Sub
 
+    ' The UMA box left empty: Grabar saves nothing, not the percentages without the UMA, and raises no error.
+    <Test>
+    Public Sub M20_ImssSinUmaNoGuardaAMedias()
+        Dim prog = Preparar("M20U")
+        Iniciales(prog)
+        File.WriteAllText(prog & "MIN225.TXT", "11314" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro66
+        f.Show()
+        f.Text3.Text = "20.4"
+        f.Text24.Text = ""
+        f.Command2.PerformClick()
+        f.Close()
+        Assert.AreEqual({0}, Numeros(prog & "SEG125.TXT", 1))
+        Assert.AreEqual({11314}, Numeros(prog & "MIN225.TXT", 1))
+    End Sub
+
     <Test>
     Public Sub M20_VariosSoloAceptaUnPacDel1Al4()
         Dim prog = Preparar("M20T")

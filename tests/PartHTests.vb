@@ -371,6 +371,38 @@ Public Class PartHTests
         Assert.AreEqual(2, doc.GetElementsByTagName("nomina12:Nomina").Count, "one Nomina a payroll of the month")
     End Sub
 
+    ' Reprint (duro71, Imprimir Nomina), its written summary: the payroll tax (1.80% S/Sueldos) is on the perceptions
+    ' less the ISR adjusted for subsidy (509), which is left out of the base as 501 and 517 are: 4650.00 - 100.00 gives
+    ' 81.90, not 85.50 on 4750.00.
+    <Test>
+    Public Sub M38_ResumenReimpresoSinIsrAjustadoEnLaBase()
+        Dim mov = Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01").ToCharArray()
+        Poner(mov, 509, "  100.00")
+        Dim prog = Empresa("M38isn", New String(mov), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        For Each r In {"SUPRO01", "RAM1", "SEMANA01", "GRUPO", "HEXENT"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        For Each r In {"FIRMA1", "FIRMA2", "FIRMA3"}
+            File.WriteAllText(prog & r & ".TXT", New String(" "c, 120))
+        Next
+        File.WriteAllText(prog & "ETIQ.TXT", Space(37) & "." & vbCrLf)
+        File.WriteAllText(prog & "ISS26.TXT", "1.8 35" & vbCrLf)
+        File.Copy(prog & "TAR125.TXT", prog & "TAR126.TXT")
+        File.WriteAllText(prog & "LINEAS.TXT", "55 44 50 80 55 13 16 0 13 0 0 9.9" & vbCrLf)
+        PartJTests.AlMostrarse(Of PrintPreviewDialog)(Sub(p) Exit Sub)
+        PartJTests.AlMostrarse(Of Mironix.duro63)(Sub(v) Exit Sub)
+        Dialogos.Responder("Cancel")
+        Dim f = Mironix.My.MyProject.Forms.duro71
+        f.Show()
+        f.Combo1.Text = "011226"
+        f.Combo2.Text = "311226"
+        f.Button1.PerformClick()
+        f.Close()
+        Dim resumen = File.ReadAllText(prog & "NOMINA01.TXT", Latin)
+        StringAssert.Contains("TOTAL PERCEPCIONES               4650.00", resumen)
+        StringAssert.Contains("1.80% S/SueldoS + .35              81.90", resumen)
+    End Sub
+
     ' The receipt layouts read the settings the receipt forms keep (LINEAS, LINEAS4, VACA) and print, as a user does.
     Private Shared Function Imprimir(prog As String, boton As Func(Of Mironix.duro51, Button), marca As String) As String
         File.WriteAllText(prog & "VACA.TXT", "2,2" & vbCrLf)
