@@ -503,6 +503,7 @@ Partial Public Class duro06
         ' An employee key without a department becomes department "00", which searches every
         ' department.
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then Text3.Text = "00"
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" + Text3.Text
         ' The last character of Combo3 chooses "T", one total line per employee, or "A", detail
         ' lines plus a SUB-TOTAL and a blank line.
         TA = Strings.Right(" " + Combo3.Text, 1)
