@@ -296,6 +296,7 @@ Partial Public Class duro28
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then
             Text3.Text = "00"
         End If
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" & Text3.Text
         Dim control_boton As String
         ' Last character of Combo3. The leading space turns an empty box into " ". "T" skips
         ' the two detail lines per record, while name lines, subtotals and totals still print.
