@@ -308,6 +308,7 @@ Partial Public Class duro28
         ' With only an employee number in Text4, Text3 becomes "00", so the key goes through the
         ' no-department branch at 387.
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then Text3.Text = "00"
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" & Text3.Text
         ' The leading space keeps this a single character when Combo3 is empty. "T" prints only
         ' the employee line, subtotals and totals; the two detail lines per record are skipped.
         OpcionT = Strings.Right(" " & Combo3.Text, 1)
