@@ -237,6 +237,7 @@ Partial Public Class duro28
         ' selects the key-prefix match at 313.
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then _
                 Text3.Text = "00"
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" + Text3.Text
         ' A final "T" in Combo3 suppresses the detail lines, so only employee totals and grand
         ' totals are printed.
         NO$ = Strings.Right(" " & Combo3.Text, 1)
