@@ -184,6 +184,7 @@ sale1:
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then
             Text3.Text = "00"
         End If
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" + Text3.Text
         ' Last character of Combo3, or a space when it is empty. "T" prints one total line per key
         ' instead of detail lines, and "A" adds a blank line after each subtotal.
         sindespa = Strings.Right(" " + Combo3.Text, 1)
