@@ -493,6 +493,7 @@ Partial Public Class duro29
         ' A key with no department becomes department "00". With "00", only the key part is
         ' compared, in every department.
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then Text3.Text = "00"
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" + Text3.Text
         CO3 = Microsoft.VisualBasic.Right(" " + Combo3.Text, 1)
 270:
         If J = 0 Then GoTo 300
