@@ -195,6 +195,7 @@ Partial Public Class duro29
         FileOpen(4, La400.Text + "MSTDEP" + jem + ".TXT", OpenMode.Random, , , 150)
         ' A department given without its first part defaults that part to "00".
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then Text3.Text = "00"
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" + Text3.Text
         Dim DEFL As String
         DEFL = Strings.Right(" " + Combo3.Text, 1)
 270:    If GA7 = 0 Then GoTo 300
