@@ -255,6 +255,7 @@ Partial Friend Class duro30
         ' A blank department with an employee prefix gets department "00", which at 1612
         ' matches the prefix against any department.
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then Text3.Text = "00"
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" & Text3.Text
 270:
         If grupoCfg = 0 Then GoTo 300
         grupoSel = Text2.Text
