@@ -242,6 +242,7 @@ Partial Class duro30
         If Len(Text4.Text) > 0 And Len(Text3.Text) = 0 Then
             Text3.Text = "00"
         End If
+        If Len(Text3.Text) = 1 Then Text3.Text = "0" + Text3.Text
 
 270:    If CPLA = 0 Then GoTo 300
         DEPTO = Text2.Text
