@@ -265,8 +265,7 @@ Public Class PartETests
         Return Nothing
     End Function
 
-    ' The bank file is written while the print preview draws its pages: the preview is let draw, then closed;
-    ' the boxes are answered here too (Dialogos would close the preview before it draws).
+    ' The bank file is written while the print preview draws its pages (see BotonDelBanco).
     <Test>
     Public Sub M34_ArchivoParaBancoHsbc()
         Empresa("M34")
@@ -275,34 +274,7 @@ Public Class PartETests
         File.WriteAllText(prog & "LETRAS.TXT", """Courier New""" & vbCrLf)
         File.WriteAllText(prog & "CUBAN01.TXT", """1234567""" & vbCrLf)
         Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), Movimiento("0002", "071226", "131226", 2453.5, "02"))
-        Dim dialogos = GetType(Dialogos).GetField("_reloj", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        CType(dialogos.GetValue(Nothing), Timer).Stop()
-        Dim respuestas As New Queue(Of String)({"Cancel", "OK"})
-        Dim propio As New Timer With {.Interval = 100}
-        AddHandler propio.Tick, Sub()
-                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        If TypeOf d Is PrintPreviewDialog Then
-                                            Dim doc = CType(d, PrintPreviewDialog).Document
-                                            doc.PrintController = New Printing.PreviewPrintController
-                                            doc.Print()
-                                            d.DialogResult = DialogResult.Cancel
-                                        ElseIf d.GetType().Name = "MessageBoxForm" Then
-                                            Dim r = respuestas.Dequeue()
-                                            Dim b = Boton(d, r)
-                                            b.PerformClick()
-                                        ElseIf d.Name = "duro63" AndAlso d.Visible Then
-                                            d.DialogResult = DialogResult.Cancel
-                                        End If
-                                    Next
-                                End Sub
-        propio.Start()
-        Dim f = Mironix.My.MyProject.Forms.duro55
-        f.Show()
-        f.Text36.Text = "1234567"
-        f.Command1.PerformClick()
-        f.Close()
-        propio.Stop()
-        CType(dialogos.GetValue(Nothing), Timer).Start()
+        BotonDelBanco("Command1", "Cancel", "OK")
         Dim t = File.ReadAllLines(prog & "TARJETA01.TXT")
         Assert.AreEqual(2, t.Length)
         StringAssert.Contains("0012345601", t(0))
@@ -521,8 +493,8 @@ Public Class PartETests
         Assert.AreEqual(3500.0, Val(m.Substring(118, 12)))
     End Sub
 
-    ' Presses one of duro55's bank buttons: the preview draws its pages once (these handlers write the file then, and a
-    ' second drawing would start past the last record), then is closed; the boxes take the answers given (OK prints
+    ' Presses one of duro55's bank buttons: the preview draws its pages once (the handlers write the file then, and a
+    ' second drawing would start past the last record), then is closed (Dialogos would close it before it draws); the boxes take the answers given (OK prints
     ' the report, Cancel writes the file) and the print dialog is accepted.
     Private Sub BotonDelBanco(cual As String, ParamArray respuestas() As String)
         Dim reloj = CType(GetType(Dialogos).GetField("_reloj", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timer)
