@@ -1,6 +1,6 @@
-' Part S: the mail class the receipts are sent with, and the stand-ins for SUA's database and the volume serial.
+' The mail class the receipts are sent with, and the stand-ins for SUA's database and the volume serial.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartSTests
+Public Class CorreoYSustitutosTests
     ' Where the SMTP stand-in (stubs/smtp_prueba.py, started by .ci/run) saves what it receives.
     Const Buzon As String = "/tmp/correo-prueba"
 

@@ -1,6 +1,6 @@
-' Part J: the jobs whose code lives in duro05's own handler files, run from the main screen.
+' The jobs whose code lives in duro05's own handler files, run from the main screen.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartJTests
+Public Class PantallaPrincipalTests
 
     ' Closes the first form of type T that shows (the program opens it with ShowDialog), after handing it to the action.
     Friend Shared Function AlMostrarse(Of T As Form)(accion As Action(Of T)) As Timer

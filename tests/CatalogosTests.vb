@@ -1,6 +1,6 @@
-' Part C: departments and pay periods, employees, attendance, keys, consolidation, ISR tariffs, net salary.
+' Departments and pay periods, employees, attendance, keys, consolidation, ISR tariffs, net salary.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartCTests
+Public Class CatalogosTests
     ' A company "1" in a fresh program folder, with the settings files duro01/duro02 write before a form opens.
     Private Function Empresa(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)

@@ -1,6 +1,6 @@
-' Part G: reports and utilities (jobs M40-M55), on a year of payrolls written by NominaPrueba.
+' Reports and utilities (jobs M40-M55), on a year of payrolls written by NominaPrueba.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartGTests
+Public Class ReportesTests
     Private WithEvents reloj As Timer
     Private abierto As DateTime
     Private dibujado As Boolean

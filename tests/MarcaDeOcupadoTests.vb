@@ -1,8 +1,8 @@
-' Part R: a refused date leaves no busy marker behind (issue 23), on NominaPrueba's year.
+' A refused date leaves no busy marker behind, on NominaPrueba's year.
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartRTests
+Public Class MarcaDeOcupadoTests
 
     <TearDown>
     Public Sub Cerrar()
@@ -18,7 +18,7 @@ Public Class PartRTests
     Private Sub Pantalla(Of T As Form)(menu As Func(Of duro05, ToolStripItem), marca As String, desde As String, hasta As String,
                                        boton As String, salida As Func(Of T, String), patron As String)
         Dim dejada = True, texto = ""
-        PartKTests.DesdeElMenu(Of T)(menu, Sub(f)
+        BotonesYTeclasTests.DesdeElMenu(Of T)(menu, Sub(f)
                                                Dim c = Function(n As String) f.Controls.Find(n, True)(0)
                                                c(desde).Text = "320125" : c(hasta).Text = "311225"
                                                CType(c(boton), Button).PerformClick()
@@ -40,7 +40,7 @@ Public Class PartRTests
     ' Each screen's run after a refused date works as a first run does.
     <Test>
     Public Sub FechaRechazadaNoDejaLaMarca()
-        prog = PartITests.Principal("R23")
+        prog = UtileriasTests.Principal("R23")
         Pantalla(Of duro64)(Function(m) m.rep9, "duro641", "Combo1", "Combo2", "Button1", AddressOf Lista, "TOTALES +0\.00 +435000\.00 ")
         Pantalla(Of duro29)(Function(m) m.rep2, "duro291", "Combo1", "Combo2", "Button2", AddressOf Lista, "TOT= +435000\.00 ")
         Pantalla(Of duro34)(Function(m) m.rep8, "duro341", "Combo1", "Combo2", "Command6", Function(f) File.ReadAllText(prog & "idse1.TXT"), "12345678903SOTO +DIAZ +EVA +052055 ")
@@ -48,7 +48,7 @@ Public Class PartRTests
         Pantalla(Of duro30)(Function(m) m.rep3, "duro301", "Combo1", "Combo2", "Button1", AddressOf Lista, "PERIODO +: 01/01/25 AL 31/12/25")
         ' Catalogo a Archivo shows the file it wrote in duro63.
         Dim visto = ""
-        Dim visor = PartJTests.AlMostrarse(Of duro63)(Sub(d) visto = d.RichTextBox1.Text)
+        Dim visor = PantallaPrincipalTests.AlMostrarse(Of duro63)(Sub(d) visto = d.RichTextBox1.Text)
         Pantalla(Of duro32)(Function(m) m.rep5, "duro325", "Combo1", "Combo2", "Command4", Function(f) visto, "02 +PRODUCCION +15000\.00 ")
         visor.Stop()
         Pantalla(Of duro32)(Function(m) m.rep5, "duro323", "Combo1", "Combo2", "Button1", AddressOf Lista, "0101 PEREZ LOPEZ ANA")
@@ -57,11 +57,11 @@ Public Class PartRTests
         Assert.AreEqual(9, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
     End Sub
 
-    ' A refused date on Imprimir shows its message from inside the print preview (issue 27): under Mono the preview
+    ' A refused date on Imprimir shows its message from inside the print preview: under Mono the preview
     ' started the same Print again there, which waited for ever on duro642. Then the year prints the breakdown.
     <Test, Timeout(120000)>
     Public Sub ImprimirConFechaRechazadaVuelve()
-        prog = PartITests.Principal("R27")
+        prog = UtileriasTests.Principal("R27")
         Dim desde = DateTime.Now
         Pantalla(Of duro64)(Function(m) m.rep9, "duro642", "Combo1", "Combo2", "Command2", Function(f) NominaPrueba.Impreso(desde, "DESGLOCE", 120), "TOTALES +0\.00 +435000\.00 ")
         Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))

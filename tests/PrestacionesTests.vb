@@ -1,6 +1,6 @@
-' Part F: vacations, Christmas bonus, PTU, severance and annual calculation (jobs M29-M33), on NominaPrueba's company and year.
+' Vacations, Christmas bonus, PTU, severance and annual calculation (jobs M29-M33), on NominaPrueba's company and year.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartFTests
+Public Class PrestacionesTests
     Private WithEvents reloj As Timer
     ' What went wrong inside a form opened modally (Cuando), for the test to report.
     Private fallas As New List(Of String)

@@ -1,6 +1,6 @@
-' Part H: CFDI receipts (stamp, cancel, e-mail, reprint and monthly stamping, printed representation).
+' CFDI receipts (stamp, cancel, e-mail, reprint and monthly stamping, printed representation).
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartHTests
+Public Class CfdiTests
     Private Shared ReadOnly Datos As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "DatosH")
 
     ' Screen settings every form reads on load: SIZE (factors), COLOR (8 OLE colours), MCIA (company).
@@ -389,8 +389,8 @@ Public Class PartHTests
         File.WriteAllText(prog & "ISS26.TXT", "1.8 35" & vbCrLf)
         File.Copy(prog & "TAR125.TXT", prog & "TAR126.TXT")
         File.WriteAllText(prog & "LINEAS.TXT", "55 44 50 80 55 13 16 0 13 0 0 9.9" & vbCrLf)
-        PartJTests.AlMostrarse(Of PrintPreviewDialog)(Sub(p) Exit Sub)
-        PartJTests.AlMostrarse(Of Mironix.duro63)(Sub(v) Exit Sub)
+        PantallaPrincipalTests.AlMostrarse(Of PrintPreviewDialog)(Sub(p) Exit Sub)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(v) Exit Sub)
         Dialogos.Responder("Cancel")
         Dim f = Mironix.My.MyProject.Forms.duro71
         f.Show()

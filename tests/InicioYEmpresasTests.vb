@@ -1,9 +1,9 @@
-' Part B: the start (duro01), companies (duro02, duro04), the main screen's load (duro05) and the manual (duro03).
+' The start (duro01), companies (duro02, duro04), the main screen's load (duro05) and the manual (duro03).
 Imports System.Reflection
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartBTests
+Public Class InicioYEmpresasTests
     Private WithEvents reloj As Timer
     Private pendientes As New List(Of KeyValuePair(Of Type, Action(Of Form)))
 

@@ -1,6 +1,6 @@
-' Part P: reports reached from duro05's menus (issue 19: M49, M47, M40, M41, M53), on NominaPrueba's year.
+' Reports reached from duro05's menus (M49, M47, M40, M41, M53), on NominaPrueba's year.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartPTests
+Public Class ReportesDelMenuTests
 
     <TearDown>
     Public Sub Cerrar()
@@ -13,9 +13,9 @@ Public Class PartPTests
     ' Imprimir of the breakdown of remunerations previews and prints it.
     <Test>
     Public Sub M49_DesgloceImpreso()
-        PartITests.Principal("P49")
+        UtileriasTests.Principal("P49")
         Dim desde = Now
-        PartKTests.DesdeElMenu(Of Mironix.duro64)(Function(m) m.rep9, Sub(f)
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro64)(Function(m) m.rep9, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "311225"
                                                         f.Command2.PerformClick()
@@ -30,12 +30,12 @@ Public Class PartPTests
     ' Actualizar Salarios writes each changed integrated salary into the IMSS files idse and movt.
     <Test>
     Public Sub M47_ActualizarSalariosEscribeIdseYMovt()
-        Dim prog = PartITests.Principal("P47")
+        Dim prog = UtileriasTests.Principal("P47")
         ' 0102's integrated salary is already the one its year gives (400.00 + 15 days of aguinaldo over 365 = 416.44).
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
         File.WriteAllText(prog & "MSTNOM1.TXT", mst.Substring(0, 600) & NominaPrueba.Empleado("0102", "GARCIA$RUIZ$LUIS", "GARL810202",
                           "12345678902", 400, 416.44, "150320", "01") & mst.Substring(1200), Text.Encoding.GetEncoding(1252))
-        PartKTests.DesdeElMenu(Of Mironix.duro34)(Function(m) m.rep8, Sub(f)
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro34)(Function(m) m.rep8, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "311225"
                                                         f.Command6.PerformClick()
@@ -54,8 +54,8 @@ Public Class PartPTests
     ' Archivo DBF writes a dBase file: the shipped header, one row per payroll record, dates as yyyymmdd.
     <Test>
     Public Sub M40_ArchivoDbf()
-        Dim prog = PartITests.Principal("P40")
-        PartKTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
+        Dim prog = UtileriasTests.Principal("P40")
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "311225"
                                                         f.Combo3.Text = "A"
@@ -87,10 +87,10 @@ Public Class PartPTests
     <TestCase(20)>
     <TestCase(12)>
     Public Sub M40_ImpresosCuentanLosEmpleados(lineas As Integer)
-        Dim prog = PartITests.Principal("P40-" & lineas)
+        Dim prog = UtileriasTests.Principal("P40-" & lineas)
         File.WriteAllText(prog & "LINEAS.TXT", "55,44,50," & lineas & ",55,13,16,0,13,9.9,0,9.9" & vbCrLf)
         Dim desde = Now
-        PartKTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
                                                         f.Combo1.Text = "010125"
                                                         f.Combo2.Text = "310325"
                                                         f.Combo3.Text = "A"
@@ -112,9 +112,9 @@ Public Class PartPTests
     ' The printed accumulated of a concept is headed with the exercise's dates.
     <Test>
     Public Sub M41_EncabezadoConElAnio()
-        PartITests.Principal("P41")
+        UtileriasTests.Principal("P41")
         Dim desde = Now
-        PartKTests.DesdeElMenu(Of Mironix.duro54)(Function(m) m.rep6, Sub(f)
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro54)(Function(m) m.rep6, Sub(f)
                                                         f.Combo1.SelectedIndex = 15   ' 16 Sueldo
                                                         f.Combo2.Text = "010125"
                                                         f.Combo3.Text = "311225"
@@ -127,9 +127,9 @@ Public Class PartPTests
     ' The average salaries list six-figure perceptions whole.
     <Test>
     Public Sub M53_PercepcionesDeSeisCifras()
-        PartITests.Principal("P53")
+        UtileriasTests.Principal("P53")
         Dim lista As String = Nothing
-        PartKTests.DesdeElMenu(Of Mironix.duro07)(Function(m) m.uti15, Sub(f)
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro07)(Function(m) m.uti15, Sub(f)
                                                          f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
                                                          f.Command10.PerformClick()
                                                          lista = String.Join(vbLf, f.List1.Items.Cast(Of Object))

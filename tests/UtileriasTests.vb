@@ -1,10 +1,10 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartITests
+Public Class UtileriasTests
 
-    ' A program folder with the settings duro01 makes (PartBTests.Programa) and a company with a year of payrolls
+    ' A program folder with the settings duro01 makes (InicioYEmpresasTests.Programa) and a company with a year of payrolls
     ' (NominaPrueba), its SUA folder set: what the main screen (duro05) needs to load.
     Friend Shared Function Principal(nombre As String) As String
-        Dim prog = PartBTests.Programa(nombre)
+        Dim prog = InicioYEmpresasTests.Programa(nombre)
         NominaPrueba.AnioDePrueba(prog)
         File.WriteAllText(prog & "SUADOS1.TXT", "C:" & vbCrLf)
         Return prog

@@ -1,8 +1,8 @@
-' Part M: the annual ISR calculation for the returns (job M33: duro29's Calculo Anual, Imprimir 2 and Archivo).
+' The annual ISR calculation for the returns (job M33: duro29's Calculo Anual, Imprimir 2 and Archivo).
 Imports System.Text.RegularExpressions
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartMTests
+Public Class CalculoAnualTests
     ' duro05's "Calculo Anual para Informativas" (duro29) on NominaPrueba's year, after the perceptions on screen (Pantalla).
     ' Calculo Anual lists each employee's taxable income of the year, its annual ISR by the shipped TAR325.TXT, the ISR
     ' withheld and the difference: 0101 108,000.00 -> 7,945.22 against 10,800.00, 2,854.78 in favour; 0102 147,000.00 ->
@@ -10,7 +10,7 @@ Public Class PartMTests
     ' Imprimir 2 prints the same, Archivo writes it to datosdim1.TXT.
     <Test>
     Public Sub M33_CalculoAnualEnPantallaImpresoYEnArchivo()
-        Dim prog = PartBTests.Programa("M33m")
+        Dim prog = InicioYEmpresasTests.Programa("M33m")
         NominaPrueba.AnioDePrueba(prog)
         File.WriteAllText(prog & "SUADOS1.TXT", "C:" & vbCrLf)
         Dim pantalla As New List(Of String)
@@ -25,7 +25,7 @@ Public Class PartMTests
                                     Next
                                 End Sub
         previo.Start()
-        PartJTests.AlMostrarse(Of Mironix.duro29)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro29)(Sub(d)
                                                       d.Button2.PerformClick()
                                                       d.Command10.PerformClick()
                                                       titulo = d.label7.Text & "|" & d.Label9.Text

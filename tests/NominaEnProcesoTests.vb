@@ -1,6 +1,6 @@
-' Part E: the payroll in process (duro14, duro16, duro17, duro20, duro21 ...), jobs M22-M28, M34.
+' The payroll in process (duro14, duro16, duro17, duro20, duro21 ...), jobs M22-M28, M34.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartETests
+Public Class NominaEnProcesoTests
     Private prog As String
     ' An error in a form's Load reaches Application.ThreadException (Mono would then end the
     ' application, and every later form with it): each test fails on one.

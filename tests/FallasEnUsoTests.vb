@@ -1,10 +1,10 @@
-' Part Q: slips seen in use (issue 20), each run from duro05 as a user reaches it, on PartJTests' company and year.
+' Slips seen in use, each run from duro05 as a user reaches it, on PantallaPrincipalTests' company and year.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartQTests
+Public Class FallasEnUsoTests
 
     <TearDown>
     Public Sub Cerrar()
-        PartJTests.Cerrar()
+        PantallaPrincipalTests.Cerrar()
     End Sub
 
     ' Opens the main screen (duro05), does there what the user does, and closes it.
@@ -25,7 +25,7 @@ Public Class PartQTests
     ' each worker and payroll once, from its own department.
     <Test>
     Public Sub M18_CadaDepartamentoSeRenumeraUnaVez()
-        Dim prog = PartJTests.Programa("M18q")
+        Dim prog = PantallaPrincipalTests.Programa("M18q")
         ' The flag the program's forms leave behind, which duro24's exit reads.
         File.WriteAllText(prog & "RECORD1.TXT", "0" & vbCrLf)
         NominaPrueba.Escribir(prog & "MSTDEP1.TXT", 150, {NominaPrueba.Departamento("01", "ADMINISTRACION"), NominaPrueba.Departamento("02", "PRODUCCION"), NominaPrueba.Departamento("03", "CALIDAD")})
@@ -33,7 +33,7 @@ Public Class PartQTests
         NominaPrueba.Escribir(prog & "MSTNOM2.TXT", 600, {NominaPrueba.Empleado("0001", "NUEVO$CANO$RAUL", "NUCR800101", "44444444444", 280, 290, "010124", "02"),
                                                          NominaPrueba.Empleado("0002", "MORA$LUNA$IVAN", "MOLI800101", "55555555555", 300, 310, "010124", "04")})
         NominaPrueba.Escribir(prog & "NOM252.TXT", 600, {NominaPrueba.Nomina("0001", "010125", "310125", "02", 30, 8400), NominaPrueba.Nomina("0002", "010125", "310125", "04", 30, 9000)})
-        PartJTests.AlMostrarse(Of Mironix.duro24)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro24)(Sub(d)
                                                       d.TextBox1.Text = "2"
                                                       d.TextBox2.Text = "25"
                                                       Dialogos.Responder("OK")
@@ -51,9 +51,9 @@ Public Class PartQTests
     ' no postal code in SUA, the second has one, the third none again. All three come in, each with its own.
     <Test>
     Public Sub M58_CadaAseguradoConSuCodigoPostal()
-        Dim prog = PartJTests.Programa("M58q")
+        Dim prog = PantallaPrincipalTests.Programa("M58q")
         File.WriteAllText(prog & "MSTNOM1.TXT", "")
-        PartITests.SuaDeLaEmpresa(prog,
+        UtileriasTests.SuaDeLaEmpresa(prog,
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678901','PELA800101XX1','1','PELA800101MNLRPN01','PEREZ LOPEZ ANA',330.25,'2020-01-01','C1')",
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678902','GARL810202XX2','1','GARL810202HNLRZS02','GARCIA RUIZ LUIS',420.25,'2020-03-15','C1')",
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678903','SODE820303XX3','1','SODE820303MNLTZV03','SOTO DIAZ EVA',525,'2021-06-01','C1')",
@@ -70,9 +70,9 @@ Public Class PartQTests
     ' left (02, no 08), so he is not imported; the second, with no movement, gets the base of his own salary.
     <Test>
     Public Sub M58_CadaAltaConLaBaseDeSuSalario()
-        Dim prog = PartJTests.Programa("M58b")
+        Dim prog = PantallaPrincipalTests.Programa("M58b")
         File.WriteAllText(prog & "MSTNOM1.TXT", "")
-        PartITests.SuaDeLaEmpresa(prog,
+        UtileriasTests.SuaDeLaEmpresa(prog,
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678901','PELA800101XX1','1','PELA800101MNLRPN01','PEREZ LOPEZ ANA',330.25,'2020-01-01','C1')",
             "INSERT INTO Asegura VALUES ('Y5410001101','12345678902','GARL810202XX2','1','GARL810202HNLRZS02','GARCIA RUIZ LUIS',300,'2020-03-15','C1')",
             "INSERT INTO MOVTOS VALUES ('Y5410001101','12345678901','07','2025-03-01',0,500,'',0,'')",
@@ -87,8 +87,8 @@ Public Class PartQTests
     ' The company's CFDI data saved in duro77 (Datos para CFDI): the exit mail names the company, not its tax regime.
     <Test>
     Public Sub M61_ElCorreoDeSalidaNombraLaEmpresa()
-        PartJTests.Programa("M61q")
-        PartJTests.AlMostrarse(Of Mironix.duro77)(Sub(d)
+        PantallaPrincipalTests.Programa("M61q")
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro77)(Sub(d)
                                                       d.Text2.Text = "601"
                                                       d.Text3.Text = "EMPRESA DE PRUEBA SA DE CV"
                                                       d.Text12.Text = "secreto"
@@ -108,13 +108,13 @@ Public Class PartQTests
     ' Aguinaldo por fecha de ingreso (duro22) for department 00: every department's workers get their bonus.
     <Test>
     Public Sub M30_Departamento00SonTodos()
-        Dim prog = PartJTests.Programa("M30q")
+        Dim prog = PantallaPrincipalTests.Programa("M30q")
         File.WriteAllText(prog & "RECORD6.TXT", "0" & vbCrLf)
         Dim claves As String() = Nothing
         ' After the bonus, duro05 goes on to the payroll (duro15) and its print (duro17): closed as they show.
-        PartJTests.AlMostrarse(Of Mironix.duro15)(Sub(d) claves = Leer(prog & "MOVNOM1.TXT").Select(Function(r) r.Substring(0, 4)).ToArray())
-        PartJTests.AlMostrarse(Of Mironix.duro17)(Sub(d) Exit Sub)
-        PartJTests.AlMostrarse(Of Mironix.duro22)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro15)(Sub(d) claves = Leer(prog & "MOVNOM1.TXT").Select(Function(r) r.Substring(0, 4)).ToArray())
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro17)(Sub(d) Exit Sub)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro22)(Sub(d)
                                                       d.Text1.Text = "151225"
                                                       d.Text2.Text = "00"
                                                       d.Text3.Text = "15"
@@ -129,9 +129,9 @@ Public Class PartQTests
     ' duro33 stays open for the date to be mended.
     <Test>
     Public Sub M31_FechaIncorrectaDetieneElPtu()
-        Dim prog = PartJTests.Programa("M31q")
+        Dim prog = PantallaPrincipalTests.Programa("M31q")
         Dim abierto = False
-        PartJTests.AlMostrarse(Of Mironix.duro33)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro33)(Sub(d)
                                                       d.Text1.Text = "43200"
                                                       d.Text2.Text = "310925"
                                                       d.Command2.PerformClick()
@@ -148,10 +148,10 @@ Public Class PartQTests
     ' two months cancelled. Neither leaves its busy marker.
     <Test>
     Public Sub M38_FechaIncorrectaNoAbreElTimbrado()
-        Dim prog = PartJTests.Programa("M38q")
+        Dim prog = PantallaPrincipalTests.Programa("M38q")
         Dim timbrado = False
-        Dim d51 = PartJTests.AlMostrarse(Of Mironix.duro51)(Sub(d) timbrado = True)
-        PartJTests.AlMostrarse(Of Mironix.duro71)(Sub(d)
+        Dim d51 = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro51)(Sub(d) timbrado = True)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro71)(Sub(d)
                                                       d.Combo1.Text = "010925"
                                                       d.Combo2.Text = "310925"
                                                       d.Command8.PerformClick()
@@ -173,10 +173,10 @@ Public Class PartQTests
     ' Generar PDF, on a stamped receipt, makes its PDF.
     <Test>
     Public Sub M39_XmlQueNoExisteSeAvisaYElSiguientePdfSale()
-        Dim prog = PartJTests.Programa("M39q")
+        Dim prog = PantallaPrincipalTests.Programa("M39q")
         File.Copy(Path.Combine(Carpetas.Binarios, "..", "tests", "DatosH", "recibo-timbrado.xml"), prog & "0001_recibo.xml")
         Dim marcador = ""
-        PartJTests.AlMostrarse(Of Mironix.duro76)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of Mironix.duro76)(Sub(d)
                                                       d.Text1.Text = prog & "no_existe.xml"
                                                       d.Command5.PerformClick()
                                                       d.Command1.PerformClick()

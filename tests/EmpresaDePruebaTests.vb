@@ -1,6 +1,6 @@
-' Issue 17: the demo company's data (duro04's templates), the monthly ISR print (duro62) and duro15's captions.
+' The demo company's data (duro04's templates), the monthly ISR print (duro62) and duro15's captions.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartNDatosTests
+Public Class EmpresaDePruebaTests
     ' Does something with the program's form of type T once it shows (forms the program opens with ShowDialog), on a
     ' timer of its own: a timer does not tick again while its own tick waits on a dialog.
     Private Sub Al(Of T As Form)(accion As Action(Of T))
@@ -27,7 +27,7 @@ Public Class PartNDatosTests
     ' opened in the main screen (duro05), with a payroll in process of the week 08-14/09/25: each employee's
     ' department's 6 days at the daily salary (0001 300.00, 0002 350.00, 0003 278.80).
     Private Function Demo(nombre As String) As Mironix.duro05
-        Dim prog = PartBTests.Programa(nombre)
+        Dim prog = InicioYEmpresasTests.Programa(nombre)
         Al(Of Mironix.duro04)(Sub(a)
                                   a.Button4.PerformClick()
                                   a.Command3.PerformClick()
@@ -64,7 +64,7 @@ Public Class PartNDatosTests
     ' payroll in process (duro15) gives ISR (300.00 and 350.00 a day; 278.80, the minimum wage, pays none), and the
     ' monthly ISR worksheet has numbers.
     <Test>
-    Public Sub N5_EmpresaDePruebaCalculaIsr()
+    Public Sub M6_EmpresaDePruebaCalculaIsr()
         Dim m = Demo("N5")
         Al(Of Mironix.duro15)(Sub(f)
                                   For i = 1 To 3
@@ -83,7 +83,7 @@ Public Class PartNDatosTests
 
     ' duro62 prints each employee's worksheet, one a page.
     <Test>
-    Public Sub N6_IsrMensualImprimeCadaEmpleado()
+    Public Sub M34_IsrMensualImprimeCadaEmpleado()
         Dim texto = IsrMensual(Demo("N6").Command27)
         Dim hojas = texto.Split(ChrW(12))
         For Each nombre In {"GARCIA LOPEZ MARIA", "HERNANDEZ RUIZ JOSE", "MARTINEZ SOTO ANA"}
@@ -94,7 +94,7 @@ Public Class PartNDatosTests
     ' duro15 as the changes to the payroll in process show it: every label it declares is on it, and every box and
     ' list has a caption on its left.
     <Test>
-    Public Sub N9_CamposDeDuro15ConSuNombre()
+    Public Sub M23_CamposDeDuro15ConSuNombre()
         Dim m = Demo("N9")
         Dim sinNombre As New List(Of String)
         Al(Of Mironix.duro15)(Sub(f)

@@ -1,6 +1,6 @@
-' Part D: the settings screens (M20), the CFDI data of the company (M21) and this computer (M56).
+' The settings screens (M20), the CFDI data of the company (M21) and this computer (M56).
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartDTests
+Public Class ConfiguracionTests
     ' A program folder with the settings files duro01 writes on its first start (window size and colours).
     Private Function Preparar(nombre As String) As String
         Dim prog = Carpetas.Preparar(nombre)

@@ -1,13 +1,13 @@
-' Part K: faults met on the jobs (M9's sibling folder list in duro02; the buttons and keys the first commit's forms
+' Faults met on the jobs (M9's sibling folder list in duro02; the buttons and keys the first commit's forms
 ' declared and their Designer files left out: duro18, duro19, duro22, duro28, duro33).
 Imports System.Reflection
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartKTests
+Public Class BotonesYTeclasTests
     ' From the main screen (duro05), the menu item that opens a form of type T, acted on once it shows (then both closed).
     Friend Shared Sub DesdeElMenu(Of T As Form)(menu As Func(Of duro05, ToolStripItem), accion As Action(Of T))
-        Dim reloj = PartJTests.AlMostrarse(accion)
+        Dim reloj = PantallaPrincipalTests.AlMostrarse(accion)
         Dim m = Mironix.My.MyProject.Forms.duro05
         m.Show()
         menu(m).PerformClick()
@@ -28,7 +28,7 @@ Public Class PartKTests
     ' duro02's list holds the folders beside the data folder; a double click on one makes it the data folder.
     <Test>
     Public Sub M9_CarpetaHermanaDesdeLaListaDeDuro02()
-        Dim prog = PartBTests.Programa("M9k")
+        Dim prog = InicioYEmpresasTests.Programa("M9k")
         Dim datos = prog & "datos/"
         Dim otra = prog & "otra/"
         For Each c In {datos, otra}
@@ -54,7 +54,7 @@ Public Class PartKTests
     ' duro05's "Nomina de Vacaciones global" -> duro19: Salir closes it, and duro05 goes on with no payroll in process.
     <Test>
     Public Sub M29_SalirDeVacacionesGlobal()
-        Dim prog = PartITests.Principal("M29k")
+        Dim prog = UtileriasTests.Principal("M29k")
         Dim cerrado = False
         DesdeElMenu(Of duro19)(Function(m) m.nom3,
                                Sub(f)
@@ -69,7 +69,7 @@ Public Class PartKTests
     ' to the department.
     <Test>
     Public Sub M30_FlechasEnLaFechaDeAguinaldos()
-        PartITests.Principal("M30k")
+        UtileriasTests.Principal("M30k")
         Dim foco As New List(Of String)
         DesdeElMenu(Of duro22)(Function(m) m.nom9,
                                Sub(f)
@@ -87,7 +87,7 @@ Public Class PartKTests
     ' salary the payroll forms take with "Salario Promedio" S, and is listed.
     <Test>
     Public Sub M40_SalarioDiarioPromedioAlMaestro()
-        Dim prog = PartITests.Principal("M40k")
+        Dim prog = UtileriasTests.Principal("M40k")
         Dim lista = ""
         DesdeElMenu(Of duro28)(Function(m) m.rep1,
                                Sub(f)
@@ -107,7 +107,7 @@ Public Class PartKTests
     ' at 150,000, the leftover cents shared out) in the list, and no payroll in process written.
     <Test>
     Public Sub M31_PantallaDePtuConLoQueImprime()
-        Dim prog = PartITests.Principal("M31k")
+        Dim prog = UtileriasTests.Principal("M31k")
         Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17))
         NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
         Dim lista = ""
@@ -129,7 +129,7 @@ Public Class PartKTests
     ' stamps it for good: XML and PDF kept, the next folio in NUCFD, the records marked.
     <Test>
     Public Sub M35_Duro18PruebaTimbradoYTimbrarCfdi()
-        Dim prog = PartHTests.Empresa("M35k", PartHTests.Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), PartHTests.Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        Dim prog = CfdiTests.Empresa("M35k", CfdiTests.Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), CfdiTests.Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
         File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
         Dim f = Mironix.My.MyProject.Forms.duro18
         f.Show()

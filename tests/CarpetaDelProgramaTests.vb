@@ -1,9 +1,9 @@
-' Part O: the data folder left where the program puts it (the program folder), names that differ only in case.
+' The data folder left where the program puts it (the program folder), names that differ only in case.
 Imports System.Reflection
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartOTests
+Public Class CarpetaDelProgramaTests
     <TearDown>
     Public Sub Cerrar()
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
@@ -16,9 +16,9 @@ Public Class PartOTests
 
     ' Periodo and Carpeta de Datos Local copy the tables and images onto themselves: they come out as shipped.
     <Test>
-    Public Sub O1_PeriodoYCarpetaLocalConLosDatosEnLaCarpetaDelPrograma()
-        Dim prog = PartBTests.Programa("O1")
-        PartBTests.Empresa(prog, 1, "EMPRESA UNO")
+    Public Sub M9_PeriodoYCarpetaLocalConLosDatosEnLaCarpetaDelPrograma()
+        Dim prog = InicioYEmpresasTests.Programa("O1")
+        InicioYEmpresasTests.Empresa(prog, 1, "EMPRESA UNO")
         Dim d = Mironix.My.MyProject.Forms.duro02
         d.Show()
         Dialogos.Responder("=2025")
@@ -32,9 +32,9 @@ Public Class PartOTests
 
     ' The year picked in duro05's EJERCICIO list, then another in duro02's Periodo: the last one stays.
     <Test>
-    Public Sub O2_EjercicioYLuegoPeriodo()
-        Dim prog = PartBTests.Programa("O2")
-        PartBTests.Empresa(prog, 1, "EMPRESA UNO")
+    Public Sub M8_EjercicioYLuegoPeriodo()
+        Dim prog = InicioYEmpresasTests.Programa("O2")
+        InicioYEmpresasTests.Empresa(prog, 1, "EMPRESA UNO")
         File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
         File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
         Dim m = Mironix.My.MyProject.Forms.duro05
@@ -51,16 +51,16 @@ Public Class PartOTests
 
     ' The main screen's Empresas menu: a company number and Enter switch to that company.
     <Test>
-    Public Sub O3_NumeroYEnterDesdeElMenuDeEmpresas()
-        Dim prog = PartBTests.Programa("O3")
-        PartBTests.Empresa(prog, 1, "EMPRESA UNO")
-        PartBTests.Empresa(prog, 2, "EMPRESA DOS")
+    Public Sub M4_NumeroYEnterDesdeElMenuDeEmpresas()
+        Dim prog = InicioYEmpresasTests.Programa("O3")
+        InicioYEmpresasTests.Empresa(prog, 1, "EMPRESA UNO")
+        InicioYEmpresasTests.Empresa(prog, 2, "EMPRESA DOS")
         File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
         File.WriteAllText(prog & "FEDIA2.TXT", "01012025" & vbCrLf)
         File.WriteAllText(prog & "MCIA.TXT", "1" & vbCrLf)
         Dim m = Mironix.My.MyProject.Forms.duro05
         m.Show()
-        Dim reloj = PartJTests.AlMostrarse(Of duro02)(Sub(d)
+        Dim reloj = PantallaPrincipalTests.AlMostrarse(Of duro02)(Sub(d)
                                                          d.Text1.Text = "2"
                                                          GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(d.Text1, {New KeyPressEventArgs(ChrW(13))})
                                                      End Sub)
@@ -72,8 +72,8 @@ Public Class PartOTests
 
     ' The employee screen's busy marker is found and removed when Altas ends.
     <Test>
-    Public Sub O4_MarcadorDeOcupadoSeBorraAlTerminar()
-        Dim prog = PartBTests.Programa("O4m")
+    Public Sub M14_MarcadorDeOcupadoSeBorraAlTerminar()
+        Dim prog = InicioYEmpresasTests.Programa("O4m")
         NominaPrueba.AnioDePrueba(prog)
         File.WriteAllText(prog & "SUADOS1.TXT", "C:" & vbCrLf)
         Directory.CreateDirectory(prog & "RESPALDO")

@@ -1,14 +1,14 @@
-' Part N: the payroll in process made automatically (duro16 with duro15's calculation, the import of duro52), the 2025
-' subsidy table, duro17 opened from the vacation payroll and its settlement letter (issue 17).
+' The payroll in process made automatically (duro16 with duro15's calculation, the import of duro52), the 2025
+' subsidy table, duro17 opened from the vacation payroll and its settlement letter.
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class PartNTests
+Public Class NominaAutomaticaTests
     ' NominaPrueba's company 1 (weekly from Monday, the shipped 2025 tariffs and IMSS rates), departments 01 (a week of 6
     ' days) and 02 (of 5 days, duro09's "Semana de 5 Dias"), employees 0101 (450.00 a day), 0102 (820.50) in 01 and 0103
     ' (285.00) in 02, working 8 hours a day (MSTNOM 157-160).
     Private Function Compania(nombre As String) As String
-        Dim prog = PartBTests.Programa(nombre)
+        Dim prog = InicioYEmpresasTests.Programa(nombre)
         NominaPrueba.Empresa(prog)
         For i = 1 To 4
             File.Copy(Carpetas.Binarios & "/SEG" & i & "25.TXT", prog & "SEG" & i & "25.TXT", True)
@@ -34,11 +34,11 @@ Public Class PartNTests
     ' duro05's Hacer Nominas Automaticas for the week 08-14/09/25 (duro16's Hacer Nomina or Importar), leaving duro15's
     ' changes and duro17 as they open.
     Private Sub NominaAutomatica(boton As String)
-        Dim relojes = {PartJTests.AlMostrarse(Of duro16)(Sub(d)
+        Dim relojes = {PantallaPrincipalTests.AlMostrarse(Of duro16)(Sub(d)
                                                               d.Text1.Text = "080925" : d.Text2.Text = "140925"
                                                               CType(d.Controls(boton), Button).PerformClick()
                                                           End Sub),
-                       PartJTests.AlMostrarse(Of duro15)(Sub(d) Return), PartJTests.AlMostrarse(Of duro17)(Sub(d) Return)}
+                       PantallaPrincipalTests.AlMostrarse(Of duro15)(Sub(d) Return), PantallaPrincipalTests.AlMostrarse(Of duro17)(Sub(d) Return)}
         Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()
         f.Command32.PerformClick()
@@ -53,7 +53,7 @@ Public Class PartNTests
     ' seventh day, 3,150.00; ISR with the 2025 tables 303.22 (13,687.50 a month: 1,182.88 + 17.92% of 751.67 = 1,317.58,
     ' x 12 / 365 x 7), no subsidy above 10,171.00.
     <Test>
-    Public Sub N1_NominaAutomaticaConDiasDelDepartamentoYCalculada()
+    Public Sub M22_NominaAutomaticaConDiasDelDepartamentoYCalculada()
         Dim prog = Compania("N1")
         NominaAutomatica("Command1")
         Dim movs = Movimientos(prog)
@@ -77,10 +77,10 @@ Public Class PartNTests
     ' Importar (duro52) from Hacer Nominas Automaticas: the employees of the imported file (keys at 37-40) get their
     ' movements in the payroll in process, computed as the others.
     <Test>
-    Public Sub N2_ImportarAgregaSusMovimientos()
+    Public Sub M34_ImportarAgregaSusMovimientos()
         Dim prog = Compania("N2")
         File.WriteAllText(prog & "reloj.txt", "X" & Space(36) & "0101" & vbCrLf & Space(36) & "0103" & vbCrLf)
-        Dim reloj = PartJTests.AlMostrarse(Of duro52)(Sub(d)
+        Dim reloj = PantallaPrincipalTests.AlMostrarse(Of duro52)(Sub(d)
                                                           d.Text1.Text = prog & "reloj.txt"
                                                           d.Command1.PerformClick()
                                                       End Sub)
@@ -93,19 +93,19 @@ Public Class PartNTests
 
     ' Nomina de Vacaciones global (duro05 -> duro19 -> duro15 -> duro17) writes no RECORD6: duro17 opens to print.
     <Test>
-    Public Sub N3_NominaDeVacacionesLlegaADuro17()
+    Public Sub M29_NominaDeVacacionesLlegaADuro17()
         Dim prog = Compania("N3")
         File.Delete(prog & "RECORD6.TXT")
         Dim fallas As New List(Of String)
         Dim manejador As Threading.ThreadExceptionEventHandler = Sub(s, e) fallas.Add(e.Exception.ToString())
         AddHandler Application.ThreadException, manejador
         Dim visto = False
-        PartJTests.AlMostrarse(Of duro19)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of duro19)(Sub(d)
                                               d.Text1.Text = "151225" : d.Text2.Text = "" : d.Text3.Text = "15" : d.Text4.Text = ""
                                               d.Command1.PerformClick()
                                           End Sub)
-        PartJTests.AlMostrarse(Of duro15)(Sub(d) Return)
-        PartJTests.AlMostrarse(Of duro17)(Sub(d) visto = d.Command1.Visible)
+        PantallaPrincipalTests.AlMostrarse(Of duro15)(Sub(d) Return)
+        PantallaPrincipalTests.AlMostrarse(Of duro17)(Sub(d) visto = d.Command1.Visible)
         Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()
         f.nom3.PerformClick()
@@ -120,7 +120,7 @@ Public Class PartNTests
     ' movement (type 6) while the payroll in process holds it (its exempt total in duro42's TextBox1), and the payroll in
     ' process stays as it was.
     <Test>
-    Public Sub N4_CartaDeFiniquitoImprimeElMovimiento()
+    Public Sub M32_CartaDeFiniquitoImprimeElMovimiento()
         Dim prog = Compania("N4")
         Dim fin = NominaPrueba.Nomina("0102", "151225", "151225", "01", 0, 0, 59, 12, 5736.99, 47, 12, 7763.29, 95, 12, 1663.56)
         Dim movs = {NominaPrueba.Nomina("0101", "080925", "140925", "01", 6, 3150), fin.Substring(0, 499) & "6" & fin.Substring(500)}
@@ -128,11 +128,11 @@ Public Class PartNTests
         ' RECORD7 as Finiquitos e Indemnizaciones leaves it (duro42 reads it on load).
         File.WriteAllText(prog & "RECORD7.TXT", "0" & vbCrLf)
         Dim desde = Now
-        PartJTests.AlMostrarse(Of duro17)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of duro17)(Sub(d)
                                               Dialogos.Responder("=0102")
                                               d.Command8.PerformClick()
                                           End Sub)
-        PartJTests.AlMostrarse(Of duro42)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of duro42)(Sub(d)
                                               d.Text1.Text = "151225"
                                               d.Command3.PerformClick()
                                           End Sub)
@@ -157,7 +157,7 @@ Public Class PartNTests
     ' a monthly base up to the minimum's month (113.14 x 365 / 12 = 3,441.35) pays no ISR; 450.00 a day (13,687.50 a
     ' month) still pays its 303.22, and 820.50 a day its ISR too.
     <Test>
-    Public Sub N7_IsrASalarioMinimoSoloHastaElMinimo()
+    Public Sub M23_IsrASalarioMinimoSoloHastaElMinimo()
         Dim prog = Compania("N7")
         File.WriteAllText(prog & "MON.TXT", "1" & vbCrLf)
         Maestro(prog, Function(r) r.Substring(0, 78) & "G" & r.Substring(79))
@@ -171,7 +171,7 @@ Public Class PartNTests
     ' FALTAS1 0 makes field 18 of the employee (MSTNOM 408-413) a second alimony percentage: Calcular takes it off the
     ' week's pay, 10% of 3,150.00 = 315.00 (movement 337-344).
     <Test>
-    Public Sub N8_SegundaPensionAlimenticiaDelPorcentaje()
+    Public Sub M23_SegundaPensionAlimenticiaDelPorcentaje()
         Dim prog = Compania("N8")
         File.WriteAllText(prog & "FALTAS1.TXT", "0" & vbCrLf)
         Maestro(prog, Function(r) If(r.StartsWith("0101"), r.Substring(0, 407) & " 10.00" & r.Substring(413), r))
@@ -185,7 +185,7 @@ Public Class PartNTests
     ' (PERCEA's first concept, PRE.ASIST; GENPRE 1) at the rate duro69 keeps in PREAS.TXT: 5% of the integrated salary
     ' (SUA.TXT 1) 472.19 for the 6 days of a 6-day week, 165.27.
     <Test>
-    Public Sub N10_PremioDeAsistenciaConLaTasaDePreas()
+    Public Sub M23_PremioDeAsistenciaConLaTasaDePreas()
         Dim prog = Compania("N10")
         File.WriteAllText(prog & "GENPRE1.TXT", "1" & vbCrLf)
         File.WriteAllText(prog & "PREAS.TXT", "5" & vbCrLf)
@@ -208,17 +208,17 @@ Public Class PartNTests
     ' Recibo de Finiquito of the same movement: the receipt spells the amount "la cantidad de", here 15,263.84, whose
     ' hundreds digit is a 2 (DOSCIENTOS).
     <Test>
-    Public Sub N5_ReciboDeFiniquitoDeletreaLosCientos()
+    Public Sub M32_ReciboDeFiniquitoDeletreaLosCientos()
         Dim prog = Compania("N5")
         Dim fin = NominaPrueba.Nomina("0101", "151225", "151225", "01", 0, 0, 59, 12, 5836.99, 47, 12, 7763.29, 95, 12, 1663.56)
         NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, {fin.Substring(0, 499) & "6" & fin.Substring(500)})
         File.WriteAllText(prog & "RECORD7.TXT", "0" & vbCrLf)
         Dim desde = Now
-        PartJTests.AlMostrarse(Of duro17)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of duro17)(Sub(d)
                                               Dialogos.Responder("=0101")
                                               d.Command8.PerformClick()
                                           End Sub)
-        PartJTests.AlMostrarse(Of duro42)(Sub(d)
+        PantallaPrincipalTests.AlMostrarse(Of duro42)(Sub(d)
                                               d.Text1.Text = "151225"
                                               d.Command4.PerformClick()
                                           End Sub)
