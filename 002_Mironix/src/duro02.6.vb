@@ -170,11 +170,11 @@ Fin:
         Dim i As Short = 1
         For Each ctlTemp As Control In Me.Controls
             With m_ControlPositions(i)
-                .Left_Renamed = CSng(ctlTemp.Left)
-                .Top_Renamed = CSng(ctlTemp.Top)
-                .Width_Renamed = CSng(ctlTemp.Width)
-                .Height_Renamed = CSng(ctlTemp.Height)
-                .FontSize = CSng(ctlTemp.Font.SizeInPoints)
+                .Left_Renamed = ctlTemp.Left
+                .Top_Renamed = ctlTemp.Top
+                .Width_Renamed = ctlTemp.Width
+                .Height_Renamed = ctlTemp.Height
+                .FontSize = ctlTemp.Font.SizeInPoints
             End With
             i = i + 1
         Next ctlTemp
