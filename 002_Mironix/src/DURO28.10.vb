@@ -30,8 +30,9 @@ Partial Public Class duro28
 
     End Sub
 
-    ' 3: each employee's daily average of the period goes into MSTNOM columns 344-351 (the salary the payroll
-    ' forms take with "Salario Promedio" S) and is listed in List1, as duro07's S.Diario Promedio does.
+    ' modo 3 in RECORD1.TXT: each employee's daily average of the period goes into MSTNOM columns 344-351
+    ' (the salary the payroll forms take with "Salario Promedio" S) and is listed in List1, as duro07's
+    ' S.Diario Promedio does.
     Private Sub Command1_Click(eventSender As Object, eventArgs As EventArgs) Handles Command1.Click
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
         PrintLine(1, 3)
