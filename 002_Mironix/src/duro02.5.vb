@@ -99,7 +99,7 @@ Partial Public Class duro02
         End If
 
         ' Strings.Right(DateString, 2) is the two-digit year, since DateString is "MM-dd-yyyy":
-        ' "03-15-2024" gives "24", so the file looked for is tar124.txt.
+        ' "03-15-2024" gives "24", so the file looked for is TAR124.TXT.
         If Dir(origen & "\TAR1" & Strings.Right(DateString, 2) & ".TXT", FileAttribute.Normal) <> "" Then
             macro2.copyfile(origen & "\TAR1" & Strings.Right(DateString, 2) & ".TXT", La400.Text & "TAR1" & Strings.Right(DateString, 2) & ".TXT")
             ProgressBar1.Value = 7

@@ -94,7 +94,7 @@ Partial Public Class duro02
                 ProgressBar1.Value = 6
             End If
             ' DateString is mm-dd-yyyy, so its last two characters are the year's last two digits.
-            ' The yearly tables are tar1 plus those two digits plus ".txt".
+            ' The yearly tables are TAR1 plus those two digits plus ".TXT".
             If Dir(La400.Text & "TAR1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT") <> "" Then
                 fso_Renamed.copyfile(h1 & "\" & "TAR1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT", La400.Text & "TAR1" & Microsoft.VisualBasic.Right(DateString, 2) & ".TXT")
                 ProgressBar1.Value = 7
