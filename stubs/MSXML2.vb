@@ -123,12 +123,12 @@ Namespace MSXML2
                 existente.Value = CStr(valor)
                 Return
             End If
-            Dim dos As Integer = nombre.IndexOf(":"c)
-            If dos > 0 AndAlso Not nombre.StartsWith("xmlns:") Then
-                Dim espacio As String = DOMDocument.EspacioDe(e, nombre.Substring(0, dos))
+            Dim dosPuntos As Integer = nombre.IndexOf(":"c)
+            If dosPuntos > 0 AndAlso Not nombre.StartsWith("xmlns:") Then
+                Dim espacio As String = DOMDocument.EspacioDe(e, nombre.Substring(0, dosPuntos))
                 If espacio <> "" Then
-                    e.SetAttribute(nombre.Substring(dos + 1), espacio, CStr(valor))
-                    e.GetAttributeNode(nombre.Substring(dos + 1), espacio).Prefix = nombre.Substring(0, dos)
+                    e.SetAttribute(nombre.Substring(dosPuntos + 1), espacio, CStr(valor))
+                    e.GetAttributeNode(nombre.Substring(dosPuntos + 1), espacio).Prefix = nombre.Substring(0, dosPuntos)
                     Return
                 End If
             End If
@@ -252,10 +252,10 @@ Namespace MSXML2
         End Sub
 
         Public Function createElement(nombre As String) As IXMLDOMElement
-            Dim dos As Integer = nombre.IndexOf(":"c)
-            If dos > 0 Then
-                Dim espacio As String = EspacioDe(Doc, nombre.Substring(0, dos))
-                Return DirectCast(Envolver(Doc.CreateElement(nombre.Substring(0, dos), nombre.Substring(dos + 1), If(espacio = "", "urn:sin-declarar:" & nombre.Substring(0, dos), espacio))), IXMLDOMElement)
+            Dim dosPuntos As Integer = nombre.IndexOf(":"c)
+            If dosPuntos > 0 Then
+                Dim espacio As String = EspacioDe(Doc, nombre.Substring(0, dosPuntos))
+                Return DirectCast(Envolver(Doc.CreateElement(nombre.Substring(0, dosPuntos), nombre.Substring(dosPuntos + 1), If(espacio = "", "urn:sin-declarar:" & nombre.Substring(0, dosPuntos), espacio))), IXMLDOMElement)
             End If
             Return DirectCast(Envolver(Doc.CreateElement(nombre)), IXMLDOMElement)
         End Function
