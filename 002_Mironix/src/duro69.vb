@@ -140,22 +140,22 @@ Public Class duro69
     End Sub
 
     Private Sub duro69_LOAD1()
-        Dim v1, v2, v3, v4, v5 As Double
-        Dim v6 As String
-        FileOpen(1, La400.Text & "PREAS.TXT", OpenMode.Input) : Input(1, v1) : FileClose(1)
-        FileOpen(1, La400.Text & "PREPU.TXT", OpenMode.Input) : Input(1, v2) : FileClose(1)
-        FileOpen(1, La400.Text & "AYUTR.TXT", OpenMode.Input) : Input(1, v3) : FileClose(1)
-        FileOpen(1, La400.Text & "PREASI.TXT", OpenMode.Input) : Input(1, v4) : FileClose(1)
-        FileOpen(1, La400.Text & "PREPUN.TXT", OpenMode.Input) : Input(1, v5) : FileClose(1)
-        FileOpen(1, La400.Text & "INCDESP.TXT", OpenMode.Input) : Input(1, v6) : FileClose(1)
-        Text1.Text = CStr(v1)
-        Text2.Text = CStr(v2)
-        Text3.Text = CStr(v3)
+        Dim preas, prepu, ayutr, preasi, prepun As Double
+        Dim incdesp As String
+        FileOpen(1, La400.Text & "PREAS.TXT", OpenMode.Input) : Input(1, preas) : FileClose(1)
+        FileOpen(1, La400.Text & "PREPU.TXT", OpenMode.Input) : Input(1, prepu) : FileClose(1)
+        FileOpen(1, La400.Text & "AYUTR.TXT", OpenMode.Input) : Input(1, ayutr) : FileClose(1)
+        FileOpen(1, La400.Text & "PREASI.TXT", OpenMode.Input) : Input(1, preasi) : FileClose(1)
+        FileOpen(1, La400.Text & "PREPUN.TXT", OpenMode.Input) : Input(1, prepun) : FileClose(1)
+        FileOpen(1, La400.Text & "INCDESP.TXT", OpenMode.Input) : Input(1, incdesp) : FileClose(1)
+        Text1.Text = CStr(preas)
+        Text2.Text = CStr(prepu)
+        Text3.Text = CStr(ayutr)
         ' PREASI and PREPUN: 1 adds the premium to the base, 0 leaves it out.
-        If v4 = 1 Then Option1.Checked = True Else Option2.Checked = True
-        If v5 = 1 Then Option3.Checked = True Else Option4.Checked = True
+        If preasi = 1 Then Option1.Checked = True Else Option2.Checked = True
+        If prepun = 1 Then Option3.Checked = True Else Option4.Checked = True
         ' INCDESP: "S" includes the despensa, anything else leaves it out.
-        If v6 = "S" Then Option5.Checked = True Else Option6.Checked = True
+        If incdesp = "S" Then Option5.Checked = True Else Option6.Checked = True
         Text1.Focus()
     End Sub
 
