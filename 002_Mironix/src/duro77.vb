@@ -154,12 +154,12 @@ Public Class duro77
 
     ' The record as it stands, padded to 778 (a new company's file is shorter).
     Private Function Registro() As String
-        Dim e1 As String
+        Dim CFIN As String
         FileOpen(1, Archivo(), OpenMode.Random, , , 778)
-        e1 = New String(" ", IIf(LOF(1) < 778, LOF(1), 778))
-        If LOF(1) > 0 Then FileGet(1, e1, 1, True)
+        CFIN = New String(" ", IIf(LOF(1) < 778, LOF(1), 778))
+        If LOF(1) > 0 Then FileGet(1, CFIN, 1, True)
         FileClose(1)
-        Return Strings.Left(e1 & Space(778), 778)
+        Return Strings.Left(CFIN & Space(778), 778)
     End Function
 
     Private Function Caja(ByVal n As Integer) As TextBox
