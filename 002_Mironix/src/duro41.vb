@@ -65,7 +65,7 @@ Partial Public Class duro41
         REGISTRO = New String(" "c, 600)
         FileOpen(2, La400.Text & "MSTNOM" & EMPR & ".TXT", OpenMode.Random, , , 600)
         For I = 1 To LOF(2) / 600
-            FileGet(2, REGISTRO, CLng(I), True)
+            FileGet(2, REGISTRO, I, True)
             ' The name is stored in two pieces, with "$" between surnames and names.
             NOMBRE = Replace(Trim(Mid(REGISTRO, 6, 22)) & Trim(Mid(REGISTRO, 127, 15)), "$", " ")
             LINEA = Mid(REGISTRO, 1, 4) & "  " & Strings.Left(NOMBRE & Space(40), 40) & " " & Mid(REGISTRO, 28, 10) & Mid(REGISTRO, 124, 3) & " " & _
