@@ -135,7 +135,7 @@ Friend Class duro17
         Dim Y As Single = e.MarginBounds.Top
         Dim X As Single = 25
         Dim H As Single = F.GetHeight(e.Graphics)
-        If RC = 0 Then Array.Clear(TOTALES, 0, 5)
+        If RC = 0 Then Array.Clear(TOTALES, 0, TOTALES.Length)
         HOJA += 1
         e.Graphics.DrawString("REGISTRO DE NOMINA DEL " & Mid(REGS(0), 6, 6) & " AL " & Mid(REGS(0), 12, 6) & Space(20) & "HOJA NO. " & HOJA, F, Brushes.Black, X, Y)
         Y += H
