@@ -77,8 +77,7 @@ Partial Public Class duro35
   End Sub
 
   Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-    Dim dummy As Object
-    dummy = CStr(ShellandWait("CALC.EXE", 0))
+    ShellandWait("CALC.EXE", 0)
   End Sub
 
   ' Enter moves on to the next field, as the arrow keys do.
