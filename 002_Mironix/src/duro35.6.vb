@@ -25,11 +25,11 @@ Partial Public Class duro35
   End Sub
 
   Private Sub duro35_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-    Dim temp4 As String
+    Dim ruta As String
     FileOpen(1, CurDir() & "\PATH5.TXT", OpenMode.Input)
-    Input(1, temp4)
+    Input(1, ruta)
     FileClose(1)
-    La400.Text = temp4
+    La400.Text = ruta
     SaveSizes()
     Combo1.Items.AddRange(New Object() {"S", "Q", "M"})
     Combo2.Items.AddRange(New Object() {"S", "N"})
