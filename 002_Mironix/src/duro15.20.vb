@@ -332,7 +332,6 @@ Partial Friend Class duro15
 					Case System.Windows.Forms.Keys.F1 ' Presiono la techa F1
 						Dim pp30 As String
 						Dim pp45 As Double
-						' The label's value is read by Val below.
 						Dim valor As Double
 						' Val reads only leading numeric characters and always treats '.' as the
 						' decimal point. Text it cannot read gives 0.
