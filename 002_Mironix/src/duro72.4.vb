@@ -32,7 +32,7 @@ Partial Class duro72
 	End Sub
 	
 End Class
-' Date and number helpers shared by duro22, duro33 and duro72.
+' Date and number helpers shared by duro22, duro23, duro33 and duro72.
 Friend Module Rutinas
 	Public Function FECHAS(ByRef FIA As String, ByRef C As Double) As Object
 		Dim MES, DIA, AGNO As String
