@@ -105,8 +105,7 @@ Partial Public Class duro19
 	
 	Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
 		
-		Dim X As Object
-		X = CStr(ShellandWait("CALC.EXE", 0))
+		ShellandWait("CALC.EXE", 0)
 		
 	End Sub
 	

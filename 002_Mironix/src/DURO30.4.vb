@@ -77,8 +77,7 @@ Partial Friend Class duro30
 
 	End Sub
 	Private Sub Command40_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command40.Click
-		Dim s
-		s = CStr(ShellandWait("CALC.EXE", 0))
+		ShellandWait("CALC.EXE", 0)
 	End Sub
 
 	Private Sub duro30_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

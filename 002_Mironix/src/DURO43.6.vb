@@ -129,11 +129,10 @@ Partial Public Class duro43
 	
 	
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim RESULTADO As Object
         Dim PROGRAMA As String
         Dim TOPERACION As Integer
         PROGRAMA = "CALC.EXE"
         TOPERACION = 0
-        RESULTADO = CStr(ShellandWait(PROGRAMA, TOPERACION))
+        ShellandWait(PROGRAMA, TOPERACION)
     End Sub
 End Class

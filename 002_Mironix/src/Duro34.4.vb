@@ -22,8 +22,7 @@ Partial Friend Class duro34
 	End Sub
 	
 	Private Sub Command40_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command40.Click
-		Dim SHELL As Object
-		SHELL = CStr(ShellandWait("CALC.EXE", 0))
+		ShellandWait("CALC.EXE", 0)
 	End Sub
 	
 	Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click

@@ -88,10 +88,10 @@ Partial Public Class duro06
 
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles command40.Click
         Dim X1 As String
-        Dim t As Integer, X2 As Object
+        Dim t As Integer
         X1 = "CALC.EXE"
         t = 0
-        X2 = CStr(ShellandWait(X1, t))
+        ShellandWait(X1, t)
 
     End Sub
 

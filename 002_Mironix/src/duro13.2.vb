@@ -177,12 +177,11 @@ ERROR_HANDLER:
 	End Sub
 	
 	Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-		Dim dummy As Object
 		' Command1's handler runs before the calculator is launched.
 		Command1_Click(Command1, New System.EventArgs())
 		Dim Msg As String
 		Msg = "CALC.EXE"
-		dummy = CStr(ShellandWait(Msg, 0))
+		ShellandWait(Msg, 0)
 	End Sub
 	
     Private Sub Text15_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text15.KeyPress

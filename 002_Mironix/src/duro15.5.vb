@@ -243,11 +243,10 @@ NEX:
 	
 	Private Sub Command40_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command40.Click
 		Command1_Click(Command1, New System.EventArgs())
-		Dim rc As Object
 		Dim PROGRAMA As String
 		Dim RETVAL As Integer
 		PROGRAMA = "CALC.EXE"
 		RETVAL = 0
-		rc = CStr(ShellandWait(PROGRAMA, RETVAL))
+		ShellandWait(PROGRAMA, RETVAL)
 	End Sub
 End Class

@@ -99,10 +99,9 @@ Partial Public Class duro22
     End Sub
 
     Private Sub Command40_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Command40.Click
-        Dim Ss2 As Object
         Dim ss As String = "CALC.EXE"
         Dim x As Integer = 0
-        Ss2 = CStr(ShellandWait(ss, x))
+        ShellandWait(ss, x)
     End Sub
 
     Private Sub duro22_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load

@@ -230,10 +230,9 @@ Partial Public Class duro23
     End Sub
 
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim CK As Object
         Dim C As String
         C = "CALC.EXE"
-        CK = CStr(ShellandWait(C, 0))
+        ShellandWait(C, 0)
     End Sub
 
 

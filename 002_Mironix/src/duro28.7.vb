@@ -3,8 +3,7 @@ Imports System.Drawing.Printing
 Partial Public Class duro28
     Inherits System.Windows.Forms.Form
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim x As Object
-        x = CStr(ShellandWait("CALC.EXE", 0))
+        ShellandWait("CALC.EXE", 0)
     End Sub
     ''' <summary>
     ''' Shows a full-screen preview first, then the printer dialog. Printing happens only if the

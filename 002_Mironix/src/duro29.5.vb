@@ -8,10 +8,10 @@ Partial Public Class duro29
     End Sub
 
     Private Sub Command40_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim valor As Object, Archivo As String
+        Dim Archivo As String
         Archivo = "CALC.EXE"
 
-        valor = CStr(ShellandWait(Archivo, False))
+        ShellandWait(Archivo, False)
     End Sub
 
     Private Sub COMMAND5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click

@@ -17,12 +17,11 @@ Partial Public Class duro32
 	End Sub
 
     Private Sub Command40_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command40.Click
-        Dim RSP As Object
         Dim programa As String
         Dim FORMA As Integer
         programa = "CALC.EXE"
         FORMA = 0
-        RSP = CStr(ShellandWait(programa, FORMA))
+        ShellandWait(programa, FORMA)
     End Sub
 	
 	Private Sub duro32_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -129,8 +129,8 @@ salir1:
 	End Sub
 
 	Private Sub Command40_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command40.Click
-		Dim ParmReloj2 As String = "CALC.EXE", REL2 As Object
-		REL2 = CStr(ShellandWait(ParmReloj2, 0))
+		Dim ParmReloj2 As String = "CALC.EXE"
+		ShellandWait(ParmReloj2, 0)
 	End Sub
 
 	' The list is the imprimir1 pass of Command2 (RECORD1 1). Its print follows a first pass, so a second pass here

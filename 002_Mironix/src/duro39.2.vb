@@ -168,10 +168,9 @@ Partial Friend Class duro39
     End Sub
 
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim y As Object
         Dim argpathname6 As String = "CALC.EXE"
         Dim argwinstyle9 As Integer = 0
-        y = CStr(ShellandWait(argpathname6, argwinstyle9))
+        ShellandWait(argpathname6, argwinstyle9)
     End Sub
 
     Private Sub Command8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command8.Click

@@ -234,8 +234,7 @@ Partial Public Class duro42
         DiagoloImpr.Dispose()
     End Sub
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim cal1
-        cal1 = CStr(ShellandWait("CALC.EXE", 0))
+        ShellandWait("CALC.EXE", 0)
     End Sub
     Private Sub Command6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
         Dim Digi As String

@@ -93,9 +93,8 @@ Public Class duro47
 	''' </summary>
 	Private Sub Command40_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command40.Click
 		Dim X As String
-		Dim A As Object
 		X = "CALC.EXE"
-		A = CStr(ShellandWait(X, 0))
+		ShellandWait(X, 0)
 	End Sub
     ''' <summary>
     ''' Both Load handlers read PATH5.TXT themselves, so neither depends on the other having set

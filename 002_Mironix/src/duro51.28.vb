@@ -939,9 +939,8 @@ Partial Public Class duro51
         FastQRCode(expresionURL, archivo1)
 
         archivo1 = "CREAJPG"
-        Dim aRetorno As Object
 
-        aRetorno = CStr(ShellandWait(archivo1, 0))
+        ShellandWait(archivo1, 0)
 
         Dim p As New mjwPDF
         With p

@@ -537,11 +537,10 @@ Partial Friend Class duro54
     ''' Runs the calculator through Module4.ShellandWait with the shown arguments.
     ''' </summary>
     Private Sub Command40_Click(sender As Object, e As EventArgs) Handles Command40.Click
-        Dim RetVal As Object
         Dim SFILE As String
         Dim ICON As Integer
         SFILE = "CALC.EXE"
         ICON = 0
-        RetVal = CStr(Module4.ShellandWait(SFILE, ICON))
+        Module4.ShellandWait(SFILE, ICON)
     End Sub
 End Class

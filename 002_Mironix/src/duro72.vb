@@ -80,8 +80,7 @@ Partial Friend Class duro72
     End Sub
 
     Private Sub Command40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command40.Click
-        Dim RetVal As Object
-        RetVal = CStr(ShellandWait("CALC.EXE", 0))
+        ShellandWait("CALC.EXE", 0)
     End Sub
 
     Private Sub duro72_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

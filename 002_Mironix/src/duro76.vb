@@ -1214,7 +1214,6 @@ Public Class duro76
 		Dim CADENAA As String
 		Dim BALDOR As String
 		Dim A3 As String
-		Dim RQ As Object
 		Dim pase00 As String
 		Dim x As Object
 		Dim y As Object
@@ -2020,7 +2019,7 @@ Public Class duro76
 		A3 = "https://verificacfdi.facturaelectronica.sat.gob.mx/default.aspx?id=" & VERSIONSAT & "&re=" & Trim(EmisorRFC) & "&rr=" & Trim(receptorrfc) & "&tt=" & Trim(CADENAA) & "&fe=" & BALDOR
 
 		Call FastQRCode(A3, "QRCODE.BMP")
-		RQ = CStr(ShellandWait("CREAJPG", 0))
+		ShellandWait("CREAJPG", 0)
 
 		Dim pdf As mjwPDF
 		pdf = New mjwPDF
