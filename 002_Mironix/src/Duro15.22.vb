@@ -51,7 +51,7 @@ Partial Friend Class duro15
             'luego valido con mayor y menor o pregunto sii esta vacio
             Text10.Focus()
             Text10.SelectionStart = 0
-            Text10.SelectionLength = Len(CStr(Text10.Text))
+            Text10.SelectionLength = Len(Text10.Text)
             ' Output mode overwrites the file, so it keeps only the last field number.
             FileOpen(1, CurDir() & "\RECORD5.TXT", OpenMode.Output)
             PrintLine(1, 10)
@@ -63,7 +63,7 @@ Partial Friend Class duro15
             'luego valido con mayor y menor o pregunto sii esta vacio
             Text12.Focus()
             Text12.SelectionStart = 0
-            Text12.SelectionLength = Len(CStr(Text12.Text))
+            Text12.SelectionLength = Len(Text12.Text)
             FileOpen(1, CurDir() & "\RECORD5.TXT", OpenMode.Output)
             PrintLine(1, 12)
             FileClose(1)

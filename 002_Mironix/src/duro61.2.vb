@@ -54,14 +54,14 @@ Partial Friend Class duro61
             ' A company's errorred files stay open while another user works in it, so the write,
             ' Kill or Rename fails here and raises the "another user" message. Record length 5
             ' fits "Error" exactly.
-            FileOpen(1, CStr(La400.Text) & "errorred" & CStr(comp) & ".txt", OpenMode.Random, , , 5)
+            FileOpen(1, La400.Text & "errorred" & CStr(comp) & ".txt", OpenMode.Random, , , 5)
             FilePut(1, pll, 1, True)
             FileClose(1)
-            FileOpen(1, CStr(La400.Text) & "errorred1" & comp & ".txt", OpenMode.Random, , , 5)
+            FileOpen(1, La400.Text & "errorred1" & comp & ".txt", OpenMode.Random, , , 5)
             FilePut(1, pll, 1, True)
             FileClose(1)
-            Kill(CStr(La400.Text) & "errorred" & comp & ".txt")
-            Rename(CStr(La400.Text) & "errorred1" & comp & ".txt", CStr(La400.Text) & "errorred" & comp & ".txt")
+            Kill(La400.Text & "errorred" & comp & ".txt")
+            Rename(La400.Text & "errorred1" & comp & ".txt", La400.Text & "errorred" & comp & ".txt")
         Next nw
         FileClose()
         GoTo 1
@@ -72,9 +72,9 @@ Partial Friend Class duro61
         GoTo 11112
 1:
         ' Waits until no other screen holds the duro612 marker. It loops with no limit.
-        If Dir(CStr(La400.Text) & "duro612" & CStr(comp) & ".txt") <> "" Then GoTo 1
+        If Dir(La400.Text & "duro612" & CStr(comp) & ".txt") <> "" Then GoTo 1
         ' This marker is removed at the end of a normal load.
-        FileOpen(1, CStr(La400.Text) & "duro612" & CStr(comp) & ".txt", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro612" & CStr(comp) & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         marca = True
@@ -89,7 +89,7 @@ Partial Friend Class duro61
 
         Dim brum As String
         Dim bi4, bi3, bi2, bi1, bn4, bn3, bn2, bn1 As Double
-        FileOpen(1, CStr(La400.Text) & "COLOR.TXT", OpenMode.Input)
+        FileOpen(1, La400.Text & "COLOR.TXT", OpenMode.Input)
         Input(1, bi4)
         Input(1, bi3)
         Input(1, bi2)
@@ -113,7 +113,7 @@ Partial Friend Class duro61
         Dim glop As String
         ' The buffer length matches the 600-byte MSTNOM record.
         glop = New String(" ", 600)
-        FileOpen(4, CStr(La400.Text) & "MSTDEP" & CStr(rty) & ".TXT", OpenMode.Random, , , 150)
+        FileOpen(4, La400.Text & "MSTDEP" & CStr(rty) & ".TXT", OpenMode.Random, , , 150)
         ' MSTDEP uses 150-byte records. If it has none, the employee list is not loaded.
         If LOF(4) / 150 = 0 Then
             GoTo 4550
@@ -122,7 +122,7 @@ Partial Friend Class duro61
         Dim iv, coun, maso As Double
         ladi = "MSTNOM" & CStr(rty) & ".TXT"
 
-4130:   FileOpen(1, CStr(La400.Text) & CStr(ladi), OpenMode.Random, , , 600)
+4130:   FileOpen(1, La400.Text & CStr(ladi), OpenMode.Random, , , 600)
 
         coun = 1
 
@@ -161,8 +161,8 @@ Partial Friend Class duro61
         FileClose()
         ProgressBar1.Visible = False
 5350:
-        If Dir(CStr(La400.Text) & "duro612" & CStr(comp) & ".txt") <> "" Then
-            Kill(CStr(La400.Text) & "duro612" & CStr(comp) & ".txt")
+        If Dir(La400.Text & "duro612" & CStr(comp) & ".txt") <> "" Then
+            Kill(La400.Text & "duro612" & CStr(comp) & ".txt")
         End If
 11112:
     End Sub
