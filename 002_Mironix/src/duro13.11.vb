@@ -126,7 +126,7 @@ Partial Public Class duro13
             Dim H, IHK, D, I As Double
             ' FileGet fills a fixed-length string, so the buffer must already be SALTO characters
             ' long to read a whole record.
-            registro_mcia = New String(CType(" ", Char), CInt(SALTO))
+            registro_mcia = New String(CType(" ", Char), SALTO)
             FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
             Input(1, Cia)
             FileClose(1)

@@ -116,8 +116,8 @@ Public Class duro24
         Input(1, wid0)
         FileClose(1)
 
-        h0 = Me.Height * CDbl(h0)
-        wid0 = Me.Width * CDbl(wid0)
+        h0 = Me.Height * h0
+        wid0 = Me.Width * wid0
         Me.ClientSize = New System.Drawing.Size(wid0, h0)
         ' The form is centred on the primary screen after the resize.
         h0 = (Screen.PrimaryScreen.Bounds.Height / 2) - (Me.Height / 2)

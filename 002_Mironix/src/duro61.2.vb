@@ -54,7 +54,7 @@ Partial Friend Class duro61
             ' A company's errorred files stay open while another user works in it, so the write,
             ' Kill or Rename fails here and raises the "another user" message. Record length 5
             ' fits "Error" exactly.
-            FileOpen(1, La400.Text & "errorred" & CStr(comp) & ".txt", OpenMode.Random, , , 5)
+            FileOpen(1, La400.Text & "errorred" & comp & ".txt", OpenMode.Random, , , 5)
             FilePut(1, pll, 1, True)
             FileClose(1)
             FileOpen(1, La400.Text & "errorred1" & comp & ".txt", OpenMode.Random, , , 5)
@@ -72,9 +72,9 @@ Partial Friend Class duro61
         GoTo 11112
 1:
         ' Waits until no other screen holds the duro612 marker. It loops with no limit.
-        If Dir(La400.Text & "duro612" & CStr(comp) & ".txt") <> "" Then GoTo 1
+        If Dir(La400.Text & "duro612" & comp & ".txt") <> "" Then GoTo 1
         ' This marker is removed at the end of a normal load.
-        FileOpen(1, La400.Text & "duro612" & CStr(comp) & ".txt", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro612" & comp & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
         marca = True
@@ -113,16 +113,16 @@ Partial Friend Class duro61
         Dim glop As String
         ' The buffer length matches the 600-byte MSTNOM record.
         glop = New String(" ", 600)
-        FileOpen(4, La400.Text & "MSTDEP" & CStr(rty) & ".TXT", OpenMode.Random, , , 150)
+        FileOpen(4, La400.Text & "MSTDEP" & rty & ".TXT", OpenMode.Random, , , 150)
         ' MSTDEP uses 150-byte records. If it has none, the employee list is not loaded.
         If LOF(4) / 150 = 0 Then
             GoTo 4550
         End If
         Dim total, ladi As String
         Dim iv, coun, maso As Double
-        ladi = "MSTNOM" & CStr(rty) & ".TXT"
+        ladi = "MSTNOM" & rty & ".TXT"
 
-4130:   FileOpen(1, La400.Text & CStr(ladi), OpenMode.Random, , , 600)
+4130:   FileOpen(1, La400.Text & ladi, OpenMode.Random, , , 600)
 
         coun = 1
 
@@ -161,8 +161,8 @@ Partial Friend Class duro61
         FileClose()
         ProgressBar1.Visible = False
 5350:
-        If Dir(La400.Text & "duro612" & CStr(comp) & ".txt") <> "" Then
-            Kill(La400.Text & "duro612" & CStr(comp) & ".txt")
+        If Dir(La400.Text & "duro612" & comp & ".txt") <> "" Then
+            Kill(La400.Text & "duro612" & comp & ".txt")
         End If
 11112:
     End Sub

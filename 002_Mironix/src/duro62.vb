@@ -164,7 +164,7 @@ Partial Public Class duro62
             With m_ControlPositions(i)
                 On Error Resume Next
                 .Left_Renamed = ctl.Left
-                .Top_Renamed = CInt(ctl.Top)
+                .Top_Renamed = ctl.Top
                 .Width_Renamed = ctl.Width
                 .Height_Renamed = ctl.Height
                 .FontSize = ctl.Font.SizeInPoints
