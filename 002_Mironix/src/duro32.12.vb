@@ -19,7 +19,7 @@ Partial Public Class duro32
         Dim Es, Inf1, Afil, nombre_pantalla, COMX, FED As String
         Dim IND1, IND, W6, PP1, CODD1, CODD2, DDEP As String
         Dim FFTIL, R, NONOM, U, CLIMSTNOM As Double
-        Dim filas, totalvariables, fieldnumber, QQ, AAA, ATY, totalfila, PFJKH As Double
+        Dim filas, totalvariables, fieldnumber, QQ, AAA, ATY, totalfila, ACEPTADOS As Double
         Dim KK, EUL, DEP, INGR, EXT5, PP2, DESC, PPP As String
         Dim DD, FIND, FIND1, I As Double
         Dim ORDEN As Double
@@ -405,8 +405,8 @@ Partial Public Class duro32
         GoTo 1700
 1680:
         RH = RH4
-        PFJKH = PFJKH + 1
-        ' Records marked "9" at position 500 are counted in PFJKH but not copied to NOMAS.
+        ACEPTADOS = ACEPTADOS + 1
+        ' Records marked "9" at position 500 are counted in ACEPTADOS but not copied to NOMAS.
         If Mid(RH4, 500, 1) = "9" Then
         Else
 1690:
