@@ -15,7 +15,7 @@ Partial Friend Class duro15
         Dim RAYITAS, FONACOT, INFONAVIT, PRE1, PRE2, COMES, PRESTAMO, DESPENSA, ISPT2, VALES, AYU5, SFA2, SFA3, V5, PENCION, FALTAP1 As Double
         Dim tcal, semana1, quincena1, DT7, INTV, SALDO, y3, salto, QQ1, PMT, DIA1, MES1, ANIO1, Q, W, DIFA, SSS, DIAANIO As Double
         Dim DTPRG, DTPRG1, PRO, PRO1, QQQ, SISM, NNNN, PORC, diasVac, STOM, DIAS, PORC1, TPRIMA, TSUELDO1 As Double
-        Dim HRSE, DD8, DD9, DD10, DD11, BBBBB, TMIN1, TMIN2, IMSSP, IMSST, ISPT1, y1, y2, TMIN3, TJH, TJM, JH2 As Double
+        Dim HRSE, DD8, DD9, DD10, DD11, SUMASDI, TMIN1, TMIN2, IMSSP, IMSST, ISPT1, y1, y2, TMIN3, TJH, TJM, JH2 As Double
         Dim PM1, PM2, PPM1, PPM2, IPAS1, IPAS2, PMISPT, PMISPT1, PMISPT2, PMISPT3, PMISPT4, PMISPT11, PMISPT22 As Double
         Dim BM72, BM73, PMON1, BM10, BM11, DEP1, DEP2, DEP5, DEP6, BR3, QNA, QNA2, DIASMES, DIASMES2, QQ2, PMV As Double
         Dim TFRACC, UFA, FRACC, ISPM13, ISPM13B, TDN1, SUELDOP, LDP1, TSIS, ISPM2, ISPM2B, ISPM17 As Double
@@ -351,9 +351,9 @@ Partial Friend Class duro15
         DD9 = DD8 * (2 * (uf / 8))
         DD10 = HRSE * (3 * (uf / 8))
         DD11 = Int((DD9 + DD10) / 7 * 100 + 0.5) / 100
-        BBBBB = uf + TPRIMA + TSUELDO1 + DD11
+        SUMASDI = uf + TPRIMA + TSUELDO1 + DD11
         ' TMIN1 is carried in whole units until it is multiplied back to cents further on.
-        TMIN1 = Int(BBBBB + 0.5) / 100
+        TMIN1 = Int(SUMASDI + 0.5) / 100
         If Val(Mid(campo2, 277, 1)) >= 1 Then
             TMIN2 = Int(uf * 0.25 / 7 + 0.5) / 100
             TMIN1 = TMIN1 + TMIN2
