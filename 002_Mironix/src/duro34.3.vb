@@ -158,7 +158,7 @@ Partial Friend Class duro34
         label7.Text = ""
         Label8.Text = ""
         Label9.Text = ""
-        Dim locura As New String(" "c, 600)
+        Dim REGNOMAS As New String(" "c, 600)
         Dim registro As New String(" "c, 600)
         Dim lin3 As New String(" "c, 150)
         Dim registro0 As New String(" "c, 600)
@@ -414,7 +414,7 @@ Partial Friend Class duro34
 1660:
         Next
 1670:   GoTo 1700
-1680:   locura = registro0
+1680:   REGNOMAS = registro0
         ' A record reaches this point when its date lies within WGREP to wgre7 inclusive and its
         ' code matches the filter. Contend is characters 191-192 followed by 1-4.
         FEBRI = FEBRI + 1
@@ -422,7 +422,7 @@ Partial Friend Class duro34
         ' copied records from 1.
         If Mid(registro0, 500, 1) = "9" Then
         Else
-1690:       FilePut(1, locura, CInt(xQ), True)
+1690:       FilePut(1, REGNOMAS, CInt(xQ), True)
             xQ = xQ + 1
         End If
 1700:   ProgressBar1.Value = rrr
@@ -514,27 +514,27 @@ Partial Friend Class duro34
         GoTo 9700
 9452:   GoTo 9970
 9453:   GoTo 15000
-9460:   FileGet(1, locura, RC, True)
+9460:   FileGet(1, REGNOMAS, RC, True)
         ' flagfe is local and starts at 0 on each call. So the first record of every page draws
         ' the header and forces the MSTNOM lookup at label 9610.
         If flagfe = 0 Then fgshn = 1 : GoTo 9380
-9500:   If Mid(locura, 1, 4) = SUELCOMP Then GoTo 9525
+9500:   If Mid(REGNOMAS, 1, 4) = SUELCOMP Then GoTo 9525
         ' A new key closes the previous employee: its totals are output at label 9700, and FECEND
         ' = 2 brings control back to label 9525 for this record. SUELCOMP holds the last key, so
         ' NOMAS must be grouped by its first four characters.
         flagclave = 1
         FECEND = 2
         GoTo 9700
-9525:   clave = Mid(locura, 1, 4)
-540:    Contractual = Mid(locura, 6, 6)
-        tipocont = Mid(locura, 12, 6)
-580:    fecting = Mid(locura, 197, 8)
-        FECFROZ = Mid(locura, 205, 8)
-590:    sumapercep = Mid(locura, 18, 8)
-        sumadeduc = Mid(locura, 26, 8)
-        pueTOTAL = Mid(locura, 481, 8)
-        ECOSSUM = Val(Mid(locura, 18, 8))
-        cveca = Mid(locura, 191, 2)
+9525:   clave = Mid(REGNOMAS, 1, 4)
+540:    Contractual = Mid(REGNOMAS, 6, 6)
+        tipocont = Mid(REGNOMAS, 12, 6)
+580:    fecting = Mid(REGNOMAS, 197, 8)
+        FECFROZ = Mid(REGNOMAS, 205, 8)
+590:    sumapercep = Mid(REGNOMAS, 18, 8)
+        sumadeduc = Mid(REGNOMAS, 26, 8)
+        pueTOTAL = Mid(REGNOMAS, 481, 8)
+        ECOSSUM = Val(Mid(REGNOMAS, 18, 8))
+        cveca = Mid(REGNOMAS, 191, 2)
         ' Label 19000 looks up the payroll type for code cveca in MSTDEP, scales the days, and
         ' returns to label 591. If no record matches, abre keeps its earlier value.
         GoTo 19000
@@ -546,67 +546,67 @@ Partial Friend Class duro34
         ' From here on, sumapercep holds the scaled SUELD44 rather than the raw field. DOMUCHAS
         ' and CUENTADOSUM both use this scaled value.
         sumapercep = DEPSTR
-595:    NETM0 = Mid(locura, 36, 11)
-        PTUNO1 = Mid(locura, 48, 11)
-        DSMIN2 = Mid(locura, 60, 11)
-        FECCON = Mid(locura, 489, 2)
-600:    IONOM3 = Mid(locura, 72, 11)
-        IONDOS2 = Mid(locura, 156, 11)
-605:    IONDO1 = Mid(locura, 108, 11)
-        IONN0 = Mid(locura, 96, 11)
-        ESP = espaces3 & Mid(locura, 501, 8)
-        Esp1 = espaces3 & Mid(locura, 509, 8)
-        ESP2 = espaces3 & Mid(locura, 517, 8)
-        ESP4 = espaces3 & Mid(locura, 525, 8)
-        ESP8 = espaces3 & Mid(locura, 533, 8)
-        ESP9 = espaces3 & Mid(locura, 541, 8)
-610:    IONDO01 = Mid(locura, 222, 11)
-        IONDO02 = Mid(locura, 234, 11)
-        IONDO03 = Mid(locura, 246, 11)
-        IONDO04 = Mid(locura, 438, 11)
-615:    IONDO05 = Mid(locura, 258, 11)
-        IONDO06 = Mid(locura, 270, 11)
-        Esp10 = espaces3 & Mid(locura, 281, 8)
+595:    NETM0 = Mid(REGNOMAS, 36, 11)
+        PTUNO1 = Mid(REGNOMAS, 48, 11)
+        DSMIN2 = Mid(REGNOMAS, 60, 11)
+        FECCON = Mid(REGNOMAS, 489, 2)
+600:    IONOM3 = Mid(REGNOMAS, 72, 11)
+        IONDOS2 = Mid(REGNOMAS, 156, 11)
+605:    IONDO1 = Mid(REGNOMAS, 108, 11)
+        IONN0 = Mid(REGNOMAS, 96, 11)
+        ESP = espaces3 & Mid(REGNOMAS, 501, 8)
+        Esp1 = espaces3 & Mid(REGNOMAS, 509, 8)
+        ESP2 = espaces3 & Mid(REGNOMAS, 517, 8)
+        ESP4 = espaces3 & Mid(REGNOMAS, 525, 8)
+        ESP8 = espaces3 & Mid(REGNOMAS, 533, 8)
+        ESP9 = espaces3 & Mid(REGNOMAS, 541, 8)
+610:    IONDO01 = Mid(REGNOMAS, 222, 11)
+        IONDO02 = Mid(REGNOMAS, 234, 11)
+        IONDO03 = Mid(REGNOMAS, 246, 11)
+        IONDO04 = Mid(REGNOMAS, 438, 11)
+615:    IONDO05 = Mid(REGNOMAS, 258, 11)
+        IONDO06 = Mid(REGNOMAS, 270, 11)
+        Esp10 = espaces3 & Mid(REGNOMAS, 281, 8)
         ESPTT = espaces3 & "     .00"
-        IONDO07 = Mid(locura, 180, 11)
-620:    ESP11 = espaces3 & Mid(locura, 289, 8)
-        ESP12 = espaces3 & Mid(locura, 345, 8)
-        ESP13 = espaces3 & Mid(locura, 353, 8)
-        ESP14 = espaces3 & Mid(locura, 361, 8)
-        ESP15 = espaces3 & Mid(locura, 449, 8)
-625:    IONDO60 = Mid(locura, 270, 11)
-        IONDOML = Mid(locura, 84, 11)
-        PR105 = Mid(locura, 84, 11)
+        IONDO07 = Mid(REGNOMAS, 180, 11)
+620:    ESP11 = espaces3 & Mid(REGNOMAS, 289, 8)
+        ESP12 = espaces3 & Mid(REGNOMAS, 345, 8)
+        ESP13 = espaces3 & Mid(REGNOMAS, 353, 8)
+        ESP14 = espaces3 & Mid(REGNOMAS, 361, 8)
+        ESP15 = espaces3 & Mid(REGNOMAS, 449, 8)
+625:    IONDO60 = Mid(REGNOMAS, 270, 11)
+        IONDOML = Mid(REGNOMAS, 84, 11)
+        PR105 = Mid(REGNOMAS, 84, 11)
         ' Unless INCDESP.TXT holds "S", the amount at character 84 is left out of PR105 and
         ' IONDOML, and so out of every sum that uses them.
-        If sel <> "S" Then PR105 = "       0.00" : IONDOML = "       0.00" : Metecarr = Mid(locura, 84, 11)
-        ESP19 = espaces3 & Mid(locura, 417, 8)
-        ESP8G = espaces3 & Mid(locura, 337, 8)
-630:    NETNO5 = Mid(locura, 120, 11)
-        NETNO6 = Mid(locura, 144, 11)
-        ESP16 = espaces3 & Mid(locura, 409, 8)
-631:    ESP17 = espaces3 & Mid(locura, 457, 8)
-        ESP18 = espaces3 & Mid(locura, 465, 8)
-        veca = Mid(locura, 191, 2)
-        lochispa0 = Mid(locura, 297, 8)
-        lochispa1 = Mid(locura, 305, 8)
+        If sel <> "S" Then PR105 = "       0.00" : IONDOML = "       0.00" : Metecarr = Mid(REGNOMAS, 84, 11)
+        ESP19 = espaces3 & Mid(REGNOMAS, 417, 8)
+        ESP8G = espaces3 & Mid(REGNOMAS, 337, 8)
+630:    NETNO5 = Mid(REGNOMAS, 120, 11)
+        NETNO6 = Mid(REGNOMAS, 144, 11)
+        ESP16 = espaces3 & Mid(REGNOMAS, 409, 8)
+631:    ESP17 = espaces3 & Mid(REGNOMAS, 457, 8)
+        ESP18 = espaces3 & Mid(REGNOMAS, 465, 8)
+        veca = Mid(REGNOMAS, 191, 2)
+        lochispa0 = Mid(REGNOMAS, 297, 8)
+        lochispa1 = Mid(REGNOMAS, 305, 8)
         ' Sum of the three 11-character amounts at 374, 386 and 398.
-        DEPSTRTR = Val(Mid(locura, 374, 11)) + Val(Mid(locura, 386, 11)) + Val(Mid(locura, 398, 11))
+        DEPSTRTR = Val(Mid(REGNOMAS, 374, 11)) + Val(Mid(REGNOMAS, 386, 11)) + Val(Mid(REGNOMAS, 398, 11))
         TTOS = 11
         NUMEROS(DEPSTR, DEPSTRTR, TTOS)
         PRIMADOMINICAL = DEPSTR
-        ESP4G = Mid(locura, 313, 8)
-        ESP9G = Mid(locura, 321, 8)
-        ESP20G = Mid(locura, 329, 8)
-640:    NETNO10 = Mid(locura, 131, 12)
-        NETNO11 = Mid(locura, 168, 11)
+        ESP4G = Mid(REGNOMAS, 313, 8)
+        ESP9G = Mid(REGNOMAS, 321, 8)
+        ESP20G = Mid(REGNOMAS, 329, 8)
+640:    NETNO10 = Mid(REGNOMAS, 131, 12)
+        NETNO11 = Mid(REGNOMAS, 168, 11)
 645:    DEPSTRTR = (Val(NETNO5) + Val(IONDO07) + Val(IONDO01) + Val(IONDO02) + Val(NETM0) + Val(IONDO03) + Val(IONDO04) + Val(IONDO05) + Val(DSMIN2) + Val(PTUNO1) + Val(IONN0) + Val(IONOM3) + Val(ESP) + Val(Esp1) + Val(ESP2) + Val(PR105) + Val(IONDO06) + Val(PRIMADOMINICAL))
         ' IONDO08 adds these eighteen amounts before the reductions after label 9590 run, so FUM
         ' uses the unreduced values.
         TTOS = 11
         NUMEROS(DEPSTR, DEPSTRTR, TTOS)
         IONDO08 = DEPSTR
-        ESP21 = Mid(locura, 213, 8)
+        ESP21 = Mid(REGNOMAS, 213, 8)
         If Val(ESP21) = 0 Then
         Else
 9582:
@@ -678,7 +678,7 @@ Partial Friend Class duro34
         TOT24 = TOT24 + Val(IONDO05)
         TOT25 = TOT25 + Val(PRIMADOMINICAL)
         TOT26 = TOT26 + Val(IONDO04)
-9670:   SUELCOMP = Mid(locura, 1, 4)
+9670:   SUELCOMP = Mid(REGNOMAS, 1, 4)
         flagfe = 1
         flaghy = 1
 9680:   flagfe = 1
@@ -920,14 +920,14 @@ Partial Friend Class duro34
         If FECEND = 2 Then GoTo 9525
 9840:   If RECNO55 > LOF(2) / 600 Then
             flagclave = 0
-            MsgBox("LA CLAVE " & Mid(locura, 1, 4) & " NO EXISTE")
+            MsgBox("LA CLAVE " & Mid(REGNOMAS, 1, 4) & " NO EXISTE")
         Else
 9850:       FileGet(2, registro, RECNO55, True)
-9880:       If Strings.Left(registro, 4) > Strings.Left(locura, 4) Then
+9880:       If Strings.Left(registro, 4) > Strings.Left(REGNOMAS, 4) Then
                 flagclave = 0
-                MsgBox("LA CLAVE " & Mid(locura, 1, 4) & " NO EXISTE")
+                MsgBox("LA CLAVE " & Mid(REGNOMAS, 1, 4) & " NO EXISTE")
             Else
-9890:           If Strings.Left(registro, 4) <> Strings.Left(locura, 4) Then GoTo 9960
+9890:           If Strings.Left(registro, 4) <> Strings.Left(REGNOMAS, 4) Then GoTo 9960
 9900:           formatear = Mid(registro, 6, 22) & Mid(registro, 127, 15)
                 ' A "$" in the name field prints as a space.
                 For w6 = 1 To Len(formatear)
