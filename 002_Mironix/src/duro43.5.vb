@@ -416,7 +416,7 @@ xLista1:
         Dim xcc As String
         Dim sexo As String
         Dim hey As String
-        Dim chicle As Double
+        Dim NOENCONTRO As Double
         Dim NOMA As String
         Dim nombre As String, segmento As String, match As String, L000 As String, hude As String
         Dim A6 As String
@@ -494,8 +494,8 @@ madretierra:
 pisos:
         ' A key missing from the master gets one message and a blank 37-character name. That is
         ' the same width as the name built in Lista2 (22 + 15).
-        If chicle = 1 Then
-            chicle = 0
+        If NOENCONTRO = 1 Then
+            NOENCONTRO = 0
             MsgBox("LA CLAVE " & xcc & " NO EXISTE")
             NOMA = Space(37)
         End If
@@ -1048,34 +1048,34 @@ enangeles:
         ' be deleted.
         Kill(La400.Text + "NOMAS" + ky1 + ".TXT")
         GoTo XX
-        Dim esteban As Double
+        Dim SALTO As Double
 AAA:
         ' Binary search of MSTNOM on the 4-character key in columns 1-4, so the file must be
         ' sorted ascending on that key. The step starts at the record count and halves on each
         ' probe, and the search gives up once the step drops below 0.01. With 8 records and the
         ' key in slot 3 the probes go 8, 4, 2, 3.
         codo2 = LOF(2) / 600
-        esteban = codo2
+        SALTO = codo2
 buscar:
         ' Rounding can step outside 1..count. Low values are pulled back to 1; high ones end the
         ' search as not found.
         If codo2 < 1 Then codo2 = 1
         If codo2 > LOF(2) / 600 Then
-            chicle = 1
+            NOENCONTRO = 1
             GoTo pisos
         End If
         FileGet(2, REGMST, codo2, True)
-        If esteban < 0.01 Then
-            chicle = 1
+        If SALTO < 0.01 Then
+            NOENCONTRO = 1
             GoTo pisos
         End If
-        esteban = esteban / 2
+        SALTO = SALTO / 2
         A = Mid(REGMST, 1, 4)
         A6 = Mid(REGMST, 1, 4)
         If A > hey Then
-            codo2 = Int(codo2 - esteban + 0.5)
+            codo2 = Int(codo2 - SALTO + 0.5)
         ElseIf A < hey Then
-            codo2 = Int(codo2 + esteban + 0.5)
+            codo2 = Int(codo2 + SALTO + 0.5)
         Else
             GoTo Lista2
         End If
