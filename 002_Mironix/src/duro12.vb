@@ -907,7 +907,7 @@ Public Class duro12
         Dim ROS, FORMA, ba, FOLIO As String
         Dim KELLY, NOS As String
         Dim BBB, LKPS As Double
-        Dim OCTAVIO As String
+        Dim RESPUESTA As String
         Dim Indice As Integer
         Dim OSU As Double
         Dim CHA, CHE As String
@@ -927,9 +927,9 @@ Public Class duro12
                 ba = Mid(Me.List1.Items(Indice), 62, 4)
             End If
             ' MsgBox style 1 is OK/Cancel, and OK returns 1.
-            OCTAVIO = MsgBox("Desea continuar ", 1, "Este Programa Borra el Empleado")
+            RESPUESTA = MsgBox("Desea continuar ", 1, "Este Programa Borra el Empleado")
 
-            If OCTAVIO = CStr(1) Then
+            If RESPUESTA = CStr(1) Then
             Else
                 GoTo 450
             End If
@@ -1042,8 +1042,8 @@ Public Class duro12
                 LKPS = 1
                 BBB = 1
             Else
-                OCTAVIO = MsgBox("", 1, "Existen movimientos en acumulados.No se borrara.")
-                If OCTAVIO = CStr(1) Then FileClose() : GoTo 450
+                RESPUESTA = MsgBox("", 1, "Existen movimientos en acumulados.No se borrara.")
+                If RESPUESTA = CStr(1) Then FileClose() : GoTo 450
                 FileClose()
                 GoTo 450
             End If
@@ -1053,8 +1053,8 @@ Public Class duro12
                 LKPS = 1
                 BBB = 1
             Else
-                OCTAVIO = MsgBox("", 1, "Existen movimientos en acumulados.No se borrara.")
-                If OCTAVIO = CStr(1) Then FileClose() : GoTo 450
+                RESPUESTA = MsgBox("", 1, "Existen movimientos en acumulados.No se borrara.")
+                If RESPUESTA = CStr(1) Then FileClose() : GoTo 450
                 FileClose()
                 GoTo 450
             End If
@@ -1589,7 +1589,7 @@ Public Class duro12
     ''' BBBB CCCC" becomes "AAAA$DE LA BBBB$CCCC".
     ''' </summary>
     Private Sub CAMBIAR()
-        Dim LETICIA As String
+        Dim NUMCIA As String
         Dim SAN, REY, NOT_Renamed, TRAMO As String
         Dim ALTAS, OFS, ALTAS3 As Double
         Dim BAJA As String
@@ -1602,9 +1602,9 @@ Public Class duro12
         Dim REFRI As String
         REFRI = Space(600)
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, LETICIA)
+        Input(1, NUMCIA)
         FileClose(1)
-        LSS = "MSTNOM" & LETICIA & ".TXT"
+        LSS = "MSTNOM" & NUMCIA & ".TXT"
         FileOpen(1, La400.Text & LSS, OpenMode.Random, , , 600)
         SQQ = 1
         If LOF(1) / 600 = 0 Then
