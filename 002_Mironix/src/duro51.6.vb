@@ -16,18 +16,18 @@ Partial Public Class duro51
 		FileOpen(1, CurDir() & "\RECORD8.TXT", OpenMode.Output)
 		PrintLine(1, 0)
 		FileClose(1)
-		Dim hola As Double
+		Dim INDICE As Double
 		Dim PRESS1 As New PrintPreviewDialog
 		With List1
-			hola = .SelectedIndex
+			INDICE = .SelectedIndex
 			If .SelectedIndex > -1 Then
-				hola = .SelectedIndex
+				INDICE = .SelectedIndex
 				' The last four characters of the selected item become REG1. With no selection,
 				' SelectedIndex is -1 and REG1 is set empty below.
-				REG1 = Strings.Right(List1.Items.Item(hola), 4)
+				REG1 = Strings.Right(List1.Items.Item(INDICE), 4)
 			End If
 		End With
-		If hola < 0 Then
+		If INDICE < 0 Then
 			REG1 = ""
 		End If
 		If prtSettings Is Nothing Then prtSettings = New System.Drawing.Printing.PrinterSettings
