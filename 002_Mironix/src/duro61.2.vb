@@ -110,9 +110,9 @@ Partial Friend Class duro61
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, rty)
         FileClose(1)
-        Dim glop As String
+        Dim REGMST As String
         ' The buffer length matches the 600-byte MSTNOM record.
-        glop = New String(" ", 600)
+        REGMST = New String(" ", 600)
         FileOpen(4, La400.Text & "MSTDEP" & rty & ".TXT", OpenMode.Random, , , 150)
         ' MSTDEP uses 150-byte records. If it has none, the employee list is not loaded.
         If LOF(4) / 150 = 0 Then
@@ -134,7 +134,7 @@ Partial Friend Class duro61
         coun = 1
 4200:   If coun > LOF(1) / 600 Then GoTo 4250
 
-4210:   FileGet(1, glop, coun, True)
+4210:   FileGet(1, REGMST, coun, True)
         ' Str puts a leading space before positive numbers. It is stripped, then the number is
         ' padded to four digits, so 7 becomes "0007".
         total = Str(coun)
@@ -142,14 +142,14 @@ Partial Friend Class duro61
         total = Strings.Right("0000" & total, 4)
         ' 22 + 15 = 37 characters, plus two spaces, puts the employee key at column 40. RUTINA
         ' reads it from there.
-        brum = Mid(glop, 6, 22) & Mid(glop, 127, 15)
+        brum = Mid(REGMST, 6, 22) & Mid(REGMST, 127, 15)
         maso = Len(brum)
         For iv = 1 To maso
             If Mid(brum, iv, 1) = "$" Then
                 Mid(brum, iv, 1) = " "
             End If
         Next iv
-        List1.Items.Add(brum & "  " & Strings.Left(glop, 4) & " " & total)
+        List1.Items.Add(brum & "  " & Strings.Left(REGMST, 4) & " " & total)
 4240:   ProgressBar1.Value = coun
         coun = coun + 1
         GoTo 4200
@@ -171,11 +171,11 @@ Partial Friend Class duro61
         Dim lol As String
         Dim JDL As ListBox
         JDL = List1
-        Dim llol As Integer
+        Dim INDICE As Integer
         If JDL.SelectedIndex > -1 Then
-            llol = JDL.SelectedIndex
+            INDICE = JDL.SelectedIndex
             ' Reads the four-character key placed at column 40 of the list item.
-            lol = Mid(List1.Items(llol), 40, 4)
+            lol = Mid(List1.Items(INDICE), 40, 4)
             FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
             PrintLine(1, lol)
             FileClose()
@@ -214,20 +214,20 @@ Partial Friend Class duro61
         Dim JDL As ListBox
         JDL = List1
         lol = List1.SelectedIndex
-        Dim lola As Double
+        Dim RUTINASEL As Double
         ' RECORD6 selects the routine: 1, 2, 3 or 5. Any other value does nothing.
         FileOpen(1, CurDir() & "\RECORD6.TXT", OpenMode.Input)
-        Input(1, lola)
+        Input(1, RUTINASEL)
         FileClose(1)
         ' The S/N choice is passed on through RECORD7.
         FileOpen(1, CurDir() & "\RECORD7.TXT", OpenMode.Output)
         PrintLine(1, Combo1.Text)
         FileClose(1)
         If lol > -1 Then
-            If lola = 1 Then Call RUTINA()
-            If lola = 2 Then Call RUTINA1()
-            If lola = 3 Then Call RUTINA2()
-            If lola = 5 Then Call RUTINA4()
+            If RUTINASEL = 1 Then Call RUTINA()
+            If RUTINASEL = 2 Then Call RUTINA1()
+            If RUTINASEL = 3 Then Call RUTINA2()
+            If RUTINASEL = 5 Then Call RUTINA4()
         End If
     End Sub
 
