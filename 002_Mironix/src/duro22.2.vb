@@ -61,8 +61,8 @@ Partial Public Class duro22
         'ORDENAMIENTO
         Dim BORRA1 As String
         BORRA1 = New String(CChar(" "), 600)
-        Dim BUBU As String
-        BUBU = New String(CChar(" "), 600)
+        Dim REGMOV As String
+        REGMOV = New String(CChar(" "), 600)
         Dim BUF As String
         BUF = New String(CChar(" "), 600)
 4020:
@@ -371,7 +371,7 @@ Partial Public Class duro22
             GoTo 5160
         End If
 4960:
-        FileGet(2, BUBU, paso, True)
+        FileGet(2, REGMOV, paso, True)
 4980:
         If paso > LOF(2) / 600 And asti = sumi Then GoTo 5230
 4990:
@@ -380,14 +380,14 @@ Partial Public Class duro22
             GoTo 5160
         End If
 5000:
-        clave = Mid(BUBU, 1, 4)
+        clave = Mid(REGMOV, 1, 4)
 5030:
         If asti = sumi Then
             CVE = "zzzzzzzz"
             GoTo 5150
         End If
 5060:
-        clave = Mid(BUBU, 1, 4)
+        clave = Mid(REGMOV, 1, 4)
 5090:
         If asti = sumi Then
             CVE = "zzzzzzzz"
@@ -407,7 +407,7 @@ Partial Public Class duro22
         ' On equal keys the TEMPO record goes first, since it comes from earlier input.
         GoTo 5170
 5150:
-        BUF = LSet(BUBU, Len(BUF))
+        BUF = LSet(REGMOV, Len(BUF))
         FilePut(3, BUF, CInt(Ktam), True)
         Ktam += 1
         GoTo 5190
@@ -422,7 +422,7 @@ Partial Public Class duro22
         Ktam += 1
         GoTo 4980
 5170:
-        BUF = BUBU
+        BUF = REGMOV
         FilePut(3, BUF, CInt(Ktam), True)
         Ktam += 1
 5190:
@@ -557,7 +557,7 @@ Partial Public Class duro22
             GoTo 5850
         End If
 5650:
-        FileGet(2, BUBU, paso, True)
+        FileGet(2, REGMOV, paso, True)
 5670:
         If paso > LOF(2) / 600 And asti = sumi Then GoTo 5920
 5680:
@@ -566,14 +566,14 @@ Partial Public Class duro22
             GoTo 5850
         End If
 5690:
-        clave = Mid(BUBU, 1, 4)
+        clave = Mid(REGMOV, 1, 4)
 5720:
         If asti = sumi Then
             CVE = "zzzzzzzz"
             GoTo 5840
         End If
 5750:
-        clave = Mid(BUBU, 1, 4)
+        clave = Mid(REGMOV, 1, 4)
 5780:
         If asti = sumi Then
             CVE = "zzzzzzzz"
@@ -592,7 +592,7 @@ Partial Public Class duro22
 5830:
         GoTo 5860
 5840:
-        BUF = BUBU
+        BUF = REGMOV
         FilePut(3, BUF, CInt(Ktam), True)
         Ktam += 1
         GoTo 5880
@@ -605,7 +605,7 @@ Partial Public Class duro22
         Ktam += 1
         GoTo 5670
 5860:
-        BUF = BUBU
+        BUF = REGMOV
         FilePut(3, BUF, CInt(Ktam), True)
         Ktam += 1
 5880:
@@ -719,7 +719,7 @@ Partial Public Class duro22
             GoTo 6300
         End If
 6230:
-        FileGet(2, BUBU, paso, True)
+        FileGet(2, REGMOV, paso, True)
 6250:
         If paso > LOF(2) / 600 And inm = 1 Then GoTo 6440
 6260:
@@ -728,7 +728,7 @@ Partial Public Class duro22
             GoTo 6300
         End If
 6290:
-        cue = Mid(BUBU, 1, 4)
+        cue = Mid(REGMOV, 1, 4)
 6300:
         If inm = 1 Then
             CVE = "zzzzzzzzzz"
@@ -750,7 +750,7 @@ Partial Public Class duro22
             GoTo 6390
         End If
 6370:
-        BUF = BUBU
+        BUF = REGMOV
         ProgressBar1.Value = Ktam
         FilePut(3, BUF, CInt(Ktam), True)
         Ktam += 1
@@ -763,7 +763,7 @@ Partial Public Class duro22
         Ktam += 1
         GoTo 6200
 6390:
-        BUF = BUBU
+        BUF = REGMOV
         ProgressBar1.Value = Ktam
         FilePut(3, BUF, CInt(Ktam), True)
         Ktam += 1
