@@ -17,7 +17,7 @@ Partial Public Class duro42
 			Dim NTemp As Double
 			Dim LIQAUTO, REDON As String
 			Dim MNO, MANO, LNA As String
-			Dim SOMETHING8, AA, MANO1, SOMETHING13, REGISTRO As String
+			Dim RENGTAR, AA, MANO1, REGNOMINA, REGISTRO As String
 			Dim MNT, MNT1 As Double
 			Dim MESINI, ANOSERINI As Double
 			Dim REGN, REGVAC, REGN1, REGTAR As Double
@@ -52,10 +52,10 @@ Partial Public Class duro42
 				GoTo GRABAR
 			End If
 			
-			SOMETHING8 = New String(" "c, 48)
+			RENGTAR = New String(" "c, 48)
 			AA = New String(" "c, 48)
 			MANO1 = New String(" "c, 48)
-			SOMETHING13 = New String(" "c, 48)
+			REGNOMINA = New String(" "c, 48)
 			
 			FileClose(1, 4, 6, 9)
 			FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
@@ -408,24 +408,24 @@ REDONPLUS:
 			' A REND above every row reads the last row and goes straight to SEG, so the top
 			' bracket has no upper bound.
 			If REGN > LOF(4) / 48 Then
-				FileGet(4, SOMETHING8, CLng(LOF(4) / 48), True)
+				FileGet(4, RENGTAR, CLng(LOF(4) / 48), True)
 			Else
 				
-				FileGet(4, SOMETHING8, CLng(REGN), True)
-				If REND >= Val(VB.Left(SOMETHING8, 12)) * 100 Then
+				FileGet(4, RENGTAR, CLng(REGN), True)
+				If REND >= Val(VB.Left(RENGTAR, 12)) * 100 Then
 				Else
 					GoTo SIGREG
 				End If
-				If REND <= Val(Mid(SOMETHING8, 13, 12)) * 100 Then GoTo SEG
+				If REND <= Val(Mid(RENGTAR, 13, 12)) * 100 Then GoTo SEG
 				GoTo SIGREG
 			End If
 			
 SEG: 		
 			' TAR1 rows hold four 12-character fields: lower bound, upper bound, fixed amount and
 			' rate, each scaled by 100 like REND.
-			MENOSGRA = Val(Mid(SOMETHING8, 1, 12)) * 100
+			MENOSGRA = Val(Mid(RENGTAR, 1, 12)) * 100
 			
-			VALFIJO = Val(Mid(SOMETHING8, 25, 12)) * 100
+			VALFIJO = Val(Mid(RENGTAR, 25, 12)) * 100
 			GoTo CALCULO1
 PMAY: 		
 			If LIQAUTO = "G" Then
@@ -454,7 +454,7 @@ SIGREG:
 CALCULO1: 	
 			GoTo LIMPIAR
 CALCINT: 	
-			DIVCUSTI = Val(Mid(SOMETHING8, 37, 12)) * 100
+			DIVCUSTI = Val(Mid(RENGTAR, 37, 12)) * 100
 			RESTO = REND - MENOSGRA
 			
 			' The rate field, scaled by 100, is divided by 10000. Example: rate 15 gives DIVCUSTI
@@ -492,13 +492,13 @@ MOVER0:
 				REGN1 = LOF(9) / 600
 			End If
 			
-			FileGet(9, SOMETHING13, CLng(REGN1), True)
+			FileGet(9, REGNOMINA, CLng(REGN1), True)
 			
 			If FILE22 < 0.01 Then GoTo SALIR
 			FILE21 = FILE21 / 2
 			FILE22 = FILE22 / 2
 			
-			LNOMPUN1 = Mid(SOMETHING13, 1, 4)
+			LNOMPUN1 = Mid(REGNOMINA, 1, 4)
 			
 			If LNOMPUN1 = FETIQUETA Then
 				GoTo SALIR0
@@ -526,8 +526,8 @@ SALIR0:
 				GoTo BUSCANDO
 			End If
 			If REGN1 > LOF(9) / 600 Then GoTo SALIR
-			FileGet(9, SOMETHING13, CLng(REGN1), True)
-			REGISTRO = SOMETHING13
+			FileGet(9, REGNOMINA, CLng(REGN1), True)
+			REGISTRO = REGNOMINA
 			
 			LNOMPUN1 = Mid(REGISTRO, 1, 4)
 			If LNOMPUN1 < FETIQUETA Then
@@ -540,8 +540,8 @@ BUSCANDO:
 			If REGN1 > LOF(9) / 600 Then
 				GoTo SALIR
 			End If
-			FileGet(9, SOMETHING13, CLng(REGN1), True)
-			REGISTRO = SOMETHING13
+			FileGet(9, REGNOMINA, CLng(REGN1), True)
+			REGISTRO = REGNOMINA
 			
 			LNOMPUN1 = Mid(REGISTRO, 1, 4)
 			
