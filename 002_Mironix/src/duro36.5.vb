@@ -109,9 +109,9 @@ Partial Public Class duro36
     End Function
 
     Function DIANAC2(ByRef DAT As String, ByRef DT As Object)
-        Dim GILES, DIA, MES, ANO, ALT, UNAÑO, ANO2, BISI
+        Dim ESBISIESTO, DIA, MES, ANO, ALT, UNAÑO, ANO2, BISI
 
-        GILES = 1
+        ESBISIESTO = 1
         MES = Val(Mid(DAT, 1, 2))
         DIA = Val(Mid(DAT, 3, 2))
         ANO = Val(VB.Right(DAT, 4))
@@ -119,7 +119,7 @@ Partial Public Class duro36
         If MES = 0 Then Exit Function
         UNAÑO = ANO
         ANO2 = DIA
-        If ANO / 4 > Int(ANO / 4) Then GILES = 0 Else GILES = 1
+        If ANO / 4 > Int(ANO / 4) Then ESBISIESTO = 0 Else ESBISIESTO = 1
         ANO = ANO - 1
         GoTo L1
 CALCULO:
@@ -149,7 +149,7 @@ L1:
         If DIA = 0 Then ALT = 0
         ' Leap years here are the years divisible by 4, and the extra day counts only from the
         ' third month on.
-        If GILES = 1 And DIA > 1 Then ALT = ALT + 1
+        If ESBISIESTO = 1 And DIA > 1 Then ALT = ALT + 1
         ' The first pair of DAT is added as the day of the month. For "15032020" this gives 59 + 1
         ' + 15 = 75.
         UNAÑO = ALT + MES
