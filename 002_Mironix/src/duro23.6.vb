@@ -25,7 +25,7 @@ Partial Public Class duro23
 		Dim VAD As Double
 		Dim QLBR As Double
 		Dim PBRUTO, PBRUTO2 As Double
-		Dim SHIT As Double
+		Dim INDEM20 As Double
 		Dim IMMS As Double
 		Dim FECR1, FECR2 As String
 		Dim NOMINA As String
@@ -121,7 +121,7 @@ Partial Public Class duro23
 		QLBR = Val(Text7.Text)
 		PBRUTO = Val(Text10.Text)
 		PBRUTO2 = Val(Text13.Text)
-		SHIT = Val(Text15.Text)
+		INDEM20 = Val(Text15.Text)
 		IMMS = Val(Text17.Text)
 		
 		' The period file is scanned only when there is bonus or vacation pay. Otherwise M301 and
@@ -389,12 +389,12 @@ Partial Public Class duro23
 		CSTOT = CS2 + CS3
 		
 		If EM1 = "S" Then
-			CSD = (PBRUTO2 + SHIT + IMMS) * 100 / 100
+			CSD = (PBRUTO2 + INDEM20 + IMMS) * 100 / 100
 		Else
-			If PBRUTO2 + SHIT + IMMS > 0 Then CSD = ((PBRUTO2 + SHIT + IMMS) * 100 - CSTOT * 100) / 100
+			If PBRUTO2 + INDEM20 + IMMS > 0 Then CSD = ((PBRUTO2 + INDEM20 + IMMS) * 100 - CSTOT * 100) / 100
 			If CSD <= 0 Then CSD = 0
-			If CSTOT > PBRUTO2 + SHIT + IMMS Then
-				Tptu = Tptu + (PBRUTO2 + SHIT + IMMS) * 100
+			If CSTOT > PBRUTO2 + INDEM20 + IMMS Then
+				Tptu = Tptu + (PBRUTO2 + INDEM20 + IMMS) * 100
 			Else
 				Tptu = Tptu + CSTOT * 100
 			End If
