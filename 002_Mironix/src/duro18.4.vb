@@ -50,13 +50,13 @@ Partial Public Class duro18
         FileClose(1)
 
         Dim SIF As Double
-        Dim Ringreso, IngresoImss, RANIO1, ANIO1, RAnio5, Anio5, SD1, Mystringapaucal2, TotalpRET3, TEX, Lx9 As String
+        Dim Ringreso, IngresoImss, RANIO1, ANIO1, RAnio5, Anio5, SD1, CONCEPTO22, TotalpRET3, TEX, Lx9 As String
         Dim ALTA1 As Double
         Dim FECHA2, BBP3N, B_NOM, TEST2 As String
         Dim SaltoFrac, Salto, PosEnt, PosBus, RenBus, COUN As Double
         Dim XY1NUM2, TOT11, TOT12, TOT1 As String
         Dim TOT10, TOTP, RenBlanco, FnCuatro, NumeAb As Double
-        Dim Mystringapaucal, PresionIMSSS, NUM, Totalpret5, TEX2 As String
+        Dim CONCEPTO17, PresionIMSSS, NUM, Totalpret5, TEX2 As String
         Dim SUMSDI, UNI As Double
         Dim bloquearv, bloqueisrafecha, Bb_ImpPri, BBP1, BB_Nom, str41 As String
         Dim Totalprev1 As Double
@@ -979,21 +979,21 @@ SinSubsidio:
             Es1 = Es1 + 1
         End If
         If Faltas = 0 Or Faltas = 3 Then
-            Mystringapaucal = "Pension Alimenticia"
+            CONCEPTO17 = "Pension Alimenticia"
         Else
-            Mystringapaucal = "Fondo de Ahorro    "
+            CONCEPTO17 = "Fondo de Ahorro    "
         End If
         If Val(TX17) > 0 Then
-            LP(Es1) = Mystringapaucal + TX17
+            LP(Es1) = CONCEPTO17 + TX17
             Es1 = Es1 + 1
         End If
         If Faltas1 = 0 Or Faltas1 = 3 Then
-            Mystringapaucal2 = "Pension Alimenticia"
+            CONCEPTO22 = "Pension Alimenticia"
         Else
-            Mystringapaucal2 = "Fondo de Ahorro    "
+            CONCEPTO22 = "Fondo de Ahorro    "
         End If
         If Val(TX22) > 0 Then
-            LP(Es1) = Mystringapaucal2 + TX22
+            LP(Es1) = CONCEPTO22 + TX22
             Es1 = Es1 + 1
         End If
 
