@@ -56,7 +56,7 @@ Partial Public Class duro18
         Dim numdat, mscomple, numerr, conci, CuentaTot As Double
         Dim nuplat As String
         Dim maap, maustot, sumsa As Double
-        Dim Masterchad, registroimss, Tipemp, Director, Representante, empresa7, nombr7 As String
+        Dim ARCHMST, registroimss, Tipemp, Director, Representante, empresa7, nombr7 As String
         Dim con As Double
         Dim numigua, cm7, cm6, cm5, cm4, cm3, cm2, aae6, aae5, aae4, aae3, aae2, aae, espae As String
         Dim regaux1 As String = REG1
@@ -222,8 +222,8 @@ Partial Public Class duro18
 
         ' File 7 receives a text copy; each drawn line is mirrored with PrintLine.
         FileOpen(7, La400.Text + "RECIBO" + numcia + ".TXT", OpenMode.Output)
-        Masterchad = "MSTNOM" + numcia + ".TXT"
-        FileOpen(2, La400.Text + Masterchad, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
+        ARCHMST = "MSTNOM" + numcia + ".TXT"
+        FileOpen(2, La400.Text + ARCHMST, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
         sumsa = 1
         maustot = 1
         maap = 1
