@@ -61,7 +61,7 @@ Partial Public Class duro18
 		Dim variablee, variablef, variableg2, variableb, variablec, variabled As String
 		Dim fff5, fff6, comoimpri2 As Single
 		Dim font5, font4 As Font
-		Dim lllk, complem As Single
+		Dim POSY, complem As Single
 		Dim pleito As String
 		Dim TES8() As String
 		Dim TES9() As String
@@ -153,7 +153,7 @@ Partial Public Class duro18
 		End If
 		' The vertical cursor starts 30 units above one line height, and text is placed 100 units
 		' left of the left margin. The top margin is not used.
-		lllk = font5.GetHeight(e.Graphics) - 30
+		POSY = font5.GetHeight(e.Graphics) - 30
 		fff5 = font5.GetHeight(e.Graphics)
 		fff6 = font4.GetHeight(e.Graphics)
 		complem = e.MarginBounds.Left - 100
@@ -312,18 +312,18 @@ cabecera:
 			' The second and third receipts on a page are pushed down by k2 blank lines to line up
 			' with their slot on the form.
 			For jj = 1 To k2
-				lllk = lllk + fff5
-				e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, lllk)
+				POSY = POSY + fff5
+				e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, POSY)
 			Next 
 			
 		End If
 		
-		e.Graphics.DrawString(sangria & " ", font4, Brushes.Black, complem, lllk)
-		lllk = lllk + fff6
-		e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, lllk)
+		e.Graphics.DrawString(sangria & " ", font4, Brushes.Black, complem, POSY)
+		POSY = POSY + fff6
+		e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, POSY)
 		
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & VB.Space(30) & " DEL " & cm1 & " AL " & cm2 & VB.Space(25) & ll, font5, Brushes.Black, complem, lllk)
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & VB.Space(30) & " DEL " & cm1 & " AL " & cm2 & VB.Space(25) & ll, font5, Brushes.Black, complem, POSY)
 		
 		GoTo Ciclo13
 Ciclo: 
@@ -549,11 +549,11 @@ Ciclo13:
 		eee = 8
 		NUMEROS(fff, iii, eee)
 		sumahoras = fff
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & VB.Space(30) & letra2, font5, Brushes.Black, complem, lllk)
-		lllk = lllk + fff5
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & VB.Space(30) & letra2, font5, Brushes.Black, complem, POSY)
+		POSY = POSY + fff5
 		
-		e.Graphics.DrawString(sangria & VB.Space(30) & VB.Left(suma2, 4) & Mid(suma2, 5, 6) & Mid(suma2, 11, 3) & VB.Space(25) & nombre1, font5, Brushes.Black, complem, lllk)
+		e.Graphics.DrawString(sangria & VB.Space(30) & VB.Left(suma2, 4) & Mid(suma2, 5, 6) & Mid(suma2, 11, 3) & VB.Space(25) & nombre1, font5, Brushes.Black, complem, POSY)
 		pendiente = 0
 		GoTo Ciclo5
 		
@@ -575,10 +575,10 @@ noocurremas:
 			GoTo Ciclo4
 		End If
 Ciclo16: 
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, lllk)
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, lllk)
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, POSY)
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, POSY)
 		
 		' Seventh day is listed on its own line, so it is taken out of the salary line. The totals
 		' still use the whole IE.
@@ -851,15 +851,15 @@ Ciclo23:
 				seu2 = VB.Space(26) & Mid(TES9(factor), 1, 19) & Mid(TES9(factor), 20, 11)
 			End If
 			
-			lllk = lllk + fff5
-			e.Graphics.DrawString(sangria & VB.Space(5) & seu1 & seu2, font5, Brushes.Black, complem, lllk)
+			POSY = POSY + fff5
+			e.Graphics.DrawString(sangria & VB.Space(5) & seu1 & seu2, font5, Brushes.Black, complem, POSY)
 		Next 
 Ciclo0: 
 		' Blank lines fill the body out to flet7 rows so every receipt has the same height.
 		ultimo = flet7
 		For libre = factor To ultimo
-			lllk = lllk + fff5
-			e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, lllk)
+			POSY = POSY + fff5
+			e.Graphics.DrawString(sangria & " ", font5, Brushes.Black, complem, POSY)
 		Next 
 		GoTo Ciclo18
 		
@@ -877,8 +877,8 @@ Ciclo9:
 				seu1 = Mid(TES8(factor), 1, 19) & Mid(TES8(factor), 20, 11)
 			End If
 			
-			lllk = lllk + fff5
-			e.Graphics.DrawString(sangria & VB.Space(5) & seu1 & VB.Space(26) & Mid(TES9(factor), 1, 19) & Mid(TES9(factor), 20, 11), font5, Brushes.Black, complem, lllk)
+			POSY = POSY + fff5
+			e.Graphics.DrawString(sangria & VB.Space(5) & seu1 & VB.Space(26) & Mid(TES9(factor), 1, 19) & Mid(TES9(factor), 20, 11), font5, Brushes.Black, complem, POSY)
 			
 			seu2 = VB.Space(26) & Mid(TES9(factor), 1, 19) & Mid(TES9(factor), 20, 11)
 		Next 
@@ -909,12 +909,12 @@ Ciclo18:
 		NUMEROS(fff, iii, eee)
 		com = fff
 		
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & VB.Space(26) & "RFC  = " & rrr & VB.Space(19) & "$" & com, font5, Brushes.Black, complem, lllk)
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & VB.Space(26) & "IMSS = " & imss & VB.Space(16) & subsidppe & VB.Space(17) & subsidrenf, font5, Brushes.Black, complem, lllk)
-		lllk = lllk + fff5
-		e.Graphics.DrawString(sangria & VB.Space(62) & VB.Right(suma3, 3) & ":" & VB.Right(suma4, 3) & VB.Space(16) & conse, font5, Brushes.Black, complem, lllk)
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & VB.Space(26) & "RFC  = " & rrr & VB.Space(19) & "$" & com, font5, Brushes.Black, complem, POSY)
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & VB.Space(26) & "IMSS = " & imss & VB.Space(16) & subsidppe & VB.Space(17) & subsidrenf, font5, Brushes.Black, complem, POSY)
+		POSY = POSY + fff5
+		e.Graphics.DrawString(sangria & VB.Space(62) & VB.Right(suma3, 3) & ":" & VB.Right(suma4, 3) & VB.Space(16) & conse, font5, Brushes.Black, complem, POSY)
 		' RC3 is local, so each page starts counting at zero and the third receipt ends the page.
 		RC3 = RC3 + 1
 		
