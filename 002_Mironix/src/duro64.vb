@@ -132,7 +132,7 @@ Partial Class duro64
         Dim waf3 As String = New String(CChar(" "), 600)
         Dim waf4 As String = New String(CChar(" "), 72)
         Dim waf5 As String = New String(CChar(" "), 72)
-        Dim watch123 As String = New String(CChar(" "), 325)
+        Dim REGCIA As String = New String(CChar(" "), 325)
 
 30:
         FileOpen(1, La400.Text & "LETRAS.TXT", 1)
@@ -243,8 +243,8 @@ Partial Class duro64
 
 150:
         FileOpen(1, La400.Text & "CIA" & estring1 & ".TXT", 4, , , 325)
-        FileGet(1, watch123, 1, True)
-        There2 = Strings.Left(watch123, 255)
+        FileGet(1, REGCIA, 1, True)
+        There2 = Strings.Left(REGCIA, 255)
         FileClose(1)
 155:
 
