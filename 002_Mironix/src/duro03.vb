@@ -382,7 +382,7 @@ Partial Public Class duro03
         ' fifth value and ARREGLO18, the left indent in spaces, is the tenth.
         Input(1, V1) : Input(1, V2) : Input(1, V3) : Input(1, V4) : Input(1, LINEAS)
         Input(1, V5) : Input(1, V6) : Input(1, V7) : Input(1, ARREGLO17) : Input(1, ARREGLO18)
-        Dim stringberry As String = Space(ARREGLO18) : Input(1, ARREGLO21)
+        Dim SANGRIA As String = Space(ARREGLO18) : Input(1, ARREGLO21)
         FileClose(1)
 
         Dim FONTFACE, FILL As String
@@ -411,11 +411,11 @@ Partial Public Class duro03
                 HO = prtDoc.PrinterSettings.FromPage - 1 : PR = HO * LINEAS
             End If
             PR += 1 : HO += 1
-            e.Graphics.DrawString(stringberry & "MANUAL DE OPERACION DEL SISTEMA DE NOMINAS NOMI-PAGOS " & Space(12) & "HOJA NO. " & HO, printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
+            e.Graphics.DrawString(SANGRIA & "MANUAL DE OPERACION DEL SISTEMA DE NOMINAS NOMI-PAGOS " & Space(12) & "HOJA NO. " & HO, printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
             YI += FontHeight
-            e.Graphics.DrawString(stringberry & "EMPRESA EJEMPLO S.A.", printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
+            e.Graphics.DrawString(SANGRIA & "EMPRESA EJEMPLO S.A.", printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
             YI += FontHeight
-            e.Graphics.DrawString(stringberry & StrDup(71, "-"), printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
+            e.Graphics.DrawString(SANGRIA & StrDup(71, "-"), printFont, System.Drawing.Brushes.Black, LEFTMARGEN, YI)
             YI += FontHeight
             Do
                 ' The record count is LOF/80. For example, a 61,680-byte file holds 771 records.
@@ -429,7 +429,7 @@ Partial Public Class duro03
                 ' Y advances before each body line, which leaves one blank line between the dashed
                 ' rule and the first line of text.
                 YI += FontHeight
-                e.Graphics.DrawString(stringberry & lineOutput, printFont, System.Drawing.Brushes.Black, XI, YI)
+                e.Graphics.DrawString(SANGRIA & lineOutput, printFont, System.Drawing.Brushes.Black, XI, YI)
 
                 A = (A + 1)
                 ' A is local, so it restarts at 0 on every page. A page ends after LINEAS lines or
