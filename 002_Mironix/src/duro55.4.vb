@@ -157,9 +157,9 @@ Partial Public Class duro55
         Input(1, tamaniote4)
         FileClose(1)
 
-        Dim fljk As Single
-        fljk = e1.MarginBounds.Left
-        Dim fljkLeft As Single = (e1.MarginBounds.Left) - 100
+        Dim MARGENIZQ As Single
+        MARGENIZQ = e1.MarginBounds.Left
+        Dim POSX As Single = (e1.MarginBounds.Left) - 100
         Dim printAfont As New Font(tiponom, tamaniote, FontStyle.Regular)
         ' Each line advances y by one font height before drawing, so the first line sits two
         ' heights below the top.
@@ -280,7 +280,7 @@ Partial Public Class duro55
 
         If CHEC <> 1 Then
             initpositiY = initpositiY + initpositiREP
-            e1.Graphics.DrawString(Spaceinicio & Bo4, printAfont, Brushes.Black, fljkLeft, initpositiY)
+            e1.Graphics.DrawString(Spaceinicio & Bo4, printAfont, Brushes.Black, POSX, initpositiY)
 
             ' Turns six characters into three slash-separated pairs, e.g. "123456" becomes
             ' "12/34/56".
@@ -288,20 +288,20 @@ Partial Public Class duro55
             cg = Strings.Left(cg, 2) & "/" & Mid(cg, 3, 2) & "/" & Strings.Right(cg, 2)
             For ik = 1 To MTD
                 initpositiY = initpositiY + initpositiREP
-                e1.Graphics.DrawString(Spaceinicio & " ", printAfont, Brushes.Black, fljkLeft, initpositiY)
+                e1.Graphics.DrawString(Spaceinicio & " ", printAfont, Brushes.Black, POSX, initpositiY)
             Next ik
 
             initpositiY = initpositiY + initpositiREP
-            e1.Graphics.DrawString(Spaceinicio & "REPORTE DE NOMINA DEL " & ch & " AL " & cg & Space(20) & "HOJA NO. " & HO, printAfont, Brushes.Black, fljkLeft, initpositiY)
+            e1.Graphics.DrawString(Spaceinicio & "REPORTE DE NOMINA DEL " & ch & " AL " & cg & Space(20) & "HOJA NO. " & HO, printAfont, Brushes.Black, POSX, initpositiY)
 
             initpositiY = initpositiY + initpositiREP
-            e1.Graphics.DrawString(Spaceinicio & New String("-"c, 80), printAfont, Brushes.Black, fljkLeft, initpositiY)
+            e1.Graphics.DrawString(Spaceinicio & New String("-"c, 80), printAfont, Brushes.Black, POSX, initpositiY)
 
             initpositiY = initpositiY + initpositiREP
-            e1.Graphics.DrawString(Spaceinicio & "NO.DE CUENTA         N O M B R E                                   IMPORTE", printAfont, Brushes.Black, fljkLeft, initpositiY)
+            e1.Graphics.DrawString(Spaceinicio & "NO.DE CUENTA         N O M B R E                                   IMPORTE", printAfont, Brushes.Black, POSX, initpositiY)
 
             initpositiY = initpositiY + initpositiREP
-            e1.Graphics.DrawString(Spaceinicio & New String("-"c, 80), printAfont, Brushes.Black, fljkLeft, initpositiY)
+            e1.Graphics.DrawString(Spaceinicio & New String("-"c, 80), printAfont, Brushes.Black, POSX, initpositiY)
         End If
 470:
         If finarchivo = 1 Then GoTo 621
@@ -461,7 +461,7 @@ Partial Public Class duro55
         ' other than 1.
         If CHEC = 0 Then
             initpositiY = initpositiY + initpositiREP
-            e1.Graphics.DrawString(Spaceinicio & o2 & " " & PER1 & "    " & V55, printAfont, Brushes.Black, fljkLeft, initpositiY)
+            e1.Graphics.DrawString(Spaceinicio & o2 & " " & PER1 & "    " & V55, printAfont, Brushes.Black, POSX, initpositiY)
         End If
 
         SECU = SECU + 1
@@ -553,14 +553,14 @@ Partial Public Class duro55
         If CHEC = 1 Then GoTo 6000
 
         initpositiY = initpositiY + initpositiREP
-        e1.Graphics.DrawString(Spaceinicio & Space(62) & "-----------", printAfont, Brushes.Black, fljkLeft, initpositiY)
+        e1.Graphics.DrawString(Spaceinicio & Space(62) & "-----------", printAfont, Brushes.Black, POSX, initpositiY)
 
         vx = TIM2
         vx1 = 11
         Call NUMEROS(al, vx, vx1)
         TOT = al
         initpositiY = initpositiY + initpositiREP
-        e1.Graphics.DrawString(Spaceinicio & Space(62) & TOT, printAfont, Brushes.Black, fljkLeft, initpositiY)
+        e1.Graphics.DrawString(Spaceinicio & Space(62) & TOT, printAfont, Brushes.Black, POSX, initpositiY)
         GoTo 6000
 1110:
 1111:
