@@ -93,7 +93,7 @@ Partial Public Class duro05
         Dim DME As Double
         Dim DFALTA As Double
         Dim ETRF As Double
-        Dim FAFUD832 As Double
+        Dim FECBAJA As Double
         Dim BRF As Double
         Dim DATOPRUEBA As String = New String(" "c, 325)
         Dim TIPO1_ As String = New String(" "c, 242)
@@ -209,7 +209,7 @@ CONTINUA1:
         ACT = 0
         DME = 0
         ACTCOMP = 0
-        FAFUD832 = 0
+        FECBAJA = 0
         BRF = 0
         ' Single quotes are doubled so the values stay inside the SQL literals.
         REGISTROS2.Open("select * from MOVTOS where REG_PATR = '" & Replace(RS_REG, "'", "''") & "' and NUM_AFIL = '" & Replace(NUMEROID, "'", "''") & "'", CONEXION, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -458,12 +458,12 @@ MODDELELEDD:
         End If
         ' Reads the ddMMyy stored at 117 back as yyyymmdd so a later 08 can be compared with
         ' it.
-        If TIPOMOV = "02" Then FAFUD832 = Val(SIGLO & Mid(RASATD, 121, 2) & Mid(RASATD, 119, 2) & Mid(RASATD, 117, 2))
+        If TIPOMOV = "02" Then FECBAJA = Val(SIGLO & Mid(RASATD, 121, 2) & Mid(RASATD, 119, 2) & Mid(RASATD, 117, 2))
         BRF = Val(SIGLO & Mid(ECUAD, 5, 2) & Mid(ECUAD, 3, 2) & Mid(ECUAD, 1, 2))
         ' An 08 reactivates the worker only if dated after the stored 02 date, and also
         ' rewrites the salary when newer than the last 07; with CONCBD = 2 the date at 73 is
         ' left as it was.
-        If TIPOMOV = "08" And BRF > FAFUD832 Then
+        If TIPOMOV = "08" And BRF > FECBAJA Then
             If TIPOMOV = "08" And FAME > ERU Then
                 If TIPOMOV = "08" And CONCBD <> 2 Then
                     Mid(RASATD, 61, 12) = ACC
