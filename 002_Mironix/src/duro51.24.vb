@@ -15,7 +15,7 @@ Partial Public Class duro51
         Dim pinto As Object
         Dim fecha_pago As String
         Dim pince, control As Object
-        Dim guante, fecha, num, numnom As String
+        Dim NUMCIA, fecha, num, numnom As String
         Dim produccion As Object
         Dim respuesta, criterio As String
         Dim total_ine, total_tim As Double
@@ -44,7 +44,7 @@ Partial Public Class duro51
         Dim OtraRespuesta, respuesta_cancel As Object
         Dim vgdo, regnom, regnoma As Double
         Dim cabur, bimestre1, bimestre, num_empleado As String
-        Dim ROLITO As Object
+        Dim NODO As Object
         Dim elcfdi0 As New MSXML2.DOMDocument
         Dim elcfdi1 As New MSXML2.DOMDocument
 
@@ -122,14 +122,14 @@ Partial Public Class duro51
 
 40:
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-            Input(1, guante)
+            Input(1, NUMCIA)
             FileClose(1)
-            FileOpen(1, La400.Text & "TIMILI" & guante & ".TXT", OpenMode.Input)
+            FileOpen(1, La400.Text & "TIMILI" & NUMCIA & ".TXT", OpenMode.Input)
             Input(1, respuesta)
             FileClose(1)
 
             nowcant = New String(" "c, 758)
-            FileOpen(1, La400.Text & "CFCIA" & guante & ".TXT", OpenMode.Random, , , 758)
+            FileOpen(1, La400.Text & "CFCIA" & NUMCIA & ".TXT", OpenMode.Random, , , 758)
             FileGet(1, nowcant, 1, True)
             pañal = Strings.Left(nowcant, 758)
             FileClose(1)
@@ -180,7 +180,7 @@ Partial Public Class duro51
             Dim ReDimman(50) As String
             Dim certifika(100) As String
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-            Input(1, guante)
+            Input(1, NUMCIA)
             FileClose(1)
 
             ' This handler stays active for the rest of the routine, so any later run-time
@@ -193,16 +193,16 @@ Partial Public Class duro51
             ' Each pass rewrites, deletes and renames the errorred files. If any of these file
             ' operations fails, the handler reports the company as in use.
             For asignacion = 1 To 5
-                FileOpen(1, La400.Text & "errorred" & guante & ".txt", OpenMode.Random, , , 5)
+                FileOpen(1, La400.Text & "errorred" & NUMCIA & ".txt", OpenMode.Random, , , 5)
                 FilePut(1, Polk, 1, True)
                 FileClose(1)
 
-                FileOpen(1, La400.Text & "errorred1" & guante & ".txt", OpenMode.Random, , , 5)
+                FileOpen(1, La400.Text & "errorred1" & NUMCIA & ".txt", OpenMode.Random, , , 5)
                 FilePut(1, Polk, 1, True)
                 FileClose(1)
 
-                Kill(La400.Text & "errorred" & guante & ".txt")
-                Rename(La400.Text & "errorred1" & guante & ".txt", La400.Text & "errorred" & guante & ".txt")
+                Kill(La400.Text & "errorred" & NUMCIA & ".txt")
+                Rename(La400.Text & "errorred1" & NUMCIA & ".txt", La400.Text & "errorred" & NUMCIA & ".txt")
             Next asignacion
 
             FileClose()
@@ -215,16 +215,16 @@ Partial Public Class duro51
 1:
             ' Waits while the duro513 marker exists. This routine creates the marker next and
             ' deletes it before finishing.
-            If Dir(La400.Text & "duro513" & guante & ".txt") <> "" Then GoTo 1
+            If Dir(La400.Text & "duro513" & NUMCIA & ".txt") <> "" Then GoTo 1
 
-            FileOpen(1, La400.Text & "duro513" & guante & ".txt", OpenMode.Output)
+            FileOpen(1, La400.Text & "duro513" & NUMCIA & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
 
 305:
-            archivotra = "MSTNOM" & guante & ".TXT"
+            archivotra = "MSTNOM" & NUMCIA & ".TXT"
 
-            FileOpen(1, La400.Text & "FEDIA" & guante & ".TXT", OpenMode.Input)
+            FileOpen(1, La400.Text & "FEDIA" & NUMCIA & ".TXT", OpenMode.Input)
             Input(1, fedi)
             FileClose(1)
 
@@ -237,13 +237,13 @@ Partial Public Class duro51
             regtfd = 1
             negocio = Space(3)
             ' The NOM file name takes the last two characters of the FEDIA value.
-            FileOpen(6, La400.Text & "NOM" & Strings.Right(fedi, 2) & guante & ".TXT", OpenMode.Random, , , 600)
+            FileOpen(6, La400.Text & "NOM" & Strings.Right(fedi, 2) & NUMCIA & ".TXT", OpenMode.Random, , , 600)
             regnom = 1
             regnoma = 1
             vgdo = 1
 
 320:
-            FileOpen(1, La400.Text & "NOMAS" & guante & ".TXT", OpenMode.Random, , , 600)
+            FileOpen(1, La400.Text & "NOMAS" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
             registro = 1
             controll = 0
             regnoms = 1
@@ -466,18 +466,18 @@ Partial Public Class duro51
 
                 ' Matches this employee's receipts by pay date. Example: employee "0012" and
                 ' victimado "123456" give the pattern "0012_??56-34_*.xml".
-                sNombres = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & guante,
+                sNombres = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & NUMCIA,
                                 RTrim(Strings.Left(certifi2, 4)) & "_??" & Strings.Right(victimado, 2) & "-" & Mid(victimado, 3, 2) & "_*.xml", System.IO.SearchOption.TopDirectoryOnly)
 
                 For Each sFile As String In sNombres
                     ' Keeps only the file name, dropping the RECCFD folder and its backslash.
-                    ListBox2.Items.Add(Strings.Right(sFile, Len(sFile) - Len(La400.Text & "RECCFD" & guante) - 1))
+                    ListBox2.Items.Add(Strings.Right(sFile, Len(sFile) - Len(La400.Text & "RECCFD" & NUMCIA) - 1))
                 Next sFile
 
                 If ListBox2.Items.Count > 0 Then
                     conta = ListBox2.Items.Count
                     For ex = 1 To conta
-                        archivoxml = La400.Text & "RECCFD" & guante & "\" & ListBox2.Items(ex - 1)
+                        archivoxml = La400.Text & "RECCFD" & NUMCIA & "\" & ListBox2.Items(ex - 1)
 
                         ' Acknowledgement files are left out, and so are receipts that already
                         ' have a _CANCEL.xml beside them. Only the first remaining receipt is
@@ -492,10 +492,10 @@ Partial Public Class duro51
                     Next ex
 
                     If List4.Items.Count > 0 Then
-                        If Dir(La400.Text & "RECCFD" & guante & "\" & Strings.Left(List4.Items(0), Len(List4.Items(0)) - 4) & "_CANCEL.xml") <> "" Then
+                        If Dir(La400.Text & "RECCFD" & NUMCIA & "\" & Strings.Left(List4.Items(0), Len(List4.Items(0)) - 4) & "_CANCEL.xml") <> "" Then
                             List2.Items.Add("COMPROBANTE CANCELADO EMPLEADO " & Mid(negocios, 1, 4))
                         Else
-                            archivoxml = La400.Text & "RECCFD" & guante & "\" & List4.Items(0)
+                            archivoxml = La400.Text & "RECCFD" & NUMCIA & "\" & List4.Items(0)
                             elcfdi1.resolveExternals = False
                             elcfdi1.load(archivoxml)
                             simpleSerial = elcfdi1.selectSingleNode("cfdi:Comprobante/cfdi:Complemento/tfd:TimbreFiscalDigital/@UUID").text
@@ -503,28 +503,28 @@ Partial Public Class duro51
                             ' RFCEMISOR receives the version attribute; when both spellings
                             ' exist, the capitalised one wins. A missing node leaves the value
                             ' from before in place.
-                            ROLITO = elcfdi1.selectSingleNode("cfdi:Comprobante/@version")
-                            If ROLITO Is Nothing Then
+                            NODO = elcfdi1.selectSingleNode("cfdi:Comprobante/@version")
+                            If NODO Is Nothing Then
                             Else
-                                RFCEMISOR = ROLITO.Text
+                                RFCEMISOR = NODO.Text
                             End If
 
-                            ROLITO = elcfdi1.selectSingleNode("cfdi:Comprobante/@Version")
-                            If ROLITO Is Nothing Then
+                            NODO = elcfdi1.selectSingleNode("cfdi:Comprobante/@Version")
+                            If NODO Is Nothing Then
                             Else
-                                RFCEMISOR = ROLITO.Text
+                                RFCEMISOR = NODO.Text
                             End If
 
-                            ROLITO = elcfdi1.selectSingleNode("cfdi:Comprobante/cfdi:Receptor/@Rfc")
-                            If ROLITO Is Nothing Then
+                            NODO = elcfdi1.selectSingleNode("cfdi:Comprobante/cfdi:Receptor/@Rfc")
+                            If NODO Is Nothing Then
                             Else
-                                RFCEMPLEADO = ROLITO.Text
+                                RFCEMPLEADO = NODO.Text
                             End If
 
-                            ROLITO = elcfdi1.selectSingleNode("cfdi:Comprobante/@Total")
-                            If ROLITO Is Nothing Then
+                            NODO = elcfdi1.selectSingleNode("cfdi:Comprobante/@Total")
+                            If NODO Is Nothing Then
                             Else
-                                TOTALPAGO = ROLITO.Text
+                                TOTALPAGO = NODO.Text
                             End If
 
                             nexrank = elcfdi1.xml
@@ -629,7 +629,7 @@ Partial Public Class duro51
                                 elcfdi0 = New MSXML2.DOMDocument
                                 elcfdi0.resolveExternals = False
                                 elcfdi0.loadXML(respuesta_envio2)
-                                elcfdi0.save(La400.Text & "RECCFD" & guante & "\" & Strings.Left(List4.Items(0), Len(List4.Items(0)) - 4) & "_CANCEL.xml")
+                                elcfdi0.save(La400.Text & "RECCFD" & NUMCIA & "\" & Strings.Left(List4.Items(0), Len(List4.Items(0)) - 4) & "_CANCEL.xml")
 
                                 ' In test mode the acknowledgement is saved but the payroll
                                 ' file is left unmarked.
@@ -660,7 +660,7 @@ Partial Public Class duro51
                                 Mid(recibo, 499, 1) = " "
                                 FilePut(6, recibo, CInt(vgdo), True)
                                 FileClose(6)
-                                FileOpen(6, La400.Text & "NOM" & Strings.Right(fedi, 2) & guante & ".TXT", OpenMode.Random, , , 600)
+                                FileOpen(6, La400.Text & "NOM" & Strings.Right(fedi, 2) & NUMCIA & ".TXT", OpenMode.Random, , , 600)
 
 2495:
                                 vgdo = vgdo + 1
@@ -764,8 +764,8 @@ Partial Public Class duro51
 7500:
             FileClose()
 
-            If Dir(La400.Text & "duro513" & guante & ".txt") <> "" Then
-                Kill(La400.Text & "duro513" & guante & ".txt")
+            If Dir(La400.Text & "duro513" & NUMCIA & ".txt") <> "" Then
+                Kill(La400.Text & "duro513" & NUMCIA & ".txt")
             End If
 
 11112:
