@@ -29,7 +29,7 @@ Partial Public Class duro19
         Dim PATRONALES, PREPUN, PREASI, DEPTOS, GRUPO, RECORD, IEZ As Double
         Dim YYY, YB, DOIAX, NOBIS, BIS4, ANO, MES3, DIA1, DIAS30, MARIA, DIASACUM, ANONOBIS As Double
         Dim MES, MES1, MESX, AÑO, SUMAALL, SUMAALL2, YA, MOA, NUMFACT, VARX, DEPTOVAL As Double
-        Dim MOSQUITO, MOSQUITO2, MARTILLO, TELA, FIERRO, QUIENQUIER, SOLDADURA As Double
+        Dim SALTOREAL, SALTODEP, SALTOPOS, POSFRAC, POSENT, POSREAL, POS As Double
         Dim BN, NUMERO, ANTIG, SALARIO, PAGPRIMA, NUMDIAS, LAGA As Double
         Dim AN, [ME], DA, AUMENTO, PATR, CONT1, VIA, VIA2, CONT3, ITE3, NUM, CIA, TIPO As Double
         Dim VAI, LARGO, PRIMA, BUENO, BUENO2 As Double
@@ -723,34 +723,34 @@ SEGUNDA2:
 LOOP3:
             ' Same halving search as ALINEA2, over MOVNOM keyed on its first four characters.
             ' It ends at INTS5 whether or not it finds a match.
-            SOLDADURA = LOF(5) / 600
-            QUIENQUIER = LOF(5) / 600
-            FIERRO = Int(QUIENQUIER)
-            TELA = QUIENQUIER - FIERRO + 1
-            MARTILLO = SOLDADURA
-            MOSQUITO = QUIENQUIER
+            POS = LOF(5) / 600
+            POSREAL = LOF(5) / 600
+            POSENT = Int(POSREAL)
+            POSFRAC = POSREAL - POSENT + 1
+            SALTOPOS = POS
+            SALTOREAL = POSREAL
             If LOF(5) / 600 = 0 Then GoTo INTS5
 ALINEA:
-            If SOLDADURA < 1 Then SOLDADURA = 1
-            If SOLDADURA > LOF(5) / 600 Then SOLDADURA = LOF(5) / 600
-            FileGet(5, CVE1CONSULTAR, SOLDADURA, True)
-            If MOSQUITO < 0.01 Then GoTo INTS5
+            If POS < 1 Then POS = 1
+            If POS > LOF(5) / 600 Then POS = LOF(5) / 600
+            FileGet(5, CVE1CONSULTAR, POS, True)
+            If SALTOREAL < 0.01 Then GoTo INTS5
             LETRERO = CVE1CONSULTAR
-            MARTILLO = MARTILLO / 2
-            MOSQUITO = MOSQUITO / 2
+            SALTOPOS = SALTOPOS / 2
+            SALTOREAL = SALTOREAL / 2
             EMP1 = Mid(LETRERO, 1, 4)
             If EMP1 > DEPTO Then
-                SOLDADURA = SOLDADURA - MARTILLO
-                QUIENQUIER = QUIENQUIER - MOSQUITO
-                SOLDADURA = Int(QUIENQUIER)
-                FIERRO = Int(QUIENQUIER)
-                TELA = QUIENQUIER - FIERRO + 1
+                POS = POS - SALTOPOS
+                POSREAL = POSREAL - SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             ElseIf EMP1 < DEPTO Then
-                SOLDADURA = SOLDADURA + MARTILLO
-                QUIENQUIER = QUIENQUIER + MOSQUITO
-                SOLDADURA = Int(QUIENQUIER)
-                FIERRO = Int(QUIENQUIER)
-                TELA = QUIENQUIER - FIERRO + 1
+                POS = POS + SALTOPOS
+                POSREAL = POSREAL + SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             Else
                 GoTo YAESTA
             End If
@@ -830,26 +830,26 @@ IN2:
             ' Halving search of MSTDEP for the department in columns 4 and 5, so the file must
             ' be sorted ascending on them. Positions round with Int(x + 0.5). If nothing is
             ' found, DEPTOS is set so IN1 reports it and leaves.
-            QUIENQUIER = LOF(4) / 150
-            MOSQUITO2 = QUIENQUIER
+            POSREAL = LOF(4) / 150
+            SALTODEP = POSREAL
 BUSCADEPTO:
-            If QUIENQUIER < 1 Then QUIENQUIER = 1
-            If QUIENQUIER > LOF(4) / 150 Then
+            If POSREAL < 1 Then POSREAL = 1
+            If POSREAL > LOF(4) / 150 Then
                 DEPTOS = 1
                 GoTo IN1
             End If
-            FileGet(4, DEPTOREG, QUIENQUIER, True)
-            If MOSQUITO2 < 0.01 Then
+            FileGet(4, DEPTOREG, POSREAL, True)
+            If SALTODEP < 0.01 Then
                 DEPTOS = 1
                 GoTo IN1
             End If
-            MOSQUITO2 = MOSQUITO2 / 2
+            SALTODEP = SALTODEP / 2
             DEPTO1 = Mid(DEPTOREG, 4, 2)
             DEPTO2 = Mid(DEPTOREG, 4, 2)
             If DEPTO1 > DEPTO Then
-                QUIENQUIER = Int(QUIENQUIER - MOSQUITO2 + 0.5)
+                POSREAL = Int(POSREAL - SALTODEP + 0.5)
             ElseIf DEPTO1 < DEPTO Then
-                QUIENQUIER = Int(QUIENQUIER + MOSQUITO2 + 0.5)
+                POSREAL = Int(POSREAL + SALTODEP + 0.5)
             Else
                 GoTo DEPTOHALLADO
             End If
@@ -863,36 +863,36 @@ INT4:
             ' position starts at the last record and the step halves with each probe: with 10
             ' records the probes go 10, 5, then 7 or 2. The search gives up once the step
             ' falls below 0.01.
-            SOLDADURA = LOF(6) / 600
-            QUIENQUIER = LOF(6) / 600
-            FIERRO = Int(QUIENQUIER)
-            TELA = QUIENQUIER - FIERRO + 1
-            MARTILLO = SOLDADURA
-            MOSQUITO = QUIENQUIER
+            POS = LOF(6) / 600
+            POSREAL = LOF(6) / 600
+            POSENT = Int(POSREAL)
+            POSFRAC = POSREAL - POSENT + 1
+            SALTOPOS = POS
+            SALTOREAL = POSREAL
             If LOF(6) / 600 = 0 Then GoTo INTS4
 ALINEA2:
-            If SOLDADURA < 1 Then SOLDADURA = 1
-            If SOLDADURA > LOF(6) / 600 Then SOLDADURA = LOF(6) / 600
-            FileGet(6, CONCONOM3, SOLDADURA, True)
-            If MOSQUITO < 0.01 Then GoTo INTS4
+            If POS < 1 Then POS = 1
+            If POS > LOF(6) / 600 Then POS = LOF(6) / 600
+            FileGet(6, CONCONOM3, POS, True)
+            If SALTOREAL < 0.01 Then GoTo INTS4
             LETRERO2 = CONCONOM3
-            MARTILLO = MARTILLO / 2
-            MOSQUITO = MOSQUITO / 2
+            SALTOPOS = SALTOPOS / 2
+            SALTOREAL = SALTOREAL / 2
             EMP5 = Mid(LETRERO2, 6, 6)
             EMP5 = Strings.Right(EMP5, 2) & Mid(EMP5, 3, 2) & Strings.Left(EMP5, 2)
             EMP2 = Mid(LETRERO2, 1, 4) & EMP5
             If EMP2 > CVECALC Then
-                SOLDADURA = SOLDADURA - MARTILLO
-                QUIENQUIER = QUIENQUIER - MOSQUITO
-                SOLDADURA = Int(QUIENQUIER)
-                FIERRO = Int(QUIENQUIER)
-                TELA = QUIENQUIER - FIERRO + 1
+                POS = POS - SALTOPOS
+                POSREAL = POSREAL - SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             ElseIf EMP2 < CVECALC Then
-                SOLDADURA = SOLDADURA + MARTILLO
-                QUIENQUIER = QUIENQUIER + MOSQUITO
-                SOLDADURA = Int(QUIENQUIER)
-                FIERRO = Int(QUIENQUIER)
-                TELA = QUIENQUIER - FIERRO + 1
+                POS = POS + SALTOPOS
+                POSREAL = POSREAL + SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             Else
                 GoTo ESHORA
             End If
@@ -901,16 +901,16 @@ ESHORA:
             ' Several records can share the same key and the search may land on any of them.
             ' The scan therefore restarts up to five records earlier and walks forward from
             ' there.
-            SOLDADURA = SOLDADURA - 5
-            If SOLDADURA <= 0 Then
-                SOLDADURA = 1
+            POS = POS - 5
+            If POS <= 0 Then
+                POS = 1
             End If
 BUSCAR1:
-            If SOLDADURA > LOF(6) / 600 Then
+            If POS > LOF(6) / 600 Then
                 YACAPTURO = 0
                 GoTo INTS4
             End If
-            FileGet(6, CONCONOM3, SOLDADURA, True)
+            FileGet(6, CONCONOM3, POS, True)
             LETRERO2 = CONCONOM3
             EMP5 = Mid(LETRERO2, 6, 6)
             EMP5 = Strings.Right(EMP5, 2) & Mid(EMP5, 3, 2) & Strings.Left(EMP5, 2)
@@ -932,7 +932,7 @@ BUSCAR1:
             YACAPTURO = 1
             GoTo INTS4
 SIGUE6:
-            SOLDADURA = SOLDADURA + 1
+            POS = POS + 1
             GoTo BUSCAR1
 AJUSTAPC:
             VARX = 1
