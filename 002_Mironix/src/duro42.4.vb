@@ -76,7 +76,7 @@ Partial Public Class duro42
         Dim variables_cadena As String
         Dim REBO, Variable_1en_2, Variable_1en_1, dias_fin_mes, Dias_Ingreso_TempA, tis_dias, Variable1a, variableaño, Variable_x1, Uno_Infonavit, SUMA_PRESTAMO1 As Double
         Dim clave_leida, registro_mst As String
-        Dim analiza, paana, carolina, BLOQUEMSH5, occidente As Double
+        Dim SALTOREAL, SALTOPOS, POSFRAC, POSENT, POS As Double
         Dim nombre_depto_largo, Bloque16, Bloque15, Bloque14, Bloque13, Bloque12, cola_dias, digito_dias As String
         Dim suma_17 As Double
         Dim texto_01, texto_03, texto_04, texto_05, texto_06, texto_07, texto_08, texto_09, texto_10 As String
@@ -103,7 +103,7 @@ Partial Public Class duro42
         Dim mes_ingreso, clave_trabajador, cajad, CLAVECIA, TITULO1a, TITULO1, TextT, mes_actual, FechaActual As String
         Dim Baja_Mes, Baja_Dia As Double
         Dim Baja_Ano, Fecha_Baja2, BloqueNueve, Fecha_Baja1, FECHI, FECHA_HOY_ACTUAL As String
-        Dim kenario, FRE2, FRE1, GHF As Double
+        Dim POSREAL, FRE2, FRE1, GHF As Double
         Dim NOMBRE_EMPR, DPF As String
         Dim freg4, bandera_tarifa, ERH1, SUMITO1 As Double
         Dim TituloAnterior, titulo_secundario_new, FechaF2, FechaF1, variable_VDQ, quee1 As String
@@ -111,7 +111,7 @@ Partial Public Class duro42
         Dim quee, cuarto_l, mesl, diasax, anol, Ano_Baja, fecha_revisa, Lavar3, Lavar4 As String
         Dim exento_prima As Double
         Dim fecha_desde, fecha_desde_l, fecha_hasta, fecha_hasta_l As String
-        Dim Fx, kenario2, aguinaldo_exento_f, prima_exenta_f As Double
+        Dim Fx, POSREAL2, aguinaldo_exento_f, prima_exenta_f As Double
         Dim GENERAL_EMPRESA1, Var60, Var21, Ano_02, Ano_03, texto_exento As String
         Dim dias_tope As Double
         Dim tipo_registro, infonavit, nombre_trab As String
@@ -311,7 +311,7 @@ Partial Public Class duro42
         Fx = 1
         FileOpen(3, La400.Text & "MSTDEP" & quincena_quincena & ".TXT", OpenMode.Random, , , 150)
         FileOpen(2, La400.Text & "MOVNOM" & quincena_quincena & ".TXT", OpenMode.Random, , , 600)
-        kenario = 1
+        POSREAL = 1
 
         FECHA_HOY_ACTUAL = Text1.Text
         ' Two-digit years 00 to 25 are read as 20xx and 26 to 99 as 19xx; the same pivot
@@ -1152,44 +1152,44 @@ BuscaDepto:
         'BUSQUEDA BINARIA DEL TRABAJADOR EN MSTNOM
 BuscaTrabajador:
         ' Binary search of MSTNOM by the four-character key, so the records must be sorted
-        ' ascending by that key as a string. kenario holds the fractional position and analiza
-        ' the step, halved on each probe. occidente is reset to Int(kenario), so the paana
+        ' ascending by that key as a string. POSREAL holds the fractional position and SALTOREAL
+        ' the step, halved on each probe. POS is reset to Int(POSREAL), so the SALTOPOS
         ' steps never reach the read.
-        occidente = LOF(1) / 600
-        kenario = LOF(1) / 600
-        BLOQUEMSH5 = Int(kenario)
-        carolina = kenario - BLOQUEMSH5 + 1
-        paana = occidente
-        analiza = kenario
+        POS = LOF(1) / 600
+        POSREAL = LOF(1) / 600
+        POSENT = Int(POSREAL)
+        POSFRAC = POSREAL - POSENT + 1
+        SALTOPOS = POS
+        SALTOREAL = POSREAL
         Do
-            ' The clamps keep the probe between record 1 and the last record, because kenario
+            ' The clamps keep the probe between record 1 and the last record, because POSREAL
             ' can step past either end.
-            If occidente < 1 Then occidente = 1
-            If occidente > LOF(1) / 600 Then occidente = LOF(1) / 600
-            FileGet(1, CAJASD, occidente, True)
+            If POS < 1 Then POS = 1
+            If POS > LOF(1) / 600 Then POS = LOF(1) / 600
+            FileGet(1, CAJASD, POS, True)
             ' Once the step drops below 0.01 (about 17 probes for 1000 records), the key is
             ' taken as absent. departamento is cleared and encontrado stays 0, so
             ' ValidaTrabajador goes to NoExiste.
-            If analiza < 0.01 Then
+            If SALTOREAL < 0.01 Then
                 departamento = ""
                 GoTo ValidaTrabajador
             End If
             registro_mst = CAJASD
-            paana = paana / 2
-            analiza = analiza / 2
+            SALTOPOS = SALTOPOS / 2
+            SALTOREAL = SALTOREAL / 2
             clave_leida = Mid(registro_mst, 1, 4)
             If clave_leida > clave_trabajador Then
-                occidente = occidente - paana
-                kenario = kenario - analiza
-                occidente = Int(kenario)
-                BLOQUEMSH5 = Int(kenario)
-                carolina = kenario - BLOQUEMSH5 + 1
+                POS = POS - SALTOPOS
+                POSREAL = POSREAL - SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             ElseIf clave_leida < clave_trabajador Then
-                occidente = occidente + paana
-                kenario = kenario + analiza
-                occidente = Int(kenario)
-                BLOQUEMSH5 = Int(kenario)
-                carolina = kenario - BLOQUEMSH5 + 1
+                POS = POS + SALTOPOS
+                POSREAL = POSREAL + SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             Else
                 Exit Do
             End If
@@ -1766,37 +1766,37 @@ BuscaCaptura:
         ' Looks in the NOM file for this worker and baja date. cajad is matched against each
         ' record's key plus its position-6 date reordered from DDMMYY. An empty file means
         ' nothing has been captured yet.
-        occidente = LOF(8) / 600
-        kenario = LOF(8) / 600
-        BLOQUEMSH5 = Int(kenario)
-        carolina = kenario - BLOQUEMSH5 + 1
-        paana = occidente
-        analiza = kenario
+        POS = LOF(8) / 600
+        POSREAL = LOF(8) / 600
+        POSENT = Int(POSREAL)
+        POSFRAC = POSREAL - POSENT + 1
+        SALTOPOS = POS
+        SALTOREAL = POSREAL
         If LOF(8) / 600 = 0 Then GoTo RevisaCaptura
         Do
-            If occidente < 1 Then occidente = 1
-            If occidente > LOF(8) / 600 Then occidente = LOF(8) / 600
-            FileGet(8, CAJASD3, occidente, True)
+            If POS < 1 Then POS = 1
+            If POS > LOF(8) / 600 Then POS = LOF(8) / 600
+            FileGet(8, CAJASD3, POS, True)
             ' Key not found: no capture, and the forward scan is skipped.
-            If analiza < 0.01 Then GoTo RevisaCaptura
+            If SALTOREAL < 0.01 Then GoTo RevisaCaptura
             CAJASD1 = CAJASD3
-            paana = paana / 2
-            analiza = analiza / 2
+            SALTOPOS = SALTOPOS / 2
+            SALTOREAL = SALTOREAL / 2
             FechaActual = Mid(CAJASD1, 6, 6)
             FechaActual = Strings.Right(FechaActual, 2) & Mid(FechaActual, 3, 2) & Strings.Left(FechaActual, 2)
             Archivo2 = Mid(CAJASD1, 1, 4) & FechaActual
             If Archivo2 > cajad Then
-                occidente = occidente - paana
-                kenario = kenario - analiza
-                occidente = Int(kenario)
-                BLOQUEMSH5 = Int(kenario)
-                carolina = kenario - BLOQUEMSH5 + 1
+                POS = POS - SALTOPOS
+                POSREAL = POSREAL - SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             ElseIf Archivo2 < cajad Then
-                occidente = occidente + paana
-                kenario = kenario + analiza
-                occidente = Int(kenario)
-                BLOQUEMSH5 = Int(kenario)
-                carolina = kenario - BLOQUEMSH5 + 1
+                POS = POS + SALTOPOS
+                POSREAL = POSREAL + SALTOREAL
+                POS = Int(POSREAL)
+                POSENT = Int(POSREAL)
+                POSFRAC = POSREAL - POSENT + 1
             Else
                 Exit Do
             End If
@@ -1804,14 +1804,14 @@ BuscaCaptura:
         ' The binary search may stop on any record that shares the key and date, so the scan
         ' restarts five records earlier and walks forward. This relies on any matching record
         ' lying within five places before the stop.
-        occidente = occidente - 5
-        If occidente <= 0 Then occidente = 1
+        POS = POS - 5
+        If POS <= 0 Then POS = 1
         Do
-            If occidente > LOF(8) / 600 Then
+            If POS > LOF(8) / 600 Then
                 bandera_capturada = 0
                 GoTo RevisaCaptura
             End If
-            FileGet(8, CAJASD3, occidente, True)
+            FileGet(8, CAJASD3, POS, True)
             CAJASD1 = CAJASD3
             FechaActual = Mid(CAJASD1, 6, 6)
             FechaActual = Strings.Right(FechaActual, 2) & Mid(FechaActual, 3, 2) & Strings.Left(FechaActual, 2)
@@ -1832,7 +1832,7 @@ BuscaCaptura:
                 bandera_capturada = 1
                 GoTo RevisaCaptura
             End If
-            occidente = occidente + 1
+            POS = POS + 1
         Loop
 
         'ACUMULA AGUINALDO Y PRIMA PAGADOS EN EL AÑO
@@ -1841,35 +1841,35 @@ BuscaMovimientos:
         ' binary search on the key, walks back to this worker's first record, then scans
         ' forward through all of them.
         Fx = LOF(8) / 600
-        kenario2 = LOF(8) / 600
-        BLOQUEMSH5 = Int(kenario2)
-        carolina = kenario2 - BLOQUEMSH5 + 1
-        paana = Fx
-        analiza = kenario2
+        POSREAL2 = LOF(8) / 600
+        POSENT = Int(POSREAL2)
+        POSFRAC = POSREAL2 - POSENT + 1
+        SALTOPOS = Fx
+        SALTOREAL = POSREAL2
         If LOF(8) / 600 <> 0 Then
             Do
                 If Fx < 1 Then Fx = 1
                 If Fx > LOF(8) / 600 Then Fx = LOF(8) / 600
                 FileGet(8, CAJASD2, Fx, True)
-                If analiza < 0.01 Then GoTo FinMovimientos
-                paana = paana / 2
-                analiza = analiza / 2
+                If SALTOREAL < 0.01 Then GoTo FinMovimientos
+                SALTOPOS = SALTOPOS / 2
+                SALTOREAL = SALTOREAL / 2
                 clave_leida = Mid(CAJASD2, 1, 4)
                 ' On a key match the search stops early; the walk back below finds the
                 ' worker's first record.
                 If clave_leida = clave_trabajador Then Exit Do
                 If clave_leida > clave_trabajador Then
-                    Fx = Fx - paana
-                    kenario2 = kenario2 - analiza
-                    Fx = Int(kenario2)
-                    BLOQUEMSH5 = Int(kenario2)
-                    carolina = kenario2 - BLOQUEMSH5 + 1
+                    Fx = Fx - SALTOPOS
+                    POSREAL2 = POSREAL2 - SALTOREAL
+                    Fx = Int(POSREAL2)
+                    POSENT = Int(POSREAL2)
+                    POSFRAC = POSREAL2 - POSENT + 1
                 ElseIf clave_leida < clave_trabajador Then
-                    Fx = Fx + paana
-                    kenario2 = kenario2 + analiza
-                    Fx = Int(kenario2)
-                    BLOQUEMSH5 = Int(kenario2)
-                    carolina = kenario2 - BLOQUEMSH5 + 1
+                    Fx = Fx + SALTOPOS
+                    POSREAL2 = POSREAL2 + SALTOREAL
+                    Fx = Int(POSREAL2)
+                    POSENT = Int(POSREAL2)
+                    POSFRAC = POSREAL2 - POSENT + 1
                 Else
                     Exit Do
                 End If
