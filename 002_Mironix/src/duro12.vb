@@ -89,14 +89,14 @@ Public Class duro12
 
 
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
-        Dim BERTHA As String
+        Dim NUMCIA As String
         Dim CORRE As String
-        Dim MANETA As String
+        Dim REGMAYOR As String
         Dim CTA As Double
-        Dim PIGEON As String
+        Dim REGMENOR As String
         Dim OFS, TAZ, MAMAZ, CPDO As Double
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, BERTHA)
+        Input(1, NUMCIA)
         FileClose(1)
         ' This handler stays in force for the rest of the procedure, so any later file error also
         ' ends at the "another user" message.
@@ -107,14 +107,14 @@ Public Class duro12
         ' Writes and renames the errorred files five times. If another user of this company holds
         ' either file, an open, Kill or Rename fails and the handler reports the company as busy.
         For j As Double = 1 To 5
-            FileOpen(1, La400.Text & "errorred" & BERTHA & ".txt", OpenMode.Random, , , 5)
+            FileOpen(1, La400.Text & "errorred" & NUMCIA & ".txt", OpenMode.Random, , , 5)
             FilePut(1, file, 1, True)
             FileClose(1)
-            FileOpen(1, La400.Text & "errorred1" & BERTHA & ".txt", OpenMode.Random, , , 5)
+            FileOpen(1, La400.Text & "errorred1" & NUMCIA & ".txt", OpenMode.Random, , , 5)
             FilePut(1, file, 1, True)
             FileClose(1)
-            Kill(La400.Text & "errorred" & BERTHA & ".txt")
-            Rename(La400.Text & "errorred1" & BERTHA & ".txt", La400.Text & "errorred" & BERTHA & ".txt")
+            Kill(La400.Text & "errorred" & NUMCIA & ".txt")
+            Rename(La400.Text & "errorred1" & NUMCIA & ".txt", La400.Text & "errorred" & NUMCIA & ".txt")
         Next j
         FileClose()
         GoTo 1
@@ -123,10 +123,10 @@ Public Class duro12
 1:
         ' Waits while the duro12 marker file exists, then creates it. The loop repeats without
         ' pause until the file is gone.
-        If Dir(La400.Text & "duro12" & BERTHA & ".txt", FileAttribute.Normal) <> "" Then
+        If Dir(La400.Text & "duro12" & NUMCIA & ".txt", FileAttribute.Normal) <> "" Then
             GoTo 1
         End If
-        FileOpen(1, La400.Text & "duro12" & BERTHA & ".txt", OpenMode.Output)
+        FileOpen(1, La400.Text & "duro12" & NUMCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
 
@@ -154,7 +154,7 @@ Public Class duro12
         Dim POS, CNO As Double
         Dim Numero As String
         Dim CC, TOPE, CP1, CTTT, CC1 As Double
-        Dim CURRO, LORE As String
+        Dim CLAVEMAX, CLAVEMIN As String
         Dim LOL1, LOL2, LOL3, LOL4, LOL5, CUENTA As Double
         Dim formatouno, EMPEZA As String
         Dim UOL1, LOR, LOR1, VS, NO, TT, [TO], TA, TN, MAMAZO, CPDD, TAZO, CAMBIOSO As Double
@@ -165,10 +165,10 @@ Public Class duro12
         TEMPO = Space(600)
 4020:
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-        Input(1, BERTHA)
+        Input(1, NUMCIA)
         FileClose(1)
 4070:
-        ALTASO = "TEMPO" & BERTHA & ".TXT"
+        ALTASO = "TEMPO" & NUMCIA & ".TXT"
 4080:
         CAMBIOSO = 1
         TAZO = 1
@@ -189,7 +189,7 @@ Public Class duro12
         CUENTA = 6
         TA = TA - TN + 1
 4120:
-        FileOpen(1, La400.Text & "ALTAS" & BERTHA & ".TXT", OpenMode.Random, , , 600)
+        FileOpen(1, La400.Text & "ALTAS" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
         LOL5 = 1
         LOL4 = 1
         LOL3 = 1
@@ -197,14 +197,14 @@ Public Class duro12
         LOL1 = 1
         CPDO += 1
 4130:
-        LORE = "zzzzzzzz"
-        CURRO = "        "
+        CLAVEMIN = "zzzzzzzz"
+        CLAVEMAX = "        "
         CC1 = 1
         CTTT = 1
         CP1 = 1
 4140:
         FileOpen(2, La400.Text & ALTASO, OpenMode.Random, , , 600)
-        FileOpen(3, La400.Text & "GRABA2" & BERTHA & ".TXT", OpenMode.Random, , , 600)
+        FileOpen(3, La400.Text & "GRABA2" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
 4190:
         ' An empty ALTAS file skips both merges and leaves MSTNOM as it is.
         If LOF(1) / 600 = 0 Then
@@ -218,18 +218,18 @@ Public Class duro12
             CPDO = 200
             TOPE = 1000
             ' A run holds at most 200 keys: CPDO becomes 201, so VS = 201 ends a run. The merged
-            ' buffer holds at most 1000 keys (TOPE 1001). RIOJA and RIOJA1 have 1001 slots so the
+            ' buffer holds at most 1000 keys (TOPE 1001). MEZCLA1 and MEZCLA2 have 1001 slots so the
             ' "*" end mark still fits after 1000 entries. Example: 450 new records give runs of
             ' 200, 200 and 50, merged in memory and written in one pass. 2500 records flush after
             ' 1000, after 2000 and at the end.
-            Dim LENADO(200) As String
-            Dim RIOJA(1001) As String
-            Dim RIOJA1(1001) As String
+            Dim LOTE(200) As String
+            Dim MEZCLA1(1001) As String
+            Dim MEZCLA2(1001) As String
             CPDO += 1
             TOPE += 1
 4210:
-            RIOJA(1) = "*"
-            RIOJA1(1) = "*"
+            MEZCLA1(1) = "*"
+            MEZCLA2(1) = "*"
             CC = 1
 4220:
             ' The end of ALTAS closes the current run and sets TAZ, so the buffer is flushed one
@@ -264,7 +264,7 @@ Public Class duro12
             ' right-aligned in 8 characters, e.g. key 0123 from record 7 gives "0123       7".
             ' Only keys are sorted in memory. The full 600-byte record is fetched again by that
             ' number when output is written.
-            LENADO(VS) = Mid(GRAB1, 1, 4) & Numero
+            LOTE(VS) = Mid(GRAB1, 1, 4) & Numero
 4280:
             VS += 1
             CP1 += 1
@@ -276,24 +276,24 @@ Public Class duro12
             CNO = VS - 1
             ' Double-ended selection sort of one run. Each pass finds the smallest and largest
             ' 4-character keys between NO and CNO, puts the smallest at NO and the largest at CNO,
-            ' and narrows the range from both ends. LORE and CURRO start at "zzzzzzzz" and spaces
+            ' and narrows the range from both ends. CLAVEMIN and CLAVEMAX start at "zzzzzzzz" and spaces
             ' so the first real key always replaces them.
             Do
 4340:
                 For POS = NO To CNO
 4350:
-                    LLAVE = VB.Left(LENADO(POS), 4)
+                    LLAVE = VB.Left(LOTE(POS), 4)
 4360:
-                    If LLAVE < LORE Then
-                        LORE = LLAVE
+                    If LLAVE < CLAVEMIN Then
+                        CLAVEMIN = LLAVE
                         OFS = POS
-                        PIGEON = LENADO(POS)
+                        REGMENOR = LOTE(POS)
                     End If
 4370:
-                    If LLAVE > CURRO Then
-                        CURRO = LLAVE
+                    If LLAVE > CLAVEMAX Then
+                        CLAVEMAX = LLAVE
                         CTA = POS
-                        MANETA = LENADO(POS)
+                        REGMAYOR = LOTE(POS)
                     End If
 4380:
                 Next POS
@@ -308,25 +308,25 @@ Public Class duro12
                 If CTA = NO Then
                 Else
 4410:
-                    LUCERO = LENADO(NO)
-                    LENADO(NO) = PIGEON
-                    LENADO(OFS) = LUCERO
+                    LUCERO = LOTE(NO)
+                    LOTE(NO) = REGMENOR
+                    LOTE(OFS) = LUCERO
                     LOL1 += 1
                     NO += 1
                 End If
 4420:
-                HERMOSO = LENADO(CNO)
-                LENADO(CNO) = MANETA
-                LENADO(CTA) = HERMOSO
+                HERMOSO = LOTE(CNO)
+                LOTE(CNO) = REGMAYOR
+                LOTE(CTA) = HERMOSO
                 LOL1 += 1
                 CNO -= 1
 4430:
-                LORE = "zzzzzzzz"
-                CURRO = "        "
+                CLAVEMIN = "zzzzzzzz"
+                CLAVEMAX = "        "
 4440:
             Loop
 4450:
-            ' Merges the sorted run in LENADO with the keys merged so far, writing into the other
+            ' Merges the sorted run in LOTE with the keys merged so far, writing into the other
             ' array. The two arrays swap roles on each run. An entry ending in "*" marks the end
             ' of an array, and "zzzzzzzz" in LLAVE marks an exhausted run.
             If CC = 1 Then
@@ -335,24 +335,24 @@ Public Class duro12
             End If
             Do
 4460:
-                If VB.Right(RIOJA(CC1), 1) = "*" And LOR1 = CPDO Then
+                If VB.Right(MEZCLA1(CC1), 1) = "*" And LOR1 = CPDO Then
                     Exit Do
                 End If
 4470:
-                If VB.Right(RIOJA(CC1), 1) = "*" Then
+                If VB.Right(MEZCLA1(CC1), 1) = "*" Then
                     TAZAS = "        "
                     GoTo 4680
                 End If
 4500:
-                If VB.Right(RIOJA(CC1), 1) = "*" And LOR1 = CPDO Then
+                If VB.Right(MEZCLA1(CC1), 1) = "*" And LOR1 = CPDO Then
                     Exit Do
                 End If
 4510:
-                If VB.Right(RIOJA(CC1), 1) = "*" Then
+                If VB.Right(MEZCLA1(CC1), 1) = "*" Then
                     TAZAS = "        "
                 Else
 4520:
-                    TAZAS = Mid(RIOJA(CC1), 1, 4)
+                    TAZAS = Mid(MEZCLA1(CC1), 1, 4)
 4530:
                     If TAZAS = "9999" And LOR1 = CPDO Then
                         Exit Do
@@ -366,13 +366,13 @@ Public Class duro12
                             LLAVE = "zzzzzzzz"
                         Else
 4580:
-                            TAZAS = VB.Left(RIOJA(CC1), 4)
+                            TAZAS = VB.Left(MEZCLA1(CC1), 4)
 4610:
                             If LOR1 = CPDO Then
                                 LLAVE = "zzzzzzzz"
                             Else
 4620:
-                                LLAVE = VB.Left(LENADO(LOR1), 4)
+                                LLAVE = VB.Left(LOTE(LOR1), 4)
 4640:
                                 If TAZAS < LLAVE Then
                                     GoTo 4670
@@ -386,21 +386,21 @@ Public Class duro12
                             End If
                         End If
 4670:
-                        RIOJA1(CTTT) = RIOJA(CC1)
-                        RIOJA(CC1) = ""
+                        MEZCLA2(CTTT) = MEZCLA1(CC1)
+                        MEZCLA1(CC1) = ""
                         CTTT += 1
                         GoTo 4700
                     End If
                 End If
 4680:
-                RIOJA1(CTTT) = LENADO(LOR1)
-                LENADO(LOR1) = ""
+                MEZCLA2(CTTT) = LOTE(LOR1)
+                LOTE(LOR1) = ""
                 LOR1 += 1
                 CTTT += 1
                 GoTo 4500
 4690:
-                RIOJA1(CTTT) = RIOJA(CC1)
-                RIOJA(CC1) = ""
+                MEZCLA2(CTTT) = MEZCLA1(CC1)
+                MEZCLA1(CC1) = ""
                 CTTT += 1
 4700:
                 CC1 += 1
@@ -414,12 +414,12 @@ Public Class duro12
                 GoTo 4860
             End If
 4850:
-            Array.Clear(RIOJA, 0, RIOJA.Length)
-            RIOJA1(CTTT) = "*"
+            Array.Clear(MEZCLA1, 0, MEZCLA1.Length)
+            MEZCLA2(CTTT) = "*"
             GoTo 4760
 4860:
-            Array.Clear(RIOJA1, 0, RIOJA1.Length)
-            RIOJA(CTTT) = "*"
+            Array.Clear(MEZCLA2, 0, MEZCLA2.Length)
+            MEZCLA1(CTTT) = "*"
 4760:
             If TAZ = 1 Or MAMAZ = 1 Then
             Else
@@ -430,8 +430,8 @@ Public Class duro12
                 CTTT = 1
                 VS = 1
                 LOR1 = 1
-                LORE = "zzzzzzzz"
-                CURRO = "        "
+                CLAVEMIN = "zzzzzzzz"
+                CLAVEMAX = "        "
                 ' Neither end of input nor a full buffer, so the next run starts. The jump goes to
                 ' label 4260, not 4220, because GRAB1 already holds record LOL5, which was read
                 ' but not yet placed.
@@ -440,8 +440,8 @@ Public Class duro12
 4800:
 4830:
 4930:
-            ' CC says which array holds the merged keys: 1 for RIOJA, 2 for RIOJA1. After a flush
-            ' both arrays are cleared and RIOJA(1) is marked again, so CC must be 1. That is why
+            ' CC says which array holds the merged keys: 1 for MEZCLA1, 2 for MEZCLA2. After a flush
+            ' both arrays are cleared and MEZCLA1(1) is marked again, so CC must be 1. That is why
             ' this branch resets it before jumping.
             If CC = 2 Then
                 CC = 1
@@ -484,7 +484,7 @@ Public Class duro12
                             LLAVE = "zzzzzzzz"
                         Else
 5100:
-                            LLAVE = VB.Left(RIOJA(LOR), 4)
+                            LLAVE = VB.Left(MEZCLA1(LOR), 4)
 5120:
                             If TAZAS < LLAVE Then
                                 GoTo 5150
@@ -504,7 +504,7 @@ Public Class duro12
                     GoTo 5190
                 End If
 5160:
-                REGISTRO = Val(VB.Right(RIOJA(LOR), 8))
+                REGISTRO = Val(VB.Right(MEZCLA1(LOR), 8))
                 FileGet(1, GRAB1, REGISTRO, True)
                 TEMPO = GRAB1
                 LOR += 1
@@ -527,11 +527,11 @@ Public Class duro12
                 ' GRABA2 replaces the TEMPO file. After each flush TEMPO holds every record sorted
                 ' so far, and GRABA2 is opened again as a new file for the next flush.
                 Kill(La400.Text & ALTASO)
-                Rename(La400.Text & "GRABA2" & BERTHA & ".TXT", La400.Text & ALTASO)
+                Rename(La400.Text & "GRABA2" & NUMCIA & ".TXT", La400.Text & ALTASO)
 5250:
                 FileOpen(2, La400.Text & ALTASO, OpenMode.Random, , , 600)
 5260:
-                FileOpen(3, La400.Text & "GRABA2" & BERTHA & ".TXT", OpenMode.Random, , , 600)
+                FileOpen(3, La400.Text & "GRABA2" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
 5270:
                 KLMO = 0
                 NO = 1
@@ -545,13 +545,13 @@ Public Class duro12
                 LOR = 1
                 MAMAZ = 0
                 CPDO = 201
-                LORE = "zzzzzzzz"
-                Array.Clear(LENADO, 0, LENADO.Length)
-                Array.Clear(RIOJA, 0, RIOJA.Length)
-                Array.Clear(RIOJA1, 0, RIOJA1.Length)
-                RIOJA(1) = "*"
-                RIOJA1(1) = "*"
-                CURRO = "        "
+                CLAVEMIN = "zzzzzzzz"
+                Array.Clear(LOTE, 0, LOTE.Length)
+                Array.Clear(MEZCLA1, 0, MEZCLA1.Length)
+                Array.Clear(MEZCLA2, 0, MEZCLA2.Length)
+                MEZCLA1(1) = "*"
+                MEZCLA2(1) = "*"
+                CLAVEMAX = "        "
                 ' Record LOL5 was read before the buffer filled but not yet put in a run, and the
                 ' file merge above reused GRAB1. It is read again here, and the jump to label 4260
                 ' places it so it is not skipped.
@@ -561,35 +561,35 @@ Public Class duro12
 5280:
             FileClose()
             Kill(La400.Text & ALTASO)
-            Rename(La400.Text & "GRABA2" & BERTHA & ".TXT", La400.Text & ALTASO)
+            Rename(La400.Text & "GRABA2" & NUMCIA & ".TXT", La400.Text & ALTASO)
 5290:
             ' All of ALTAS is now in TEMPO in key order. TEMPO takes the ALTAS name for the merge
             ' into the master file below.
-            Kill(La400.Text & "ALTAS" & BERTHA & ".TXT")
-            Rename(La400.Text & ALTASO, La400.Text & "ALTAS" & BERTHA & ".TXT")
+            Kill(La400.Text & "ALTAS" & NUMCIA & ".TXT")
+            Rename(La400.Text & ALTASO, La400.Text & "ALTAS" & NUMCIA & ".TXT")
 5310:
             FileClose()
             GoTo 6010
 5330:
             Do
-                If VB.Right(RIOJA1(CC1), 1) = "*" And LOR1 = CPDO Then
+                If VB.Right(MEZCLA2(CC1), 1) = "*" And LOR1 = CPDO Then
                     GoTo 4750
                 End If
 5340:
-                If VB.Right(RIOJA1(CC1), 1) = "*" Then
+                If VB.Right(MEZCLA2(CC1), 1) = "*" Then
                     TAZAS = "        "
                     GoTo 5550
                 End If
 5370:
-                If VB.Right(RIOJA1(CC1), 1) = "*" And LOR1 = CPDO Then
+                If VB.Right(MEZCLA2(CC1), 1) = "*" And LOR1 = CPDO Then
                     GoTo 4750
                 End If
 5380:
-                If VB.Right(RIOJA1(CC1), 1) = "*" Then
+                If VB.Right(MEZCLA2(CC1), 1) = "*" Then
                     TAZAS = "        "
                 Else
 5390:
-                    TAZAS = Mid(RIOJA1(CC1), 1, 4)
+                    TAZAS = Mid(MEZCLA2(CC1), 1, 4)
 5400:
                     If TAZAS = "9999" And LOR1 = CPDO Then
                         GoTo 4750
@@ -603,13 +603,13 @@ Public Class duro12
                             LLAVE = "zzzzzzzz"
                         Else
 5450:
-                            TAZAS = VB.Left(RIOJA1(CC1), 4)
+                            TAZAS = VB.Left(MEZCLA2(CC1), 4)
 5480:
                             If LOR1 = CPDO Then
                                 LLAVE = "zzzzzzzz"
                             Else
 5490:
-                                LLAVE = VB.Left(LENADO(LOR1), 4)
+                                LLAVE = VB.Left(LOTE(LOR1), 4)
 5510:
                                 If TAZAS < LLAVE Then
                                     GoTo 5540
@@ -623,21 +623,21 @@ Public Class duro12
                             End If
                         End If
 5540:
-                        RIOJA(CTTT) = RIOJA1(CC1)
-                        RIOJA1(CC1) = ""
+                        MEZCLA1(CTTT) = MEZCLA2(CC1)
+                        MEZCLA2(CC1) = ""
                         CTTT += 1
                         GoTo 5570
                     End If
                 End If
 5550:
-                RIOJA(CTTT) = LENADO(LOR1)
-                LENADO(LOR1) = ""
+                MEZCLA1(CTTT) = LOTE(LOR1)
+                LOTE(LOR1) = ""
                 LOR1 += 1
                 CTTT += 1
                 GoTo 5370
 5560:
-                RIOJA(CTTT) = RIOJA1(CC1)
-                RIOJA1(CC1) = ""
+                MEZCLA1(CTTT) = MEZCLA2(CC1)
+                MEZCLA2(CC1) = ""
                 CTTT += 1
 5570:
                 CC1 += 1
@@ -675,7 +675,7 @@ Public Class duro12
                             LLAVE = "zzzzzzzz"
                         Else
 5790:
-                            LLAVE = VB.Left(RIOJA1(LOR), 4)
+                            LLAVE = VB.Left(MEZCLA2(LOR), 4)
 5810:
                             If TAZAS < LLAVE Then
                                 GoTo 5840
@@ -695,7 +695,7 @@ Public Class duro12
                     GoTo 5880
                 End If
 5850:
-                REGISTRO = Val(VB.Right(RIOJA1(LOR), 8))
+                REGISTRO = Val(VB.Right(MEZCLA2(LOR), 8))
                 FileGet(1, GRAB1, REGISTRO, True)
                 TEMPO = GRAB1
                 LOR += 1
@@ -716,11 +716,11 @@ Public Class duro12
                 FileClose(3)
                 FileClose(2)
                 Kill(La400.Text & ALTASO)
-                Rename(La400.Text & "GRABA2" & BERTHA & ".TXT", La400.Text & ALTASO)
+                Rename(La400.Text & "GRABA2" & NUMCIA & ".TXT", La400.Text & ALTASO)
 5940:
                 FileOpen(2, La400.Text & ALTASO, OpenMode.Random, , , 600)
 5950:
-                FileOpen(3, La400.Text & "GRABA2" & BERTHA & ".TXT", OpenMode.Random, , , 600)
+                FileOpen(3, La400.Text & "GRABA2" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
 5960:
                 KLMO = 0
                 NO = 1
@@ -734,29 +734,29 @@ Public Class duro12
                 LOR = 1
                 MAMAZ = 0
                 CPDO = 201
-                LORE = "zzzzzzzz"
-                Array.Clear(LENADO, 0, LENADO.Length)
-                Array.Clear(RIOJA, 0, RIOJA.Length)
-                Array.Clear(RIOJA1, 0, RIOJA1.Length)
-                RIOJA(1) = "*"
-                RIOJA1(1) = "*"
-                CURRO = "        "
+                CLAVEMIN = "zzzzzzzz"
+                Array.Clear(LOTE, 0, LOTE.Length)
+                Array.Clear(MEZCLA1, 0, MEZCLA1.Length)
+                Array.Clear(MEZCLA2, 0, MEZCLA2.Length)
+                MEZCLA1(1) = "*"
+                MEZCLA2(1) = "*"
+                CLAVEMAX = "        "
                 FileGet(1, GRAB1, LOL5, True)
                 GoTo 4260
             End If
 5970:
             FileClose()
             Kill(La400.Text & ALTASO)
-            Rename(La400.Text & "GRABA2" & BERTHA & ".TXT", La400.Text & ALTASO)
+            Rename(La400.Text & "GRABA2" & NUMCIA & ".TXT", La400.Text & ALTASO)
 5980:
-            Kill(La400.Text & "ALTAS" & BERTHA & ".TXT")
-            Rename(La400.Text & ALTASO, La400.Text & "ALTAS" & BERTHA & ".TXT")
+            Kill(La400.Text & "ALTAS" & NUMCIA & ".TXT")
+            Rename(La400.Text & ALTASO, La400.Text & "ALTAS" & NUMCIA & ".TXT")
 6000:
             FileClose()
 6010:
 6050:
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-            Input(1, BERTHA)
+            Input(1, NUMCIA)
             FileClose(1)
 6060:
             CPDO = 500
@@ -766,9 +766,9 @@ Public Class duro12
             UOL1 = 1
             CUENTA = 2
 6090:
-            ALTASO = "MSTNOM" & BERTHA & ".TXT"
+            ALTASO = "MSTNOM" & NUMCIA & ".TXT"
 6100:
-            FileOpen(1, La400.Text & "ALTAS" & BERTHA & ".TXT", OpenMode.Random, , , 600)
+            FileOpen(1, La400.Text & "ALTAS" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
             LOL5 = 1
             LOL4 = 1
             LOL3 = 1
@@ -776,15 +776,15 @@ Public Class duro12
             LOL2 = 1
             CPDO += 1
 6110:
-            LORE = "zzzzzzzzzz"
-            CURRO = "          "
+            CLAVEMIN = "zzzzzzzzzz"
+            CLAVEMAX = "          "
             TAZ = 0
 6120:
             FileOpen(2, La400.Text & ALTASO, OpenMode.Random, , , 600)
             ProgressBar1.Minimum = 0
             ProgressBar1.Maximum = LOF(1) / 600 + LOF(2) / 600
             ProgressBar1.Visible = True
-            FileOpen(3, La400.Text & "GRABA" & BERTHA & ".TXT", OpenMode.Random, , , 600)
+            FileOpen(3, La400.Text & "GRABA" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
 6160:
             If LOL5 > LOF(1) / 600 Then
                 TAZ = 1
@@ -874,8 +874,8 @@ Public Class duro12
                 LOL3 = 1
                 VS = 1
                 LOR1 = 1
-                LORE = "zzzzzzzz"
-                CURRO = "        "
+                CLAVEMIN = "zzzzzzzz"
+                CLAVEMAX = "        "
                 GoTo 6180
             End If
 6460:
@@ -883,9 +883,9 @@ Public Class duro12
             ' MSTNOM is replaced only after both inputs are fully written to GRABA. ALTAS is then
             ' deleted so the same new records are not merged a second time.
             Kill(La400.Text & ALTASO)
-            Rename(La400.Text & "GRABA" & BERTHA & ".TXT", La400.Text & ALTASO)
+            Rename(La400.Text & "GRABA" & NUMCIA & ".TXT", La400.Text & ALTASO)
 6470:
-            Kill(La400.Text & "ALTAS" & BERTHA & ".TXT")
+            Kill(La400.Text & "ALTAS" & NUMCIA & ".TXT")
             FileClose()
         End If
 6480:
@@ -893,8 +893,8 @@ Public Class duro12
 7000:
         ProgressBar1.Visible = False
         ' Removes the marker so another user waiting on it can continue.
-        If Dir(La400.Text & "duro12" & BERTHA & ".txt", FileAttribute.Normal) <> "" Then
-            Kill(La400.Text & "duro12" & BERTHA & ".txt")
+        If Dir(La400.Text & "duro12" & NUMCIA & ".txt", FileAttribute.Normal) <> "" Then
+            Kill(La400.Text & "duro12" & NUMCIA & ".txt")
         End If
         update1()
 11112:
@@ -905,7 +905,7 @@ Public Class duro12
         Dim ELKS As String
         Dim FALVO As Double
         Dim ROS, FORMA, ba, FOLIO As String
-        Dim KELLY, NOS As String
+        Dim CLAVE4, NOS As String
         Dim BBB, LKPS As Double
         Dim RESPUESTA As String
         Dim Indice As Integer
@@ -914,7 +914,7 @@ Public Class duro12
         Dim NOT_Renamed, LTT As String
         Dim ALS, DIAS As Double
         Dim DDDS As Object
-        Dim LORETAS, LORETAB, LSS As String
+        Dim REGMST, LORETAB, LSS As String
         Dim ListBox1 As System.Windows.Forms.ListBox = List1
         CHA = Space(600)
         CHE = Space(600)
@@ -998,11 +998,11 @@ Public Class duro12
                 FileGet(3, CHE, LKPS, True)
                 If OSU < 0.01 Then FALVO = 1 : GoTo 2011
                 OSU /= 2
-                KELLY = Mid(CHE, 1, 4)
+                CLAVE4 = Mid(CHE, 1, 4)
                 ELKS = Mid(CHE, 1, 4)
-                If KELLY > NOS Then
+                If CLAVE4 > NOS Then
                     LKPS -= OSU
-                ElseIf KELLY < NOS Then
+                ElseIf CLAVE4 < NOS Then
                     LKPS += OSU
                 Else
                     Exit Do
@@ -1022,11 +1022,11 @@ Public Class duro12
                 FileGet(4, CHE, LKPS, True)
                 If OSU < 0.01 Then DOLLY = 1 : GoTo 2012
                 OSU /= 2
-                KELLY = Mid(CHE, 1, 4)
+                CLAVE4 = Mid(CHE, 1, 4)
                 ELKS = Mid(CHE, 1, 4)
-                If KELLY > NOS Then
+                If CLAVE4 > NOS Then
                     LKPS = Int(LKPS - OSU + 0.5)
-                ElseIf KELLY < NOS Then
+                ElseIf CLAVE4 < NOS Then
                     LKPS = Int(LKPS + OSU + 0.5)
                 Else
                     Exit Do
@@ -1092,7 +1092,7 @@ Public Class duro12
         End If
 450:
         ProgressBar1.Visible = False
-        LORETAS = Space(600)
+        REGMST = Space(600)
         LORETAB = Space(21)
         FileOpen(1, CurDir() & "\CHECK.TXT", OpenMode.Random, , , 21)
         FileGet(1, LORETAB, 1, True)
@@ -1121,8 +1121,8 @@ Public Class duro12
                     DDDS = 0
                     Exit Do
                 End If
-                FileGet(1, LORETAS, DDDS, True)
-                If Mid(LORETAS, 5, 1) = "A" Then
+                FileGet(1, REGMST, DDDS, True)
+                If Mid(REGMST, 5, 1) = "A" Then
                     DIAS += 1
                 End If
                 DDDS += 1
@@ -1164,12 +1164,12 @@ Public Class duro12
     ''' Runs the same CHECK and CLAVE update as Command2_Click before closing.
     ''' </summary>
     Private Sub COMMAND5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
-        Dim LORETAS2 As String
+        Dim NUMCIA As String
         Dim LSS, NOT_Renamed, LTT As String
         Dim ALS, DIAS As Double
         Dim DDDS As Object
-        Dim LORETAS, LORETAB As String
-        LORETAS = Space(600)
+        Dim REGMST, LORETAB As String
+        REGMST = Space(600)
         LORETAB = Space(21)
         FileOpen(1, CurDir() & "\CHECK.TXT", OpenMode.Random, , , 21)
         FileGet(1, LORETAB, 1, True)
@@ -1177,9 +1177,9 @@ Public Class duro12
         If VB.Right(LORETAB, 3) = Chr(10) & Chr(13) & Chr(10) Then
         Else
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
-            Input(1, LORETAS2)
+            Input(1, NUMCIA)
             FileClose(1)
-            FileOpen(1, La400.Text & "MSTNOM" & LORETAS2 & ".TXT", OpenMode.Random, , , 600)
+            FileOpen(1, La400.Text & "MSTNOM" & NUMCIA & ".TXT", OpenMode.Random, , , 600)
             DDDS = 1
             DIAS = 0
             ALS = LOF(1) / 600
@@ -1192,8 +1192,8 @@ Public Class duro12
                 DDDS = 0
                 GoTo 2
             End If
-            FileGet(1, LORETAS, DDDS, True)
-            If Mid(LORETAS, 5, 1) = "A" Then
+            FileGet(1, REGMST, DDDS, True)
+            If Mid(REGMST, 5, 1) = "A" Then
                 DIAS += 1
             End If
             DDDS += 1
@@ -1201,10 +1201,10 @@ Public Class duro12
 2:
             LSS = Space(20)
             If DIAS > 1000 Then
-                If Dir(La400.Text & "CLAVE" & LORETAS2 & ".TXT", FileAttribute.Normal) = "" Then
+                If Dir(La400.Text & "CLAVE" & NUMCIA & ".TXT", FileAttribute.Normal) = "" Then
                     GoTo 11
                 Else
-                    FileOpen(1, La400.Text & "CLAVE" & LORETAS2 & ".TXT", OpenMode.Random)
+                    FileOpen(1, La400.Text & "CLAVE" & NUMCIA & ".TXT", OpenMode.Random)
                     FileGet(1, LSS, 1, True)
                     NOT_Renamed = LSS
                     FileClose(1)
@@ -1214,7 +1214,7 @@ Public Class duro12
                     Mid(LSS, 5, 1) = Mid(LTT, 2, 1)
                     Mid(LSS, 9, 1) = Mid(LTT, 3, 1)
                     Mid(LSS, 12, 1) = Mid(LTT, 4, 1)
-                    FileOpen(1, La400.Text & "CLAVE" & LORETAS2 & ".TXT", OpenMode.Random)
+                    FileOpen(1, La400.Text & "CLAVE" & NUMCIA & ".TXT", OpenMode.Random)
                     FilePut(1, LSS, 1, True)
                     FileClose(1)
                     FileClose()
@@ -1367,14 +1367,14 @@ Public Class duro12
     End Sub
 
     Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Dim LORETAS As String
+        Dim CLAVE4 As String
         Dim NOS As Integer
         Dim ListBox1 As System.Windows.Forms.ListBox = List1
         If ListBox1.SelectedIndex > -1 Then
             NOS = ListBox1.SelectedIndex
-            LORETAS = Mid(Me.List1.Items(NOS), 62, 4)
+            CLAVE4 = Mid(Me.List1.Items(NOS), 62, 4)
             FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Output)
-            PrintLine(1, LORETAS)
+            PrintLine(1, CLAVE4)
             FileClose()
             FileOpen(1, CurDir() & "\RECORD2.TXT", OpenMode.Output)
             PrintLine(1, 0)
@@ -1495,8 +1495,8 @@ Public Class duro12
         Dim LIS As Object
         Dim LOR, OR_Renamed As String
         Dim REY, FLO As Double
-        Dim KELLY As String
-        Dim LUPITA, CARMEN As Double
+        Dim CLAVE4 As String
+        Dim CANTIDAD, DIGITOS As Double
         Dim FILLER As String
         Dim CHA, CHE As String
         CHA = Space(600)
@@ -1530,12 +1530,12 @@ Public Class duro12
                 Exit Do
             End If
             FileGet(1, CHA, LIS, True)
-            KELLY = Mid(CHA, 1, 4)
+            CLAVE4 = Mid(CHA, 1, 4)
             GoTo 40
 3660:
-            LUPITA = FLO
-            CARMEN = 8
-            NUMEROS(CONTA, LUPITA, CARMEN)
+            CANTIDAD = FLO
+            DIGITOS = 8
+            NUMEROS(CONTA, CANTIDAD, DIGITOS)
             FILLER = CONTA
             Mid(CHA, 227, 8) = FILLER
             FilePut(1, CHA, CInt(LIS), True)
@@ -1549,10 +1549,10 @@ Public Class duro12
                     GoTo 3660
                 End If
                 FileGet(3, CHE, REY, True)
-                If Mid(CHE, 1, 4) > KELLY Then
+                If Mid(CHE, 1, 4) > CLAVE4 Then
                     GoTo 3660
                 End If
-                If Mid(CHE, 1, 4) = KELLY Then
+                If Mid(CHE, 1, 4) = CLAVE4 Then
                 Else
                     GoTo 3730
                 End If
