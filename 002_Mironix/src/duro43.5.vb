@@ -447,7 +447,7 @@ xLista1:
         Dim aguil, aguilla, aguirre, agilita, agilidad, agosto, alguacil, carro1, garra, garras, garrazo, garraste, garrote As String
         Dim ASIDERO, aspamara, amanos, andaluz, andadizo, asturiano, cenies, alimentacion, aliviado, nomina, raya, ene, dic As String
         Dim axonero, avaro, bocadillo, bomba, bocanada, bogar, ventus, vera, bono, beata2, alamo, alemania, anormal As String
-        Dim babieca, anales, BALANA, aforado, afortunado, FECHAING, FECHAF2, FECHAF3, YY As String
+        Dim SIGLOT, SIGLOLQ, SIGLOING, SIGLOF2, SIGLOF3, FECHAING, FECHAF2, FECHAF3, YY As String
         Dim U, Y, BF, AF, var13, var14, var16, zagui, aguilar, aguado, auxilio, abuela As Double
         Dim aguinaldo, aguinaldoaguantar, aguinobre, aguacero, aguelita, aguero, alguazas, algunos As Double
         Dim carro2, carro3, gordo, gato, gatadetras, gatadelante, garrastradas, garrasmordidas As Double
@@ -677,17 +677,17 @@ scape:
         angol = angol + Val(anormal)
         ' Two-digit years above "25" are taken as 19xx and the rest as 20xx: 30 → 1930, 07 → 2007.
         ' The comparison is on strings, so the year must be exactly two digits.
-        If Strings.Right(FECHAT, 2) > "25" Then babieca = "19" Else babieca = "20"
-        If Strings.Right(FECHALQ, 2) > "25" Then anales = "19" Else anales = "20"
-        If Strings.Right(L000, 2) > "25" Then BALANA = "19" Else BALANA = "20"
-        If Strings.Right(Combo1.Text, 2) > "25" Then aforado = "19" Else aforado = "20"
-        If Strings.Right(Combo2.Text, 2) > "25" Then afortunado = "19" Else afortunado = "20"
+        If Strings.Right(FECHAT, 2) > "25" Then SIGLOT = "19" Else SIGLOT = "20"
+        If Strings.Right(FECHALQ, 2) > "25" Then SIGLOLQ = "19" Else SIGLOLQ = "20"
+        If Strings.Right(L000, 2) > "25" Then SIGLOING = "19" Else SIGLOING = "20"
+        If Strings.Right(Combo1.Text, 2) > "25" Then SIGLOF2 = "19" Else SIGLOF2 = "20"
+        If Strings.Right(Combo2.Text, 2) > "25" Then SIGLOF3 = "19" Else SIGLOF3 = "20"
         ' Rebuilds DDMMYY as DD/MM/YYYY.
-        FECHAT = Strings.Left(FECHAT, 2) + "/" + Mid(FECHAT, 3, 2) + "/" + babieca + Strings.Right(FECHAT, 2)
-        FECHALQ = Strings.Left(FECHALQ, 2) + "/" + Mid(FECHALQ, 3, 2) + "/" + babieca + Strings.Right(FECHALQ, 2)
-        FECHAING = Strings.Left(L000, 2) + "/" + Mid(L000, 3, 2) + "/" + BALANA + Strings.Right(L000, 2)
-        FECHAF2 = Strings.Left(Combo1.Text, 2) + "/" + Mid(Combo1.Text, 3, 2) + "/" + aforado + Strings.Right(Combo1.Text, 2)
-        FECHAF3 = Strings.Left(Combo2.Text, 2) + "/" + Mid(Combo2.Text, 3, 2) + "/" + afortunado + Strings.Right(Combo2.Text, 2)
+        FECHAT = Strings.Left(FECHAT, 2) + "/" + Mid(FECHAT, 3, 2) + "/" + SIGLOT + Strings.Right(FECHAT, 2)
+        FECHALQ = Strings.Left(FECHALQ, 2) + "/" + Mid(FECHALQ, 3, 2) + "/" + SIGLOT + Strings.Right(FECHALQ, 2)
+        FECHAING = Strings.Left(L000, 2) + "/" + Mid(L000, 3, 2) + "/" + SIGLOING + Strings.Right(L000, 2)
+        FECHAF2 = Strings.Left(Combo1.Text, 2) + "/" + Mid(Combo1.Text, 3, 2) + "/" + SIGLOF2 + Strings.Right(Combo1.Text, 2)
+        FECHAF3 = Strings.Left(Combo2.Text, 2) + "/" + Mid(Combo2.Text, 3, 2) + "/" + SIGLOF3 + Strings.Right(Combo2.Text, 2)
         ' With GENERO "T" the per-record lines are skipped and only the employee line at the break
         ' is printed.
         If GENERO = "T" Then GoTo ZygoteST
@@ -696,12 +696,12 @@ scape:
         Else
             GoTo zigoma
         End If
-        If Strings.Right(FECHAT, 2) > "25" Then babieca = "19" Else babieca = "20"
-        If Strings.Right(FECHALQ, 2) > "25" Then anales = "19" Else anales = "20"
+        If Strings.Right(FECHAT, 2) > "25" Then SIGLOT = "19" Else SIGLOT = "20"
+        If Strings.Right(FECHALQ, 2) > "25" Then SIGLOLQ = "19" Else SIGLOLQ = "20"
         ' The field order here is the DATOS.DBF record layout. Widening or inserting a field
         ' shifts every later column of the 566-byte record.
-        YY = xcc + Strings.Left(NOMA, 36) + actualmes1 + mescom1 + babieca + Strings.Right(FECHAT, 2) + Mid(FECHAT, 3, 2) + _
-        Strings.Left(FECHAT, 2) + anales + Strings.Right(FECHALQ, 2) + Mid(FECHALQ, 3, 2) + Strings.Left(FECHALQ, 2) + faltas + incae + subsidiopagado _
+        YY = xcc + Strings.Left(NOMA, 36) + actualmes1 + mescom1 + SIGLOT + Strings.Right(FECHAT, 2) + Mid(FECHAT, 3, 2) + _
+        Strings.Left(FECHAT, 2) + SIGLOLQ + Strings.Right(FECHALQ, 2) + Mid(FECHALQ, 3, 2) + Strings.Left(FECHALQ, 2) + faltas + incae + subsidiopagado _
         + cae + FECHAS + pos1 + dias + bon + aguil + aguilla + aguirre + agilita + agilidad + agosto + alguacil + carro1 + garra + P3 _
         + garras + garrazo + garraste + garrote + ASIDERO + aspamara + amanos + andaluz + andadizo + asturiano + cenies + alimentacion _
         + aliviado + ene + dic + axonero + avaro + bocadillo + bomba + bocanada + bogar + ventus + vera + alamo + beata2 + alemania + anormal _
