@@ -233,6 +233,20 @@ Public Class CfdiTests
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"), lista)
     End Sub
 
+    ' Loading a stamping screen decrypts the key for the seal (nocer.pem) and keeps it encrypted (md6f.pem); the
+    ' second unencrypted copy it makes on the way (key.pem) doesn't stay in the folder.
+    <Test>
+    Public Sub M35_LlaveSinCifrarNoQuedaEnLaCarpeta()
+        Dim prog = Empresa("M35k", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
+        For Each f As Form In {Mironix.My.MyProject.Forms.duro51, Mironix.My.MyProject.Forms.duro18}
+            f.Show()
+            f.Close()
+            FileAssert.DoesNotExist(prog & "key.pem", f.Name)
+            Assert.That(New FileInfo(prog & "md6f.pem").Length > 0, f.Name)
+        Next
+    End Sub
+
     ' duro18 stamps the payroll in process (MOVNOM) the same way: XML and PDF kept, the next folio in NUCFD, the
     ' stamped records marked so that a rerun skips them.
     <Test>

@@ -239,19 +239,25 @@ Partial Public Class duro18
             GoTo 6600
         End If
         If Len(Dir(Trim(ARC2), FileAttribute.Normal)) <> 0 Then
-            ExeCmd = "openssl pkcs8 -inform DER -in " & ArgumentoCmd(Trim(ARC2)) + " -passin " + ArgumentoCmd("pass:" + Trim(passKey)) + " -out " & CurDir() & "\nocer.pem"
+            ' The passwords reach openssl through the environment, where no other user's process list shows them.
+            Environment.SetEnvironmentVariable("CLAVEKEY", Trim(passKey))
+            Environment.SetEnvironmentVariable("CLAVEPEM", Trim(passPem))
+            ExeCmd = "openssl pkcs8 -inform DER -in " & ArgumentoCmd(Trim(ARC2)) + " -passin env:CLAVEKEY -out " & CurDir() & "\nocer.pem"
             WindowState = 0
             J1 = CStr(ShellandWait(ExeCmd, WindowState))
             ExeCmd = "openssl enc -base64 -in " + ArgumentoCmd(Trim(ARC2)) + " -out " & CurDir() & "\certific1.txt"
             WindowState = 0
             I1 = ShellandWait(ExeCmd, WindowState)
-            ExeCmd = "openssl pkcs8 -inform DER -in " & ArgumentoCmd(Trim(ARC2)) + " -passin " + ArgumentoCmd("pass:" + Trim(passKey)) + " -out " & CurDir() & "\key.pem"
+            ExeCmd = "openssl pkcs8 -inform DER -in " & ArgumentoCmd(Trim(ARC2)) + " -passin env:CLAVEKEY -out " & CurDir() & "\key.pem"
             WindowState = 0
             T2 = ShellandWait(ExeCmd, WindowState)
-            ' The decrypted key is written again to md6f.pem, encrypted with DES3 under passPem.
-            ExeCmd = "openssl rsa -in " & CurDir() + "\key.pem" + " -des3 -out " & CurDir() + "\md6f.pem" + " -passout " + ArgumentoCmd("pass:" + Trim(passPem))
+            ' The decrypted key is written again to md6f.pem, encrypted with DES3 under passPem; the unencrypted key.pem then goes.
+            ExeCmd = "openssl rsa -in " & CurDir() + "\key.pem" + " -des3 -out " & CurDir() + "\md6f.pem" + " -passout env:CLAVEPEM"
             WindowState = 0
             J2 = ShellandWait(ExeCmd, WindowState)
+            Kill(CurDir() & "\key.pem")
+            Environment.SetEnvironmentVariable("CLAVEKEY", Nothing)
+            Environment.SetEnvironmentVariable("CLAVEPEM", Nothing)
         Else
             MsgBox("LA CARPETA " + ARC2 + " NO EXISTE FAVOR DE CORREGIR EN DATOS DEL CFDI")
             GoTo 6600

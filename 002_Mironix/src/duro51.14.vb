@@ -206,18 +206,25 @@ GoTo Err11
 End If
 
 If Len(Dir(Trim(O4), FileAttribute.Normal)) <> 0 Then
-COMANDO = "openssl pkcs8 -inform DER -in " + Trim(O4) + " -passin pass:" + Trim(NUM5) + " -out " + CurDir() + "\nocer.pem"
+' The passwords reach openssl through the environment, where no other user's process list shows them.
+Environment.SetEnvironmentVariable("CLAVEKEY", Trim(NUM5))
+Environment.SetEnvironmentVariable("CLAVEPEM", Trim(NUM7))
+COMANDO = "openssl pkcs8 -inform DER -in " + Trim(O4) + " -passin env:CLAVEKEY -out " + CurDir() + "\nocer.pem"
 B1 = 0
 TIY = CStr(ShellandWait(COMANDO, B1))
 COMANDO = "openssl enc -base64 -in " + Trim(O4) + " -out " + CurDir() + "\certific1.txt"
 B1 = 0
 TI1 = ShellandWait(COMANDO, B1)
-COMANDO = "openssl pkcs8 -inform DER -in " + Trim(O4) + " -passin pass:" + Trim(NUM5) + " -out " + CurDir() + "\key.pem"
+COMANDO = "openssl pkcs8 -inform DER -in " + Trim(O4) + " -passin env:CLAVEKEY -out " + CurDir() + "\key.pem"
 B1 = 0
 TI2 = ShellandWait(COMANDO, B1)
-COMANDO = "openssl rsa -in " + CurDir() + "\key.pem -des3 -out " + CurDir() + "\md6f.pem -passout pass:" + Trim(NUM7)
+' md6f.pem holds the key encrypted with DES3; the unencrypted key.pem then goes.
+COMANDO = "openssl rsa -in " + CurDir() + "\key.pem -des3 -out " + CurDir() + "\md6f.pem -passout env:CLAVEPEM"
 B1 = 0
 TI4 = ShellandWait(COMANDO, B1)
+Kill(CurDir() + "\key.pem")
+Environment.SetEnvironmentVariable("CLAVEKEY", Nothing)
+Environment.SetEnvironmentVariable("CLAVEPEM", Nothing)
 Else
 MsgBox("LA CARPETA " + O4 + " NO EXISTE FAVOR DE CORREGIR EN DATOS DEL CFDI")
 GoTo Err11
