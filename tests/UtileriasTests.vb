@@ -139,6 +139,36 @@ Public Class UtileriasTests
         Assert.IsTrue(f.IsDisposed)
     End Sub
 
+    ' A damaged download of the installer, from the main screen and from the downloads screen: the unzip's message
+    ' shows, and the setup.exe an earlier download left in the folder isn't started in its place.
+    <Test>
+    Public Sub M60_InstaladorDanadoNoArrancaElAnterior()
+        Dim prog = Principal("M60c")
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        Environment.SetEnvironmentVariable("USERPROFILE", prog.TrimEnd("/"c))
+        Dim marca = prog & "descargas/instalado.txt"
+        Dim anterior = DescargaTests.Instalador(prog & "fuente", marca)
+        For Each carpeta In {"insnp", "insnp1"}
+            Directory.CreateDirectory(prog & "descargas/" & carpeta)
+            File.Copy(anterior, prog & "descargas/" & carpeta & "/setup.exe")
+        Next
+        DescargaTests.Publicar("insnp.zip")
+        DescargaTests.Publicar("descargas.zip")
+        File.WriteAllText("/tmp/ftp-mironix/insnp.zip", "no es un zip")
+        File.WriteAllText("/tmp/ftp-mironix/descargas.zip", "no es un zip")
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        f.Button7.PerformClick()
+        Dim g = Mironix.My.MyProject.Forms.duro60
+        g.Show()
+        g.Button1.PerformClick()
+        g.Close()
+        f.Close()
+        Threading.Thread.Sleep(3000)
+        FileAssert.DoesNotExist(marca)
+        Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m.Contains("Central Directory")).Count(), String.Join(" | ", Dialogos.Mensajes))
+    End Sub
+
     <Test>
     Public Sub M57_PaginaWebYCalculadora()
         Dim prog = Principal("M57")

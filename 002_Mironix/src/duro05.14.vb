@@ -321,6 +321,7 @@ Partial Public Class duro05
         ggx = gg.Unzip()                    'descomprimir
         If ggx Then
             MsgBox(gg.GetLastMessage)
+            Exit Sub
         End If
 
         gg = Nothing

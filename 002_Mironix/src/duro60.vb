@@ -332,6 +332,7 @@ Public Class duro60
                 .HonorDirectories = True
                 If .Unzip() <> 0 Then
                     MsgBox(objUnZip.GetLastMessage)
+                    GoTo 7000
                 End If
             End With
             objUnZip = Nothing

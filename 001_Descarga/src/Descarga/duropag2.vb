@@ -570,7 +570,7 @@ Partial Friend Class duropag2
         Unzip.ZipFileName = Carpeta & "\insnp.zip"
         Unzip.ExtractDir = Carpeta
         Unzip.HonorDirectories = True
-        If Unzip.Unzip() <> 0 Then MsgBox(Unzip.GetLastMessage())
+        If Unzip.Unzip() <> 0 Then MsgBox(Unzip.GetLastMessage()) : Me.Text = "Descarga no completada" : Me.Enabled = True : Exit Sub
         Me.Enabled = True
         Me.Text = "Finalizado"
 
