@@ -211,6 +211,22 @@ Public Class ReportesTests
         StringAssert.Contains("373800.00", pdf)
     End Sub
 
+    ' Enter in a valid final date goes on to Imprimir, as Enter in the initial date goes on to the final one.
+    <Test>
+    Public Sub M43_EnterEnLaFechaFinalPasaAImprimir()
+        Dim prog = Carpetas.Preparar("M43e")
+        NominaPrueba.AnioDePrueba(prog)
+        Dim f = Mironix.My.MyProject.Forms.duro39
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Combo2.Focus()
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Combo2, {New KeyPressEventArgs(ChrW(13))})
+        Dim foco = f.ActiveControl.Name
+        f.Close()
+        Assert.AreEqual("Command8", foco, String.Join("|", Dialogos.Mensajes))
+    End Sub
+
     ' A one-digit department (Text3 "1") is department 01: the summary takes its employees 0101 and 0102, sueldo
     ' 252,000.00 plus 0102's vacations and premium, 3,000.00.
     <Test>

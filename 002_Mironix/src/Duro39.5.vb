@@ -542,7 +542,7 @@ FIN:
         If KeyAscii = 13 Then
             FECHAS((Combo2.Text), Lenght)
             If Lenght = 0 Then
-                Command1.SetFocus()
+                Command8.Focus()
             Else
                 MsgBox("La fecha Final esta incorrecta")
                 Combo2.Focus()
