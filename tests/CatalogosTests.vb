@@ -363,6 +363,27 @@ Public Class CatalogosTests
         StringAssert.Contains("PEREZ LOPEZ ANA", lista)
         StringAssert.DoesNotContain("DIAZ", lista)
     End Sub
+    ' Enter in Text13 goes on to Text16 whatever it holds, as Enter in Text12 goes on to Text13.
+    <Test>
+    Public Sub M14_EnterEnText13PasaAText16()
+        Dim prog = Empresa("M14e")
+        Plantilla(prog)
+        For Each r In {"RECORD1", "RECORD2", "RECORD5", "RECORD6"}
+            File.WriteAllText(prog & r & ".TXT", "0" & vbCrLf)
+        Next
+        Dim f = Mironix.My.MyProject.Forms.duro13
+        f.Show()
+        f.SSTab1.SelectedIndex = 1
+        Dim foco As New List(Of String)
+        For Each valor In {"", "1"}
+            f.Text13.Focus()
+            f.Text13.Text = valor
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Text13, {New KeyPressEventArgs(ChrW(13))})
+            foco.Add(f.ActiveControl.Name)
+        Next
+        f.Close()
+        CollectionAssert.AreEqual({"Text16", "Text16"}, foco)
+    End Sub
     <Test>
     Public Sub M18_ConcentraOtraEmpresa()
         Dim prog = Empresa("M18")

@@ -353,14 +353,13 @@ FINAL:
 	Private Sub Text13_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text13.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = System.Windows.Forms.Keys.Return Then
-			' Enter moves on only when this field is blank or zero, after setting it to "0". Any
-			' other value keeps focus here.
+			' A blank or zero value becomes "0". Enter then moves on to Text16 whatever the value.
 			If Len(Text13.Text) = 0 Or Val(Text13.Text) = 0 Then
 				Text13.Text = "0"
-				Text16.Focus()
-				Text16.SelectionStart = 0
-				Text16.SelectionLength = Len(Text16.Text)
 			End If
+			Text16.Focus()
+			Text16.SelectionStart = 0
+			Text16.SelectionLength = Len(Text16.Text)
 		End If
 		FileOpen(1, CurDir() & "\RECORD5.TXT", OpenMode.Output)
         PrintLine(1, 13)
