@@ -144,6 +144,19 @@ Public Class CatalogosTests
         f.Close()
         Assert.AreEqual("0", File.ReadAllText(prog & "MCIA.TXT").Trim())
     End Sub
+    ' RECORD1.TXT holding 0 opens duro10 on the first table, as 1 does.
+    <Test>
+    Public Sub M19_TablaCeroEsLaPrimera()
+        Dim prog = Empresa("M19c")
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        File.WriteAllText(prog & "RECORD1.TXT", "0" & vbCrLf)
+        Registros(prog & "TAR125.TXT", 48, Renglon("0.01", "746.04", "0.00", "1.92"), Renglon("746.05", "7777.77", "14.32", "6.40"))
+        Dim f = Mironix.My.MyProject.Forms.duro10
+        f.Show()
+        Assert.AreEqual(0, f.List1.SelectedIndex)
+        Assert.AreEqual(2, f.List2.Items.Count)
+        f.Close()
+    End Sub
     ' An employee record of MSTNOM (600 bytes): key 1-4, status 5, name 6-27 ("$" between its parts), NSS 38-48, daily salary 49-60, department 142-143.
     Private Function Empleado(clave As String, estado As String, nombre As String, nss As String, salario As String, depto As String) As String
         Dim r = Left(clave & estado & Left(nombre & Space(22), 22) & Space(10) & Left(nss & Space(11), 11) & Right(Space(12) & salario, 12) & Space(600), 600)
