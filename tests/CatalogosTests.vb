@@ -260,6 +260,23 @@ Public Class CatalogosTests
         Assert.AreEqual("0", campo(f.Text40, "OnClick", EventArgs.Empty))
         f.Close()
     End Sub
+    ' Paging with the status box (Text42) set shows active employees only; with none active it goes round the file once
+    ' and shows the first record.
+    <Test, Timeout(120000)>
+    Public Sub M14_FiltroDeActivosSinNingunoActivo()
+        Dim prog = Empresa("M14d")
+        Plantilla(prog)
+        Registros(prog & "MSTNOM1.TXT", 600, Empleado("0001", "I", "PEREZ$LOPEZ$ANA", "12345678901", "350.00", "01"))
+        File.WriteAllText(prog & "RECORD1.TXT", "CAMBIOS" & vbCrLf)
+        File.WriteAllText(prog & "RECORD2.TXT", "0" & vbCrLf)
+        File.WriteAllText(prog & "RECORD5.TXT", "0" & vbCrLf)
+        File.WriteAllText(prog & "RECORD6.TXT", "1" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro13
+        f.Text42.Text = "A"
+        f.Show()
+        Assert.AreEqual("0001", f.Text1.Text)
+        f.Close()
+    End Sub
     <Test>
     Public Sub M51_SueldoLiquidoDaElBrutoQueLoProduce()
         Dim prog = Empresa("M51")

@@ -464,7 +464,7 @@ Partial Public Class duro13
 
 2745:
         ' This guard ends the filter loop. Once more records have been skipped than the file
-        ' holds, it restarts at record 1 with both filters cleared. SALTOS rises only on
+        ' holds, it restarts at record 1 with both filters cleared. SALTOS rises on status and
         ' department mismatches.
         If SALTOS > (LOF(1) / 600) Then
             PC = 1
@@ -495,6 +495,7 @@ Partial Public Class duro13
                 Else
                     PC = PC - 1
                 End If
+                SALTOS = SALTOS + 1
                 GoTo 2745
             End If
         End If
