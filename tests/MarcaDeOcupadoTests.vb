@@ -1,4 +1,4 @@
-' A refused date leaves no busy marker behind, on NominaPrueba's year.
+' A refused date or a department that does not exist leaves no busy marker behind, on NominaPrueba's year.
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
@@ -65,5 +65,42 @@ Public Class MarcaDeOcupadoTests
         Dim desde = DateTime.Now
         Pantalla(Of duro64)(Function(m) m.rep9, "duro642", "Combo1", "Combo2", "Command2", Function(f) NominaPrueba.Impreso(desde, "DESGLOCE", 120), "TOTALES +0\.00 +435000\.00 ")
         Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' From duro05's menu: the button with the year and a department (Text3) that MSTDEP does not have; the marker
+    ' (duroNNN of company 1) is gone after the run.
+    Private Sub SinDepartamento(Of T As Form)(menu As Func(Of duro05, ToolStripItem), marca As String, boton As String)
+        Dim dejada = True
+        BotonesYTeclasTests.DesdeElMenu(Of T)(menu, Sub(f)
+                                               Dim c = Function(n As String) f.Controls.Find(n, True)(0)
+                                               c("Combo1").Text = "010125" : c("Combo2").Text = "311225" : c("Text3").Text = "99"
+                                               CType(c(boton), Button).PerformClick()
+                                               dejada = File.Exists(prog & marca & "1.txt")
+                                           End Sub)
+        Assert.IsFalse(dejada, marca & " left by the missing department")
+    End Sub
+
+    ' A department that does not exist is said so, and the run leaves without taking the company from other users.
+    <Test>
+    Public Sub DepartamentoQueNoExisteNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R25")
+        SinDepartamento(Of duro28)(Function(m) m.rep1, "duro283", "Command4")
+        SinDepartamento(Of duro32)(Function(m) m.rep5, "duro325", "Command4")
+        SinDepartamento(Of duro34)(Function(m) m.rep8, "duro341", "Command6")
+        SinDepartamento(Of duro64)(Function(m) m.rep9, "duro641", "Button1")
+        Assert.AreEqual(4, Dialogos.Mensajes.Where(Function(m) m = "El Departamento no existe.").Count, String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' The printed accumulated perceptions and deductions (duro28's Imprimir and Deducciones) with a department that
+    ' does not exist: the preview and then the print each say so, and the print does not wait for ever on a marker
+    ' the preview left.
+    <Test, Timeout(180000)>
+    Public Sub ImpresoSinDepartamentoVuelve()
+        prog = UtileriasTests.Principal("R25b")
+        SinDepartamento(Of duro28)(Function(m) m.rep1, "duro282", "Command2")
+        SinDepartamento(Of duro28)(Function(m) m.rep1, "duro284", "Command5")
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m = "El Departamento no existe.").Count, 2, String.Join("|", Dialogos.Mensajes))
     End Sub
 End Class

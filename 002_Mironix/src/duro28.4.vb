@@ -1469,7 +1469,7 @@ Partial Public Class duro28
         ' deleted only then. Page breaks jump to 16000 directly, which keeps NOMAS for the
         ' next call.
         FileClose()
-        Kill(La400.Text & "NOMAS" & cvta5 & ".TXT")
+        If Dir$(La400.Text & "NOMAS" & cvta5 & ".TXT", vbNormal) <> "" Then Kill(La400.Text & "NOMAS" & cvta5 & ".TXT")
 
 16000:
         FileClose()

@@ -1196,7 +1196,7 @@ Partial Public Class duro28
 15000:
         ' Closes every handle, including the export, and deletes the NOMAS work file.
         FileClose()
-        Kill(La400.Text & "NOMAS" & NUM & ".TXT")
+        If Dir(La400.Text & "NOMAS" & NUM & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & NUM & ".TXT")
 16000:
         List1.Focus()
         ProgressBar1.Visible = False

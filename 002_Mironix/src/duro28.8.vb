@@ -1238,7 +1238,7 @@ Partial Public Class duro28
 15000:
         ' Reached after the grand totals. It closes the files and removes the scratch file.
         FileClose()
-        Kill(La400.Text & "NOMAS" & gj & ".TXT")
+        If Dir(La400.Text & "NOMAS" & gj & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & gj & ".TXT")
         FileClose()
 16000:
         ' Every exit path, including each page end, closes the files and removes the marker

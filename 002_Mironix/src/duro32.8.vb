@@ -1621,7 +1621,7 @@ Partial Public Class duro32
 
         ' NOMAS is a work file built by the selection phase of this run. It is deleted once the
         ' totals are done.
-        Kill(La400.Text & "NOMAS" & cbicia & ".TXT")
+        If Dir(La400.Text & "NOMAS" & cbicia & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & cbicia & ".TXT")
 16000:
         FileClose()
         List1.Focus()

@@ -1321,7 +1321,7 @@ Partial Class duro34
 55:
 15000:      FileClose()
         ' The work file exists only for the length of this run.
-        Kill(La400.Text & "NOMAS" & Cia & ".TXT")
+        If Dir(La400.Text & "NOMAS" & Cia & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & Cia & ".TXT")
 16000:      List1.Items.Add(" ")
         List1.Items.Add("SE GENERO ARCHIVO IDSE" & Cia & ".TXT EN CARPETA " & La400.Text)
         List1.Items.Add("SE GENERO ARCHIVO MOVT" & Cia & ".TXT EN CARPETA " & La400.Text)

@@ -1168,7 +1168,7 @@ Partial Friend Class duro64
 15000:
         ' Removes the NOMAS scratch copy before the marker file is deleted at 16000.
         FileClose()
-        Kill(La400.Text & "NOMAS" & mnemonico & ".TXT")
+        If Dir(La400.Text & "NOMAS" & mnemonico & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & mnemonico & ".TXT")
 16000:
         List1.Focus()
         ProgressBar1.Visible = False
