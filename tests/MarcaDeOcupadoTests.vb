@@ -1,4 +1,5 @@
-' A refused date or a department that does not exist leaves no busy marker behind, on NominaPrueba's year.
+' A refused date, a department that does not exist or a payroll file another station holds leaves no busy marker
+' behind, on NominaPrueba's year.
 Imports Mironix
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
@@ -7,7 +8,7 @@ Public Class MarcaDeOcupadoTests
     <TearDown>
     Public Sub Cerrar()
         With Mironix.My.MyProject.Forms
-            .duro05 = Nothing : .duro28 = Nothing : .duro29 = Nothing : .duro30 = Nothing : .duro32 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
+            .duro05 = Nothing : .duro15 = Nothing : .duro28 = Nothing : .duro29 = Nothing : .duro30 = Nothing : .duro32 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
         End With
     End Sub
 
@@ -102,5 +103,45 @@ Public Class MarcaDeOcupadoTests
         SinDepartamento(Of duro28)(Function(m) m.rep1, "duro284", "Command5")
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
         Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m = "El Departamento no existe.").Count, 2, String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' Another station holds the payroll in process (MOVNOM) open while the movements are merged into it, after a vacation
+    ' payment (duro05's clasif) or on Terminar of the changes to the payroll (duro15): the busy message, and no marker
+    ' (duro051, duro15) left behind, so the merge goes through once the file is free.
+    <Test, Timeout(120000)>
+    Public Sub MezclaConLaNominaOcupadaNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R10")
+        Dim movimiento = NominaPrueba.Nomina("0102", "151225", "151225", "01", 0, 2000)
+        File.WriteAllText(prog & "MOVNOM1.TXT", "")
+        Dim m = Mironix.My.MyProject.Forms.duro05
+        m.Show()
+        ' duro05's load clears MOVTOS: the vacation payment writes its movement after.
+        NominaPrueba.Escribir(prog & "MOVTOS1.TXT", 600, {movimiento})
+        Dim clasif = GetType(duro05).GetMethod("clasif", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            clasif.Invoke(m, Nothing)
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro0511.txt")
+        clasif.Invoke(m, Nothing)
+        m.Close()
+        Assert.AreEqual(600, New FileInfo(prog & "MOVNOM1.TXT").Length)
+
+        ' duro15 on a new capture (RECORD1 0): Terminar with no key only merges MOVTOS into MOVNOM.
+        File.WriteAllText(prog & "RECORD1.TXT", "0" & vbCrLf)
+        NominaPrueba.Escribir(prog & "MOVTOS1.TXT", 600, {movimiento})
+        Dialogos.Mensajes.Clear()
+        Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dim f = Mironix.My.MyProject.Forms.duro15
+            f.Show()
+            f.COMMAND2.PerformClick()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro151.txt")
+        Mironix.My.MyProject.Forms.duro15 = Nothing
+        Dim g = Mironix.My.MyProject.Forms.duro15
+        g.Show()
+        g.COMMAND2.PerformClick()
+        Assert.AreEqual(1200, New FileInfo(prog & "MOVNOM1.TXT").Length)
     End Sub
 End Class

@@ -17,8 +17,8 @@ Partial Public Class duro05
         FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
         Input(1, Ta)
         FileClose(1)
-        ' From here on, any run-time error in either phase jumps to the "another user" message
-        ' and leaves without removing the duro051 marker.
+        ' From here on, any run-time error in either phase jumps to the "another user" message;
+        ' once the duro051 marker is created, it goes through 11113, which first removes it.
         On Error GoTo 11111
         Archi1 = New String(" ", 5)
         Archi1 = "Error"
@@ -40,6 +40,9 @@ Partial Public Class duro05
         FileClose()
         GoTo 1
 
+11113:
+        FileClose()
+        If Dir(La400.Text + "duro051" + Ta + ".txt") <> "" Then Kill(La400.Text + "duro051" + Ta + ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -50,10 +53,12 @@ Partial Public Class duro05
         If Dir(La400.Text + "duro051" + Ta + ".txt") <> "" Then
             GoTo 1
         End If
-        ' Creates the marker that other runs wait on. It is deleted at the end of the routine.
+        ' Creates the marker that other runs wait on. It is deleted at the end of the routine,
+        ' or at 11113 on an error.
         FileOpen(1, La400.Text + "duro051" + Ta + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         '******************************************** TERMINO DE TEMPORALES ************************************************* 
 
 4000:

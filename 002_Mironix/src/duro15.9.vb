@@ -9,7 +9,7 @@ Partial Class duro15
         Input(1, remoto)
         FileClose(1)
         ' From here on, any runtime error jumps to 11111 and shows the busy message, not only a
-        ' failure of the probe below.
+        ' failure of the probe below. Once the duro15 marker is created, 11113 removes it first.
         On Error GoTo 11111
         Dim desc10 As String
         Dim i As Double
@@ -29,12 +29,15 @@ Partial Class duro15
         Next
         FileClose()
         GoTo 111
+11113:  FileClose()
+        If Dir(La400.Text & "duro15" & remoto & ".txt") <> "" Then Kill(La400.Text & "duro15" & remoto & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 111:    If Dir(La400.Text & "duro15" & remoto & ".txt") <> "" Then GoTo 111
         FileOpen(1, La400.Text & "duro15" & remoto & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         ' With no employee key, validation and Command1 are skipped and only the rebuild runs.
         If Len(Text1.Text) = 0 Then GoTo 11
         ' Leaving through 8000 removes the marker just created.
