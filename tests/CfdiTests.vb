@@ -322,6 +322,25 @@ Public Class CfdiTests
         StringAssert.Contains(timbrados.Single(Function(a) a.StartsWith("0001_")), maria(0))
     End Sub
 
+    ' duro18's cancellation against the PAC's test service (No = PRUEBAS) keeps no _CANCEL companion: a later run in
+    ' production would take the receipt as cancelled and skip it, so it was never cancelled for real.
+    <Test>
+    Public Sub M36_Duro18CancelacionDePruebaNoGuardaAcuse()
+        Dim prog = Empresa("M36p", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
+        Dim f = Mironix.My.MyProject.Forms.duro18
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command17.PerformClick()
+        Assert.AreEqual(1, Directory.GetFiles(prog & "RECCFD01", "0001_*.xml").Length, String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        Dialogos.Responder("No")
+        f.Command24.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        StringAssert.Contains("CFDI cancelado Empleado no. 0001", lista)
+        Assert.AreEqual(0, Directory.GetFiles(prog & "RECCFD01", "*_CANCEL.xml").Length, lista)
+    End Sub
+
     ' A key that is not the certificate's: the PAC refuses the seal, nothing is kept, the folio does not move and
     ' the refusal is logged in ERROR.TXT (shown through duro63).
     <Test>

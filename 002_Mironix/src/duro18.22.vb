@@ -550,8 +550,8 @@ PeriodDates:
                     cancelDoc = New MSXML2.DOMDocument
                     cancelDoc.loadXML(resultXml)
                     ' The _CANCEL.xml companion is what later runs check at 378 to treat the
-                    ' receipt as cancelled.
-                    cancelDoc.save(La400.Text & "RECCFD" & companyCode & "\" & Strings.Left(List3.Items.Item(0), Len(List3.Items.Item(0)) - 4) & "_CANCEL.xml")
+                    ' receipt as cancelled, so only a cancellation by the production service keeps it.
+                    If production = True Then cancelDoc.save(La400.Text & "RECCFD" & companyCode & "\" & Strings.Left(List3.Items.Item(0), Len(List3.Items.Item(0)) - 4) & "_CANCEL.xml")
                     ' Only production clears byte 499 of the movement record. Channel 1 is closed
                     ' and reopened after the write so the scan continues on the same file with the
                     ' change committed.
