@@ -200,7 +200,7 @@ Public Class duro10
         ' two characters of the FEDIA field pick the file, e.g. a field ending in "24" with table
         ' 2 opens TAR224.TXT.
         If rv7 = 0 Then rv7 = 1
-        If rv7 = 1 Or rv7 = 0 Then llTARIFAS = "TAR1" & Strings.Right(FSsy, 2) & ".TXT"
+        If rv7 = 1 Then llTARIFAS = "TAR1" & Strings.Right(FSsy, 2) & ".TXT"
         If rv7 = 2 Then llTARIFAS = "TAR2" & Strings.Right(FSsy, 2) & ".TXT"
         If rv7 = 3 Then llTARIFAS = "TAR3" & Strings.Right(FSsy, 2) & ".TXT"
 
