@@ -296,6 +296,29 @@ Public Class ReportesTests
         StringAssert.Contains("21000.00", pdf)
     End Sub
 
+    ' 0101's only payroll pays nothing, so its net is zero: the accumulated payrolls still go on to 0102 and 0201,
+    ' on screen and on paper.
+    <Test>
+    Public Sub M46_EmpleadoConNetoCeroNoCortaElAcumulado()
+        Dim prog = Carpetas.Preparar("M46b")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom.RemoveRange(1, 11)
+        nom(0) = NominaPrueba.Nomina("0101", "010125", "310125", "01", 0, 0)
+        NominaPrueba.Escribir(prog & "NOM" & NominaPrueba.Anio & NominaPrueba.Cia & ".TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro32
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Button1.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command6.PerformClick()
+        f.Close()
+        StringAssert.Contains("0201 SOTO DIAZ EVA", pantalla)
+        StringAssert.IsMatch("TOTAL EMPLEADOS = +3", pantalla)
+        StringAssert.IsMatch("TOTAL EMPLEADOS = +3", Impreso(desde, "ACUMULADO DE PERCEPCIONES"))
+    End Sub
+
     <Test>
     Public Sub M47_IntegracionDeSalarioImpresaYActualizada()
         Dim prog = Carpetas.Preparar("M47")

@@ -677,7 +677,9 @@ Partial Public Class duro32
 9690:   ProgressBar1.Value = RC
         RC = RC + 1
         GoTo 9450
-9700:   If T22 = 0 Then GoTo 9452
+        ' The subtotal is skipped only when no record was read since the last one (s = 0); an
+        ' employee whose records net to zero still gets it, and the listing goes on after it.
+9700:   If s = 0 Then GoTo 9452
         NUMEROS1(bt2, D0T, 7)
         cD0T = bt2
         NUMEROS(bt2, T0, 11)

@@ -826,7 +826,10 @@ Bucleotro:
         RC = RC + 1
         GoTo 9450
 9700:
-        If T22 = 0 Then GoTo 9452
+        ' The subtotal is skipped only when no record was read since the last one or the page
+        ' break (s = 0); an employee whose records net to zero still gets it, and the report goes
+        ' on after it.
+        If s = 0 Then GoTo 9452
         ce1 = D0T
         NUMEROS1(y84, ce1, 7)
         sz43 = y84
