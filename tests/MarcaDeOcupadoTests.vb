@@ -144,4 +144,21 @@ Public Class MarcaDeOcupadoTests
         g.COMMAND2.PerformClick()
         Assert.AreEqual(1200, New FileInfo(prog & "MOVNOM1.TXT").Length)
     End Sub
+
+    ' Another station holds the payroll in process (MOVNOM) while duro42's ACUMULAR would sort it into the year's payroll:
+    ' the busy message, and no duro42 marker left for every later run to wait on.
+    <Test, Timeout(120000)>
+    Public Sub AcumularConLaNominaOcupadaNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R42")
+        NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, {NominaPrueba.Nomina("0102", "151225", "151225", "01", 0, 2000)})
+        Using f As New duro42()
+            f.La400.Text = prog
+            Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                GetType(duro42).GetMethod("ACUMULAR", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            End Using
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro421.txt")
+    End Sub
+
 End Class

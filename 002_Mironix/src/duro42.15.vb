@@ -10,8 +10,8 @@ Partial Public Class duro42
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, s1)
         FileClose(1)
-        ' This handler stays in force for the rest of the procedure, so any later runtime error
-        ' also ends at the "another user" message and exits.
+        ' This handler stays in force until the duro42 marker is created; after that any runtime
+        ' error goes through 11113, which removes the marker before the "another user" message.
         On Error GoTo 11111
         Dim EST1 As String
         EST1 = New String(" ", 5)
@@ -32,16 +32,20 @@ Partial Public Class duro42
         Next i1
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro42" & s1 & ".txt") <> "" Then Kill(La400.Text & "duro42" & s1 & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Spins until the duro42 marker for this company is gone, then creates it. The marker is
-        ' deleted again at 7000.
+        ' deleted again at 7000, or at 11113 on an error.
         If Dir(La400.Text & "duro42" & s1 & ".txt") <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro42" & s1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 4000:
         Dim s2 As String = New String(" ", 600)
         Dim s3 As String = New String(" ", 600)
