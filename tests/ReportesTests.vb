@@ -383,6 +383,23 @@ Public Class ReportesTests
         StringAssert.DoesNotContain("12345678903", linea)
     End Sub
 
+    ' REIMS4 (Button3) of the week from 27/12/1999 to 02/01/2000 (exercise 2000): each period date is printed with its own
+    ' century, the final one in 2000, not in the initial one's 1900.
+    <Test>
+    Public Sub M48_Reims4ConCadaFechaEnSuSiglo()
+        Dim prog = Carpetas.Preparar("M48s")
+        NominaPrueba.AnioDePrueba(prog)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012000" & vbCrLf)
+        NominaPrueba.Escribir(prog & "NOM001.TXT", 600, {NominaPrueba.Nomina("0101", "271299", "020100", "01", 7, 2100)})
+        Dim f = Mironix.My.MyProject.Forms.duro43
+        f.Show()
+        f.Combo1.Text = "010100"
+        f.Combo2.Text = "311200"
+        f.Button3.PerformClick()
+        f.Close()
+        StringAssert.Contains(" 27/12/1999 02/01/2000 ", Leer(prog & "REIMS41.TXT"), String.Join("|", Dialogos.Mensajes))
+    End Sub
+
     <Test>
     Public Sub M49_DesgloceDeRemuneraciones()
         Dim prog = Carpetas.Preparar("M49")

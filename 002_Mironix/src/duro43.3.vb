@@ -535,7 +535,7 @@ fr:         numero = impmes
             an4 = "20"
         End If
         ingreso = Strings.Left(ingreso, 2) & "/" & Mid(ingreso, 3, 2) & "/" & ano5 & Strings.Right(ingreso, 2)
-        dob = Strings.Left(dob, 2) & "/" & Mid(dob, 3, 2) & "/" & ano5 & Strings.Right(dob, 2)
+        dob = Strings.Left(dob, 2) & "/" & Mid(dob, 3, 2) & "/" & ano6 & Strings.Right(dob, 2)
         fingreso1 = Strings.Left(fingreso, 2) & "/" & Mid(fingreso, 3, 2) & "/" & an3 & Strings.Right(fingreso, 2)
         com = Strings.Left(Combo1.Text, 2) & "/" & Mid(Combo1.Text, 3, 2) & "/" & an5 & Strings.Right(Combo1.Text, 2)
         com1 = Strings.Left(Combo2.Text, 2) & "/" & Mid(Combo2.Text, 3, 2) & "/" & an4 & Strings.Right(Combo2.Text, 2)
