@@ -400,6 +400,23 @@ Public Class ReportesTests
         StringAssert.Contains(" 27/12/1999 02/01/2000 ", Leer(prog & "REIMS41.TXT"), String.Join("|", Dialogos.Mensajes))
     End Sub
 
+    ' REIMS3 (Button2) with a payroll whose vacation premium (columns 71-82) is blank, as 0.00: the listing is saved with
+    ' the year's totals.
+    <Test>
+    Public Sub M48_Reims3ConLaPrimaVacacionalEnBlanco()
+        Dim prog = Carpetas.Preparar("M48p")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom(0) = nom(0).Substring(0, 70) & Space(12) & nom(0).Substring(82)
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro43
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Button2.PerformClick()
+        f.Close()
+        StringAssert.IsMatch("TOTAL .* 432000\.00 .* 2400\.00", Leer(prog & "REIMS31.TXT"))
+    End Sub
+
     <Test>
     Public Sub M49_DesgloceDeRemuneraciones()
         Dim prog = Carpetas.Preparar("M49")

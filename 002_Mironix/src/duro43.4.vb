@@ -493,7 +493,7 @@ Error35:
         HPen = Mid(Reg2, 71, 12)
         SHPen = SHPen + Val(HPen)
         THPen = THPen + Val(HPen)
-        DComp = Val(FonEst) + Val(ViviE) + Val(JHonF) + Val(Frec) + Val(JFalInj) + Val(JFalSin) + Val(dfev) + Val(FaltS) + Val(JRetroa) + Val(CompMes) + Val(AuxEsp) + HPen
+        DComp = Val(FonEst) + Val(ViviE) + Val(JHonF) + Val(Frec) + Val(JFalInj) + Val(JFalSin) + Val(dfev) + Val(FaltS) + Val(JRetroa) + Val(CompMes) + Val(AuxEsp) + Val(HPen)
         ' Adding 0.05 before Int only moves fractions of at least 0.95 of a cent up; smaller
         ' fractions are dropped. So 12.3496 gives 12.35, but 12.348 gives 12.34.
         DComp = Int(DComp * 100 + 0.05) / 100
