@@ -161,4 +161,42 @@ Public Class MarcaDeOcupadoTests
         FileAssert.DoesNotExist(prog & "duro421.txt")
     End Sub
 
+    ' Combinar Nominas (duro46's Button1) of 0101 into 0102 while another station holds the payroll in process (MOVNOM):
+    ' the busy message and no duro468 marker left, so the next run adds 0101's twelve payrolls to 0102's in NOM25.
+    <Test, Timeout(120000)>
+    Public Sub CombinarConLaNominaOcupadaNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R46")
+        File.WriteAllText(prog & "MOVNOM1.TXT", "")
+        Dim f = Mironix.My.MyProject.Forms.duro46
+        f.Show()
+        f.List1.SelectedIndex = f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith("0101"))
+        Dialogos.Responder("=0102")
+        Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Button1.PerformClick()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro4681.txt")
+        Dialogos.Responder("=0102")
+        f.Button1.PerformClick()
+        Dim nom = File.ReadAllText(prog & "NOM251.TXT", Text.Encoding.GetEncoding(1252))
+        Assert.AreEqual(24, Enumerable.Range(0, nom.Length \ 600).Count(Function(i) nom.Substring(i * 600, 4) = "0102"), String.Join("|", Dialogos.Mensajes))
+
+        ' Borrar (Button2) of 0102 while another station holds its work file QUARAREL: no duro469 marker left, so the
+        ' next Borrar takes 0102 out of MSTNOM.
+        Dim fila = Function() f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith("0102"))
+        f.List1.SelectedIndex = fila()
+        Dialogos.Responder("OK")
+        File.WriteAllText(prog & "QUARAREL1.TXT", "")
+        Using otro As New FileStream(prog & "QUARAREL1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Button2.PerformClick()
+        End Using
+        FileAssert.DoesNotExist(prog & "duro4691.txt")
+        f.List1.SelectedIndex = fila()
+        Dialogos.Responder("OK")
+        f.Button2.PerformClick()
+        Dim quedan = fila()
+        f.Close()
+        Mironix.My.MyProject.Forms.duro46 = Nothing
+        Assert.AreEqual(-1, quedan, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -56,7 +56,7 @@ Partial Public Class duro46
                     no = Microsoft.VisualBasic.Left(CStr(List1.Items(x)), 37)
                 End If
                 ' From here on any runtime error shows the "another user" message, and 11112 skips
-                ' the marker cleanup at 450.
+                ' the marker cleanup at 450; once the duro468 marker is created, 11113 removes it first.
                 On Error GoTo 11111
 750:
                 ' Mode 1 is OpenMode.Input. MCIA.TXT in the current directory holds the company
@@ -84,6 +84,9 @@ Partial Public Class duro46
                 Next
                 FileClose()
                 GoTo 1
+11113:
+                FileClose()
+                If Dir(La400.Text + "duro468" + e3 + ".txt") <> "" Then Kill(La400.Text + "duro468" + e3 + ".txt")
 11111:
                 MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
                 GoTo 11112
@@ -91,6 +94,7 @@ Partial Public Class duro46
                 FileOpen(9, La400.Text + "duro468" + e3 + ".txt", OpenMode.Output)
                 PrintLine(9, 1)
                 FileClose(9)
+                On Error GoTo 11113
 2010:
                 FileOpen(1, La400.Text + "MSTNOM" + e3 + ".TXT", OpenMode.Random, , , longituddderegistro)
                 j = 1
@@ -256,7 +260,8 @@ Partial Public Class duro46
                 End If
 2011:
                 FileClose(1)
-                ' An error from here on leaves through 11112 with no message, unlike Button1.
+                ' An error from here on leaves through 11112 with no message, unlike Button1; once the
+                ' duro469 marker is created, 11113 removes it first.
                 On Error GoTo 11111
                 Dim error1 As String = New String(" "c, 5)
                 error1 = "Error"
@@ -272,12 +277,16 @@ Partial Public Class duro46
                 Next
                 FileClose()
                 GoTo 1
+11113:
+                FileClose()
+                If Dir(La400.Text + "duro469" + e3 + ".txt") <> "" Then Kill(La400.Text + "duro469" + e3 + ".txt")
 11111:
                 GoTo 11112
 1:              If Dir(La400.Text + "duro469" + e3 + ".txt") <> "" Then GoTo 1
                 FileOpen(9, La400.Text + "duro469" + e3 + ".txt", OpenMode.Output)
                 PrintLine(9, 1)
                 FileClose(9)
+                On Error GoTo 11113
                 FileOpen(1, La400.Text + "MSTNOM" + e3 + ".TXT", OpenMode.Random, , , longituddderegistro)
                 ProgressBar1.Minimum = 0
                 ProgressBar1.Maximum = LOF(1) / longituddderegistro
