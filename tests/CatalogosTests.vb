@@ -334,6 +334,29 @@ Public Class CatalogosTests
         f.Close()
         StringAssert.IsMatch("QUINCENAL DEVENGADO[^\f]*?\n +ISR +440\.69 ", PdfNuevo(antes, "5487.79"))
     End Sub
+    ' Aplicar ISR (Combo3) N withholds no ISR: both breakdowns show ISR 0.00, on screen and on paper.
+    <Test>
+    Public Sub M51_SinIsrNoLoDescuenta()
+        Dim prog = Empresa("M51d")
+        File.WriteAllText(prog & "CHECK.TXT", "DEMO" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012025" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro35
+        f.Show()
+        f.Combo1.Text = "Q"
+        f.Text3.Text = "4321"
+        f.Combo2.Text = "S"
+        f.Combo3.Text = "N"
+        f.Text7.Text = "0.5"
+        f.Text9.Text = "010120"
+        f.Button1.PerformClick()
+        Dim isr = f.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).Where(Function(l) l.Trim().StartsWith("ISR ")).ToList()
+        Assert.AreEqual(2, isr.Count)
+        Assert.That(isr, [Is].All.Match("^ +ISR +0\.00 "))
+        Dim antes = DateTime.Now.AddSeconds(-1)
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.IsMatch("QUINCENAL DEVENGADO[^\f]*?\n +ISR +0\.00 [^\f]*?QUINCENAL LIQUIDO[^\f]*?\n +ISR +0\.00 ", PdfNuevo(antes, "4321.00"))
+    End Sub
     <Test>
     Public Sub M16_CambioDeClaveEnMaestroYNominas()
         Dim prog = Empresa("M16")

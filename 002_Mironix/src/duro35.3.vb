@@ -454,7 +454,8 @@ salio2:
             israjustado = isranual2 * (tope + factorextra)
         End If
         israjustado += difisr
-        impuestoisr = israjustado
+        ' With Combo3 = "N" the period tax stays at zero whatever the lookups gave.
+        If mca = "N" Then impuestoisr = 0 Else impuestoisr = israjustado
         convacfina = 1
         GoTo salio1
 salir22222:

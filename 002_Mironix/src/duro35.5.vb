@@ -625,7 +625,8 @@ AjustaIsr:
         isrPeriodo = subDiario * 7 / 6 * (diasPago + diasAdic)
         If periodo = "S" Then isrPeriodo = subDiario * 7 / 6 * (diasPago + diasAdic) Else isrPeriodo = subDiario * (diasPago + diasAdic)
         isrPeriodo += isrMenosSub
-        isr = isrPeriodo
+        ' With no ISR chosen (N), the period tax stays at zero whatever the lookups gave.
+        If aplicaIsr = "N" Then isr = 0 Else isr = isrPeriodo
         regIsr = 1
         GoTo AplicaSubsidio
 SiguienteTarifa:
