@@ -68,6 +68,27 @@ Public Class MarcaDeOcupadoTests
         Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
     End Sub
 
+    ' Another station holds the employee master (MSTNOM) while the attendance list (duro37) is shown and printed: the
+    ' busy message, and no marker (duro371, duro372) left behind, so the list comes out once the file is free.
+    <Test, Timeout(180000)>
+    Public Sub ListaDeAsistenciaConMaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R40")
+        Dim dejadas As String() = {}, texto = ""
+        BotonesYTeclasTests.DesdeElMenu(Of duro37)(Function(m) m.emp2, Sub(f)
+                                                                      Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                                                                          f.Button1.PerformClick()
+                                                                          f.Command2.PerformClick()
+                                                                      End Using
+                                                                      dejadas = {"duro3711.txt", "duro3721.txt"}.Where(Function(m) File.Exists(prog & m)).ToArray()
+                                                                      If dejadas.Length > 0 Then Return
+                                                                      f.Button1.PerformClick()
+                                                                      texto = Lista(f)
+                                                                  End Sub)
+        CollectionAssert.IsEmpty(dejadas)
+        Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, 2, String.Join("|", Dialogos.Mensajes))
+        StringAssert.Contains("0101 PEREZ LOPEZ ANA", texto)
+    End Sub
+
     ' From duro05's menu: the button with the year and a department (Text3) that MSTDEP does not have; the marker
     ' (duroNNN of company 1) is gone after the run.
     Private Sub SinDepartamento(Of T As Form)(menu As Func(Of duro05, ToolStripItem), marca As String, boton As String)

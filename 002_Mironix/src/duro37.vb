@@ -789,7 +789,8 @@ prob6:
         Input(1, AUT)
         FileClose(1)
         ' Any runtime error from here to the end of the method jumps to the message at label
-        ' 11111, not only failures in the loop below.
+        ' 11111, not only failures in the loop below. Once the duro372 marker is made, it goes
+        ' through 11113, which first closes the files and removes the marker.
         On Error GoTo 11111
         Dim arr11 As New String(" ", 5)
         arr11 = "Error"
@@ -808,12 +809,15 @@ prob6:
         FileClose()
 
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro372" & AUT & ".txt") <> "" Then Kill(La400.Text & "duro372" & AUT & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         Exit Sub
 1:
         ' Waits, with no delay or limit, until no other run holds the duro372 marker. The marker
-        ' is created next and removed at label 16000.
+        ' is created next and removed at label 16000, or at 11113 on an error.
         If Dir(La400.Text & "duro372" & AUT & ".txt") <> "" Then
             GoTo 1
         End If
@@ -821,6 +825,7 @@ prob6:
         FileOpen(1, La400.Text & "duro372" & AUT & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         List1.Items.Clear()
         Dim arr2000 As New String(" ", 150)
         Dim arr30000 As New String(" ", 600)
@@ -1312,7 +1317,8 @@ prob6:
         Input(1, AUT)
         FileClose(1)
         ' Any runtime error from here to the end of the method jumps to the message at label
-        ' 11111.
+        ' 11111. Once the duro371 marker is made, it goes through 11113, which first closes the
+        ' files and removes the marker.
         On Error GoTo 11111
         Dim arr11 As New String(" ", 5)
         arr11 = "Error"
@@ -1329,12 +1335,15 @@ prob6:
         FileClose()
 
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro371" & AUT & ".txt") <> "" Then Kill(La400.Text & "duro371" & AUT & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         Exit Sub
 1:
         ' Waits, with no delay or limit, until no other run holds the duro371 marker, which is
-        ' removed at label 16000.
+        ' removed at label 16000, or at 11113 on an error.
         If Dir(La400.Text & "duro371" & AUT & ".txt") <> "" Then
             GoTo 1
         End If
@@ -1342,6 +1351,7 @@ prob6:
         FileOpen(1, La400.Text & "duro371" & AUT & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         List1.Items.Clear()
         Dim arr2000 As New String(" ", 150)
         Dim arr30000 As New String(" ", 600)
