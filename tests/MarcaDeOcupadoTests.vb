@@ -89,6 +89,45 @@ Public Class MarcaDeOcupadoTests
         StringAssert.Contains("0101 PEREZ LOPEZ ANA", texto)
     End Sub
 
+    ' Another station holds the master file (MSTNOM) while the withholding certificates (duro30's list and Imprimir)
+    ' or the savings balances (duro31's opening and Imprimir) are made: the busy message, and no marker (duro301,
+    ' duro302, duro311, duro313, duro312) left behind, so each screen lists its year once the file is free.
+    <Test, Timeout(180000)>
+    Public Sub MaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R30")
+        Dim marcas = Function() String.Join(" ", Directory.GetFiles(prog, "duro3*.txt").Select(Function(a) Path.GetFileName(a)))
+        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dim f = Mironix.My.MyProject.Forms.duro30
+            f.Show()
+            f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
+            f.Button1.PerformClick()
+            Assert.AreEqual("", marcas(), "duro30's list")
+            f.Command2.PerformClick()
+            Assert.AreEqual("", marcas(), "duro30's Imprimir")
+            f.Close()
+            Dim s = Mironix.My.MyProject.Forms.duro31
+            s.Show()
+            Assert.AreEqual("", marcas(), "duro31's opening")
+            s.Command1.PerformClick()
+            Assert.AreEqual("", marcas(), "duro31's Imprimir")
+            s.Close()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Mironix.My.MyProject.Forms.duro30 = Nothing
+        Dim g = Mironix.My.MyProject.Forms.duro30
+        g.Show()
+        g.Combo1.Text = "010125" : g.Combo2.Text = "311225"
+        g.Button1.PerformClick()
+        StringAssert.IsMatch("PERIODO +: 01/01/25 AL 31/12/25", Lista(g))
+        g.Close()
+        Mironix.My.MyProject.Forms.duro31 = Nothing
+        Dim t = Mironix.My.MyProject.Forms.duro31
+        t.Show()
+        StringAssert.Contains("0201 SOTO DIAZ EVA", Lista(t))
+        t.Close()
+        Mironix.My.MyProject.Forms.duro31 = Nothing
+    End Sub
+
     ' From duro05's menu: the button with the year and a department (Text3) that MSTDEP does not have; the marker
     ' (duroNNN of company 1) is gone after the run.
     Private Sub SinDepartamento(Of T As Form)(menu As Func(Of duro05, ToolStripItem), marca As String, boton As String)

@@ -89,7 +89,8 @@ Partial Friend Class duro30
         FileClose(1)
 
         ' This handler stays in effect for the rest of the method, so any later file or
-        ' conversion error also ends here with the "other user" message.
+        ' conversion error also ends here with the "other user" message; once the duro302
+        ' marker is created, it goes through 11113, which first removes it.
         On Error GoTo 11111
 
         Dim r5 As New String(" "c, 5)
@@ -110,16 +111,20 @@ Partial Friend Class duro30
 
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro302" & MCIA & ".txt") <> "" Then Kill(La400.Text & "duro302" & MCIA & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         Exit Sub
 1:
         ' Loops for as long as the duro302 marker exists. The marker is created just below and
-        ' removed at 16000.
+        ' removed at 16000, or at 11113 on an error.
         If Dir(La400.Text & "duro302" & MCIA & ".txt") <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro302" & MCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         x1 = Combo1.Text
         Call FECHAS(x1, LM2)

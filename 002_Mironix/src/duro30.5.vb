@@ -48,7 +48,8 @@ Partial Class duro30
 
         ' Writes and renames the errorred files five times. If another process holds them, the I/O
         ' error jumps to 11111 and the run stops with the busy message. This handler stays active
-        ' for the whole procedure, so any later runtime error also ends there.
+        ' for the whole procedure, so any later runtime error also ends there; once the duro301
+        ' marker is created, it goes through 11113, which first removes it.
         On Error GoTo 11111
         ERRORE = New String(" "c, 5)
         ERRORE = "Error"
@@ -68,18 +69,22 @@ Partial Class duro30
         ' FileClose with no argument closes every open file number.
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro301" & STR1 & ".txt") <> "" Then Kill(La400.Text & "duro301" & STR1 & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 
 1:      If Dir(La400.Text & "duro301" & STR1 & ".txt") <> "" Then
             ' Waits here while the duro301 marker exists. The marker is created just below and
-            ' deleted at 16000, so two runs for the same company do not overlap.
+            ' deleted at 16000, or at 11113 on an error, so two runs for the same company do not
+            ' overlap.
             GoTo 1
         End If
 
         FileOpen(1, La400.Text & "duro301" & STR1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         fecha_final = Combo1.Text
         FECHAS(fecha_final, FOR1)

@@ -314,14 +314,18 @@ Partial Public Class duro31
         Next
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro312" & SUM & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro312" & SUM & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro312" & SUM & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         ' Reached only when no duro312 marker exists; the line above keeps polling until it is
-        ' gone. The marker is deleted at the end of the method, including the empty-file path.
+        ' gone. The marker is deleted at the end of the method, including the empty-file path, or
+        ' at 11113 on an error.
         FileOpen(1, La400.Text & "duro312" & SUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input)
         Dim PRIMERA As Double
         Input(1, PRIMERA)
@@ -588,12 +592,15 @@ Partial Public Class duro31
         Next
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro313" & SUM & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro313" & SUM & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro313" & SUM & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro313" & SUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         FileOpen(1, CurDir() & "\RECORD1.TXT", OpenMode.Input)
         Dim PRIMERA As Double
         Input(1, PRIMERA)
@@ -781,12 +788,15 @@ Partial Public Class duro31
         Next
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro311" & SUM & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro311" & SUM & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro311" & SUM & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro311" & SUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         Dim acu21, acu22 As String
 10:     acu21 = New String(" ", 600)
         acu22 = New String(" ", 600)
