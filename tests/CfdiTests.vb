@@ -233,6 +233,50 @@ Public Class CfdiTests
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"), lista)
     End Sub
 
+    ' Employees of the payroll out of MSTNOM's order (0002 before 0001), and 0003 gone from MSTNOM after his receipt was
+    ' stamped: each employee's own receipt is reported, listed and mailed to him (none to 0003, who has no address now)
+    ' and cancelled. The master search went on from the last match and, run off the end, took the last master record
+    ' and address it had read: for 0003 and 0001, 0002's receipt was reported and mailed to 0002 again, and theirs were
+    ' neither reported nor cancelled.
+    <Test>
+    Public Sub M37_EmpleadosFueraDeOrdenOQueFaltanEnMstnomTomanSuRecibo()
+        Dim movs = {Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "01"),
+                    Movimiento("0003", "071226", "131226", 1800, 120.4, 50.3, "01")}
+        Dim prog = Empresa("M37ord", movs)
+        Dim mst = File.ReadAllText(prog & "MSTNOM01.TXT", Latin).ToCharArray()
+        Poner(mst, 600 + 437, "jose@gmail.com")
+        File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst), Latin)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        Assert.That(File.Exists(prog & "RECCFD01/0003_2026-12_3.xml"), String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        File.WriteAllText(prog & "MSTNOM01.TXT", New String(mst, 0, 1200), Latin)
+        File.WriteAllText(prog & "NOMAS01.TXT", movs(1) & movs(2) & movs(0), Latin)
+        Dim antes = Correos()
+        f.List1.SelectedIndex = -1
+        Dialogos.Responder("OK")
+        f.Command25.PerformClick()
+        Dim reporte = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        Dialogos.Responder("OK")
+        f.Command23.PerformClick()
+        Dim enviados = String.Join(" | ", f.List2.Items.Cast(Of String)().Where(Function(i) i.Length = 4))
+        Dialogos.Responder("No")
+        f.Command24.PerformClick()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        StringAssert.Contains("1629.30 | ", reporte)
+        StringAssert.Contains("1889.65 | ", reporte)
+        Assert.AreEqual("0002 | 0003 | 0001", enviados)
+        Dim nuevos = Correos().Except(antes).Select(Function(a) File.ReadAllText(a)).ToList()
+        Assert.IsEmpty(nuevos.Where(Function(t) t.Contains("0003_2026-12")))
+        StringAssert.Contains("0002_2026-12_2.pdf", nuevos.Single(Function(t) t.Contains("jose@gmail.com")))
+        StringAssert.Contains("0001_2026-12_1.pdf", nuevos.Single(Function(t) t.Contains("maria@gmail.com")))
+        For Each recibo In {"0001_2026-12_1", "0003_2026-12_3"}
+            Assert.That(File.Exists(prog & "RECCFD01/" & recibo & "_CANCEL.xml"), lista)
+        Next
+    End Sub
+
     ' Loading a stamping screen decrypts the key for the seal (nocer.pem) and keeps it encrypted (md6f.pem); the
     ' second unencrypted copy it makes on the way (key.pem) doesn't stay in the folder.
     <Test>

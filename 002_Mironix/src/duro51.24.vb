@@ -467,7 +467,7 @@ Partial Public Class duro51
                 ' Matches this employee's receipts by pay date. Example: employee "0012" and
                 ' victimado "123456" give the pattern "0012_??56-34_*.xml".
                 sNombres = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & NUMCIA,
-                                RTrim(Strings.Left(certifi2, 4)) & "_??" & Strings.Right(victimado, 2) & "-" & Mid(victimado, 3, 2) & "_*.xml", System.IO.SearchOption.TopDirectoryOnly)
+                                RTrim(victima) & "_??" & Strings.Right(victimado, 2) & "-" & Mid(victimado, 3, 2) & "_*.xml", System.IO.SearchOption.TopDirectoryOnly)
 
                 For Each sFile As String In sNombres
                     ' Keeps only the file name, dropping the RECCFD folder and its backslash.
@@ -648,8 +648,8 @@ Partial Public Class duro51
                                 ' The result is compared as text against the inclusive range
                                 ' read from RECORD12.
                                 cabur = Mid(recibo, 16, 2) & Mid(recibo, 14, 2) & Mid(recibo, 12, 2)
-                                If Strings.Left(recibo, 4) > Strings.Left(certifi2, 4) Then GoTo 2496
-                                If Strings.Left(recibo, 4) = Strings.Left(certifi2, 4) And (cabur >= bimestre And cabur <= bimestre1) Then
+                                If Strings.Left(recibo, 4) > victima Then GoTo 2496
+                                If Strings.Left(recibo, 4) = victima And (cabur >= bimestre And cabur <= bimestre1) Then
                                 Else
                                     GoTo 2495
                                 End If

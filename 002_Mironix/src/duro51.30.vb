@@ -425,9 +425,11 @@ SIGUIENTE_REG:
         rrr = rrr + 1
         GoTo CICLO
 
-' DOMI only moves forward and is never reset, so the employee master must be in the same code
-' order as NOMAS. An employee earlier than the current position is not found.
+' DOMI starts again from the first master record for each employee, so the employee master may
+' be in any order. CORREOX is cleared first, so an employee missing from it gets no address.
 BUSCA_CORREO:
+        DOMI = 1
+        CORREOX = ""
         Do
             ' When the master file runs out, control still goes on to the send step.
             If DOMI > LOF(2) / 600 Then
@@ -472,7 +474,7 @@ ENVIA:
 
         ' For employee "0123" and DPC "150324", the pattern is "0123_2024-03_*.xml". It uses the
         ' last two characters of DPC as the year and characters 3-4 as the month.
-        archivos = IO.Directory.GetFiles(La400.Text & "RECCFD" & AGNOMINA, RTrim(Microsoft.VisualBasic.Left(NUMREG, 4)) & "_20" & Microsoft.VisualBasic.Right(DPC, 2) & "-" & Microsoft.VisualBasic.Mid(DPC, 3, 2) & "_*.xml", IO.SearchOption.TopDirectoryOnly)
+        archivos = IO.Directory.GetFiles(La400.Text & "RECCFD" & AGNOMINA, RTrim(NOMINA) & "_20" & Microsoft.VisualBasic.Right(DPC, 2) & "-" & Microsoft.VisualBasic.Mid(DPC, 3, 2) & "_*.xml", IO.SearchOption.TopDirectoryOnly)
         For Each ARCHIVO As String In archivos
             ' This removes the folder prefix and its backslash, leaving the file name.
             ListBox2.Items.Add(Microsoft.VisualBasic.Right(ARCHIVO, Len(ARCHIVO) - Len(La400.Text & "RECCFD" & AGNOMINA) - 1))
@@ -496,7 +498,7 @@ ENVIA:
 
             ' The code is listed whenever a receipt file exists, even if no address was found and
             ' nothing was mailed.
-            List2.Items.Add(Microsoft.VisualBasic.Left(NUMREG, 4))
+            List2.Items.Add(NOMINA)
 
         End If
 

@@ -237,7 +237,7 @@ RECIBOS:
                 ' The search pattern is the employee number, "_", any two characters, then the
                 ' last two characters of FechaPago, "-", and characters 3 to 4 of FechaPago.
                 ' For FechaPago "ABCDEF" this gives "_??EF-CD_*.xml".
-                files = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & NumCia, RTrim(Strings.Left(RegMaestro, 4)) & "_??" & Strings.Right(FechaPago, 2) & "-" & Mid(FechaPago, 3, 2) & "_*.xml", System.IO.SearchOption.TopDirectoryOnly)
+                files = System.IO.Directory.GetFiles(La400.Text & "RECCFD" & NumCia, RTrim(EmpleadoAct) & "_??" & Strings.Right(FechaPago, 2) & "-" & Mid(FechaPago, 3, 2) & "_*.xml", System.IO.SearchOption.TopDirectoryOnly)
                 For Each Archivo As String In files
                     ListBox2.Items.Add(Strings.Right(Archivo, Len(Archivo) - Len(La400.Text & "RECCFD" & NumCia) - 1))
                 Next
