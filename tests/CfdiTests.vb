@@ -277,6 +277,22 @@ Public Class CfdiTests
         Next
     End Sub
 
+    ' Another station holds NOMAS open when the cancellation opens it: the busy message, and no duro513 marker left
+    ' for every later cancellation to wait on for ever.
+    <Test>
+    Public Sub M36_CancelacionConNomasOcupadoNoDejaLaMarca()
+        Dim prog = Empresa("M36o", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Using otro As New FileStream(prog & "NOMAS01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dialogos.Responder("No")
+            f.Command24.PerformClick()
+        End Using
+        f.Close()
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(File.Exists(prog & "duro51301.txt"))
+    End Sub
+
     ' Loading a stamping screen decrypts the key for the seal (nocer.pem) and keeps it encrypted (md6f.pem); the
     ' second unencrypted copy it makes on the way (key.pem) doesn't stay in the folder.
     <Test>

@@ -183,8 +183,9 @@ Partial Public Class duro51
             Input(1, NUMCIA)
             FileClose(1)
 
-            ' This handler stays active for the rest of the routine, so any later run-time
-            ' error also ends at the in-use message.
+            ' This handler stays active for the rest of the routine (through 11113, which first
+            ' removes the duro513 marker once it is made), so any later run-time error also ends
+            ' at the in-use message.
             On Error GoTo 11111
 
             Polk = New String(" "c, 5)
@@ -208,18 +209,22 @@ Partial Public Class duro51
             FileClose()
             GoTo 1
 
+11113:
+            FileClose()
+            If Dir(La400.Text & "duro513" & NUMCIA & ".txt") <> "" Then Kill(La400.Text & "duro513" & NUMCIA & ".txt")
 11111:
             MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
             GoTo 11112
 
 1:
             ' Waits while the duro513 marker exists. This routine creates the marker next and
-            ' deletes it before finishing.
+            ' deletes it before finishing, or at 11113 on an error.
             If Dir(La400.Text & "duro513" & NUMCIA & ".txt") <> "" Then GoTo 1
 
             FileOpen(1, La400.Text & "duro513" & NUMCIA & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
 
 305:
             archivotra = "MSTNOM" & NUMCIA & ".TXT"
