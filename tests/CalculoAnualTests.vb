@@ -56,4 +56,26 @@ Public Class CalculoAnualTests
         StringAssert.Contains("01-01-25 A 31-12-25 180000.00 18633.36 18000.00 633.36 0.00", pdf)
         StringAssert.Contains("TOTAL = 435000.00 39456.36 43200.00 633.36 4377.00", pdf)
     End Sub
+
+    ' Pantalla and Imprimir of the perceptions (duro29's Button2, Command2) lower each exempt cap of the year only by what
+    ' that year's earlier payrolls exempted: with the UMA 113.14 in the records (column 313), a prima vacacional of
+    ' 1,500.00 paid to 0102 in December 2024 leaves July's 600.00 exempt (under 15 UMA, 1,697.10), not 197.10 of it.
+    <Test>
+    Public Sub M33_PrimaDelAnioAnteriorNoBajaElTope()
+        Dim prog = UtileriasTests.Principal("M33p")
+        Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 312) & "  113.14" & r.Substring(320)).ToList()
+        nom.Insert(12, NominaPrueba.Nomina("0102", "011224", "311224", "01", 0, 0, 95, 12, 1500, 313, 8, 113.14))
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Dim pantalla = ""
+        Dim desde = Now
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro29)(Function(m) m.rep2, Sub(d)
+                                                                  d.Combo1.Text = "010125" : d.Combo2.Text = "311225"
+                                                                  d.Button2.PerformClick()
+                                                                  pantalla = String.Join(vbLf, d.List1.Items.Cast(Of String))
+                                                                  d.Command2.PerformClick()
+                                                              End Sub)
+        StringAssert.Contains("0102 GARCIA RUIZ LUIS", pantalla)
+        StringAssert.IsMatch("\n +146400\.00 +0\.00 +0\.00 +600\.00 ", pantalla)
+        StringAssert.IsMatch("31-12-25 +146400\.00 +0\.00 +0\.00 +600\.00 ", NominaPrueba.Impreso(desde, "REPORTE DE PERCEPCIONES", 120))
+    End Sub
 End Class

@@ -590,7 +590,7 @@ Partial Public Class duro29
 
 1612:
         ' Records with an amount at position 95, 257 or 59 that fail this test are retried at
-        ' 1615. There the lower bound is "0101" followed by the two year digits of CT22.
+        ' 1615. There the lower bound is the two year digits of CT22 followed by "0101".
         If Val(Mid$(NUM2, 95, 12)) > 0 And XY1 >= CT22 And XY1 <= CT23 And Mid(XY, 3, Len(CO11) - 2) = Microsoft.VisualBasic.Right(CO11, Len(CO11) - 2) Then
             IMSS1 = 1
         ElseIf Val(Mid$(NUM2, 257, 12)) > 0 And XY1 >= CT22 And XY1 <= CT23 And Mid(XY, 3, Len(CO11) - 2) = Microsoft.VisualBasic.Right(CO11, Len(CO11) - 2) Then
@@ -610,7 +610,7 @@ Partial Public Class duro29
         End If
 1615:
 
-        If XY1 >= "0101" + Microsoft.VisualBasic.Left(CT22, 2) And XY1 <= CT23 And Mid(XY, 3, Len(CO11) - 2) = Microsoft.VisualBasic.Right(CO11, Len(CO11) - 2) Then
+        If XY1 >= Microsoft.VisualBasic.Left(CT22, 2) + "0101" And XY1 <= CT23 And Mid(XY, 3, Len(CO11) - 2) = Microsoft.VisualBasic.Right(CO11, Len(CO11) - 2) Then
             IMSS1 = 1
             GoTo 1680
         End If
@@ -637,7 +637,7 @@ Partial Public Class duro29
             GoTo 1700
         End If
 1622:
-        If XY1 >= "0101" + Microsoft.VisualBasic.Left(CT22, 2) And XY1 <= CT23 And Mid(XY, 1, Len(CO11)) = CO11 Then
+        If XY1 >= Microsoft.VisualBasic.Left(CT22, 2) + "0101" And XY1 <= CT23 And Mid(XY, 1, Len(CO11)) = CO11 Then
             IMSS1 = 1
             GoTo 1680
         End If
@@ -662,7 +662,7 @@ Partial Public Class duro29
             GoTo 1700
         End If
 1632:
-        If XY1 >= "0101" + Microsoft.VisualBasic.Left(CT22, 2) And XY1 <= CT23 Then
+        If XY1 >= Microsoft.VisualBasic.Left(CT22, 2) + "0101" And XY1 <= CT23 Then
             GoTo 1680
         End If
         GoTo 1700
@@ -689,7 +689,7 @@ Partial Public Class duro29
                 End If
             End If
 1652:
-            If XY1 >= "0101" + Microsoft.VisualBasic.Left(CT22, 2) And XY1 <= CT23 And Mid(XY, 1, 2) = grado(i) Then
+            If XY1 >= Microsoft.VisualBasic.Left(CT22, 2) + "0101" And XY1 <= CT23 And Mid(XY, 1, 2) = grado(i) Then
                 IMSS1 = 1
                 GoTo 1680
             End If

@@ -244,15 +244,16 @@ Partial Public Class duro29
 1611:   If CLA4 = "00" Then GoTo 1612 Else GoTo 1620
 1612:   If Val(Mid(RECORD2, 95, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 3, Len(CLA5) - 2) = Strings.Right(CLA5, Len(CLA5) - 2) Then JG = 1 : GoTo 1615
         ' A record with a positive amount at position 95, 257 or 59 jumps to 1615. That test uses
-        ' a lower bound built from "0101" and the first pair of CLA1 instead of CLA1 itself. This
-        ' lets earlier records reach NOMAS, and 2563 later adds them to RE21, RE2 and MSOP.
+        ' a lower bound built from the first pair of CLA1 and "0101", January 1 of its year,
+        ' instead of CLA1 itself. This lets that year's earlier records reach NOMAS, and 2563
+        ' later adds them to RE21, RE2 and MSOP.
         If Val(Mid(RECORD2, 257, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 3, Len(CLA5) - 2) = Strings.Right(CLA5, Len(CLA5) - 2) Then JG = 1 : GoTo 1615
         If Val(Mid(RECORD2, 59, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 3, Len(CLA5) - 2) = Strings.Right(CLA5, Len(CLA5) - 2) Then JG = 1 : GoTo 1615
         If Val(Mid(RECORD2, 95, 12)) > 0 Then GoTo 1615
         If Val(Mid(RECORD2, 257, 12)) > 0 Then GoTo 1615
         If Val(Mid(RECORD2, 59, 12)) > 0 Then GoTo 1615
 1614:   If CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 3, Len(CLA5) - 2) = Strings.Right(CLA5, Len(CLA5) - 2) Then JG = 1 : GoTo 1680 Else GoTo 1700
-1615:   If CORTE7 >= "0101" + Strings.Left(CLA1, 2) And CORTE7 <= CLA2 And Mid(BOLED, 3, Len(CLA5) - 2) = Strings.Right(CLA5, Len(CLA5) - 2) Then JG = 1 : GoTo 1680 Else GoTo 1700
+1615:   If CORTE7 >= Strings.Left(CLA1, 2) + "0101" And CORTE7 <= CLA2 And Mid(BOLED, 3, Len(CLA5) - 2) = Strings.Right(CLA5, Len(CLA5) - 2) Then JG = 1 : GoTo 1680 Else GoTo 1700
 1620:   If Val(Mid(RECORD2, 95, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, Len(CLA5)) = CLA5 Then JG = 1 : GoTo 1622
         If Val(Mid(RECORD2, 257, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, Len(CLA5)) = CLA5 Then JG = 1 : GoTo 1622
         If Val(Mid(RECORD2, 59, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, Len(CLA5)) = CLA5 Then JG = 1 : GoTo 1622
@@ -260,7 +261,7 @@ Partial Public Class duro29
         If Val(Mid(RECORD2, 257, 12)) > 0 Then GoTo 1622
         If Val(Mid(RECORD2, 59, 12)) > 0 Then GoTo 1622
 1621:   If CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, Len(CLA5)) = CLA5 Then JG = 1 : GoTo 1680 Else GoTo 1700
-1622:   If CORTE7 >= "0101" + Strings.Left(CLA1, 2) And CORTE7 <= CLA2 And Mid(BOLED, 1, Len(CLA5)) = CLA5 Then JG = 1 : GoTo 1680 Else GoTo 1700
+1622:   If CORTE7 >= Strings.Left(CLA1, 2) + "0101" And CORTE7 <= CLA2 And Mid(BOLED, 1, Len(CLA5)) = CLA5 Then JG = 1 : GoTo 1680 Else GoTo 1700
 1630:   If Val(Mid(RECORD2, 95, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 Then JG = 1 : GoTo 1632
         If Val(Mid(RECORD2, 257, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 Then JG = 1 : GoTo 1632
         If Val(Mid(RECORD2, 59, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 Then JG = 1 : GoTo 1632
@@ -268,7 +269,7 @@ Partial Public Class duro29
         If Val(Mid(RECORD2, 257, 12)) > 0 Then GoTo 1632
         If Val(Mid(RECORD2, 59, 12)) > 0 Then GoTo 1632
 1631:   If CORTE7 >= CLA1 And CORTE7 <= CLA2 Then JG = 1 : GoTo 1680 Else GoTo 1700
-1632:   If CORTE7 >= "0101" + Strings.Left(CLA1, 2) And CORTE7 <= CLA2 Then GoTo 1680 Else GoTo 1700
+1632:   If CORTE7 >= Strings.Left(CLA1, 2) + "0101" And CORTE7 <= CLA2 Then GoTo 1680 Else GoTo 1700
 1640:   For ppp = 1 To JCP - 1
 1650:       If Val(Mid(RECORD2, 95, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, 2) = GY4(ppp) Then JG = 1 : GoTo 1652
             If Val(Mid(RECORD2, 257, 12)) > 0 And CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, 2) = GY4(ppp) Then JG = 1 : GoTo 1652
@@ -277,7 +278,7 @@ Partial Public Class duro29
             If Val(Mid(RECORD2, 257, 12)) > 0 Then GoTo 1652
             If Val(Mid(RECORD2, 59, 12)) > 0 Then GoTo 1652
 1651:       If CORTE7 >= CLA1 And CORTE7 <= CLA2 And Mid(BOLED, 1, 2) = GY4(ppp) Then JG = 1 : GoTo 1680
-1652:       If CORTE7 >= "0101" + Strings.Left(CLA1, 2) And CORTE7 <= CLA2 And Mid(BOLED, 1, 2) = GY4(ppp) Then JG = 1 : GoTo 1680
+1652:       If CORTE7 >= Strings.Left(CLA1, 2) + "0101" And CORTE7 <= CLA2 And Mid(BOLED, 1, 2) = GY4(ppp) Then JG = 1 : GoTo 1680
 1660:   Next ppp
 1670:   GoTo 1700
 1680:   RECORD1 = RECORD2
