@@ -137,4 +137,27 @@ Public Class ReportesDelMenuTests
         ' 0101's sueldo of the year, over 420 days.
         StringAssert.IsMatch("0101 .* 108000\.00 +420\.000 +257\.14", lista)
     End Sub
+
+    ' S.Diario Promedio (duro28's Command1, duro07's Command10) with payrolls of an employee the master no longer has
+    ' (0201, the last key): its key is said not to exist, and its average goes into no other employee's record.
+    <Test>
+    Public Sub M40_M53_PromedioDeClaveQueNoEstaEnElMaestro()
+        Dim prog = UtileriasTests.Principal("P53c")
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252)).Substring(0, 1200)
+        File.WriteAllText(prog & "MSTNOM1.TXT", mst, Text.Encoding.GetEncoding(1252))
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro28)(Function(m) m.rep1, Sub(f)
+                                                        f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo4.Text = "N"
+                                                        f.Command1.PerformClick()
+                                                    End Sub)
+        Assert.AreEqual(mst.Substring(0, 343) & "  300.00" & mst.Substring(351, 592) & "  400.00" & mst.Substring(951),
+                        File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252)))
+        File.WriteAllText(prog & "MSTNOM1.TXT", mst, Text.Encoding.GetEncoding(1252))
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro07)(Function(m) m.uti15, Sub(f)
+                                                         f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
+                                                         f.Command10.PerformClick()
+                                                     End Sub)
+        Assert.AreEqual(mst.Substring(0, 343) & "  257.14" & mst.Substring(351, 592) & "  342.86" & mst.Substring(951),
+                        File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252)))
+        Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "LA CLAVE 0201 NO EXISTE").Count, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

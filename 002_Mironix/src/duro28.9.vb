@@ -744,10 +744,11 @@ subtotal:
             If modo = 3 Then List1.Items.Add(Strings.Left(lin, 4) + " " + numero1 + " " + sumaprep + " " + sueldosp + " " + promediop)
             ' In modo 3 nothing is printed; the average goes into columns 344-351 of MSTNOM record
             ' repa. This only works because the subtotal runs before restabla looks up the new
-            ' key, so lin, repa and numero1 still belong to the previous employee.
+            ' key, so lin, repa and numero1 still belong to the previous employee. A key that
+            ' restabla did not find leaves lin on another record, which is not written.
             If modo = 3 Then
                 Mid(lin, 344, 8) = promediop
-                FilePut(2, lin, repa, True)
+                If Mid(lin, 1, 4) = fila1 Then FilePut(2, lin, repa, True)
             Else
                 If sindespa = "T" Then
                     PrintLine(5, """" + fila1 + "  " + nomant + " " + nssant + " " + curpant + "               " + fecha1 + " " + fecha2 + " " + Space(36) + sepvacsp + " " + disfrusp + " " + primavsp + " " + sueldosp + " " + extrassp + " " + pensionsp + " " + fondosp + " " + localsp + " " + prestamosp + " " + ahorrosp + " " + vacacsp + " " + aguinsp + " " + disfrsp + " " + ccapsp + " " + cdosp + " " + closp + " " + particsp + " " + isdsp + " " + asnqsp + " " + subesp + " " + ueesp + " " + prevsp + " " + plesssp + " " + cajasp + " " + caecsp + " " + travesp + " " + ispto1sp + " " + isptosp + " " + sseesp + " " + iprensp + " " + subemsp + " " + aseansp + " " + sal2sp + " " + sal3sp + " " + pesespsp + " " + prensp + " " + nocsp + " " + neciasp + " " + noc2sp + " " + prendassp + " " + cibassp)
