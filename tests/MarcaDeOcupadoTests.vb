@@ -259,4 +259,31 @@ Public Class MarcaDeOcupadoTests
         Mironix.My.MyProject.Forms.duro46 = Nothing
         Assert.AreEqual(-1, quedan, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds a file a run of company 1 reads after making its busy marker (the year's payrolls NOM251, or
+    ' the movements MOVTOS for duro29's sort after a balance in favour): the busy message, and no marker left for every
+    ' later run to wait on. duro28's list (Command4), duro29's perceptions on screen (Button2) and its sort (CLASIFICAR).
+    <Test>
+    Public Sub ArchivoOcupadoConLaMarcaHechaNoLaDeja()
+        prog = UtileriasTests.Principal("R26")
+        Dim dejadas As New List(Of String)
+        Dim ocupado = Sub(archivo As String, marca As String, correr As Action)
+                          Using otro As New FileStream(prog & archivo, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                              correr()
+                          End Using
+                          If File.Exists(prog & marca & "1.txt") Then dejadas.Add(marca) : File.Delete(prog & marca & "1.txt")
+                      End Sub
+        BotonesYTeclasTests.DesdeElMenu(Of duro28)(Function(m) m.rep1, Sub(f)
+                                                                 f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
+                                                                 ocupado("NOM251.TXT", "duro283", AddressOf f.Command4.PerformClick)
+                                                             End Sub)
+        BotonesYTeclasTests.DesdeElMenu(Of duro29)(Function(m) m.rep2, Sub(f)
+                                                                 f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
+                                                                 ocupado("NOM251.TXT", "duro291", AddressOf f.Button2.PerformClick)
+                                                                 ocupado("MOVTOS1.TXT", "duro29", Sub() GetType(duro29).GetMethod("CLASIFICAR",
+                                                                     Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing))
+                                                             End Sub)
+        CollectionAssert.IsEmpty(dejadas)
+        Assert.AreEqual(3, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -58,7 +58,8 @@ Partial Public Class duro29
         Input(1, k)
         FileClose(1)
         ' Any error from here to the marker step, such as a file held open elsewhere, is reported
-        ' as the company being in use, and nothing is reset.
+        ' as the company being in use, and nothing is reset. Between the marker step and its
+        ' removal, 11113 removes the marker first.
         On Error GoTo 11111
         Dim u As Double
         Dim Prwad As String
@@ -83,6 +84,9 @@ Partial Public Class duro29
         ' With no arguments, FileClose closes every open channel.
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro295" & k & ".txt") <> "" Then Kill(La400.Text & "duro295" & k & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -95,6 +99,7 @@ Partial Public Class duro29
         FileOpen(1, La400.Text & "duro295" & k & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 175:
         ' DateString is mm-dd-yyyy, so this builds the day, month and two-digit year in the ddmmaa
         ' order asked for.
@@ -167,6 +172,7 @@ Partial Public Class duro29
         If Dir(La400.Text & "duro295" & k & ".txt") <> "" Then
             Kill(La400.Text & "duro295" & k & ".txt")
         End If
+        On Error GoTo 11111
         duro61.ShowDialog()
         duro61.Close()
         CLASIFICAR()

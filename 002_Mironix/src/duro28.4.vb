@@ -53,7 +53,8 @@ Partial Public Class duro28
 
         ' This handler stays active for the rest of the procedure. Any later runtime error,
         ' such as a missing file or a bad index, also shows the "another user" message and
-        ' leaves at 11112 without running the cleanup at 16000.
+        ' leaves at 11112 without running the cleanup at 16000; once the duro282 lock file is
+        ' created, it goes through 11113, which first closes the files and deletes the lock.
         On Error GoTo 11111
         Dim m As Double
         Dim temp As String
@@ -76,6 +77,9 @@ Partial Public Class duro28
         FileClose()
         GoTo 1
 
+11113:
+        FileClose()
+        If Dir$(La400.Text & "duro282" & cvta5 & ".txt", vbNormal) <> "" Then Kill(La400.Text & "duro282" & cvta5 & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -86,11 +90,12 @@ Partial Public Class duro28
         If Dir$(La400.Text & "duro282" & cvta5 & ".txt", vbNormal) <> "" Then GoTo 1
 
         ' Creates the lock file. 16000 deletes it at the end of every call, page breaks
-        ' included, so it is taken again for each page.
+        ' included, so it is taken again for each page; 11113 deletes it on an error.
         FileOpen(1, La400.Text & "duro282" & cvta5 & ".txt", OpenMode.Output)
 
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         Dim fecha As String
 

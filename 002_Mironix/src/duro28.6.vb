@@ -137,7 +137,8 @@ Partial Public Class duro28
         FileClose(1)
         ' From here on, every run-time error in this procedure jumps to 11111. Any failure, not
         ' only a lock conflict, therefore ends with the busy-company message and leaves from 11112
-        ' without reaching the steps at 15000 and 16000.
+        ' without reaching the steps at 15000 and 16000; once the duro283 marker is created, it
+        ' goes through 11113, which first closes the files and removes the marker.
         On Error GoTo 11111
         Dim cadena1 As New String(" "c, 5)
         cadena1 = "Error"
@@ -155,6 +156,9 @@ Partial Public Class duro28
         Next Intento
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro283" & NUM & ".txt") <> "" Then Kill(La400.Text & "duro283" & NUM & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -162,10 +166,11 @@ Partial Public Class duro28
         'If si la empresa esta marcada que esta en linea, no podra continuar
         If Dir(La400.Text & "duro283" & NUM & ".txt") <> "" Then GoTo 1
         ' Only the existence of this marker is tested; its content does not matter. It is deleted
-        ' at 16000.
+        ' at 16000, or at 11113 on an error.
         FileOpen(1, La400.Text & "duro283" & NUM & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         FechaTexto = Combo1.Text
         Call FECHAS(FechaTexto, FechaMala)
         If FechaMala = 0 Then GoTo 12

@@ -52,10 +52,13 @@ Partial Public Class duro28
         Next j
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro284" & gj & ".txt") <> "" Then Kill(La400.Text & "duro284" & gj & ".txt")
 11111:
 
-        ' Reached only through On Error. The duro284 marker has not been created yet, so nothing
-        ' is removed on this path.
+        ' Reached through On Error. Before the duro284 marker is created, nothing is removed on
+        ' this path; after it, an error comes through 11113, which removes it.
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
@@ -65,6 +68,7 @@ Partial Public Class duro28
         FileOpen(1, La400.Text & "duro284" & gj & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         FECHAC$ = Combo1.Text
         ' FECHAS leaves D0 nonzero when the date is invalid.

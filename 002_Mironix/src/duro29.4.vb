@@ -322,8 +322,8 @@ Partial Public Class duro29
         Input(1, NUMERO1)
         FileClose(1)
         ' This handler stays active for the rest of the procedure. Any later runtime error also
-        ' lands at 11111 and leaves through 11112 without reaching 15000 or 16000, so the duro292
-        ' marker is not removed.
+        ' lands at 11111 and leaves through 11112 without reaching 15000 or 16000; once the
+        ' duro292 marker is created, it goes through 11113, which first removes it.
         On Error GoTo 11111
         Dim MUT As String = Space(5)
         MUT = "Error"
@@ -341,18 +341,22 @@ Partial Public Class duro29
         Loop While LP <= 5
         FileClose()
         GoTo 2
+11113:
+        FileClose()
+        If Dir(La400.Text + "duro292" + NUMERO1 + ".txt") <> "" Then Kill(La400.Text + "duro292" + NUMERO1 + ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 2:
         ' This waits while a duro292 marker exists. The marker is created just below and removed
-        ' at 16000.
+        ' at 16000, or at 11113 on an error.
         If Dir(La400.Text + "duro292" + NUMERO1 + ".txt") <> "" Then
             GoTo 2
         End If
         FileOpen(1, La400.Text + "duro292" + NUMERO1 + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         fechat = Combo1.Text
         FECHAS(fechat, w35)

@@ -58,9 +58,9 @@ Partial Public Class duro29
         FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
         Input(1, jem)
         FileClose(1)
-        ' From here on, any file error jumps to 11111. The loop below writes, deletes and renames
-        ' per-company files five times, so a failure there is reported as another user holding
-        ' this company.
+        ' From here on, any file error jumps to 11111 (through 11113, which removes the duro291
+        ' marker, once it is made). The loop below writes, deletes and renames per-company files
+        ' five times, so a failure there is reported as another user holding this company.
         On Error GoTo 11111
         Dim RDS As String
         RDS = Space(5)
@@ -78,13 +78,17 @@ Partial Public Class duro29
         Next
         FileClose()
         GoTo 2
+11113:  FileClose()
+        If Dir(La400.Text + "duro291" + jem + ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text + "duro291" + jem + ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 2:      If Dir(La400.Text + "duro291" + jem + ".txt", FileAttribute.Normal) <> "" Then GoTo 2
-        ' Marker for this run. It is removed at 832 so that a waiting run at 79 can proceed.
+        ' Marker for this run. It is removed at 16000, or at 11113 on an error, so that a waiting
+        ' run at 2 can proceed.
         FileOpen(1, La400.Text + "duro291" + jem + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         FECHA1 = Combo1.Text
         FECHAS(FECHA1, FECVAL)
         If FECVAL = 0 Then GoTo 12 Else MsgBox("La fecha esta incorrecta") : Combo1.Focus() : Combo1.SelectionStart = 0 : Combo1.SelectionLength = Len(Combo1.Text) : Kill(La400.Text + "duro291" + jem + ".txt") : Exit Sub

@@ -49,17 +49,21 @@ Partial Public Class duro29
 ERRORDECLASIFICAR:
         'ARCHIVO OCUPADO POR OTRO USUARIO
         GoTo 11111
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro29" & archivo & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro29" & archivo & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 SIGUEACA:
 1:
         ' This polls with no pause or limit until another run's duro29 marker is gone. It then
-        ' creates the marker for this run, which is deleted at the end.
+        ' creates the marker for this run, which is deleted at the end, or at 11113 on an error.
         If Dir(La400.Text & "duro29" & archivo & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro29" & archivo & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         GoTo 4000
 
