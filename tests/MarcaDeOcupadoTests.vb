@@ -286,4 +286,21 @@ Public Class MarcaDeOcupadoTests
         CollectionAssert.IsEmpty(dejadas)
         Assert.AreEqual(3, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Saldo a Favor (duro29's Command8) cancelled at its payment date, or given one past the exercise's years (010126):
+    ' the run ends and leaves no duro295 marker behind.
+    <Test>
+    Public Sub SaldoAFavorSinFechaNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R29")
+        Dim dejada As New List(Of Boolean)
+        BotonesYTeclasTests.DesdeElMenu(Of duro29)(Function(m) m.rep2, Sub(f)
+                                                                 For Each respuesta In {"Cancel", "=010126"}
+                                                                     Dialogos.Responder(respuesta)
+                                                                     f.Command8.PerformClick()
+                                                                     dejada.Add(File.Exists(prog & "duro2951.txt"))
+                                                                     File.Delete(prog & "duro2951.txt")
+                                                                 Next
+                                                             End Sub)
+        CollectionAssert.AreEqual({False, False}, dejada)
+    End Sub
 End Class

@@ -92,7 +92,7 @@ Partial Public Class duro29
         GoTo 11112
 1:
         ' This line repeats until the duro295 marker of this company is gone. The marker is
-        ' created below and deleted just before duro61 opens.
+        ' created below and deleted just before duro61 opens, or when the run ends early.
         If Dir(La400.Text & "duro295" & k & ".txt") <> "" Then
             GoTo 1
         End If
@@ -105,8 +105,8 @@ Partial Public Class duro29
         ' order asked for.
         ld = Mid(DateString, 4, 2) & Microsoft.VisualBasic.Left(DateString, 2) & Microsoft.VisualBasic.Right(DateString, 2)
         j = InputBox("Teclear fecha de pago de Saldo a Favor (ddmmaa)= ", "Saldo a Favor", ld)
-        ' An empty entry or Cancel ends here without resetting anything.
-        If j = "" Then GoTo 20
+        ' An empty entry or Cancel ends here without resetting anything, only removing the marker.
+        If j = "" Then Kill(La400.Text & "duro295" & k & ".txt") : GoTo 20
 15:
         FECHAS((j), f1)
         ' FECHAS leaves f1 at 0 only for an accepted date. Any other value asks for the date
@@ -125,9 +125,10 @@ Partial Public Class duro29
         FileClose(1)
 
         ' The last two characters of a ddmmaa entry are the year, compared here as text. Anything
-        ' that sorts after "25" ends without resetting.
+        ' that sorts after "25" ends without resetting, only removing the marker.
         If Microsoft.VisualBasic.Right(j, 2) > "25" Then
             FileClose()
+            Kill(La400.Text & "duro295" & k & ".txt")
             GoTo 20
         End If
 
