@@ -303,4 +303,45 @@ Public Class MarcaDeOcupadoTests
                                                              End Sub)
         CollectionAssert.AreEqual({False, False}, dejada)
     End Sub
+
+    ' Altas (duro12's Command1) while another station holds the sort's work file TEMPO, and Bajas (Command2) of 0301
+    ' (no payrolls) while it holds JUAN: the busy message, and no duro12/duro121 marker left, so the next Altas ends
+    ' and the next Bajas takes 0301 out of MSTNOM.
+    <Test, Timeout(120000)>
+    Public Sub AltasYBajasConArchivoOcupadoNoDejanLaMarca()
+        prog = UtileriasTests.Principal("R61")
+        Directory.CreateDirectory(prog & "RESPALDO")
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, Enumerable.Range(0, 3).Select(Function(i) mst.Substring(i * 600, 600)).Concat(
+            {NominaPrueba.Empleado("0301", "NUEVO$CANO$RAUL", "NUCR800101", "44444444444", 280, 290, "010125", "01")}))
+        Dim f = Mironix.My.MyProject.Forms.duro12
+        f.Show()
+        Dim alta = Sub()
+                       Dim reloj = PantallaPrincipalTests.AlMostrarse(Of duro13)(Sub(d) Exit Sub)
+                       f.Command1.PerformClick()
+                       reloj.Stop()
+                   End Sub
+        Using otro As New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            alta()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro121.txt")
+        alta()
+        FileAssert.DoesNotExist(prog & "duro121.txt")
+        Dim fila = Function() f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) Mid(x.ToString(), 62, 4) = "0301")
+        Assert.AreNotEqual(-1, fila())
+        f.List1.SelectedIndex = fila()
+        Using otro As New FileStream(prog & "JUAN1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            f.Command2.PerformClick()
+        End Using
+        FileAssert.DoesNotExist(prog & "duro1211.txt")
+        f.List1.SelectedIndex = fila()
+        f.Command2.PerformClick()
+        Dim quedan = fila()
+        f.Close()
+        Mironix.My.MyProject.Forms.duro12 = Nothing
+        Mironix.My.MyProject.Forms.duro13 = Nothing
+        Assert.AreEqual(1, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(-1, quedan, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

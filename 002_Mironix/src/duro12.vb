@@ -98,8 +98,8 @@ Public Class duro12
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, NUMCIA)
         FileClose(1)
-        ' This handler stays in force for the rest of the procedure, so any later file error also
-        ' ends at the "another user" message.
+        ' This handler stays in force until the marker is made, so any file error also ends at the
+        ' "another user" message; after it, 11113 first closes the files and removes the marker.
         On Error GoTo 11111
         Dim file As String
         file = Space(5)
@@ -118,6 +118,8 @@ Public Class duro12
         Next j
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro12" & NUMCIA & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro12" & NUMCIA & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
@@ -129,6 +131,7 @@ Public Class duro12
         FileOpen(1, La400.Text & "duro12" & NUMCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
 460:
         ' RECORD1 is "0" for a new employee. Command3 writes the selected key, or "CAMBIOS",
@@ -938,7 +941,8 @@ Public Class duro12
             Input(1, FORMA)
             FileClose(1)
             ' Same lock as in Command1_Click, but a failure ends silently without reloading the
-            ' list. The marker here is duro121, separate from the one Altas uses.
+            ' list. The marker here is duro121, separate from the one Altas uses; once it is made,
+            ' a failure goes through 11113, which closes the files and removes it first.
             On Error GoTo 11111
             Dim file As String
             file = Space(5)
@@ -955,6 +959,8 @@ Public Class duro12
             Next j
             FileClose()
             GoTo 1
+11113:      FileClose()
+            If Dir(La400.Text & "duro121" & FORMA & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro121" & FORMA & ".txt")
 11111:      GoTo 11112
 1:
             If Dir(La400.Text & "duro121" & FORMA & ".txt", FileAttribute.Normal) <> "" Then
@@ -963,6 +969,7 @@ Public Class duro12
             FileOpen(1, La400.Text & "duro121" & FORMA & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
 750:
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
             Input(1, FORMA)
