@@ -344,4 +344,44 @@ Public Class MarcaDeOcupadoTests
         Assert.AreEqual(1, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, String.Join("|", Dialogos.Mensajes))
         Assert.AreEqual(-1, quedan, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Juntar empresas (duro24) brings company 2 into company 1 while another station holds company 2's payrolls (NOM252)
+    ' on Button1, then the program's flag RECORD1 on the exit button (Button2): the busy message, and no duro241/duro24
+    ' marker left, so the next runs bring company 2's two workers in as 0004 and 0005.
+    <Test, Timeout(120000)>
+    Public Sub JuntarEmpresasConArchivoOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R63")
+        File.WriteAllText(prog & "RECORD1.TXT", "0" & vbCrLf)
+        NominaPrueba.Escribir(prog & "MSTDEP2.TXT", 150, {NominaPrueba.Departamento("05", "VENTAS")})
+        NominaPrueba.Escribir(prog & "MSTNOM2.TXT", 600, {NominaPrueba.Empleado("0001", "NUEVO$CANO$RAUL", "NUCR800101", "44444444444", 280, 290, "010124", "05"),
+                                                         NominaPrueba.Empleado("0002", "MORA$LUNA$IVAN", "MOLI800101", "55555555555", 300, 310, "010124", "05")})
+        NominaPrueba.Escribir(prog & "NOM252.TXT", 600, {NominaPrueba.Nomina("0001", "010125", "310125", "05", 30, 8400), NominaPrueba.Nomina("0002", "010125", "310125", "05", 30, 9000)})
+        Dim abrir = Function()
+                        Mironix.My.MyProject.Forms.duro24 = Nothing
+                        Dim d = Mironix.My.MyProject.Forms.duro24
+                        d.Show()
+                        d.TextBox1.Text = "2" : d.TextBox2.Text = "25"
+                        Return d
+                    End Function
+        Dim f = abrir()
+        Dialogos.Responder("OK")
+        Using otro As New FileStream(prog & "NOM252.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Button1.PerformClick()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro2411.txt")
+        f.Close()
+        f = abrir()
+        Dialogos.Responder("OK")
+        f.Button1.PerformClick()
+        Using otro As New FileStream(prog & "RECORD1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Button2.PerformClick()
+        End Using
+        FileAssert.DoesNotExist(prog & "duro241.txt")
+        f.Button2.PerformClick()
+        If Not f.IsDisposed Then f.Close()
+        Mironix.My.MyProject.Forms.duro24 = Nothing
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        Assert.AreEqual({"0004", "0005", "0101", "0102", "0201"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -216,7 +216,8 @@ Public Class duro24
         Input(1, f1name)
         FileClose(1)
         ' This handler stays in force for the rest of the method. Any later file error also ends
-        ' at L0 with the other-user message, skipping the marker removal at the end.
+        ' at L0 with the other-user message, skipping the marker removal at the end; once the
+        ' duro241 marker is made, L11113 first closes the files and removes it.
         On Error GoTo L0
         fileror = New String(" ", 5)
         fileror = "Error"
@@ -237,6 +238,9 @@ Public Class duro24
 
         FileClose()
         GoTo L1
+L11113:
+        FileClose()
+        If Dir(Me.La400.Text + "duro241" + f1name + ".txt", vbNormal) <> "" Then Kill(Me.La400.Text + "duro241" + f1name + ".txt")
 L0:
         '11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
@@ -254,6 +258,7 @@ L1:
         FileOpen(1, Me.La400.Text + "duro241" + f1name + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo L11113
         Button1.Enabled = False
         Dim AW4c, AW5c, ALFA As String
         Dim KK, AX2, AX3, MOA, FXO As Double
@@ -524,12 +529,15 @@ L8:
 
         FileClose()
         GoTo L1
+L11113:
+        FileClose()
+        If Dir(Me.La400.Text + "duro24" + USERNAME + ".txt", vbNormal) <> "" Then Kill(Me.La400.Text + "duro24" + USERNAME + ".txt")
 L0:
         '11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo L40
 ' This spins with no timeout while a duro24 marker exists for this company, so a marker left by an
-' interrupted run blocks here.
+' interrupted run blocks here. An error after the marker is made goes through L11113, which removes it.
 L1:
         '1:
         If Dir(Me.La400.Text + "duro24" + USERNAME + ".txt", vbNormal) <> "" Then
@@ -539,6 +547,7 @@ L1:
         PrintLine(1, 1)
 
         FileClose(1)
+        On Error GoTo L11113
 
         FileOpen(1, CurDir() + "\RECORD1.TXT", OpenMode.Input)
         Input(1, AW10OP)
