@@ -384,4 +384,27 @@ Public Class MarcaDeOcupadoTests
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
         Assert.AreEqual({"0004", "0005", "0101", "0102", "0201"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Cambio de clave (duro46's Command1) of 0101 to 0301 while another station holds the year's payrolls (NOM251): no
+    ' duro464 marker left, so the next run renumbers 0101 in the master.
+    <Test, Timeout(120000)>
+    Public Sub CambioDeClaveConNominaOcupadaNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R71")
+        Dim f = Mironix.My.MyProject.Forms.duro46
+        f.Show()
+        Dim fila = Function(clave As String) f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith(clave))
+        f.List1.SelectedIndex = fila("0101")
+        Dialogos.Responder("=0301")
+        Using otro As New FileStream(prog & "NOM251.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Command1.PerformClick()
+        End Using
+        FileAssert.DoesNotExist(prog & "duro4641.txt")
+        f.List1.SelectedIndex = fila("0101")
+        Dialogos.Responder("=0301", "OK")
+        f.Command1.PerformClick()
+        f.Close()
+        Mironix.My.MyProject.Forms.duro46 = Nothing
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        Assert.AreEqual({"0102", "0201", "0301"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).OrderBy(Function(c) c).ToArray(), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -43,7 +43,8 @@ Dim reg1 As String = New String(" ", 600)
           Input(1, tex45)
           FileClose(1)
 		 ' This handler stays active for the rest of the procedure, so any later file error also
-		 ' jumps to 11111 and ends the sub without a FileClose.
+		 ' jumps to 11111 and ends the sub without a FileClose; once the duro464 marker is made,
+		 ' 11113 first closes the files and removes it.
 		 On Error GoTo 11111
 Dim err4 As String = New String(" ", 5)
 err4 = "Error"
@@ -61,6 +62,9 @@ Rename(La400.Text & "errorred1" & tex45 & ".txt", La400.Text & "errorred" & tex4
 Next ocho
 FileClose()
 							GoTo 1
+11113:
+							FileClose()
+							If (Dir(La400.Text & "duro464" & tex45 & ".txt") <> "") Then Kill(La400.Text & "duro464" & tex45 & ".txt")
 11111:
 							GoTo 11112
 1:        If (Dir(La400.Text & "duro464" & tex45 & ".txt") <> "") Then
@@ -99,6 +103,7 @@ FileClose()
 2011:     FileOpen(9, (La400.Text & "duro464" & tex45 & ".txt"), OpenMode.Output)
 				  PrintLine(9, 1)
 				  FileClose(9)
+				  On Error GoTo 11113
 		
 		
 	ProgressBar1.Minimum = 0
