@@ -407,4 +407,26 @@ Public Class MarcaDeOcupadoTests
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
         Assert.AreEqual({"0102", "0201", "0301"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).OrderBy(Function(c) c).ToArray(), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Importar Datos del SUA (duro05's Command36) while another station holds the master (MSTNOM): the busy message, and
+    ' no duro052 marker left, so the next import brings the new insured in as 0301.
+    <Test, Timeout(120000)>
+    Public Sub ImportarSuaConMaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R75")
+        UtileriasTests.SuaDeLaEmpresa(prog,
+            "INSERT INTO Asegura VALUES ('Y5410001101','98765432109','NUEV900909XX9','2','NUEV900909HNLVVN09','NUEVO INGRESO PEDRO',280.5,'2025-03-15','C2')")
+        Dim f = Mironix.My.MyProject.Forms.duro05
+        f.Show()
+        Dialogos.Responder("OK")
+        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Command36.PerformClick()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro0521.txt")
+        Dialogos.Responder("OK", "=0301", "=02")
+        f.Command36.PerformClick()
+        f.Close()
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        Assert.AreEqual({"0101", "0102", "0201", "0301"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

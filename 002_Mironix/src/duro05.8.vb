@@ -106,7 +106,8 @@ Partial Public Class duro05
         ErrorStr = New String(" ", 5)
         ErrorStr = "Error"
         ' Each pass writes both files, deletes one and renames the other over it. If another user
-        ' holds either file, the error jumps to 11111 and the import does not start.
+        ' holds either file, the error jumps to 11111 and the import does not start. Once the
+        ' duro052 marker is made, an error goes through 11113, which closes the files and removes it.
         For contador1 = 1 To 5
             FileOpen(1, La400.Text & "errorred" & dato6 & ".txt", OpenMode.Random, OpenAccess.Default, OpenShare.Default, 5)
             FilePut(1, ErrorStr, 1, True)
@@ -121,6 +122,8 @@ Partial Public Class duro05
         FileClose()
 
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro052" & dato6 & ".txt") <> "" Then Kill(La400.Text & "duro052" & dato6 & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 
@@ -130,6 +133,7 @@ Partial Public Class duro05
             FileOpen(1, La400.Text & "duro052" & dato6 & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
 
             NOM6_Click()
 
