@@ -429,4 +429,24 @@ Public Class MarcaDeOcupadoTests
         Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
         Assert.AreEqual({"0101", "0102", "0201", "0301"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' The downloads screen (duro60) asked for the tariffs of a year the server does not hold (2019): the download fails,
+    ' its message shows, and neither the duro602 marker nor the screen disabled for the download is left behind, so the
+    ' next download does not wait for ever.
+    <Test, Timeout(120000)>
+    Public Sub DescargaFallidaNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R53")
+        File.WriteAllText(prog & "DIURL.TXT", "http://www.ejemplo.test" & vbCrLf)
+        File.WriteAllText(prog & "FEDIA1.TXT", "01012019" & vbCrLf)
+        Mironix.My.MyProject.Forms.duro60 = Nothing
+        Dim g = Mironix.My.MyProject.Forms.duro60
+        g.Show()
+        g.Button2.PerformClick()
+        Dim dejada = File.Exists(prog & "duro6021.txt"), habilitada = g.Enabled
+        g.Close()
+        Mironix.My.MyProject.Forms.duro60 = Nothing
+        Assert.IsFalse(dejada, "duro602 left by the failed download")
+        Assert.IsTrue(habilitada, "duro60 left disabled")
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

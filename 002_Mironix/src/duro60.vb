@@ -129,6 +129,9 @@ Public Class duro60
         Loop While porr <= 5
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro604" & numelec & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro604" & numelec & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -139,6 +142,7 @@ Public Class duro60
             FileOpen(1, La400.Text & "duro604" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
             FileOpen(1, La400.Text & "DIURL.TXT", OpenMode.Random, , , 5)
             If LOF(1) = 0 Then
                 FileClose(1)
@@ -197,6 +201,10 @@ Public Class duro60
         Loop While porr <= 5
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro601" & numelec & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro601" & numelec & ".txt")
+        Me.Enabled = True
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -207,6 +215,7 @@ Public Class duro60
             FileOpen(1, La400.Text & "duro601" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
             Me.Text = "Descargando..."
             Me.Enabled = False
             FileOpen(1, La400.Text & "DIURL.TXT", OpenMode.Input)
@@ -272,6 +281,10 @@ Public Class duro60
         Loop While porr <= 5
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro603" & numelec & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro603" & numelec & ".txt")
+        Me.Enabled = True
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -282,6 +295,7 @@ Public Class duro60
             FileOpen(1, La400.Text & "duro603" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
             Dim resp As String
             resp = MsgBox("DESCARGA DE INSTALADOR PARA DESCARGAS DEL SISTEMA.",
             MsgBoxStyle.OkCancel, "DESEA CONTINUAR.")
@@ -372,6 +386,10 @@ Public Class duro60
         Loop While porr <= 5
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro602" & numelec & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro602" & numelec & ".txt")
+        Me.Enabled = True
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -382,6 +400,7 @@ Public Class duro60
             FileOpen(1, La400.Text & "duro602" & numelec & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
             Me.Text = "Descargando..."
             Me.Enabled = False
             FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
