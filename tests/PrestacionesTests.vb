@@ -366,6 +366,38 @@ Public Class PrestacionesTests
         Assert.AreEqual(2000.0, Val(Mid(mov(0), 96, 11)), 0.001)
         Assert.AreEqual("5", Mid(mov(0), 500, 1))
     End Sub
+    ' duro61's "Hacer Nomina" for one worker's payroll (RECORD6 2) whose key the master no longer has (another station
+    ' took 0201 out after the list was shown): it says so and ends, with no movement for him, instead of going round its
+    ' passes for ever.
+    <Test>
+    Public Sub M29_NominaDeUnTrabajadorQueYaNoEstaTermina()
+        Dim prog = UtileriasTests.Principal("M29n")
+        Banderas("RECORD6", "2")
+        File.WriteAllText(prog & "DANOM.TXT", "151225151225" & "0000" & "  " & Space(8) & vbCrLf)
+        Mironix.My.MyProject.Forms.duro61 = Nothing
+        Dim f = Mironix.My.MyProject.Forms.duro61
+        f.Show()
+        For i = 0 To f.List1.Items.Count - 1
+            If Mid(CStr(f.List1.Items(i)), 40, 4) = "0201" Then f.List1.SelectedIndex = i
+        Next
+        NominaPrueba.Escribir(prog & "MSTNOM1.TXT", 600, Leer(prog & "MSTNOM1.TXT").Take(2))
+        ' Before, the run went round its passes for ever, saying so each time: the third time, the payroll's dates
+        ' (DANOM) are taken away, so that the run stops on an error.
+        Dim dicho = Function() Dialogos.Mensajes.Where(Function(m) m = "Esta clave no existe.").Count
+        Dim vigia As New Timer With {.Interval = 200}
+        AddHandler vigia.Tick, Sub()
+                                   If dicho() > 2 Then vigia.Stop() : File.Delete(prog & "DANOM.TXT")
+                               End Sub
+        vigia.Start()
+        f.Command1.PerformClick()
+        vigia.Stop()
+        If f.Visible Then f.Close()
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        ' Once in the first pass, once in the second.
+        Assert.AreEqual(2, dicho(), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(Leer(prog & "MOVNOM1.TXT").Any(Function(r) r.StartsWith("0201")))
+    End Sub
     ' The vacation (RECORD6 1) and balance (5) movements carry the worker's time over the department's days: 7:30 a day
     ' (MSTNOM 157-160) over the 6 days of department 01 (MSTDEP 132-133) is 45 hours, 0 minutes (columns 197 and 205).
     <TestCase("1", "5")>

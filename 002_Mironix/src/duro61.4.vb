@@ -1071,11 +1071,11 @@ Salida:
 
 Sem150:
         ' Starts at the record where BuscaEmp3 stopped and steps forward through Siguien1
-        ' until columns 1-4 equal xclave3.
+        ' until columns 1-4 equal xclave3; past the last record nothing is written.
         PuntMov = Punt
 
 Sem151:
-        If PuntMov > LOF(4) / 600 Then GoTo Sem11
+        If PuntMov > LOF(4) / 600 Then GoTo Termina
         FileGet(4, RegEmp, PuntMov, True)
         If Mid(RegEmp, 1, 4) <> xclave3 Then GoTo Siguien1
         ClaveBus = Mid(RegEmp, 142, 2)
