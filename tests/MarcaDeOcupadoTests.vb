@@ -449,4 +449,15 @@ Public Class MarcaDeOcupadoTests
         Assert.IsTrue(habilitada, "duro60 left disabled")
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' A refused date on Imprimir of the accumulated payrolls (duro32's Command6) or of the salary integration (duro34's
+    ' Command2) makes no NOMAS work file: the click ends without an error on deleting it, and the year then prints.
+    <Test, Timeout(180000)>
+    Public Sub ImprimirConFechaRechazadaNoFallaAlBorrar()
+        prog = UtileriasTests.Principal("R65b")
+        Dim desde = DateTime.Now
+        Pantalla(Of duro32)(Function(m) m.rep5, "duro324", "Combo1", "Combo2", "Command6", Function(f) NominaPrueba.Impreso(desde, "ACUMULADO DE PERCEPCIONES", 120), "TOTAL EMPLEADOS = +3")
+        Pantalla(Of duro34)(Function(m) m.rep8, "duro342", "Combo1", "Combo2", "Command2", Function(f) NominaPrueba.Impreso(desde, "INTEGRACION DE SALARIO", 120), "NUMERO DE EMPLEADOS = +3")
+        Assert.AreEqual(4, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -432,7 +432,8 @@ LABEL8:
         ' With no argument, FileClose closes every open file number.
         FileClose()
         ' The data file is deleted whether the report was printed or cancelled. For example, MCIA
-        ' = 07 deletes NOMAS07.TXT in the La400.Text folder. Kill raises if that file is missing.
-        Kill(La400.Text & "NOMAS" & MCIA & ".TXT")
+        ' = 07 deletes NOMAS07.TXT in the La400.Text folder, if a page made it (a refused date or
+        ' an error makes none).
+        If Dir(La400.Text & "NOMAS" & MCIA & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & MCIA & ".TXT")
     End Sub
 End Class

@@ -114,8 +114,8 @@ Partial Friend Class duro34
 Salir:
         p.Dispose()
         FileClose()
-        ' Kill raises an error if the file does not exist.
-        Kill(La400.Text + "NOMAS" + nom + ".TXT")
+        ' A page that refused a date or failed made no file to delete.
+        If Dir(La400.Text + "NOMAS" + nom + ".TXT") <> "" Then Kill(La400.Text + "NOMAS" + nom + ".TXT")
     End Sub
 
 End Class
