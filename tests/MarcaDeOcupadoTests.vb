@@ -460,4 +460,28 @@ Public Class MarcaDeOcupadoTests
         Pantalla(Of duro34)(Function(m) m.rep8, "duro342", "Combo1", "Combo2", "Command2", Function(f) NominaPrueba.Impreso(desde, "INTEGRACION DE SALARIO", 120), "NUMERO DE EMPLEADOS = +3")
         Assert.AreEqual(4, Dialogos.Mensajes.Where(Function(m) m = "La fecha esta incorrecta").Count, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds the employee master (MSTNOM) while the accumulated payrolls (duro32's Imprimir, Command6) or
+    ' the salary integration (duro34's Imprimir, Command2) are printed: the busy message, and no marker (duro324,
+    ' duro342) left for the print after the preview, and every later one, to wait on for ever.
+    <Test, Timeout(180000)>
+    Public Sub ImpresoConMaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R65")
+        Dim marcas = Function() String.Join(" ", Directory.GetFiles(prog, "duro3*.txt").Select(Function(a) Path.GetFileName(a)))
+        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dim f = Mironix.My.MyProject.Forms.duro32
+            f.Show()
+            f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
+            f.Command6.PerformClick()
+            f.Close()
+            Assert.AreEqual("", marcas(), "duro32's Imprimir")
+            Dim g = Mironix.My.MyProject.Forms.duro34
+            g.Show()
+            g.Combo1.Text = "010125" : g.Combo2.Text = "311225"
+            g.Command2.PerformClick()
+            g.Close()
+            Assert.AreEqual("", marcas(), "duro34's Imprimir")
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -36,7 +36,8 @@ Partial Public Class duro32
         Input(1, MCIA)
         FileClose(1)
         ' On Error stays in force for the rest of the procedure. Any later run-time error, not
-        ' only a clash over the lock files, ends at 11111 with the same message.
+        ' only a clash over the lock files, ends at 11111 with the same message; once the duro324
+        ' marker is made, it passes through 11113, which removes it.
         On Error GoTo 11111
 
         Dim yj0 As String = Space(5)
@@ -61,19 +62,23 @@ Bucleotro:
         FileClose()
         GoTo 1
 
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro324" & MCIA & ".txt") <> "" Then Kill(La400.Text & "duro324" & MCIA & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 
 1:
         ' Waits for as long as this company's duro324 marker exists. It is created just below and
-        ' deleted at 16000, so it spans the work of one page.
+        ' deleted at 16000, or at 11113 on an error, so it spans the work of one page.
         If Dir(La400.Text & "duro324" & MCIA & ".txt") <> "" Then
             GoTo 1
         End If
         FileOpen(1, La400.Text & "duro324" & MCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         fec = Combo1.Text
         FECHAS(fec, fechamala)
         If fechamala = 0 Then

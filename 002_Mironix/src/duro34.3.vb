@@ -88,7 +88,8 @@ Partial Friend Class duro34
         Input(1, cia)
         FileClose(1)
         ' From here on, any runtime error, not only a failed lock, jumps to label 11111 and ends
-        ' the call with the busy-company message.
+        ' the call with the busy-company message; once the duro342 marker is made, it passes
+        ' through 11113, which removes it.
         On Error GoTo 11111
         Dim errorred As New String(" "c, 5)
         errorred = "Error"
@@ -109,15 +110,19 @@ Partial Friend Class duro34
         Loop While vuelta <= 5
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro342" & cia & ".txt") <> "" Then Kill(La400.Text & "duro342" & cia & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:      If Dir(La400.Text & "duro342" & cia & ".txt") <> "" Then GoTo 1
 
         ' The label above waits, with no timeout, while a duro342 marker exists. Creating the
-        ' marker here marks this company as in use until label 16000 deletes it.
+        ' marker here marks this company as in use until label 16000 (or 11113 on an error)
+        ' deletes it.
         FileOpen(1, La400.Text & "duro342" & cia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         textofecha = Combo1.Text
         ' Any nonzero mal rejects the text and ends the call with that box's text selected.
         FECHAS(textofecha, mal)
