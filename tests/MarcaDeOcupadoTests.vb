@@ -484,4 +484,18 @@ Public Class MarcaDeOcupadoTests
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds the sort's work file (TEMPO) while duro32's CLASIFICAR sorts the payrolls for its reports:
+    ' the busy message, and no duro32 marker left for every later report's sort to wait on.
+    <Test, Timeout(120000)>
+    Public Sub ClasificarConArchivoOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R70")
+        BotonesYTeclasTests.DesdeElMenu(Of duro32)(Function(m) m.rep5, Sub(f)
+                                                                 Using otro As New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                                                                     GetType(duro32).GetMethod("CLASIFICAR", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+                                                                 End Using
+                                                             End Sub)
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro321.txt")
+    End Sub
 End Class

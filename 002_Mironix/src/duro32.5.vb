@@ -21,8 +21,8 @@ Partial Public Class duro32
         FileOpen(1, CurDir() + "\MCIA.TXT", OpenMode.Input)
         Input(1, ISPARTICION)
         FileClose(1)
-        ' From here on, any run-time error jumps to the "another user" message. It exits without
-        ' closing files or removing the duro32 marker.
+        ' From here on, any run-time error jumps to the "another user" message. Once the duro32
+        ' marker is made, it passes through 11113, which closes the files and removes the marker.
         On Error GoTo 11111
         VARIABLE = Space(5)
         VARIABLE = "Error"
@@ -40,6 +40,9 @@ Partial Public Class duro32
         Next V
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text + "duro32" + ISPARTICION + ".txt") <> "" Then Kill(La400.Text + "duro32" + ISPARTICION + ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -50,6 +53,7 @@ Partial Public Class duro32
         FileOpen(1, La400.Text + "duro32" + ISPARTICION + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 4000:
         Dim DESCRIPIP As String, TEMPORAL As String
         ' Every file uses 600-byte records. The buffers are pre-sized because fixed-length FileGet
