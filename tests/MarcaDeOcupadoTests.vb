@@ -498,4 +498,16 @@ Public Class MarcaDeOcupadoTests
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
         FileAssert.DoesNotExist(prog & "duro321.txt")
     End Sub
+
+    ' duro32's Imprimir of the payroll catalogue (Command2) with a refused date, and its list by department (Button2)
+    ' with a department that does not exist, make no NOMAS work file: the click ends without an error on deleting it (no
+    ' unhandled error, no busy message), and the year then prints.
+    <Test, Timeout(180000)>
+    Public Sub SinNomasNoFallaAlBorrarlo()
+        prog = UtileriasTests.Principal("R65c")
+        Dim desde = DateTime.Now
+        Pantalla(Of duro32)(Function(m) m.rep5, "duro322", "Combo1", "Combo2", "Command2", Function(f) NominaPrueba.Impreso(desde, "CATALAGO DE NOMINAS", 120), "21000\.00")
+        SinDepartamento(Of duro32)(Function(m) m.rep5, "duro321", "Button2")
+        Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

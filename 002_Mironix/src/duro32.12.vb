@@ -1102,8 +1102,9 @@ Partial Public Class duro32
             duro63.Close()
         End If
         FileClose()
-        ' The filtered work file NOMAS is deleted each time this point is reached.
-        Kill(La400.Text + "NOMAS" & uy & ".TXT")
+        ' The filtered work file NOMAS is deleted each time this point is reached, if this run
+        ' made it (a department that does not exist makes none).
+        If Dir(La400.Text + "NOMAS" & uy & ".TXT") <> "" Then Kill(La400.Text + "NOMAS" & uy & ".TXT")
 11112:
     End Sub
 End Class

@@ -234,6 +234,6 @@ Partial Public Class duro32
 
                 ' With no argument, every open file number is closed.
                 FileClose()
-		Kill(La400.Text & "NOMAS" & SS & ".TXT")
+		If Dir(La400.Text & "NOMAS" & SS & ".TXT") <> "" Then Kill(La400.Text & "NOMAS" & SS & ".TXT")
 	End Sub
 End Class
