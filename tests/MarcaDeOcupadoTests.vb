@@ -510,4 +510,33 @@ Public Class MarcaDeOcupadoTests
         SinDepartamento(Of duro32)(Function(m) m.rep5, "duro321", "Button2")
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds the employee master (MSTNOM) while duro32's lists (Button1, Button2), Catalogo a Archivo
+    ' (Command4) and Imprimir (Command2), or duro34's update of salaries (Command6), run: the busy message, and no marker
+    ' (duro323, duro321, duro325, duro322, duro341) left for every later run to wait on.
+    <Test, Timeout(180000)>
+    Public Sub ReportesConMaestroOcupadoNoDejanLaMarca()
+        prog = UtileriasTests.Principal("R65d")
+        Dim dejadas As New List(Of String)
+        Dim ocupado = Sub(f As Form, boton As String)
+                          Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                              CType(f.Controls.Find(boton, True)(0), Button).PerformClick()
+                          End Using
+                          For Each a In Directory.GetFiles(prog, "duro3*.txt")
+                              dejadas.Add(boton & " " & Path.GetFileName(a)) : File.Delete(a)
+                          Next
+                      End Sub
+        BotonesYTeclasTests.DesdeElMenu(Of duro32)(Function(m) m.rep5, Sub(f)
+                                                                 f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
+                                                                 For Each b In {"Button1", "Button2", "Command4", "Command2"}
+                                                                     ocupado(f, b)
+                                                                 Next
+                                                             End Sub)
+        BotonesYTeclasTests.DesdeElMenu(Of duro34)(Function(m) m.rep8, Sub(f)
+                                                                 f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
+                                                                 ocupado(f, "Command6")
+                                                             End Sub)
+        CollectionAssert.IsEmpty(dejadas)
+        Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, 5, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

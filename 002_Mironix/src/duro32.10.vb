@@ -77,7 +77,8 @@ Partial Public Class duro32
         FileClose(1)
         ' From here on any runtime error jumps to 11111, which reports the company as in use and
         ' leaves the method. This covers every later file and parse error too, not only the lock
-        ' probe.
+        ' probe; once the duro323 marker is made, such an error passes through 11113, which
+        ' removes it.
         On Error GoTo 11111
         ' This text must stay 5 characters to match the record length of 5 used below.
         Dim bloqueo As New String(" "c, 5)
@@ -99,6 +100,9 @@ Partial Public Class duro32
         Loop While intento <= 5
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro323" & Z_ & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro323" & Z_ & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -110,6 +114,7 @@ Partial Public Class duro32
         FileOpen(1, La400.Text & "duro323" & Z_ & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         fecha = Combo1.Text
         FECHAS(fecha, OKI)
         ' FECHAS sets OKI to 0 for a valid date. Any other value stops the report and selects the

@@ -55,7 +55,8 @@ Partial Public Class duro32
         Input(1, uy)
         FileClose(1)
         ' From here on, any runtime error in this routine jumps to 11111. It shows the
-        ' busy-company message and leaves without the cleanup at 16000.
+        ' busy-company message and leaves without the cleanup at 16000; once the duro321 marker
+        ' is made, the error passes through 11113, which closes the files and removes it.
         On Error GoTo 11111
 
         ' Registro donde multiusuario controla CIA
@@ -81,6 +82,9 @@ Partial Public Class duro32
 
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro321" & uy & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro321" & uy & ".txt")
 11111:  ' ** Error_**
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -92,6 +96,7 @@ Partial Public Class duro32
         FileOpen(1, La400.Text & "duro321" & uy & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         ' ** Validación de Fechas
         FECHA = Combo1.Text

@@ -52,7 +52,7 @@ Partial Public Class duro32
         ' Probe for another user. It writes, deletes and renames the company's errorred files five
         ' times, and any file error jumps to 11111 and leaves the routine. This handler stays in
         ' force for the rest of the routine, so a later runtime error also ends at the same
-        ' message.
+        ' message; once the duro322 marker is made, it passes through 11113, which removes it.
         On Error GoTo 11111
         Dim a20 As New String(" "c, 5)
         a20 = "Error"
@@ -68,16 +68,20 @@ Partial Public Class duro32
         Next Y
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro322" & MCIA & ".txt") <> "" Then Kill(La400.Text & "duro322" & MCIA & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Spins until no duro322 file exists for this company, then creates one. The file is
-        ' removed again at 1187.
+        ' removed again at 1187, or at 11113 on an error.
         If Dir(La400.Text & "duro322" & MCIA & ".txt") <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro322" & MCIA & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         FECHA = Combo1.Text
         Call FECHAS(FECHA, ERRFECHA)
         If ERRFECHA = 0 Then

@@ -285,9 +285,9 @@ Partial Public Class duro32
         FileOpen(1, CurDir() & "\MCIA.TXT", OpenMode.Input)
         Input(1, cbicia)
         FileClose(1)
-        ' This handler stays in force for the rest of the method, so a runtime error anywhere
-        ' below also shows the "another user" message and exits at 11112, skipping the cleanup at
-        ' 16000.
+        ' This handler stays in force until the duro325 marker is made; from there a runtime
+        ' error goes through 11113, which closes the files and removes the marker, then shows the
+        ' "another user" message and exits at 11112, skipping the rest of the cleanup at 16000.
         On Error GoTo 11111
         myerror = New String(Chr(32), 5)
         myerror = "Error"
@@ -309,18 +309,23 @@ Partial Public Class duro32
         Next
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro325" & cbicia & ".txt") <> "" Then Kill(La400.Text & "duro325" & cbicia & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Waits, with no delay or limit, until no duro325 marker exists for this company, then
-        ' creates one at 315 so other sessions wait here in turn. The marker is removed at 16000.
+        ' creates one at 315 so other sessions wait here in turn. The marker is removed at 16000,
+        ' or at 11113 on an error.
         While Dir(La400.Text & "duro325" & cbicia & ".txt") <> ""
             GoTo 1
         End While
         FileOpen(1, La400.Text & "duro325" & cbicia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         fech = Combo1.Text
         ' FECHAS reports a valid date with valores 0. Otherwise the combo text is selected for
         ' retyping and the method ends.

@@ -75,8 +75,8 @@ Partial Class duro34
         Input(1, Cia)
         FileClose(1)
         ' From here to the end, every runtime error jumps to 11111, shows the "another user"
-        ' message and leaves the method. Files open at that moment stay open, and the duro341
-        ' marker is not removed.
+        ' message and leaves the method. Once the duro341 marker is made, the error first passes
+        ' through 11113, which closes the files and removes the marker.
         On Error GoTo 11111
         Dim numero3 As String = New String(" "c, 5)
         numero3 = "Error"
@@ -94,6 +94,9 @@ Partial Class duro34
         Next I
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro341" & Cia & ".txt") <> "" Then Kill(La400.Text & "duro341" & Cia & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
@@ -104,6 +107,7 @@ Partial Class duro34
         FileOpen(1, La400.Text & "duro341" & Cia & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         sfech = Combo1.Text
         Call FECHAS(sfech, dfech)
         ' A zero dfech from FECHAS means the date was accepted; any other value rejects it.
