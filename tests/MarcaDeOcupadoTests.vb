@@ -539,4 +539,39 @@ Public Class MarcaDeOcupadoTests
         CollectionAssert.IsEmpty(dejadas)
         Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, 5, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds the sort's work file (TEMPO, which duro23's accumulation also sorts in) while a new
+    ' employee is saved (duro13's Button1): the busy message, and no duro13 marker left, so the next save goes through
+    ' and both new employees are in MSTNOM.
+    <Test, Timeout(120000)>
+    Public Sub AltaConTempoOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R68")
+        Directory.CreateDirectory(prog & "RESPALDO")
+        Dim dejada = True
+        Dim alta = Sub(clave As String, ocupado As Boolean)
+                       Dim f = Mironix.My.MyProject.Forms.duro13
+                       AddHandler f.Shown, Sub()
+                                               f.Text1.Text = clave : f.Text2.Text = "GOMEZ" : f.Text72.Text = "DIAZ" : f.Text73.Text = "LUIS"
+                                               f.Text4.Text = "98765432109" : f.Text7.Text = "420.50" : f.Text70.Text = "420.50" : f.Text8.Text = "010225"
+                                               f.Text23.Text = "A" : f.Text48.Text = "01" : f.Text47.Text = "2" : f.Text57.Text = "1" : f.Text58.Text = "1" : f.Text59.Text = "1"
+                                               Using otro = If(ocupado, New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None), Nothing)
+                                                   f.Button1.PerformClick()
+                                               End Using
+                                               dejada = File.Exists(prog & "duro131.txt")
+                                               If dejada Then File.Delete(prog & "duro131.txt")
+                                           End Sub
+                       Dim d = Mironix.My.MyProject.Forms.duro12
+                       d.Show()
+                       d.Command1.PerformClick()
+                       d.Close()
+                       Mironix.My.MyProject.Forms.duro12 = Nothing : Mironix.My.MyProject.Forms.duro13 = Nothing
+                   End Sub
+        alta("0103", True)
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(dejada, "duro131 left by the failed save")
+        alta("0104", False)
+        Dim nom = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        Dim claves = Enumerable.Range(0, nom.Length \ 600).Select(Function(i) nom.Substring(i * 600, 4)).ToList()
+        CollectionAssert.IsSubsetOf({"0103", "0104"}, claves, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -229,7 +229,8 @@ Partial Public Class duro13
             ' Lock probe: writing and renaming the company's errorred files fails while another
             ' session holds them, and the error jumps to 11111. This handler stays active for the
             ' rest of the method, so any later runtime error also ends at 11111 with the same
-            ' message.
+            ' message; once the duro13 flag is created, it goes through 11113, which first
+            ' removes it.
             On Error GoTo 11111
 
             Dim Texto As String, longi As Double
@@ -250,16 +251,20 @@ Partial Public Class duro13
             Next longi
             FileClose()
             GoTo 1
+11113:
+            FileClose()
+            If Dir(La400.Text & "duro13" & empresa & ".txt") <> "" Then Kill(La400.Text & "duro13" & empresa & ".txt")
 11111:
             MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
             GoTo 11112
 1:
             ' Waits, with no delay, until no duro13 flag file exists for the company, then creates
-            ' one. It is removed at 754 and 798.
+            ' one. It is removed at 201 and 202, or at 11113 on an error.
             If Dir(La400.Text & "duro13" & empresa & ".txt") <> "" Then GoTo 1
             FileOpen(1, La400.Text & "duro13" & empresa & ".txt", OpenMode.Output)
             PrintLine(1, 1)
             FileClose(1)
+            On Error GoTo 11113
         End If
 4000:
         Dim regAlta, regTemporal, regGrabar As String
