@@ -574,4 +574,28 @@ Public Class MarcaDeOcupadoTests
         Dim claves = Enumerable.Range(0, nom.Length \ 600).Select(Function(i) nom.Substring(i * 600, 4)).ToList()
         CollectionAssert.IsSubsetOf({"0103", "0104"}, claves, String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds NOMAS when Timbrar CFDI (duro51's Command19) opens it after making its busy marker: the
+    ' busy message, and no duro51 marker left, so the next Timbrar stamps the receipt.
+    <Test>
+    Public Sub TimbrarConNomasOcupadoNoDejaLaMarca()
+        prog = CfdiTests.Empresa("R51", CfdiTests.Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        Mironix.My.MyProject.Forms.duro51 = Nothing
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Using otro As New FileStream(prog & "NOMAS01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dialogos.Responder("OK")
+            f.Command19.PerformClick()
+        End Using
+        Dim dejada = File.Exists(prog & "duro5101.txt")
+        If Not dejada Then
+            Dialogos.Responder("OK")
+            f.Command19.PerformClick()
+        End If
+        f.Close()
+        Mironix.My.MyProject.Forms.duro51 = Nothing
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(dejada, "duro5101 left by the failed run")
+        FileAssert.Exists(prog & "RECCFD01/0001_2026-12_1.xml")
+    End Sub
 End Class

@@ -430,7 +430,8 @@ bloque296:
         ' Writes, deletes and renames the errorred files five times. If another instance holds
         ' them, the I/O error lands on bloque11111. This handler stays in force for the rest of
         ' the procedure, so any later runtime error shows the same message and ends without
-        ' passing bloque7500.
+        ' passing bloque7500; once the duro51 marker is created, it goes through bloque11113,
+        ' which first closes the files and removes the marker.
         On Error GoTo bloque11111
         we = New String(" "c, 5)
         we = "Error"
@@ -446,19 +447,23 @@ bloque296:
         Next wf
         FileClose()
         GoTo bloque1
+bloque11113:
+        FileClose()
+        If Dir(La400.Text & "duro51" & pl & ".txt") <> "" Then Kill(La400.Text & "duro51" & pl & ".txt")
 bloque11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo bloque11112
 bloque1:
-        ' Waits while the duro51 marker file exists, then creates it; bloque7500 deletes it. An
-        ' exit that skips bloque7500 leaves the marker in place, and the next run waits here with
-        ' no time limit.
+        ' Waits while the duro51 marker file exists, then creates it; bloque7500 deletes it, or
+        ' bloque11113 on a runtime error. An exit that skips both leaves the marker in place, and
+        ' the next run waits here with no time limit.
         If Dir(La400.Text & "duro51" & pl & ".txt") <> "" Then
             GoTo bloque1
         End If
         FileOpen(1, La400.Text & "duro51" & pl & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo bloque11113
 bloque304:
         ' [in] is the base that every exemption cap below multiplies.
         FileOpen(1, La400.Text & "MIN1" & VB.Right(ov, 2) & ".TXT", OpenMode.Input)
