@@ -547,4 +547,23 @@ Public Class CfdiTests
         Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(impreso, "ADMINISTRACION").Count, impreso)
         StringAssert.Contains("HERNANDEZ RUIZ JOSE", impreso)
     End Sub
+
+    ' An employee with no perceptions in the period (0002, e.g. on leave) is listed, logged in ERROR.TXT (shown in
+    ' duro63) and counted as not validated once by Prueba Timbrado (Command21), not once in each of its four passes.
+    <Test>
+    Public Sub M35_EmpleadoSinPercepcionesSeCuentaUnaVez()
+        Dim prog = Empresa("M35z", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"), Movimiento("0002", "071226", "131226", 0, 0, 0, "02"))
+        Dim visto = ""
+        Dim visor = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(d) visto = d.RichTextBox1.Text)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command21.PerformClick()
+        visor.Stop()
+        Dim lista = f.List2.Items.Cast(Of Object)().Select(Function(x) x.ToString()).ToList()
+        f.Close()
+        Assert.AreEqual(1, lista.Where(Function(l) l.StartsWith("NO CALCULO")).Count, String.Join(" | ", lista))
+        CollectionAssert.Contains(lista, "No validados =  1", String.Join(" | ", lista))
+        Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(visto, "NO CALCULO").Count, visto)
+    End Sub
 End Class

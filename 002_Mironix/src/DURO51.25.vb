@@ -1482,14 +1482,15 @@ bloque19703:
             qq = qq + Val(lh)
         End If
         ' A record with no perceptions or a negative net is listed, added to rk, logged to
-        ' ERROR.TXT, and gets no nodes.
-        If Val(lc) = 0 Then
+        ' ERROR.TXT, and gets no nodes, in pass 4 only, so once per record; passes 1 to 3 go on
+        ' to bloque80000, which sends them to bloque2490 as well.
+        If Val(lc) = 0 And ql = 4 Then
             List2.Items.Add("NO CALCULO-INCAPACITADO-Vacaciones " & Mid(vq, 1, 4))
             rk = rk + 1
             PrintLine(10, "NO CALCULO-INCAPACITADO-Vacaciones  Empleado no. " & Mid(vq, 1, 4))
             GoTo bloque2490
         End If
-        If Val(la) < 0 Then
+        If Val(la) < 0 And ql = 4 Then
             List2.Items.Add("ERROR NO ADMITE CANTIDAD NEGATIVA  " & Mid(vq, 1, 4))
             rk = rk + 1
             PrintLine(10, "ERROR NO ADMITE CANTIDAD NEGATIVA   Empleado no. " & Mid(vq, 1, 4))
