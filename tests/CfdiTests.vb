@@ -566,4 +566,26 @@ Public Class CfdiTests
         CollectionAssert.Contains(lista, "No validados =  1", String.Join(" | ", lista))
         Assert.AreEqual(1, Text.RegularExpressions.Regex.Matches(visto, "NO CALCULO").Count, visto)
     End Sub
+
+    ' An employee whose first payroll of the month has no perceptions (a week on leave) and the next one has: Timbrar
+    ' CFDI (Command19) stamps and keeps his receipt, with the second payroll's nomina12:Nomina in cfdi:Complemento.
+    <Test>
+    Public Sub M35_PrimeraNominaSinPercepcionesNoDejaSinComplemento()
+        Dim prog = Empresa("M35y", Movimiento("0001", "011226", "061226", 0, 0, 0, "01"), Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        Dim visor = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(d) Return)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        visor.Stop()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Dim xml = prog & "RECCFD01/0001_2026-12_1.xml"
+        Assert.That(File.Exists(xml), lista & " | " & String.Join("|", Dialogos.Mensajes))
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(xml)
+        Dim nominas = doc.GetElementsByTagName("nomina12:Nomina")
+        Assert.AreEqual(1, nominas.Count)
+        Assert.AreEqual("cfdi:Complemento", nominas(0).ParentNode.Name)
+    End Sub
 End Class

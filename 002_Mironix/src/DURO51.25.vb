@@ -1694,8 +1694,9 @@ bloque83000:
 bloque81000:
         ' A continuation record (qk = 1) reuses the cfdi:Complemento made for the employee's first
         ' record, which ve still points to. Each record therefore adds its own nomina12:Nomina
-        ' under one complement.
-        If qk = 1 Then
+        ' under one complement. When the first record was left out (no perceptions), ve still
+        ' points to cfdi:Conceptos, and the complement is made here.
+        If qk = 1 And ve.nodeName = "cfdi:Complemento" Then
         Else
             ve = vc.createElement("cfdi:Complemento")
             vd.appendChild(ve)
