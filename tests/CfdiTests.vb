@@ -588,4 +588,21 @@ Public Class CfdiTests
         Assert.AreEqual(1, nominas.Count)
         Assert.AreEqual("cfdi:Complemento", nominas(0).ParentNode.Name)
     End Sub
+
+    ' An employee with no perceptions in the whole period (0001) gets no receipt, as in duro18: Timbrar CFDI
+    ' (Command19) sends none for him and goes on to stamp and keep 0002's.
+    <Test>
+    Public Sub M35_EmpleadoSinPercepcionesNoLlevaRecibo()
+        Dim prog = Empresa("M35x", Movimiento("0001", "071226", "131226", 0, 0, 0, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
+        Dim visor = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(d) Return)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        visor.Stop()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        CollectionAssert.IsEmpty(Directory.GetFiles(prog & "RECCFD01", "0001_*"), lista)
+        Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_1.xml"), lista & " | " & String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

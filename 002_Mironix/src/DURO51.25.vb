@@ -3049,6 +3049,11 @@ bloque82000:
             List2.Items.Add("COMPROBANTE TIMBRADO EMPLEADO " & np)
             GoTo bloque2485
         End If
+        ' An employee whose every record was left out in pass 4 (no perceptions or a negative
+        ' net, listed above) has no complement: as in duro18, no receipt is signed or sent.
+        If ve.nodeName <> "cfdi:Complemento" Then
+            GoTo bloque2485
+        End If
         ' The string is saved as a namespace URI between "[" and "]" so that MSXML writes it to
         ' the file UTF-8 encoded. The loop below copies the saved bytes from the first "[" up to
         ' the first "]". A "]" inside any field ends that copy early.
