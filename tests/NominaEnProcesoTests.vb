@@ -559,4 +559,26 @@ Public Class NominaEnProcesoTests
         StringAssert.Contains("0012345601", t)
         StringAssert.Contains("0012345602", t)
     End Sub
+
+    ' Another station holds the master (MSTNOM) when Santander (Command5, marker duro553) or Bancomer (Command4,
+    ' duro554) prints its report (the print dialog cancelled): no marker is left behind, and once the file is free the
+    ' same button writes the transfer file.
+    <TestCase("Command5", "duro553"), TestCase("Command4", "duro554"), Timeout(120000)>
+    Public Sub M34_ArchivoDelBancoConMaestroOcupadoNoDejaLaMarca(cual As String, marca As String)
+        Empresa("M34b" & cual)
+        Cuentas()
+        File.WriteAllText(prog & "CUBAN01.TXT", """1234567""" & vbCrLf)
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"))
+        Dim f = Mironix.My.MyProject.Forms.duro55
+        f.Show()
+        f.Text36.Text = "1234567"
+        Using otro As New FileStream(prog & "MSTNOM01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dialogos.Responder("OK", "OK", "OK", "Cancel")
+            CType(f.Controls(cual), Button).PerformClick()
+        End Using
+        f.Close()
+        FileAssert.DoesNotExist(prog & marca & "01.txt", String.Join("|", Dialogos.Mensajes))
+        BotonDelBanco(cual, "Cancel", "OK")
+        StringAssert.Contains("0012345601", File.ReadAllText(prog & "TARJETA01.TXT"))
+    End Sub
 End Class
