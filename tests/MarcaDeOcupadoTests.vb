@@ -598,4 +598,30 @@ Public Class MarcaDeOcupadoTests
         Assert.IsFalse(dejada, "duro5101 left by the failed run")
         FileAssert.Exists(prog & "RECCFD01/0001_2026-12_1.xml")
     End Sub
+
+    ' Another station holds the employee master (MSTNOM) while the monthly ISR worksheet (duro62's Imprimir) is previewed
+    ' and printed: the busy message, and no duro621 marker left for every later print to wait on, so the worksheet prints
+    ' once the file is free.
+    <Test, Timeout(180000)>
+    Public Sub IsrMensualConMaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R62")
+        NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, {NominaPrueba.Nomina("0101", "011225", "311225", "01", 30, 9000)})
+        File.WriteAllText(prog & "RECORD1.TXT", """CAMBIOS""" & vbCrLf)
+        File.WriteAllText(prog & "PERIOD1.TXT", "1" & vbCrLf)
+        File.WriteAllText(prog & "NOCOM1.TXT", "0" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro62
+        f.Show()
+        Dialogos.Responder("OK", "Cancel")
+        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Command1.PerformClick()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro6211.txt")
+        Dialogos.Respuestas.Clear()
+        Dim desde = DateTime.Now
+        f.Command1.PerformClick()
+        f.Close()
+        Mironix.My.MyProject.Forms.duro62 = Nothing
+        StringAssert.Contains("PEREZ LOPEZ ANA", NominaPrueba.Impreso(desde, "CUOTA FIJA", 120), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

@@ -64,7 +64,8 @@ Partial Public Class duro62
         FileClose(1)
         ' From here on, every runtime error in this procedure, not only those in the lock loop,
         ' jumps to label 11111. It shows the other-user message and ends the handler without
-        ' reaching label 6000.
+        ' reaching label 6000; once the duro621 marker is created, it goes through 11113, which
+        ' first closes the files and removes the marker.
         On Error GoTo 11111
         Dim s As New String(" "c, 5)
         s = "Error"
@@ -83,17 +84,21 @@ Partial Public Class duro62
         Next i
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro621" & Compa & ".txt") <> "" Then Kill(La400.Text & "duro621" & Compa & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Waits with no delay or limit while the duro621 marker exists. The marker is created just
-        ' below and deleted only at label 6000.
+        ' below and deleted at label 6000, or at 11113 on an error.
         If Dir(La400.Text & "duro621" & Compa & ".txt") <> "" Then GoTo 1
         ' Marker for this company. While it exists, other runs wait at label 1.
         FileOpen(1, La400.Text & "duro621" & Compa & ".txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         FileOpen(1, La400.Text & "LETRAS.TXT", OpenMode.Input, OpenAccess.Default, OpenShare.Default)
         Input(1, Tip_Let)
         FileClose(1)
