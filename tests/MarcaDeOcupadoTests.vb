@@ -624,4 +624,24 @@ Public Class MarcaDeOcupadoTests
         Mironix.My.MyProject.Forms.duro62 = Nothing
         StringAssert.Contains("PEREZ LOPEZ ANA", NominaPrueba.Impreso(desde, "CUOTA FIJA", 120), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Another station holds the employee master (MSTNOM) while the year-end bonus is listed (duro72's Button1): the busy
+    ' message, and no duro721 marker left for every later run to wait on, so the bonus is listed once the file is free.
+    <Test, Timeout(120000)>
+    Public Sub AguinaldoConMaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R72")
+        Dim f = Mironix.My.MyProject.Forms.duro72
+        f.Show()
+        f.Text1.Text = "151225" : f.Text2.Text = "" : f.Text3.Text = "15"
+        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            f.Button1.PerformClick()
+        End Using
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.DoesNotExist(prog & "duro7211.txt")
+        f.Button1.PerformClick()
+        Dim texto = Lista(f)
+        f.Close()
+        Mironix.My.MyProject.Forms.duro72 = Nothing
+        StringAssert.Contains("SOTO DIAZ EVA", texto)
+    End Sub
 End Class

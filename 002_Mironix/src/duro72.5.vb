@@ -43,7 +43,8 @@ Partial Class duro72
         Input(1, empresa)
         FileClose(1)
         ' This handler stays in effect for the rest of the routine, so any later runtime error
-        ' also ends at the "another user" message.
+        ' also ends at the "another user" message; once the duro721 marker is created, it goes
+        ' through 11113, which first closes the files and removes the marker.
         On Error GoTo 11111
         Dim diasPeriodo As Double
         Dim fechaRef, fechaMovOrd, deptoMov As String
@@ -112,15 +113,18 @@ Partial Class duro72
         Next intento
         FileClose()
         GoTo 1
+11113:  FileClose()
+        If Dir(La400.Text & "duro721" & empresa & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro721" & empresa & ".txt")
 11111:  MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 
 1:      If Dir(La400.Text & "duro721" & empresa & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         ' Marker file. Any other run waits at the check above, with no delay or timeout, until it
-        ' is deleted at label 20.
+        ' is deleted at label 20, or at 11113 on an error.
         FileOpen(1, La400.Text & "duro721" & empresa & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         List1.Items.Clear()
 
 15:     fechaNomina = Text1.Text
