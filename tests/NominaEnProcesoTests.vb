@@ -581,4 +581,33 @@ Public Class NominaEnProcesoTests
         BotonDelBanco(cual, "Cancel", "OK")
         StringAssert.Contains("0012345601", File.ReadAllText(prog & "TARJETA01.TXT"))
     End Sub
+
+    ' duro75's Imprimir (Button2) as a user prints, two lines a page (LINEAS.TXT's fifth): OK to print, the preview, then
+    ' OK in the print dialog. The integration of salaries reaches the printer whole, its second page too, with no error
+    ' message, and duro63 then shows its whole text copy (SALINT).
+    <Test>
+    Public Sub M22_IntegracionDeSalariosDeDosHojas()
+        Empresa("M22p")
+        File.WriteAllText(prog & "MIN126.TXT", "27880" & vbCrLf)
+        File.WriteAllText(prog & "LINEAS.TXT", "55,44,50,80,2,13,16,0,13,9.9,0,9.9" & vbCrLf)
+        Escribir("CIA01.TXT", 325, "EMPRESA UNO SA".PadRight(325))
+        Dim visto = ""
+        Cuando("duro63", Sub(d)
+                             visto = CType(d.Controls.Find("RichTextBox1", True)(0), RichTextBox).Text
+                             d.DialogResult = DialogResult.Cancel
+                         End Sub)
+        Dim f = Mironix.My.MyProject.Forms.duro75
+        f.Show()
+        Dialogos.Mensajes.Clear()
+        Dim desde = Date.Now.AddSeconds(-1)
+        f.Button2.PerformClick()
+        f.Close()
+        Dim pdf = PdfCon(desde, "EMPRESA UNO SA")
+        StringAssert.Contains("PEREZ LOPEZ JUAN", pdf, String.Join("|", Dialogos.Mensajes))
+        StringAssert.Contains("BAJA BAJA LUIS", pdf, String.Join("|", Dialogos.Mensajes))
+        StringAssert.Contains("PEREZ LOPEZ JUAN", visto)
+        StringAssert.Contains("BAJA BAJA LUIS", visto)
+        Assert.AreEqual(1, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Si teclea aceptar")).Count, String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(Dialogos.Mensajes.Any(Function(m) m.IndexOf("open", StringComparison.OrdinalIgnoreCase) >= 0), String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

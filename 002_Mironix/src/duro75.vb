@@ -898,11 +898,14 @@ errores2:
         HO = HO + 1
         AROO = 0
         NOM3 = 1
-        ' SALINT is opened only once per pass. Button2_Click resets FIKU before the preview and
-        ' again before the real print, so each pass starts a new file.
+        ' SALINT is started anew only once per pass. Button2_Click resets FIKU before the preview
+        ' and again before the real print, so each pass starts a new file; the FileClose() at the
+        ' top of every page closes it, so later pages open it again to add to it.
         If FIKU = 0 Then 'solo la primera Vez
             FileOpen(7, La400.Text & "SALINT" & QUI & ".TXT", OpenMode.Output)
             FIKU = 1
+        Else
+            FileOpen(7, La400.Text & "SALINT" & QUI & ".TXT", OpenMode.Append)
         End If
         GoTo 1800
 1500:   For FAK = 1 To UNO
@@ -1124,8 +1127,8 @@ errores2:
         ' A page is full after LINPAG detail lines. No break is made after the last record.
         If NOM3 > LINPAG And R < (LOF(1) / 600) Then
             e.HasMorePages = True
-            ' Ends this page without closing file 7, so SALINT keeps receiving lines from the
-            ' following PrintPage calls.
+            ' Ends this page without closing file 7; the next PrintPage call closes it at its
+            ' start and opens it again to add its lines to SALINT.
             GoTo 56
         Else
             GoTo 6002
