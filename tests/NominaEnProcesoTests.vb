@@ -610,4 +610,40 @@ Public Class NominaEnProcesoTests
         Assert.AreEqual(1, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Si teclea aceptar")).Count, String.Join("|", Dialogos.Mensajes))
         Assert.IsFalse(Dialogos.Mensajes.Any(Function(m) m.IndexOf("open", StringComparison.OrdinalIgnoreCase) >= 0), String.Join("|", Dialogos.Mensajes))
     End Sub
+
+    ' Receipts that take two pages (0001's and two of 0002's, then the third of 0002's): after each layout's print
+    ' (Button1, Command3, Button3 of duro18), duro63 shows a text copy that holds the first page's receipts too.
+    <Test>
+    Public Sub M24_RecibosDeDosHojasGuardanElTextoDeCadaHoja()
+        Empresa("M24h")
+        Dim ana = Movimiento("0002", "071226", "131226", 2453.5, "02")
+        Escribir("MOVNOM01.TXT", 600, Movimiento("0001", "071226", "131226", 3500, "01"), ana, ana, ana)
+        Dim textos As New List(Of String)
+        Dim visor As New Timer With {.Interval = 100}
+        AddHandler visor.Tick, Sub()
+                                   For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If d.Name = "duro63" AndAlso d.Visible AndAlso d.DialogResult = DialogResult.None Then
+                                           textos.Add(CType(d.Controls.Find("RichTextBox1", True)(0), RichTextBox).Text)
+                                           d.DialogResult = DialogResult.Cancel
+                                       End If
+                                   Next
+                               End Sub
+        visor.Start()
+        Cuando("duro18", Sub(d)
+                             For Each cual In {"Button1", "Command3", "Button3"}
+                                 CType(d.Controls(cual), Button).PerformClick()
+                             Next
+                             d.DialogResult = DialogResult.Cancel
+                         End Sub, 1500)
+        Dim f = Mironix.My.MyProject.Forms.duro17
+        f.Show()
+        f.Command2.PerformClick()
+        f.Close()
+        visor.Stop()
+        Assert.AreEqual(3, textos.Count, String.Join("|", Dialogos.Mensajes))
+        For Each t In textos
+            StringAssert.Contains("PEREZ LOPEZ JUAN", t)
+            StringAssert.Contains("GARCIA RUIZ ANA", t)
+        Next
+    End Sub
 End Class

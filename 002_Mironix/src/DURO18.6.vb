@@ -267,7 +267,8 @@ Partial Public Class duro18
         FileClose(1)
         CCVEE = Mid(CIA, 86, 14)
         RFCC = Mid(LINEA1, 307, 18)
-        FileOpen(7, La400.Text & "RECIBO" & FONA & ".TXT", OpenMode.Output)
+        ' The first page starts the text copy anew and later pages add to it.
+        If RC1 = 0 Then FileOpen(7, La400.Text & "RECIBO" & FONA & ".TXT", OpenMode.Output) Else FileOpen(7, La400.Text & "RECIBO" & FONA & ".TXT", OpenMode.Append)
         ARCHIVO = "MSTNOM" & FONA & ".TXT"
         FileOpen(2, La400.Text & ARCHIVO, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
         REGMST = 1

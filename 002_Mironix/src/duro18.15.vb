@@ -292,8 +292,9 @@ LL:
         FileClose(1)
 296:    B0 = Mid(G91, 86, 14)
         F51 = Mid(C2, 307, 18)
-        ' Text copy of the slips, written on channel 7 alongside the printed page.
-        FileOpen(7, La400.Text & "RECIBO" & MCIA & ".TXT", OpenMode.Output)
+        ' Text copy of the slips, written on channel 7 alongside the printed page. The first page
+        ' starts it anew and later pages add to it.
+        If RC1 = 0 Then FileOpen(7, La400.Text & "RECIBO" & MCIA & ".TXT", OpenMode.Output) Else FileOpen(7, La400.Text & "RECIBO" & MCIA & ".TXT", OpenMode.Append)
 305:    MORS2 = "MSTNOM" & MCIA & ".TXT"
 310:    FileOpen(2, La400.Text & MORS2, OpenMode.Random, , , 600) : F30 = 1
         NDED = 1 : NPER = 1

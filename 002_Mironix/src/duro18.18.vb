@@ -305,8 +305,9 @@ a71:
         Dim CEN1 As String
         CEN1 = Mid(CHAIN31, 307, 18)
 
-        ' Text copy of the receipts. Opening in Output mode replaces the file's contents.
-        FileOpen(7, La400.Text + "RECIBO" + SINO1 + ".TXT", OpenMode.Output)
+        ' Text copy of the receipts. The first page opens it in Output mode, which replaces the
+        ' file's contents; later pages add to it.
+        If RC1 = 0 Then FileOpen(7, La400.Text + "RECIBO" + SINO1 + ".TXT", OpenMode.Output) Else FileOpen(7, La400.Text + "RECIBO" + SINO1 + ".TXT", OpenMode.Append)
 
         IDH = "MSTNOM" + SINO1 + ".TXT"
 
