@@ -264,7 +264,8 @@ Partial Public Class duro18
 		imsslargo = Mid(ImssPath, 86, 14)
 		cuenta = Mid(variable1, 307, 18)
 		
-		FileOpen(7, La400.Text & "RECIBO" & anio & ".TXT", OpenMode.Output)
+		' The text copy is started anew on the first page; later pages add to it.
+		If RC1 = 0 Then FileOpen(7, La400.Text & "RECIBO" & anio & ".TXT", OpenMode.Output) Else FileOpen(7, La400.Text & "RECIBO" & anio & ".TXT", OpenMode.Append)
 		
 		ttt = "MSTNOM" & anio & ".TXT"
 		

@@ -220,8 +220,9 @@ Partial Public Class duro18
         Tipemp = Mid(numigua, 86, 14)
         registroimss = Mid(comentarfoi, 307, 18)
 
-        ' File 7 receives a text copy; each drawn line is mirrored with PrintLine.
-        FileOpen(7, La400.Text + "RECIBO" + numcia + ".TXT", OpenMode.Output)
+        ' File 7 receives a text copy; each drawn line is mirrored with PrintLine. The first page
+        ' starts it anew and later pages add to it.
+        If RC1 = 0 Then FileOpen(7, La400.Text + "RECIBO" + numcia + ".TXT", OpenMode.Output) Else FileOpen(7, La400.Text + "RECIBO" + numcia + ".TXT", OpenMode.Append)
         ARCHMST = "MSTNOM" + numcia + ".TXT"
         FileOpen(2, La400.Text + ARCHMST, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 600)
         sumsa = 1
