@@ -401,6 +401,23 @@ Public Class CfdiTests
         Assert.AreEqual(0, Directory.GetFiles(prog & "RECCFD01", "*_CANCEL.xml").Length, lista)
     End Sub
 
+    ' Another station holds the payroll in process (MOVNOM) when duro18's cancellation opens it after making its busy
+    ' marker: the busy message, and no duro183 marker left for every later cancellation to wait on for ever.
+    <Test>
+    Public Sub M36_Duro18CancelacionConMovnomOcupadoNoDejaLaMarca()
+        Dim prog = Empresa("M36m", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
+        Dim f = Mironix.My.MyProject.Forms.duro18
+        f.Show()
+        Using otro As New FileStream(prog & "MOVNOM01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dialogos.Responder("No")
+            f.Command24.PerformClick()
+        End Using
+        f.Close()
+        Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
+        Assert.IsFalse(File.Exists(prog & "duro18301.txt"))
+    End Sub
+
     ' A key that is not the certificate's: the PAC refuses the seal, nothing is kept, the folio does not move and
     ' the refusal is logged in ERROR.TXT (shown through duro63).
     <Test>

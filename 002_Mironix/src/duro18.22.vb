@@ -150,8 +150,9 @@ Partial Public Class duro18
         Input(1, companyCode)
         FileClose(1)
 
-        ' This handler stays active for the rest of the procedure. Any later runtime error, such
-        ' as a receipt without a UUID at 395, also ends at 11111 with the "another user" message.
+        ' This handler stays active for the rest of the procedure (through 11113, which first
+        ' removes the duro183 marker once it is made). Any later runtime error, such as a receipt
+        ' without a UUID at 395, also ends at 11111 with the "another user" message.
         On Error GoTo 11111
         Dim sfStr1 As String
         Dim sfX As Double
@@ -178,18 +179,22 @@ Partial Public Class duro18
         Loop Until sfX > 5
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro183" & companyCode & ".txt") <> "" Then Kill(La400.Text & "duro183" & companyCode & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Waits with no timeout while the duro183 marker exists. The marker is created just below
-        ' and removed at 601 only on the normal exit path.
+        ' and removed at 7500 on the normal exit path, or at 11113 on an error.
         If Dir(La400.Text & "duro183" & companyCode & ".txt") <> "" Then
             GoTo 1
         End If
         FileOpen(1, La400.Text & "duro183" & companyCode & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
         '-------------------------------------------DEFINIENDO LAS VARIABLES------------------------------------------------
 305:
