@@ -644,4 +644,30 @@ Public Class MarcaDeOcupadoTests
         Mironix.My.MyProject.Forms.duro72 = Nothing
         StringAssert.Contains("SOTO DIAZ EVA", texto)
     End Sub
+
+    ' Another station's sort holds the work file (TEMPO) while the global vacations (duro19's Imprimir) or the bonus by
+    ' hire date (duro22's Imprimir) put their movements into the payroll in process: the busy message, and no duro19 or
+    ' duro22 marker left for the print after the preview, and every later run, to wait on for ever.
+    <Test, Timeout(180000)>
+    Public Sub VacacionesYAguinaldoConTempoOcupadoNoDejanLaMarca()
+        prog = Carpetas.Preparar("R79")
+        NominaPrueba.AnioDePrueba(prog)
+        Using otro As New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            Dim v = Mironix.My.MyProject.Forms.duro19
+            v.Show()
+            v.Text1.Text = "151225" : v.Text2.Text = "" : v.Text3.Text = "15" : v.Text4.Text = ""
+            v.Command1.PerformClick()
+            v.Close()
+            Mironix.My.MyProject.Forms.duro19 = Nothing
+            FileAssert.DoesNotExist(prog & "duro191.txt")
+            Dim a = Mironix.My.MyProject.Forms.duro22
+            a.Show()
+            a.Text1.Text = "151225" : a.Text2.Text = "" : a.Text3.Text = "15"
+            a.Command1.PerformClick()
+            a.Close()
+            Mironix.My.MyProject.Forms.duro22 = Nothing
+            FileAssert.DoesNotExist(prog & "duro221.txt")
+        End Using
+        Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, 2, String.Join("|", Dialogos.Mensajes))
+    End Sub
 End Class

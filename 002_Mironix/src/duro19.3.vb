@@ -18,7 +18,8 @@ Partial Public Class duro19
         Input(1, f1)
         FileClose(1)
         ' From here on any run-time error, including a file held open elsewhere, jumps to 11111
-        ' and shows the busy-company message.
+        ' (through 11113, which first removes the duro19 marker once it is made) and shows the
+        ' busy-company message.
         On Error GoTo 11111
 
         ' Five characters, matching the record length of 5 used below.
@@ -41,11 +42,12 @@ Partial Public Class duro19
         Next
         FileClose()
 1:      If Dir(La400.Text & "duro19" & f1 & ".txt") <> "" Then GoTo 1
-        ' The check above spins without pause until this company's lock file is gone. Only the
-        ' normal end of the procedure deletes it.
+        ' The check above spins without pause until this company's lock file is gone. The
+        ' normal end of the procedure deletes it, or 11113 on an error.
         FileOpen(1, La400.Text & "duro19" & f1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
 4000:   Dim Yreg As Double, Y As Double, WM1 As String, Temp2 As String, Temp1 As String, WO As String
         Dim WX1 As Double, Dultimo As Double, B00 As String
@@ -354,6 +356,9 @@ Partial Public Class duro19
 11112:
         ' Keeps normal completion from falling into the busy message.
         Exit Sub
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro19" & f1 & ".txt") <> "" Then Kill(La400.Text & "duro19" & f1 & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
     End Sub

@@ -17,7 +17,8 @@ Partial Public Class duro22
         Dim fi2 As Double = 1
         ' Each round rewrites both company marker files and swaps them with Kill and Rename,
         ' five times. An error at any step jumps to 11111, and that handler stays in force for
-        ' every later statement in this routine.
+        ' every later statement in this routine (through 11113, which first removes the duro22
+        ' marker once it is made).
         Do
             FileOpen(1, La400.Text & "errorred" & Arc1 & ".txt", OpenMode.Random, , , 5)
             FilePut(1, BORRA, 1, True)
@@ -35,16 +36,20 @@ Partial Public Class duro22
         FileClose()
         GoTo 1
 
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro22" & Arc1 & ".txt", FileAttribute.Normal) <> "" Then Kill(La400.Text & "duro22" & Arc1 & ".txt")
 11111:
         MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
         GoTo 11112
 1:
         ' Waits, with no delay, until no duro22 marker exists for this company. The marker
-        ' created below is deleted only at label 7000.
+        ' created below is deleted at label 7000, or at 11113 on an error.
         If Dir(La400.Text & "duro22" & Arc1 & ".txt", FileAttribute.Normal) <> "" Then GoTo 1
         FileOpen(1, La400.Text & "duro22" & Arc1 & ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 4000:
         Dim cue As String
         Dim asiu, Z As Double
@@ -795,7 +800,7 @@ Partial Public Class duro22
         ProgressBar1.Visible = False
 
 7000:
-        ' The marker is removed only on this path; the exit through label 11111 skips it.
+        ' The marker is removed on this path, and on an error at 11113 before the message at 11111.
         If Dir(La400.Text & "duro22" & Arc1 & ".txt", FileAttribute.Normal) <> "" Then
             Kill(La400.Text & "duro22" & Arc1 & ".txt")
         End If
