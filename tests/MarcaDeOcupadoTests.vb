@@ -262,7 +262,8 @@ Public Class MarcaDeOcupadoTests
 
     ' Another station holds a file a run of company 1 reads after making its busy marker (the year's payrolls NOM251, or
     ' the movements MOVTOS for duro29's sort after a balance in favour): the busy message, and no marker left for every
-    ' later run to wait on. duro28's list (Command4), duro29's perceptions on screen (Button2) and its sort (CLASIFICAR).
+    ' later run to wait on. duro28's list (Command4) and text export (Archivo, Command7), duro29's perceptions on screen
+    ' (Button2) and its sort (CLASIFICAR).
     <Test>
     Public Sub ArchivoOcupadoConLaMarcaHechaNoLaDeja()
         prog = UtileriasTests.Principal("R26")
@@ -276,6 +277,7 @@ Public Class MarcaDeOcupadoTests
         BotonesYTeclasTests.DesdeElMenu(Of duro28)(Function(m) m.rep1, Sub(f)
                                                                  f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
                                                                  ocupado("NOM251.TXT", "duro283", AddressOf f.Command4.PerformClick)
+                                                                 ocupado("NOM251.TXT", "duro285", AddressOf f.Command7.PerformClick)
                                                              End Sub)
         BotonesYTeclasTests.DesdeElMenu(Of duro29)(Function(m) m.rep2, Sub(f)
                                                                  f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
@@ -284,7 +286,7 @@ Public Class MarcaDeOcupadoTests
                                                                      Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing))
                                                              End Sub)
         CollectionAssert.IsEmpty(dejadas)
-        Assert.AreEqual(3, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(4, Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, String.Join("|", Dialogos.Mensajes))
     End Sub
 
     ' Saldo a Favor (duro29's Command8) cancelled at its payment date, or given one past the exercise's years (010126):

@@ -93,7 +93,8 @@ Partial Public Class duro28
         Next
         FileClose()
 ' Waits while the marker file duro285 exists, polling with no pause, and then creates it. The
-' marker is removed at empieza1, which every exit of this method passes through.
+' marker is removed at empieza1, which every exit of this method passes through, or at 11113 on
+' a run-time error.
 checa1:
         If Dir(La400.Text + "duro285" + renh + ".txt") = "" Then
             GoTo sale1
@@ -103,6 +104,7 @@ sale1:
         FileOpen(1, La400.Text + "duro285" + renh + ".txt", OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
         List1.Items.Clear()
         label7.Text = ""
         Label8.Text = ""
@@ -932,6 +934,11 @@ empieza1:
             My.Forms.duro63.ShowDialog()
             My.Forms.duro63.Close()
         End If
+        Exit Sub
+11113:
+        FileClose()
+        If Dir(La400.Text + "duro285" + renh + ".txt") <> "" Then Kill(La400.Text + "duro285" + renh + ".txt")
+        MsgBox("Otro usuario esta usando esta Empresa. Intentelo de Nuevo")
     End Sub
 
 End Class
