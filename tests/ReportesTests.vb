@@ -319,6 +319,28 @@ Public Class ReportesTests
         StringAssert.IsMatch("TOTAL EMPLEADOS = +3", Impreso(desde, "ACUMULADO DE PERCEPCIONES"))
     End Sub
 
+    ' 0101's payroll of 1-15 January pays nothing, so that period of department 01 nets zero: the catalogue of payrolls
+    ' still goes on to the later periods and the year's net, on screen (Pantalla) and on paper (Imprimir).
+    <Test>
+    Public Sub M46_PeriodoConNetoCeroNoCortaElCatalogo()
+        Dim prog = Carpetas.Preparar("M46c")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom.Insert(0, NominaPrueba.Nomina("0101", "010125", "150125", "01", 0, 0))
+        NominaPrueba.Escribir(prog & "NOM" & NominaPrueba.Anio & NominaPrueba.Cia & ".TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro32
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Button2.PerformClick()
+        Dim pantalla = Lineas(f.List1)
+        Dim desde = Now
+        f.Command2.PerformClick()
+        f.Close()
+        StringAssert.IsMatch("01-12-25 AL 31-12-25 +02 .*PRODUCCION", pantalla)
+        StringAssert.Contains("373800.00", pantalla)
+        StringAssert.Contains("01/12/25 AL 31/12/25", Impreso(desde, "CATALAGO DE NOMINAS"))
+    End Sub
+
     <Test>
     Public Sub M47_IntegracionDeSalarioImpresaYActualizada()
         Dim prog = Carpetas.Preparar("M47")

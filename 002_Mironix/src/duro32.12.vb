@@ -940,7 +940,7 @@ Partial Public Class duro32
 7251:
         GoTo 5510
 7260:
-        If NETOACUM = 0 Then GoTo 7400
+        If NETOACUM = 0 Then GoTo 7390
 7270:
         If AW = "A" Then GoTo 7400
         D0 = NETOACUM

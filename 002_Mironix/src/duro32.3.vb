@@ -938,7 +938,7 @@ Partial Public Class duro32
 7251:
         GoTo 5510
 7260:
-        If TNETO = 0 Then GoTo 7400
+        If TNETO = 0 Then GoTo 7390
 7270:
         If MODO = "A" Then GoTo 7400
         paco = TNETO
