@@ -197,6 +197,26 @@ Public Class PrestacionesTests
         CollectionAssert.AreEqual({"7", "7", "7"}, mov.Select(Function(r) Mid(r, 500, 1)))
         StringAssert.Contains("REPARTO DE UTILIDADES DEL 01/01/24 AL 31/12/24", pdf)
     End Sub
+    ' 0102's July payroll pays only 6 days of vacation (2,400.00 at 400 a day, no days worked), and his August one holds
+    ' no daily salary; with those vacation days counted (Combo5 1) they count once: Pantalla lists him with 11 months of
+    ' 30 days (35 each on the weekly scale) and the 6, 391 days.
+    <Test>
+    Public Sub M31_DiasDeVacacionesSeCuentanUnaVez()
+        Dim prog = Carpetas.Preparar("M31v")
+        Dim nom = NominaPrueba.AnioDePrueba(prog).Select(Function(r) r.Substring(0, 9) & "24" & r.Substring(11, 4) & "24" & r.Substring(17)).ToList()
+        nom(18) = NominaPrueba.Nomina("0102", "010724", "310724", "01", 0, 0, 47, 12, 2400, 213, 8, 400)
+        nom(19) = NominaPrueba.Nomina("0102", "010824", "310824", "01", 30, 12000)
+        NominaPrueba.Escribir(prog & "NOM241.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro33
+        f.Show()
+        f.Text1.Text = "43200"
+        f.Text2.Text = "151225"
+        f.Combo5.Text = "1"
+        f.Button1.PerformClick()
+        Dim lista = String.Join(vbLf, f.List1.Items.Cast(Of Object)())
+        f.Close()
+        StringAssert.IsMatch("0102 GARCIA RUIZ LUIS .* 391\.000 ", lista)
+    End Sub
     ' duro05's "Finiquitos e Indemnizaciones" (RECORD6 3) -> duro61 -> duro23: the settlement of 0102 (400 a day, hired
     ' 15/03/20, leaving 15/12/25), its letter and receipt, and its movement.
     <Test>

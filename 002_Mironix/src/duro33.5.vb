@@ -668,8 +668,9 @@ Partial Public Class duro33
         DIAS_TRAB = Mid(RECORDP, 213, 8)
         ' When IPER is not "2" and a record has no days but does have an ISUBICEN amount, ISUBICEN
         ' divided by the worked days is added to the day count; 700 over 7 adds 100. The division
-        ' happens only when DIAS_TRAB is not zero.
+        ' happens only when DIAS_TRAB is not zero; a zero adds nothing.
         If Val(DIAS_TRAB) = 0 Then
+            PRECHP = 0
         Else
 9582:       If IPER = "2" Then
                 PRECHP = 0
