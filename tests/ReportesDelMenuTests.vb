@@ -6,7 +6,7 @@ Public Class ReportesDelMenuTests
     Public Sub Cerrar()
         ' duro05 opens each report with ShowDialog and only hides it: the next test gets new forms that load its folder.
         With Mironix.My.MyProject.Forms
-            .duro05 = Nothing : .duro07 = Nothing : .duro28 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
+            .duro05 = Nothing : .duro06 = Nothing : .duro07 = Nothing : .duro28 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
         End With
     End Sub
 
@@ -138,8 +138,9 @@ Public Class ReportesDelMenuTests
         StringAssert.IsMatch("0101 .* 108000\.00 +420\.000 +257\.14", lista)
     End Sub
 
-    ' S.Diario Promedio (duro28's Command1, duro07's Command10) with payrolls of an employee the master no longer has
-    ' (0201, the last key): its key is said not to exist, and its average goes into no other employee's record.
+    ' S.Diario Promedio (duro28's Command1, duro07's Command10) and Recuperar salarios (duro06's Command6) with payrolls
+    ' of an employee the master no longer has (0201, the last key): its key is said not to exist, and its average or
+    ' salaries go into no other employee's record.
     <Test>
     Public Sub M40_M53_PromedioDeClaveQueNoEstaEnElMaestro()
         Dim prog = UtileriasTests.Principal("P53c")
@@ -159,5 +160,13 @@ Public Class ReportesDelMenuTests
         Assert.AreEqual(mst.Substring(0, 343) & "  257.14" & mst.Substring(351, 592) & "  342.86" & mst.Substring(951),
                         File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252)))
         Assert.AreEqual(2, Dialogos.Mensajes.Where(Function(m) m = "LA CLAVE 0201 NO EXISTE").Count, String.Join("|", Dialogos.Mensajes))
+        ' Recuperar salarios (duro06's Command6) writes 0201's salaries into no other employee's record either.
+        File.WriteAllText(prog & "MSTNOM1.TXT", mst, Text.Encoding.GetEncoding(1252))
+        BotonesYTeclasTests.DesdeElMenu(Of Mironix.duro06)(Function(m) m.uti14, Sub(f)
+                                                         f.Combo1.Text = "010125" : f.Combo2.Text = "311225" : f.Combo3.Text = "A"
+                                                         f.Command6.PerformClick()
+                                                     End Sub)
+        Assert.AreEqual(mst, File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252)))
+        Assert.AreEqual(3, Dialogos.Mensajes.Where(Function(m) m = "LA CLAVE 0201 NO EXISTE").Count, String.Join("|", Dialogos.Mensajes))
     End Sub
 End Class

@@ -899,10 +899,11 @@ Partial Public Class duro06
             If REG = 3 Then
                 ' Mode 3 stores the last daily and integrated salary seen for the employee in
                 ' columns 49-60 and 61-72 of that employee's master record. Each is the
-                ' 8-character field right-aligned in 12.
+                ' 8-character field right-aligned in 12. A key that the search at 120 did not find
+                ' leaves DIM1 on another record, which is not written.
                 Mid(DIM1, 49, 12) = "    " + SDIA0
                 Mid(DIM1, 61, 12) = "    " + SINT0
-                FilePut(2, DIM1, CInt(IP), True)
+                If Mid(DIM1, 1, 4) = CLAVE0 Then FilePut(2, DIM1, CInt(IP), True)
             Else
                 If TA = "T" Then
                     ' Totals mode prints one line per employee using the finished employee's key
