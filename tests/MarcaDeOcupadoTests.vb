@@ -8,7 +8,7 @@ Public Class MarcaDeOcupadoTests
     <TearDown>
     Public Sub Cerrar()
         With Mironix.My.MyProject.Forms
-            .duro05 = Nothing : .duro15 = Nothing : .duro28 = Nothing : .duro29 = Nothing : .duro30 = Nothing : .duro32 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
+            .duro05 = Nothing : .duro08 = Nothing : .duro15 = Nothing : .duro28 = Nothing : .duro29 = Nothing : .duro30 = Nothing : .duro32 = Nothing : .duro34 = Nothing : .duro54 = Nothing : .duro64 = Nothing
         End With
     End Sub
 
@@ -671,5 +671,19 @@ Public Class MarcaDeOcupadoTests
             FileAssert.DoesNotExist(prog & "duro221.txt")
         End Using
         Assert.GreaterOrEqual(Dialogos.Mensajes.Where(Function(m) m.StartsWith("Otro usuario")).Count, 2, String.Join("|", Dialogos.Mensajes))
+    End Sub
+
+    ' Borrar of duro08 (Departamentos) on a department in use (01) while another station holds the company's duro081
+    ' lock file: the "en uso" message, and the other station's lock file stays.
+    <Test, Timeout(120000)>
+    Public Sub BorrarDepartamentoEnUsoNoQuitaLaMarcaDeOtro()
+        prog = UtileriasTests.Principal("R08")
+        File.WriteAllText(prog & "duro081.txt", "1" & vbCrLf)
+        BotonesYTeclasTests.DesdeElMenu(Of duro08)(Function(m) m.dep, Sub(f)
+                                                                         f.List1.SelectedIndex = 0
+                                                                         f.Command3.PerformClick()
+                                                                     End Sub)
+        Assert.IsTrue(Dialogos.Dijo("en uso"), String.Join("|", Dialogos.Mensajes))
+        FileAssert.Exists(prog & "duro081.txt")
     End Sub
 End Class

@@ -753,8 +753,10 @@ siguiente0:
         FileClose()
         ProgressBar1.Visible = False
 
-        ' Removes the lock file created before the master is rewritten.
-        If Dir((La400.Text & "duro08" & llave2 & ".txt"), FileAttribute.Normal) <> "" Then
+        ' Removes the lock file created before the master is rewritten. v2 is 1 only when the
+        ' scans above found the department unused and this run made the lock file; a cancel or
+        ' a department in use leaves another session's lock file alone.
+        If v2 = 1 And Dir((La400.Text & "duro08" & llave2 & ".txt"), FileAttribute.Normal) <> "" Then
             Kill(La400.Text & "duro08" & llave2 & ".txt")
         End If
 
