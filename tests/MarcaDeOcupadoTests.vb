@@ -686,4 +686,26 @@ Public Class MarcaDeOcupadoTests
         Assert.IsTrue(Dialogos.Dijo("en uso"), String.Join("|", Dialogos.Mensajes))
         FileAssert.Exists(prog & "duro081.txt")
     End Sub
+
+    ' Borrar of duro08 on an unused department (03) while another station holds the department master (MSTDEP): no
+    ' duro081 marker left for every later delete to wait on, so the department is deleted once the file is free.
+    <Test, Timeout(120000)>
+    Public Sub BorrarDepartamentoConMaestroOcupadoNoDejaLaMarca()
+        prog = UtileriasTests.Principal("R08b")
+        NominaPrueba.Escribir(prog & "MSTDEP1.TXT", 150, {NominaPrueba.Departamento("01", "ADMINISTRACION"),
+                              NominaPrueba.Departamento("02", "PRODUCCION"), NominaPrueba.Departamento("03", "VENTAS")})
+        Dim dejada = True
+        BotonesYTeclasTests.DesdeElMenu(Of duro08)(Function(m) m.dep, Sub(f)
+                                                                         f.List1.SelectedIndex = 2
+                                                                         Using otro As New FileStream(prog & "MSTDEP1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                                                                             f.Command3.PerformClick()
+                                                                         End Using
+                                                                         dejada = File.Exists(prog & "duro081.txt")
+                                                                         If dejada Then Return
+                                                                         f.List1.SelectedIndex = 2
+                                                                         f.Command3.PerformClick()
+                                                                     End Sub)
+        Assert.IsFalse(dejada, "duro081 left")
+        Assert.AreEqual(300, New FileInfo(prog & "MSTDEP1.TXT").Length)
+    End Sub
 End Class

@@ -693,11 +693,14 @@ siguiente0:
 
         FileClose()
         GoTo 1
+11113:
+        FileClose()
+        If Dir(La400.Text & "duro08" & llave2 & ".txt") <> "" Then Kill(La400.Text & "duro08" & llave2 & ".txt")
 11111:
         GoTo 11112
 1:
         ' Waits while another session's duro08 lock file exists, then creates it. Label 450
-        ' deletes it again.
+        ' deletes it again, or 11113 on an error.
         If Dir((La400.Text & "duro08" & llave2 & ".txt"), FileAttribute.Normal) <> "" Then
             GoTo 1
         End If
@@ -705,6 +708,7 @@ siguiente0:
         FileOpen(1, (La400.Text & "duro08" & llave2 & ".txt"), OpenMode.Output)
         PrintLine(1, 1)
         FileClose(1)
+        On Error GoTo 11113
 
 
         FileOpen(1, (La400.Text & "MSTDEP" & llave2 & ".TXT"), OpenMode.Random, , , 150)
