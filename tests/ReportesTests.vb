@@ -439,6 +439,23 @@ Public Class ReportesTests
         StringAssert.IsMatch("TOTAL .* 432000\.00 .* 2400\.00", Leer(prog & "REIMS31.TXT"))
     End Sub
 
+    ' REIMS4 (Button3) with a payroll whose vacation premium (columns 71-82) is blank, as 0.00: the listing is saved.
+    <Test>
+    Public Sub M48_Reims4ConLaPrimaVacacionalEnBlanco()
+        Dim prog = Carpetas.Preparar("M48q")
+        Dim nom = NominaPrueba.AnioDePrueba(prog)
+        nom(0) = nom(0).Substring(0, 70) & Space(12) & nom(0).Substring(82)
+        NominaPrueba.Escribir(prog & "NOM251.TXT", 600, nom)
+        Dim f = Mironix.My.MyProject.Forms.duro43
+        f.Show()
+        f.Combo1.Text = "010125"
+        f.Combo2.Text = "311225"
+        f.Button3.PerformClick()
+        f.Close()
+        Assert.IsTrue(Dialogos.Dijo("EL ARCHIVO REIMS41.TXT SE GUARDO"), String.Join("|", Dialogos.Mensajes))
+        StringAssert.Contains("TOTAL", Leer(prog & "REIMS41.TXT"))
+    End Sub
+
     <Test>
     Public Sub M49_DesgloceDeRemuneraciones()
         Dim prog = Carpetas.Preparar("M49")

@@ -415,8 +415,7 @@ fr:         numero = impmes
         prmdom = Mid(dim4, 95, 12) : prmdomt = prmdomt + Val(prmdom) : prmdomt1 = prmdomt1 + Val(prmdom)
         prspre = Mid(dim4, 59, 12) : prsprt = prsprt + Val(prspre) : prsprt1 = prsprt1 + Val(prspre)
         prspro = Mid(dim4, 71, 12) : prspot = prspot + Val(prspro) : prspot1 = prspot1 + Val(prspro)
-        ' Unlike Val, CDbl raises InvalidCastException when the field is blank or not numeric.
-        sbis = Val(cuo) + Val(ise) + Val(ispta) + Val(issstp) + CDbl(prspro)
+        sbis = Val(cuo) + Val(ise) + Val(ispta) + Val(issstp) + Val(prspro)
         ' Truncates to whole cents, and the added 0.05 absorbs binary error just under a cent
         ' boundary. Example: 12.345 becomes 1234.55, then 1234, then 12.34; 12.3399999 still
         ' gives 12.34.
