@@ -761,11 +761,12 @@ fr:         numero = impmes
             NUMEROS(sali2, numero, num)
             gz = sali2
             ' This flush runs before the new key is looked up at label 31. So in22, lp and
-            ' dim5 still belong to the last master lookup for the employee being closed.
+            ' dim5 still belong to the last master lookup for the employee being closed; a key
+            ' missing from MSTNOM leaves dim5 holding another employee's record, not written.
             If tipo = 3 Then List1.Items.Add(Strings.Left(dim5, 4) & " " & in22 & " " & gz & " " & stperc & " " & z1)
             If tipo = 3 Then
                 Mid(dim5, 344, 8) = z1
-                FilePut(2, dim5, CInt(lp), True)
+                If Strings.Left(dim5, 4) = codigo Then FilePut(2, dim5, CInt(lp), True)
             Else
                 If fraccion <> "T" Then GoTo 555777
                 ' One summary line per employee. com and com1 are the chosen period, not the

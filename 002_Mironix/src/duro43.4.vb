@@ -807,9 +807,10 @@ Error37:
             If RepTipo = 3 Then List1.Items.Add(Strings.Left(Reg1, 4) + " " + ClaveN + " " + PriR11 + " " + SSueldorTxt + " " + Ismused11)
             If RepTipo = 3 Then
                 ' Mid replaces at most 8 characters from position 344; a shorter formatted
-                ' value leaves the end of the old value in place.
+                ' value leaves the end of the old value in place. A key missing from MSTNOM
+                ' leaves Reg1 holding another employee's record, which is not written.
                 Mid(Reg1, 344, 8) = Ismused11
-                FilePut(2, Reg1, CInt(YYY), True)
+                If Strings.Left(Reg1, 4) = ClavAnt Then FilePut(2, Reg1, CInt(YYY), True)
             Else
                 ' With TipoPlaza "T" the subtotal line carries the employee's key, name and
                 ' master data; otherwise it is labelled SUB-TOTAL and follows the detail

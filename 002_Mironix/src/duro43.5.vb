@@ -830,7 +830,8 @@ basura:
                 ' This write-back has to run before madretierra looks up the next key. At this
                 ' point codo2 and REGMST still hold the master slot and record of the employee
                 ' whose subtotal was just computed, and only the 8 characters at 344 are replaced.
-                FilePut(2, REGMST, CInt(codo2), True)
+                ' A key missing from MSTNOM leaves another employee's record there, not written.
+                If Strings.Left(REGMST, 4) = sexo Then FilePut(2, REGMST, CInt(codo2), True)
             Else
                 ' GENERO "T" prints one line per employee with name, dates and subtotals. Other
                 ' values print a SUB-TOTAL line, and "A" adds a blank line after it.

@@ -824,10 +824,11 @@ SEGUILI4:
         If metodo = 3 Then List1.Items.Add(Strings.Left(Record$, 4) + " " + Dept$ + " " + BIPT + " " + TD4 + " " + IDEAL4)
         ' This runs before fin searches for the next key, so Record$ and esp still point at
         ' the master record of the employee just totalled. IDEAL4 goes into columns 344-351 of
-        ' that record in MSTNOM.
+        ' that record in MSTNOM; a key missing from MSTNOM leaves another employee's record in
+        ' Record$, which is not written.
         If metodo = 3 Then
             Mid(Record$, 344, 8) = IDEAL4
-            FilePut(2, Record$, esp, True)
+            If Strings.Left(Record$, 4) = CLAVED$ Then FilePut(2, Record$, esp, True)
         Else
             If zona = "T" Then
                 PrintLine(5, """" + CLAVED$ + "  " + FinA$ + " " + finB$ + " " + finC$ + "               " + fecha1 + " " + fecha2 + " " + Space$(36) + SD4 + " " + VL2T4 + " " + vl34 + " " + TD4 + " " + DIASE4 + " " + HORESO4 + " " + HORAS4 + " " + DOBLES4 + " " + TRIPLES4 + " " + DESCAN4 + " " + SUEXT14 + " " + EXTRAST14 + " " + TP21T4 + " " + TP22T4 + " " + TP23T4 + " " + TP24T4 + " " + TP95T4 + " " + TF4 + " " + TG4 + " " + CP21T4 + " " + CP22T4 + " " + CP23T4 + " " + CP24T4 + " " + CP95T4 + " " + CP96T4 + " " + CP97T4 + " " + max14 + " " + max24 + " " + DED21T4 + " " + DED22T4 + " " + DED23T4 + " " + DED24T4 + " " + IMPUEST4 + " " + COTIMSS4 + " " + DED51T4 + " " + DED52T4 + " " + DED94T4 + " " + DED93T4 + " " + DED95T4 + " " + DED96T4 + " " + DED924)
