@@ -418,6 +418,19 @@ Public Class PrestacionesTests
         Assert.IsFalse(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
         Assert.IsFalse(Leer(prog & "MOVNOM1.TXT").Any(Function(r) r.StartsWith("0201")))
     End Sub
+    ' duro61's "Hacer Nomina" for one worker's payroll (RECORD6 2) whose movement is still in MOVTOS (an earlier Salir that
+    ' stopped on the busy message kept it there): it says he is already captured and adds no second movement for him.
+    <Test>
+    Public Sub M29_NominaDeUnTrabajadorYaCapturadoNoSeRepite()
+        Dim prog = UtileriasTests.Principal("M29d")
+        Banderas("RECORD6", "2")
+        File.WriteAllText(prog & "DANOM.TXT", "151225151225" & "0000" & "  " & Space(8) & vbCrLf)
+        NominaPrueba.Escribir(prog & "MOVTOS1.TXT", 600, {NominaPrueba.Nomina("0102", "151225", "151225", "01", 15, 6000)})
+        HacerNomina("0102")
+        Assert.AreEqual(0, fallas.Count, String.Join("|", fallas))
+        Assert.IsTrue(Dialogos.Dijo("El Empleado ya se capturo."), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual(1, Leer(prog & "MOVNOM1.TXT").Where(Function(r) r.StartsWith("0102")).Count())
+    End Sub
     ' The vacation (RECORD6 1) and balance (5) movements carry the worker's time over the department's days: 7:30 a day
     ' (MSTNOM 157-160) over the 6 days of department 01 (MSTDEP 132-133) is 45 hours, 0 minutes (columns 197 and 205).
     <TestCase("1", "5")>

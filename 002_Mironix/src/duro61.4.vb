@@ -509,13 +509,13 @@ Sem131:
         GoTo BuscaMov
 
 ' NoDep = 1 means MOVTOS has no record for the employee, so capture continues. A found record ends
-' this pass with a message.
+' the capture with a message, and no second movement is written.
 Sem132:
         If NoDep = 1 Then
             NoDep = 0
         Else
             MsgBox("El Empleado ya se capturo.")
-            GoTo Salida
+            GoTo Termina
         End If
         GoTo BuscaEmp2
 
