@@ -179,6 +179,13 @@ Public Class CfdiTests
     Public Sub M36_CancelacionEnProduccionGuardaAcuseYQuitaLaMarca()
         Dim prog = Timbrados("M36")
         Dim f = Mironix.My.MyProject.Forms.duro51
+        ' Against the test service (No = PRUEBAS) 0002's receipt keeps no _CANCEL companion, which would make every
+        ' production run skip it as cancelled, and its payroll mark stays.
+        Elegir(f, "0002")
+        Dialogos.Responder("No")
+        f.Command24.PerformClick()
+        StringAssert.Contains("CFDI cancelado Empleado no. 0002", String.Join(" | ", f.List2.Items.Cast(Of Object)()))
+        Assert.IsFalse(File.Exists(prog & "RECCFD01/0002_2026-12_2_CANCEL.xml"))
         Elegir(f, "0001")
         Dialogos.Responder("Yes")
         f.Command24.PerformClick()
@@ -226,7 +233,7 @@ Public Class CfdiTests
         StringAssert.Contains("1889.65", String.Join(" | ", f.List2.Items.Cast(Of Object)()))
         Dialogos.Responder("OK")
         f.Command23.PerformClick()
-        Dialogos.Responder("No")
+        Dialogos.Responder("Yes")
         f.Command24.PerformClick()
         Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
         f.Close()
@@ -261,7 +268,7 @@ Public Class CfdiTests
         Dialogos.Responder("OK")
         f.Command23.PerformClick()
         Dim enviados = String.Join(" | ", f.List2.Items.Cast(Of String)().Where(Function(i) i.Length = 4))
-        Dialogos.Responder("No")
+        Dialogos.Responder("Yes")
         f.Command24.PerformClick()
         Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
         f.Close()

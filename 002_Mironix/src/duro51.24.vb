@@ -634,10 +634,10 @@ Partial Public Class duro51
                                 elcfdi0 = New MSXML2.DOMDocument
                                 elcfdi0.resolveExternals = False
                                 elcfdi0.loadXML(respuesta_envio2)
-                                elcfdi0.save(La400.Text & "RECCFD" & NUMCIA & "\" & Strings.Left(List4.Items(0), Len(List4.Items(0)) - 4) & "_CANCEL.xml")
+                                If produccion = True Then elcfdi0.save(La400.Text & "RECCFD" & NUMCIA & "\" & Strings.Left(List4.Items(0), Len(List4.Items(0)) - 4) & "_CANCEL.xml")
 
-                                ' In test mode the acknowledgement is saved but the payroll
-                                ' file is left unmarked.
+                                ' In test mode neither the acknowledgement is saved nor the
+                                ' payroll file unmarked.
                                 If produccion = True Then
                                 Else
                                     GoTo 2496
