@@ -284,6 +284,24 @@ Public Class CfdiTests
         Next
     End Sub
 
+    ' A department with no payroll (RECORD2 = 05, the payroll is all of 01): the report, the resend and the
+    ' cancellation each say that it is not captured, instead of looking up an empty employee and ending as done.
+    <Test>
+    Public Sub M37_DepartamentoSinNominaNoSeHaCapturado()
+        Dim prog = Empresa("M37dep", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
+        File.WriteAllText(prog & "RECORD2.TXT", "05" & vbCrLf)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        f.List1.SelectedIndex = -1
+        For Each boton In {f.Command25, f.Command23, f.Command24}
+            Dialogos.Mensajes.Clear()
+            Dialogos.Responder(If(boton Is f.Command24, "Yes", "OK"))
+            boton.PerformClick()
+            Assert.IsTrue(Dialogos.Dijo("El Departamento 05 no se ha capturado"), boton.Name & ": " & String.Join("|", Dialogos.Mensajes))
+        Next
+        f.Close()
+    End Sub
+
     ' Another station holds NOMAS open when the cancellation opens it: the busy message, and no duro513 marker left
     ' for every later cancellation to wait on for ever.
     <Test>

@@ -271,6 +271,8 @@ Partial Public Class duro51
                 Else
                     GoTo 490
                 End If
+                ' No record passed the filters: the department is reported as not captured.
+                If controll = 0 Then GoTo 3000
                 folder = 1
                 estatus = 2
                 GoTo 940

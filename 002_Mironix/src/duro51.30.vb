@@ -361,7 +361,9 @@ Partial Public Class duro51
 ' set j3 first.
 CICLO:
         If Not (rrr > LOF(1) / 600) Then GoTo LEE_REGISTRO
-        ' After the last record, the final open group still has to be sent.
+        ' After the last record, the final open group still has to be sent; with no group at all
+        ' the department is reported as not captured.
+        If jt = 0 Then GoTo FIN_PROCESO
         J1 = 1
         j3 = 2
         GoTo BUSCA_CORREO

@@ -145,6 +145,8 @@ Partial Public Class duro51
 ' continue with the new employee, and 4 means print the totals.
 SIGUIENTE:
                 If PosNomina > LOF(1) / 600 Then
+                    ' No record passed the filters: straight to the "not captured" message.
+                    If HayDatos = 0 Then GoTo TOTALES
                     HayRegistros = 1
                     Regreso = 2
                     GoTo BUSCACORREO
