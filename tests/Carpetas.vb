@@ -20,4 +20,9 @@ Public Module Carpetas
         Dialogos.Iniciar()
         Return prog & "/"
     End Function
+
+    ' A file of the program folder as another station holds it: open with no sharing (made if missing) until disposed.
+    Public Function Ocupado(archivo As String) As FileStream
+        Return New FileStream(archivo, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+    End Function
 End Module

@@ -171,6 +171,19 @@ Public Class CfdiTests
         Return prog
     End Function
 
+    ' Timbrar CFDI (Command19) with duro63's log closed as it shows; duro51's list afterwards.
+    Private Shared Function TimbrarConElVisor() As String
+        Dim visor = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(d) Return)
+        Dim f = Mironix.My.MyProject.Forms.duro51
+        f.Show()
+        Dialogos.Responder("OK")
+        f.Command19.PerformClick()
+        visor.Stop()
+        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
+        f.Close()
+        Return lista
+    End Function
+
     Private Shared Sub Elegir(f As Mironix.duro51, empleado As String)
         f.List1.SelectedIndex = f.List1.Items.Cast(Of String)().ToList().FindIndex(Function(i) i.EndsWith(empleado))
     End Sub
@@ -309,7 +322,7 @@ Public Class CfdiTests
         Dim prog = Empresa("M36o", Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
         Dim f = Mironix.My.MyProject.Forms.duro51
         f.Show()
-        Using otro As New FileStream(prog & "NOMAS01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "NOMAS01.TXT")
             Dialogos.Responder("No")
             f.Command24.PerformClick()
         End Using
@@ -434,7 +447,7 @@ Public Class CfdiTests
         File.Copy(prog & "NOMAS01.TXT", prog & "MOVNOM01.TXT")
         Dim f = Mironix.My.MyProject.Forms.duro18
         f.Show()
-        Using otro As New FileStream(prog & "MOVNOM01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MOVNOM01.TXT")
             Dialogos.Responder("No")
             f.Command24.PerformClick()
         End Using
@@ -614,14 +627,7 @@ Public Class CfdiTests
     <Test>
     Public Sub M35_PrimeraNominaSinPercepcionesNoDejaSinComplemento()
         Dim prog = Empresa("M35y", Movimiento("0001", "011226", "061226", 0, 0, 0, "01"), Movimiento("0001", "071226", "131226", 2100, 150.25, 60.1, "01"))
-        Dim visor = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(d) Return)
-        Dim f = Mironix.My.MyProject.Forms.duro51
-        f.Show()
-        Dialogos.Responder("OK")
-        f.Command19.PerformClick()
-        visor.Stop()
-        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
-        f.Close()
+        Dim lista = TimbrarConElVisor()
         Dim xml = prog & "RECCFD01/0001_2026-12_1.xml"
         Assert.That(File.Exists(xml), lista & " | " & String.Join("|", Dialogos.Mensajes))
         Dim doc As New Xml.XmlDocument()
@@ -636,14 +642,7 @@ Public Class CfdiTests
     <Test>
     Public Sub M35_EmpleadoSinPercepcionesNoLlevaRecibo()
         Dim prog = Empresa("M35x", Movimiento("0001", "071226", "131226", 0, 0, 0, "01"), Movimiento("0002", "071226", "131226", 2450, 190.5, 70.2, "02"))
-        Dim visor = PantallaPrincipalTests.AlMostrarse(Of Mironix.duro63)(Sub(d) Return)
-        Dim f = Mironix.My.MyProject.Forms.duro51
-        f.Show()
-        Dialogos.Responder("OK")
-        f.Command19.PerformClick()
-        visor.Stop()
-        Dim lista = String.Join(" | ", f.List2.Items.Cast(Of Object)())
-        f.Close()
+        Dim lista = TimbrarConElVisor()
         CollectionAssert.IsEmpty(Directory.GetFiles(prog & "RECCFD01", "0001_*"), lista)
         Assert.That(File.Exists(prog & "RECCFD01/0002_2026-12_1.xml"), lista & " | " & String.Join("|", Dialogos.Mensajes))
     End Sub

@@ -38,6 +38,12 @@ Public Class MarcaDeOcupadoTests
         Return String.Join(vbLf, CType(f.Controls.Find("List1", True)(0), ListBox).Items.Cast(Of Object))
     End Function
 
+    ' The employee keys of company 1's master (MSTNOM), in file order.
+    Private Function Claves() As String()
+        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
+        Return Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray()
+    End Function
+
     ' Each screen's run after a refused date works as a first run does.
     <Test>
     Public Sub FechaRechazadaNoDejaLaMarca()
@@ -75,7 +81,7 @@ Public Class MarcaDeOcupadoTests
         prog = UtileriasTests.Principal("R40")
         Dim dejadas As String() = {}, texto = ""
         BotonesYTeclasTests.DesdeElMenu(Of duro37)(Function(m) m.emp2, Sub(f)
-                                                                      Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                                                                      Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
                                                                           f.Button1.PerformClick()
                                                                           f.Command2.PerformClick()
                                                                       End Using
@@ -96,7 +102,7 @@ Public Class MarcaDeOcupadoTests
     Public Sub MaestroOcupadoNoDejaLaMarca()
         prog = UtileriasTests.Principal("R30")
         Dim marcas = Function() String.Join(" ", Directory.GetFiles(prog, "duro3*.txt").Select(Function(a) Path.GetFileName(a)))
-        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
             Dim f = Mironix.My.MyProject.Forms.duro30
             f.Show()
             f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
@@ -178,7 +184,7 @@ Public Class MarcaDeOcupadoTests
         ' duro05's load clears MOVTOS: the vacation payment writes its movement after.
         NominaPrueba.Escribir(prog & "MOVTOS1.TXT", 600, {movimiento})
         Dim clasif = GetType(duro05).GetMethod("clasif", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MOVNOM1.TXT")
             clasif.Invoke(m, Nothing)
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -191,7 +197,7 @@ Public Class MarcaDeOcupadoTests
         File.WriteAllText(prog & "RECORD1.TXT", "0" & vbCrLf)
         NominaPrueba.Escribir(prog & "MOVTOS1.TXT", 600, {movimiento})
         Dialogos.Mensajes.Clear()
-        Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MOVNOM1.TXT")
             Dim f = Mironix.My.MyProject.Forms.duro15
             f.Show()
             f.COMMAND2.PerformClick()
@@ -213,7 +219,7 @@ Public Class MarcaDeOcupadoTests
         NominaPrueba.Escribir(prog & "MOVNOM1.TXT", 600, {NominaPrueba.Nomina("0102", "151225", "151225", "01", 0, 2000)})
         Using f As New duro42()
             f.La400.Text = prog
-            Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Using otro = Carpetas.Ocupado(prog & "MOVNOM1.TXT")
                 GetType(duro42).GetMethod("ACUMULAR", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
             End Using
         End Using
@@ -231,7 +237,7 @@ Public Class MarcaDeOcupadoTests
         f.Show()
         f.List1.SelectedIndex = f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith("0101"))
         Dialogos.Responder("=0102")
-        Using otro As New FileStream(prog & "MOVNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MOVNOM1.TXT")
             f.Button1.PerformClick()
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -247,7 +253,7 @@ Public Class MarcaDeOcupadoTests
         f.List1.SelectedIndex = fila()
         Dialogos.Responder("OK")
         File.WriteAllText(prog & "QUARAREL1.TXT", "")
-        Using otro As New FileStream(prog & "QUARAREL1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "QUARAREL1.TXT")
             f.Button2.PerformClick()
         End Using
         FileAssert.DoesNotExist(prog & "duro4691.txt")
@@ -269,7 +275,7 @@ Public Class MarcaDeOcupadoTests
         prog = UtileriasTests.Principal("R26")
         Dim dejadas As New List(Of String)
         Dim ocupado = Sub(archivo As String, marca As String, correr As Action)
-                          Using otro As New FileStream(prog & archivo, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                          Using otro = Carpetas.Ocupado(prog & archivo)
                               correr()
                           End Using
                           If File.Exists(prog & marca & "1.txt") Then dejadas.Add(marca) : File.Delete(prog & marca & "1.txt")
@@ -323,7 +329,7 @@ Public Class MarcaDeOcupadoTests
                        f.Command1.PerformClick()
                        reloj.Stop()
                    End Sub
-        Using otro As New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "TEMPO1.TXT")
             alta()
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -333,7 +339,7 @@ Public Class MarcaDeOcupadoTests
         Dim fila = Function() f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) Mid(x.ToString(), 62, 4) = "0301")
         Assert.AreNotEqual(-1, fila())
         f.List1.SelectedIndex = fila()
-        Using otro As New FileStream(prog & "JUAN1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "JUAN1.TXT")
             f.Command2.PerformClick()
         End Using
         FileAssert.DoesNotExist(prog & "duro1211.txt")
@@ -367,7 +373,7 @@ Public Class MarcaDeOcupadoTests
                     End Function
         Dim f = abrir()
         Dialogos.Responder("OK")
-        Using otro As New FileStream(prog & "NOM252.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "NOM252.TXT")
             f.Button1.PerformClick()
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -376,15 +382,14 @@ Public Class MarcaDeOcupadoTests
         f = abrir()
         Dialogos.Responder("OK")
         f.Button1.PerformClick()
-        Using otro As New FileStream(prog & "RECORD1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "RECORD1.TXT")
             f.Button2.PerformClick()
         End Using
         FileAssert.DoesNotExist(prog & "duro241.txt")
         f.Button2.PerformClick()
         If Not f.IsDisposed Then f.Close()
         Mironix.My.MyProject.Forms.duro24 = Nothing
-        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
-        Assert.AreEqual({"0004", "0005", "0101", "0102", "0201"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual({"0004", "0005", "0101", "0102", "0201"}, Claves(), String.Join("|", Dialogos.Mensajes))
     End Sub
 
     ' Cambio de clave (duro46's Command1) of 0101 to 0301 while another station holds the year's payrolls (NOM251): no
@@ -397,7 +402,7 @@ Public Class MarcaDeOcupadoTests
         Dim fila = Function(clave As String) f.List1.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith(clave))
         f.List1.SelectedIndex = fila("0101")
         Dialogos.Responder("=0301")
-        Using otro As New FileStream(prog & "NOM251.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "NOM251.TXT")
             f.Command1.PerformClick()
         End Using
         FileAssert.DoesNotExist(prog & "duro4641.txt")
@@ -406,8 +411,7 @@ Public Class MarcaDeOcupadoTests
         f.Command1.PerformClick()
         f.Close()
         Mironix.My.MyProject.Forms.duro46 = Nothing
-        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
-        Assert.AreEqual({"0102", "0201", "0301"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).OrderBy(Function(c) c).ToArray(), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual({"0102", "0201", "0301"}, Claves().OrderBy(Function(c) c).ToArray(), String.Join("|", Dialogos.Mensajes))
     End Sub
 
     ' Importar Datos del SUA (duro05's Command36) while another station holds the master (MSTNOM): the busy message, and
@@ -420,7 +424,7 @@ Public Class MarcaDeOcupadoTests
         Dim f = Mironix.My.MyProject.Forms.duro05
         f.Show()
         Dialogos.Responder("OK")
-        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
             f.Command36.PerformClick()
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -428,8 +432,7 @@ Public Class MarcaDeOcupadoTests
         Dialogos.Responder("OK", "=0301", "=02")
         f.Command36.PerformClick()
         f.Close()
-        Dim mst = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
-        Assert.AreEqual({"0101", "0102", "0201", "0301"}, Enumerable.Range(0, mst.Length \ 600).Select(Function(i) mst.Substring(i * 600, 4)).ToArray(), String.Join("|", Dialogos.Mensajes))
+        Assert.AreEqual({"0101", "0102", "0201", "0301"}, Claves(), String.Join("|", Dialogos.Mensajes))
     End Sub
 
     ' The downloads screen (duro60) asked for the tariffs of a year the server does not hold (2019): the download fails,
@@ -470,7 +473,7 @@ Public Class MarcaDeOcupadoTests
     Public Sub ImpresoConMaestroOcupadoNoDejaLaMarca()
         prog = UtileriasTests.Principal("R65")
         Dim marcas = Function() String.Join(" ", Directory.GetFiles(prog, "duro3*.txt").Select(Function(a) Path.GetFileName(a)))
-        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
             Dim f = Mironix.My.MyProject.Forms.duro32
             f.Show()
             f.Combo1.Text = "010125" : f.Combo2.Text = "311225"
@@ -493,7 +496,7 @@ Public Class MarcaDeOcupadoTests
     Public Sub ClasificarConArchivoOcupadoNoDejaLaMarca()
         prog = UtileriasTests.Principal("R70")
         BotonesYTeclasTests.DesdeElMenu(Of duro32)(Function(m) m.rep5, Sub(f)
-                                                                 Using otro As New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                                                                 Using otro = Carpetas.Ocupado(prog & "TEMPO1.TXT")
                                                                      GetType(duro32).GetMethod("CLASIFICAR", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
                                                                  End Using
                                                              End Sub)
@@ -521,7 +524,7 @@ Public Class MarcaDeOcupadoTests
         prog = UtileriasTests.Principal("R65d")
         Dim dejadas As New List(Of String)
         Dim ocupado = Sub(f As Form, boton As String)
-                          Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                          Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
                               CType(f.Controls.Find(boton, True)(0), Button).PerformClick()
                           End Using
                           For Each a In Directory.GetFiles(prog, "duro3*.txt")
@@ -556,7 +559,7 @@ Public Class MarcaDeOcupadoTests
                                                f.Text1.Text = clave : f.Text2.Text = "GOMEZ" : f.Text72.Text = "DIAZ" : f.Text73.Text = "LUIS"
                                                f.Text4.Text = "98765432109" : f.Text7.Text = "420.50" : f.Text70.Text = "420.50" : f.Text8.Text = "010225"
                                                f.Text23.Text = "A" : f.Text48.Text = "01" : f.Text47.Text = "2" : f.Text57.Text = "1" : f.Text58.Text = "1" : f.Text59.Text = "1"
-                                               Using otro = If(ocupado, New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None), Nothing)
+                                               Using otro = If(ocupado, Carpetas.Ocupado(prog & "TEMPO1.TXT"), Nothing)
                                                    f.Button1.PerformClick()
                                                End Using
                                                dejada = File.Exists(prog & "duro131.txt")
@@ -572,9 +575,7 @@ Public Class MarcaDeOcupadoTests
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
         Assert.IsFalse(dejada, "duro131 left by the failed save")
         alta("0104", False)
-        Dim nom = File.ReadAllText(prog & "MSTNOM1.TXT", Text.Encoding.GetEncoding(1252))
-        Dim claves = Enumerable.Range(0, nom.Length \ 600).Select(Function(i) nom.Substring(i * 600, 4)).ToList()
-        CollectionAssert.IsSubsetOf({"0103", "0104"}, claves, String.Join("|", Dialogos.Mensajes))
+        CollectionAssert.IsSubsetOf({"0103", "0104"}, Claves(), String.Join("|", Dialogos.Mensajes))
     End Sub
 
     ' Another station holds NOMAS when Timbrar CFDI (duro51's Command19) opens it after making its busy marker: the
@@ -585,7 +586,7 @@ Public Class MarcaDeOcupadoTests
         Mironix.My.MyProject.Forms.duro51 = Nothing
         Dim f = Mironix.My.MyProject.Forms.duro51
         f.Show()
-        Using otro As New FileStream(prog & "NOMAS01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "NOMAS01.TXT")
             Dialogos.Responder("OK")
             f.Command19.PerformClick()
         End Using
@@ -614,7 +615,7 @@ Public Class MarcaDeOcupadoTests
         Dim f = Mironix.My.MyProject.Forms.duro62
         f.Show()
         Dialogos.Responder("OK", "Cancel")
-        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
             f.Command1.PerformClick()
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -635,7 +636,7 @@ Public Class MarcaDeOcupadoTests
         Dim f = Mironix.My.MyProject.Forms.duro72
         f.Show()
         f.Text1.Text = "151225" : f.Text2.Text = "" : f.Text3.Text = "15"
-        Using otro As New FileStream(prog & "MSTNOM1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MSTNOM1.TXT")
             f.Button1.PerformClick()
         End Using
         Assert.IsTrue(Dialogos.Dijo("Otro usuario"), String.Join("|", Dialogos.Mensajes))
@@ -654,7 +655,7 @@ Public Class MarcaDeOcupadoTests
     Public Sub VacacionesYAguinaldoConTempoOcupadoNoDejanLaMarca()
         prog = Carpetas.Preparar("R79")
         NominaPrueba.AnioDePrueba(prog)
-        Using otro As New FileStream(prog & "TEMPO1.TXT", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "TEMPO1.TXT")
             Dim v = Mironix.My.MyProject.Forms.duro19
             v.Show()
             v.Text1.Text = "151225" : v.Text2.Text = "" : v.Text3.Text = "15" : v.Text4.Text = ""
@@ -697,7 +698,7 @@ Public Class MarcaDeOcupadoTests
         Dim dejada = True
         BotonesYTeclasTests.DesdeElMenu(Of duro08)(Function(m) m.dep, Sub(f)
                                                                          f.List1.SelectedIndex = 2
-                                                                         Using otro As New FileStream(prog & "MSTDEP1.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                                                                         Using otro = Carpetas.Ocupado(prog & "MSTDEP1.TXT")
                                                                              f.Command3.PerformClick()
                                                                          End Using
                                                                          dejada = File.Exists(prog & "duro081.txt")

@@ -572,7 +572,7 @@ Public Class NominaEnProcesoTests
         Dim f = Mironix.My.MyProject.Forms.duro55
         f.Show()
         f.Text36.Text = "1234567"
-        Using otro As New FileStream(prog & "MSTNOM01.TXT", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        Using otro = Carpetas.Ocupado(prog & "MSTNOM01.TXT")
             Dialogos.Responder("OK", "OK", "OK", "Cancel")
             CType(f.Controls(cual), Button).PerformClick()
         End Using
